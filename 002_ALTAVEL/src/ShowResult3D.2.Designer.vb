@@ -1,0 +1,56 @@
+Partial Class ShowResult3D
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents SplitContainer1 As System.Windows.Forms.SplitContainer
+    Friend WithEvents SplitContainer2 As System.Windows.Forms.SplitContainer
+    Public WithEvents jieduanhao As System.Windows.Forms.ComboBox
+    Public WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents TabControlJF As System.Windows.Forms.TabControl
+    Friend WithEvents TabPageCD As System.Windows.Forms.TabPage
+    Friend WithEvents SplitContainer7 As System.Windows.Forms.SplitContainer
+    Friend WithEvents ButtonCD As System.Windows.Forms.Button
+    Friend WithEvents TextBoxCD As System.Windows.Forms.TextBox
+    Friend WithEvents LabelCDZS As System.Windows.Forms.Label
+    Friend WithEvents LabelCDFW As System.Windows.Forms.Label
+    Friend WithEvents DataGridViewCD As System.Windows.Forms.DataGridView
+    Friend WithEvents TabPageJF As System.Windows.Forms.TabPage
+    Friend WithEvents SplitContainer6 As System.Windows.Forms.SplitContainer
+    Friend WithEvents ButtonJF As System.Windows.Forms.Button
+    Friend WithEvents TextBoxJF As System.Windows.Forms.TextBox
+    Friend WithEvents LabelJFZS As System.Windows.Forms.Label
+    Friend WithEvents LabelJFFW As System.Windows.Forms.Label
+    Friend WithEvents DataGridViewJF As System.Windows.Forms.DataGridView
+    Public WithEvents cboxAimstress As System.Windows.Forms.ComboBox
+    Friend WithEvents ContextMenuStrip1 As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents miniToolStrip As System.Windows.Forms.ToolStrip
+    Friend WithEvents TabControlTX As System.Windows.Forms.TabControl
+    Friend WithEvents TabPageJG As System.Windows.Forms.TabPage
+    Friend WithEvents TabPageDM As System.Windows.Forms.TabPage
+    Friend WithEvents ProgressBar As openglFramework.OpenGLControlProfessional
+    Friend WithEvents ToolStrip1 As System.Windows.Forms.ToolStrip
+    Friend WithEvents ToolStripButtonF As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButtonB As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButtonT As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButtonU As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButtonL As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButtonR As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButtonWN As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButtonEN As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButtonES As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButtonWS As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStrip2 As System.Windows.Forms.ToolStrip
+    Friend WithEvents ToolStripButtonBC As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButtonBX As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripButtonXK As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButtonYY As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButtonXY As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripButtonHY As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButtonJD As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButtonDY As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButtonXYZ As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ProgressBar1 As System.Windows.Forms.ProgressBar
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+End Class

@@ -1,0 +1,6 @@
+''' <summary>
+''' Declares no members, so it carries no state or behaviour of its own.
+''' </summary>
+Public Class buckleCases
+
+End Class

@@ -1,0 +1,12 @@
+namespace openglFramework
+{
+    /// <summary>
+    /// Values 0 to 2 by order; default is TRUSS_FORCE.
+    /// </summary>
+    public enum TrussForceType
+    { 
+        TRUSS_FORCE,
+        TRUSS_STRESS,
+        TRUSS_STRAIN
+    }
+}

@@ -1,0 +1,19 @@
+namespace Geometry
+{
+    internal class MiniError
+    {
+        private const float _mini = 0.000001f;
+
+        /// <summary>
+        /// 微调参数，起到辅助对齐的效果
+        /// </summary>
+        /// <param name="f"></param>
+        public static void ErrorAdjust(ref float f)
+        {
+            // Every value below the threshold becomes 0, including every negative number, not only
+            // values close to zero.
+            if (f < _mini)
+                f = 0;
+        }
+    }
+}
