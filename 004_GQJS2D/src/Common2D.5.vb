@@ -1,5 +1,4 @@
 Partial Module Common2D
-    Public Const WUCHA100 As Double = 0.005
     Public Const MAXJM0 As Integer = 100
 
 

@@ -3,7 +3,6 @@ Partial Module Common2D
 '2008.5.1
 '常数
     Public Const pi As Double = 3.14159265359
-    Public Const pi_2 As Double = 1.570796326795
 '变截面，节段，横向力等模型
 
     '箱梁横向分段的原理，将大的梯形或矩形（截面）划分为小的梯形或矩形，每一个小的分为两个三角形

@@ -106,9 +106,9 @@ Err_Renamed:
                 Return kNstr
             End If
         Next n
-        ' A miss returns the length, not zero, so it looks like a match on the last character. An
-        ' empty CHRACTER gives 0, and only a single-character str can match.
-        kNstr = LENGTH
+        ' A miss returns one past the end, so a closing mark that is absent takes the text to the
+        ' end. An empty CHRACTER gives 1, and only a single-character str can match.
+        kNstr = LENGTH + 1
         Return kNstr
     End Function
     '##########################################################################################################################################################
@@ -136,8 +136,8 @@ Err_Renamed:
         On Error GoTo Err_Renamed
         n = kNstr(CHRACTER, str1) + 1
         m = kNstr(CHRACTER, str2)
-        ' An empty str2 never matches, so the extra one makes the value run to the end. For
-        ' example, "N=12" with "=" and "" gives n=3 and m=5, hence "12".
+        ' An empty str2 never matches, so the value runs to the end. For example, "N=12" with "="
+        ' and "" gives n=3 and m=6, hence "12".
         If (str2 = "") Then
             m += 1
         End If

@@ -100,10 +100,10 @@ Partial Module READWRITE2D
         MsgBox("组合截面合成时出错！")
     End Sub
     '获取混凝土强度等级
-    Public Sub HNTBZHQD(ByVal Fcd As Double, ByVal Ftd As Double, ByVal Fck As Double, ByVal Ftk As Double, ByVal Cbh As Double)
+    Public Sub HNTBZHQD(ByVal Fcd As Double, ByRef Ftd As Double, ByRef Fck As Double, ByRef Ftk As Double, ByRef Cbh As Double)
         On Error Resume Next
-        ' The first bound above Fcd picks the grade, e.g. 13.8 gives 30. At Fcd of 35 or more
-        ' nothing is assigned.
+        ' The first bound above Fcd picks the grade, e.g. 13.8 gives 30. Fcd of 33 or more gives
+        ' the top grade, 80.
         If Fcd < 7 Then
             Cbh = 15 : Ftd = 0.88 : Fck = 10 : Ftk = 1.27
         ElseIf Fcd < 10 Then
@@ -130,7 +130,7 @@ Partial Module READWRITE2D
             Cbh = 70 : Ftd = 2.07 : Fck = 44.5 : Ftk = 3.0
         ElseIf Fcd < 33 Then
             Cbh = 75 : Ftd = 2.1 : Fck = 47.4 : Ftk = 3.05
-        ElseIf Fcd < 35 Then
+        Else
             Cbh = 80 : Ftd = 2.14 : Fck = 50.2 : Ftk = 3.1
         End If
     End Sub
