@@ -256,10 +256,10 @@ namespace Geometry {
 													else {
 																	float _yPos = 0;
 																	// Height of the circle at a horizontal offset of
-																	// span/2 − zPos from the centre, minus |centre y|.
-																	// In the example above, zPos 0 gives 0 and zPos 5
-																	// gives 5. Offsets larger than the radius give NaN.
-																	_yPos = (float)Math.Sqrt(_radius * _radius - (_span / 2 - zPos) * (_span / 2 - zPos)) - (float)Math.Abs(_centerPt.y);
+																	// zPos − centre z from the centre. In the example
+																	// above, zPos 0 gives 0 and zPos 5 gives 5. Offsets
+																	// larger than the radius give NaN.
+																	_yPos = (float)Math.Sqrt(_radius * _radius - (zPos - _centerPt.z) * (zPos - _centerPt.z)) + _centerPt.y;
 																	return _yPos;
 													}
 									}

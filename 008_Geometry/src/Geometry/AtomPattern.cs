@@ -204,7 +204,7 @@ namespace Geometry
             if (!AnalysisMap(cmap, pointNum, ref mx))
                 return false;
             //计算矩阵
-            Matrix result = mx.EchelonForm();
+            Matrix result = mx.ReducedEchelonForm();
             // Any nonzero return value means some diagonal entry of the reduced form is 0, and the
             // method gives up without changing PointList.
             if (CheckMapTable(mx, result, pointNum) != -1)
@@ -214,14 +214,12 @@ namespace Geometry
             {
                 string ptname = "pts_" + i;
                 Point3D pt = new Point3D();
-                // The solution is read from row i*3 and column pointNum*3, while AnalysisMap
-                // writes columns ii*2, ii*2+1 and pointNum*2. Rows are turned back from offsets
-                // into absolute points by adding the previous point, the reverse of
-                // GetGeoParaList.
+                // Rows are turned back from offsets into absolute points by adding the previous
+                // point, the reverse of GetGeoParaList.
                 if (i == 0)
-                    pt = new Point3D((float)result[i * 3, pointNum * 3].ToDouble(), (float)result[i * 3 + 1, pointNum * 3].ToDouble(), (float)result[i * 3 + 2, pointNum * 3].ToDouble());
+                    pt = new Point3D((float)result[i * 2, pointNum * 2].ToDouble(), (float)result[i * 2 + 1, pointNum * 2].ToDouble(), 0);
                 else
-                    pt = new Point3D((float)result[i * 3, pointNum * 3].ToDouble(), (float)result[i * 3 + 1, pointNum * 3].ToDouble(), (float)result[i * 3 + 2, pointNum * 3].ToDouble()) + PointList[i - 1];
+                    pt = new Point3D((float)result[i * 2, pointNum * 2].ToDouble(), (float)result[i * 2 + 1, pointNum * 2].ToDouble(), 0) + PointList[i - 1];
                 PointList.Add(pt);
             }
 
@@ -242,8 +240,8 @@ namespace Geometry
             // caller passes in is not read.
             ech = mat.ReducedEchelonForm();
             int i = 0;
-            // The scan covers pointNum*3 diagonal entries, and the first zero found is returned.
-            for (i = 0; i < pointNum * 3; i++)
+            // The scan covers pointNum*2 diagonal entries, and the first zero found is returned.
+            for (i = 0; i < pointNum * 2; i++)
             {
                 if (ech[i, i] == 0)
                 {
@@ -361,9 +359,7 @@ namespace Geometry
                 if (dr["ParaType"].ToString() == "operation")
                 {
                     string ss = dr["ParaMap"].ToString();
-                    // Operation rows written by setOperationInMapTable use "start_end" with an
-                    // underscore, so splitting on '-' does not separate them.
-                    string[] re = ss.Split('-');
+                    string[] re = ss.Split('_');
                     int start = Convert.ToInt32(re[0]);
                     int end = Convert.ToInt32(re[1]);
                     //操作图元数据

@@ -6,6 +6,10 @@ namespace Geometry {
 					/// 悬链线类
 					/// </summary>
 					public class CatenaryCurve : Curve {
+									/// <summary>
+									/// 悬链线参数 a：y = a·(cosh(z/a) − 1)，在跨端取值为垂度
+									/// </summary>
+									private double _a;
 									#region Constructors
 									public CatenaryCurve() {
 									}
@@ -21,9 +25,15 @@ namespace Geometry {
 													// Goes through Height, so a zero height becomes 1
 													// before the divisions below.
 													Height = height;
-													// Length = span²/(4h)·sinh(4h/span). Span 10 with
-													// height 2.5 gives 10·sinh(1) ≈ 11.75.
-													_length = ((float)(_span * _span / (4 * _height) * Math.Sinh(4 * _height / _span)));
+													// a solves a·(cosh(span/2a) − 1) = h by iteration,
+													// starting from the parabola's span²/(8h).
+													_a = _span * _span / (8 * _height);
+													for (int i = 0; i < 60; i++) {
+																	double c = 1 + Math.Abs(_height / _a);
+																	_a = Math.Sign(_height) * _span / 2 / Math.Log(c + Math.Sqrt(c * c - 1));
+													}
+													// Length = 2a·sinh(span/2a).
+													_length = (float)(2 * _a * Math.Sinh(_span / 2 / _a));
 									}
 									#endregion
 									#region Methods
@@ -40,15 +50,13 @@ namespace Geometry {
 																	double pos = _span / dividePart;
 																	float zPos = Convert.ToSingle(-_span / 2 + pos * i);
 																	// yPos is the catenary rise at zPos, measured from
-																	// midspan, with parameter span²/(8h). yMax is the
-																	// same rise at the ends.
-																	float yPos = Convert.ToSingle(_span * _span / (8 * _height) * (Math.Cosh(8 * _height * zPos / (_span * _span)) - 1));
-																	float yMax = Convert.ToSingle(_span * _span / (8 * _height) * (Math.Cosh(8 * _height * _span / 2 / (_span * _span)) - 1));
+																	// midspan. yMax is the same rise at the ends.
+																	float yPos = Convert.ToSingle(_a * (Math.Cosh(zPos / _a) - 1));
+																	float yMax = Convert.ToSingle(_a * (Math.Cosh(_span / 2 / _a) - 1));
 																	float _x = _startPoint.x;
 																	// The ±height terms cancel, so y = start y + yMax −
 																	// yPos. That equals start y at both ends and start y
-																	// + yMax at midspan. yMax is not exactly h: span 10
-																	// with height 2.5 gives 5·(cosh 1 − 1) ≈ 2.72.
+																	// + yMax at midspan.
 																	float _y = _startPoint.y - (yPos - _height) + (yMax - _height);
 																	float _z = _startPoint.z + (_span / 2 + zPos);
 																	plist.Add(new Point3D(_x, _y, _z));
@@ -77,10 +85,8 @@ namespace Geometry {
 									/// <returns></returns>
 									public override float GetYPos(float xPos) {
 													float yPos = 0;
-													// xPos is measured from the span start at 0, not
-													// from the start point's z.
-													yPos = Convert.ToSingle(_span * _span / (8 * _height) * (Math.Cosh(8 * _height * (xPos - _span / 2) / (_span * _span)) - 1));
-													float yMax = Convert.ToSingle(_span * _span / (8 * _height) * (Math.Cosh(8 * _height * _span / 2 / (_span * _span)) - 1));
+													yPos = Convert.ToSingle(_a * (Math.Cosh((xPos - _startPoint.z - _span / 2) / _a) - 1));
+													float yMax = Convert.ToSingle(_a * (Math.Cosh(_span / 2 / _a) - 1));
 													return _startPoint.y - (yPos - _height) + (yMax - _height);
 									}
 									#endregion

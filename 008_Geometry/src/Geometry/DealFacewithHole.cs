@@ -43,9 +43,7 @@ namespace Geometry {
 													if (faceTmp.EdgeList.Count == 0) { }
 													else {
 																	Point3D pt1 = faceTmp.EdgeList[ 0 ].beginPoint;
-																	// Compares against the current culture's text for
-																	// NaN, so this check depends on the culture.
-																	if (pt1.x.ToString() == "非数字" || pt1.y.ToString() == "非数字" || pt1.z.ToString() == "非数字") { return; }
+																	if (float.IsNaN(pt1.x) || float.IsNaN(pt1.y) || float.IsNaN(pt1.z)) { return; }
 																	Point3D start = Point3D.Copy(faceTmp.EdgeList[ 0 ].beginPoint);
 																	List<Point3D> cell = new List<Point3D>();
 																	// Follows the edges whose begin point matches the

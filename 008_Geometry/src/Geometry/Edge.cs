@@ -21,6 +21,7 @@ namespace Geometry
         public Edge(Point3D beginPoint, Vector normal, float length)
         {
             this.beginPoint = beginPoint;
+            normal = Vector.Copy(normal);
             normal.Normalize();
             this.length = length;
             endPoint = new Point3D();

@@ -961,7 +961,9 @@ namespace Geometry
         public static void Adjust(Face f)
         {
             // Rebuilds the edge list from the loops that FanFace produces. Other fields are left
-            // as they are.
+            // as they are. A single splitting edge (see Volume.SplitPolygon) is no loop and stays.
+            if (f.EdgeList.Count < 2)
+                return;
             FanFace FF = new FanFace(f);
             List<Edge> LE = new List<Edge>();
             for (int i = 0; i < FF.FaceList.Count; i++)

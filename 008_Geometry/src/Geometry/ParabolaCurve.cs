@@ -70,7 +70,7 @@ namespace Geometry {
 									/// <returns></returns>
 									public override float GetYPos(float zPos) {
 													float yPos = 0;
-													yPos = Convert.ToSingle(-4 * _height / (_span * _span) * (zPos - _startPoint.y) * (zPos - _startPoint.y) + 4 * _height / _span * (zPos - _startPoint.y));
+													yPos = Convert.ToSingle(-4 * _height / (_span * _span) * (zPos - _startPoint.z) * (zPos - _startPoint.z) + 4 * _height / _span * (zPos - _startPoint.z));
 													return yPos + _startPoint.y;
 									}
 									#endregion

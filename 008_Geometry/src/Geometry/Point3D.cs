@@ -125,7 +125,8 @@ namespace Geometry
         public static Point3D DtoPaceDY(Point3D pt, Face face1)
         {
             face1.GetNormalOfFace(ref face1);
-            Vector normal = face1.Normal;//获取面的法向量
+            Vector normal = Vector.Copy(face1.Normal);//获取面的法向量
+            normal.Normalize();
             Point3D P = face1.Point3DList[0];//获取面上的任意一点
             float D = -Vector.Dot(P, normal);
 
@@ -237,6 +238,7 @@ namespace Geometry
         /// <returns>Point</returns>
         public static Point3D Move(Point3D p, Vector v, float d)
         {
+            v = Vector.Copy(v);
             v.Normalize();
             return new Point3D(p.x + v.x * d, p.y + v.y * d, p.z + v.z * d);
         }

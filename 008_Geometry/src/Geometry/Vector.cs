@@ -45,11 +45,13 @@ namespace Geometry
         }
 
         /// <summary>
-        /// 单位化（改变自身）。
+        /// 单位化（改变自身）；零向量保持为零。
         /// </summary>
         public void Normalize()
         {
             float length = Length();
+            if (length == 0)
+                return;
             x /= length;
             y /= length;
             z /= length;
@@ -123,6 +125,33 @@ namespace Geometry
         public static Vector operator -(Vector a)
         {
             return new Vector(-a.x, -a.y, -a.z);
+        }
+
+        /// <summary>
+        /// 各分量之差都小于 0.0001 时相等。
+        /// </summary>
+        public static bool operator ==(Vector a, Vector b)
+        {
+            if (ReferenceEquals(a, b))
+                return true;
+            if (a is null || b is null)
+                return false;
+            return Math.Abs(a.x - b.x) < 0.0001f && Math.Abs(a.y - b.y) < 0.0001f && Math.Abs(a.z - b.z) < 0.0001f;
+        }
+
+        public static bool operator !=(Vector a, Vector b)
+        {
+            return !(a == b);
+        }
+
+        public override bool Equals(object obj)
+        {
+            return base.Equals(obj);
+        }
+
+        public override int GetHashCode()
+        {
+            return base.GetHashCode();
         }
 
         public static Vector operator *(float n, Vector a)

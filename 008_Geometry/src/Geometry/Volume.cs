@@ -621,10 +621,10 @@ namespace Geometry
 
                  }
                  V.FaceList.Add(F21);
-                 // The last face added is the far cap, and its normal is flipped so that it points
-                 // away from the solid.
-                 Vector test = new Vector(-V.FaceList[V.FaceList.Count - 1].Normal.x, -V.FaceList[V.FaceList.Count - 1].Normal.y, -V.FaceList[V.FaceList.Count - 1].Normal.z);
-                 V.FaceList[V.FaceList.Count - 1].Normal = test;
+                 // The first face is the reversed near cap, and its normal is flipped so that it
+                 // points away from the solid.
+                 Vector test = new Vector(-V.FaceList[0].Normal.x, -V.FaceList[0].Normal.y, -V.FaceList[0].Normal.z);
+                 V.FaceList[0].Normal = test;
              }
              else
              {
