@@ -1,6 +1,5 @@
 using System;
 using System.Windows.Forms;
-using CSharpAlgorithm.Algorithm;
 using System.Drawing;
 using Geometry;
 
@@ -17,7 +16,7 @@ namespace openglFramework
         /// <param name="edgecolor"></param>
         /// <param name="Issolidevis">实体是否显示</param>
         /// <param name="IsBeamGB">梁是否显示圆径</param>
-        public void ShowModelWithoutResult(OpenGLControlProfessional currentControl, ProgressBar progressBar1, Color edgecolor, bool Issolidevis, bool IsBeamGB)
+        public void ShowModelWithoutResult(OpenGLControlProfessional currentControl, ProgressBar progressBar1, Color edgecolor, bool Issolidevis = true, bool IsBeamGB = true)
         {
             // Running count of processed cells, shells, trusses, beams and constraints; it drives
             // the progress bar. Node labels are not counted, so nodes never move the bar.
@@ -65,10 +64,6 @@ namespace openglFramework
                         }
                     }
                 }
-
-                // NodeList is emptied once its labels are built. findLoadSize reads NodeList, so
-                // after this call it sees the empty-list case and returns 0.1.
-                NodeList.Clear();
 
                 int num111 = DateTime.Now.Minute * 60 + DateTime.Now.Second;
                 // num222 holds elapsed seconds built from minute*60+second. This goes negative

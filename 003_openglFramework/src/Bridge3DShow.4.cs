@@ -4,7 +4,6 @@ using System.Windows.Forms;
 using System.Drawing;
 using Geometry;
 using System.Threading;
-using CSharpAlgorithm.Algorithm;
 namespace openglFramework
 {
     public partial class Bridge3DShow
@@ -398,9 +397,10 @@ namespace openglFramework
                     return false;
                 }
                 double InPlaneRadius;
-                // When _Isaddzz is set, the magnitude comes from FDises instead of Dises. Only
-                // Dises is checked for the step, though.
-                if (!_Isaddzz)
+                // As in Node.UpdatePos and UpdateColorByDisplace, _Isaddzz takes the absolute
+                // displacement (Dises) and otherwise the difference (FDises). Only Dises is
+                // checked for the step, though.
+                if (_Isaddzz)
                     InPlaneRadius = Math.Sqrt(Vector.Dot(node.Dises[step], node.Dises[step]));
                 else
                     InPlaneRadius = Math.Sqrt(Vector.Dot(node.FDises[step], node.FDises[step]));

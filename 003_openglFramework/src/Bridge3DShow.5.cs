@@ -4,7 +4,6 @@ using System.Linq;
 using System.Windows.Forms;
 using System.Drawing;
 using Geometry;
-using Algorithm;
 
 
 namespace openglFramework
@@ -474,7 +473,7 @@ namespace openglFramework
                             }
                         }
                     }
-                    Geometry.StressIntegral sgmnIntegral = new StressIntegral();
+                    StressIntegral sgmnIntegral = new StressIntegral();
                     if (sType == 1)
                     {
                         Result = sgmnIntegral.Sgmn(ptAimStress, vc1);
@@ -528,14 +527,14 @@ namespace openglFramework
             // reached with a zero-length side.
             if (a == 0)
             {
-                fac0 = 1.0f;
-                fac1 = 0.0f;
+                fac0 = 0.0f;
+                fac1 = 1.0f;
                 return true;
             }
             if (b == 0)
             {
-                fac0 = 0.0f;
-                fac1 = 1.0f;
+                fac0 = 1.0f;
+                fac1 = 0.0f;
                 return true;
             }
             Geometry.Vector cVector = new Geometry.Vector(Pt0, Pt1);

@@ -4,7 +4,6 @@ using System.Linq;
 using System.Windows.Forms;
 using Geometry;
 using System.Drawing;
-using CSharpAlgorithm.Algorithm;
 using System.Xml.Serialization;
 
 namespace openglFramework

@@ -1,7 +1,6 @@
 using System;
 using System.Collections.Generic;
 using System.Linq;
-using Util;
 using System.Windows.Forms;
 using Geometry;
 using System.Drawing;
@@ -15,7 +14,7 @@ namespace openglFramework
     /// type must be serializable too.
     /// </summary>
     [Serializable]
-    public class Bridge3DShow
+    public partial class Bridge3DShow
     {
         /// <summary>
         /// Each minimum starts at 1e10 and each maximum at -1e10, so the first real result replaces

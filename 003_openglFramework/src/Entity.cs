@@ -4,7 +4,6 @@ using OpenGL;
 using Geometry;
 using System.Drawing;
 using System.Collections.Generic;
-using PluginInterface;
 using System.IO;
 namespace openglFramework
 {
@@ -773,10 +772,12 @@ namespace openglFramework
         public override void DrawEdges()
         {
             base.Draw();
+            OpenGL.gl.Begin(OpenGL.gl.LINE_LOOP);
             foreach (Single[] item in vertices)
             {
                 OpenGL.gl.Vertex3fv(item);	//顶点的描述函数
             }
+            OpenGL.gl.End();
         }
 
         //绘制阴影的方式

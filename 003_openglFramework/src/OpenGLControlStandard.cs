@@ -1,5 +1,5 @@
-using openglFramework.Properties;
 using System;
+using Geometry;
 using System.Collections;
 using System.Collections.Generic;
 using System.ComponentModel;
@@ -241,24 +241,24 @@ namespace openglFramework
             OpenGL.gl.Disable(OpenGL.GL_BLEND);
             OpenGL.gl.Color3f(255 - backgroundBottomColor.R, 255 - backgroundBottomColor.G, 255 - backgroundBottomColor.B);
             DrawBoldText(4, Height - 36, TypeNote);
-            DrawText(32, Height - 207 + 140, (_stressMax * 1d).ToString("0.000"));
-            // Nine colour bands get ten labels at min + (max - min) * k / 9. For min 0 and max 90
-            // the labels read 0, 10, ... 90 from bottom to top.
-            double stress9 = _stressMin + (_stressMax - _stressMin) * 8d / 9d;
+            // The nine swatches are the colours Node.ColorInterpolation gives at the ends of its
+            // eight bands, so each is labelled min + (max - min) * k / 8. For min 0 and max 80
+            // the labels read 0, 10, ... 80 from bottom to top.
+            double stress9 = _stressMin + (_stressMax - _stressMin) * 8d / 8d;
             DrawText(32, Height - 207 + 125, (stress9).ToString("0.000"));
-            double stress8 = _stressMin + (_stressMax - _stressMin) * 7d / 9d;
+            double stress8 = _stressMin + (_stressMax - _stressMin) * 7d / 8d;
             DrawText(32, Height - 207 + 111, (stress8).ToString("0.000"));
-            double stress7 = _stressMin + (_stressMax - _stressMin) * 6d / 9d;
+            double stress7 = _stressMin + (_stressMax - _stressMin) * 6d / 8d;
             DrawText(32, Height - 207 + 94, (stress7).ToString("0.000"));
-            double stress6 = _stressMin + (_stressMax - _stressMin) * 5d / 9d;
+            double stress6 = _stressMin + (_stressMax - _stressMin) * 5d / 8d;
             DrawText(32, Height - 207 + 78, (stress6).ToString("0.000"));
-            double stress5 = _stressMin + (_stressMax - _stressMin) * 4d / 9d;
+            double stress5 = _stressMin + (_stressMax - _stressMin) * 4d / 8d;
             DrawText(32, Height - 207 + 62, (stress5).ToString("0.000"));
-            double stress4 = _stressMin + (_stressMax - _stressMin) * 3d / 9d;
+            double stress4 = _stressMin + (_stressMax - _stressMin) * 3d / 8d;
             DrawText(32, Height - 207 + 47, (stress4).ToString("0.000"));
-            double stress3 = _stressMin + (_stressMax - _stressMin) * 2d / 9d;
+            double stress3 = _stressMin + (_stressMax - _stressMin) * 2d / 8d;
             DrawText(32, Height - 207 + 31, (stress3).ToString("0.000"));
-            double stress2 = _stressMin + (_stressMax - _stressMin) * 1d / 9d;
+            double stress2 = _stressMin + (_stressMax - _stressMin) * 1d / 8d;
             DrawText(32, Height - 207 + 16, (stress2).ToString("0.000"));
             double stress1 = _stressMin;
             DrawText(32, Height - 207, (stress1).ToString("0.000"));
@@ -482,10 +482,10 @@ namespace openglFramework
                                         {
                                             if (truss.TrussID == li.LineID)
                                             {
-                                                if (!trussIds.Contains(ser))
+                                                if (!trussIds.Contains(truss.TrussID))
                                                 {
                                                     trussIds.Add(truss.TrussID);
-                                                    groupIds.Add(ser);
+                                                    if (!groupIds.Contains(ser)) groupIds.Add(ser);
                                                 }
                                             }
                                         }
@@ -493,20 +493,17 @@ namespace openglFramework
                                         {
                                             if (beam.BeamID == li.LineID)
                                             {
-                                                if (!beamIds.Contains(ser))
+                                                if (!beamIds.Contains(beam.BeamID))
                                                 {
                                                     beamIds.Add(beam.BeamID);
-                                                    groupIds.Add(ser);
+                                                    if (!groupIds.Contains(ser)) groupIds.Add(ser);
                                                 }
                                             }
                                         }
                                     }
                                 }
+                                else if (!selectedIDs.Contains(ID)) { selectedIDs.Add(ID); }
 
-                            }
-                            else
-                            {
-                                if (!selectedIDs.Contains(ID)) { selectedIDs.Add(ID); }
                             }
                         }
                     }
@@ -547,7 +544,7 @@ namespace openglFramework
                         {
                             foreach (int t in beamIds)
                             {
-                                if (t == beam.BeamInEntitiesID)
+                                if (t == beam.BeamID)
                                     if (entities.ContainsKey(beam.BeamInEntitiesID))
                                     {
                                         EntityStandard es = (EntityStandard)entities[beam.BeamInEntitiesID];
@@ -559,7 +556,7 @@ namespace openglFramework
                         {
                             foreach (int t in trussIds)
                             {
-                                if (t == truss.TrussInEntitiesID)
+                                if (t == truss.TrussID)
                                     if (entities.ContainsKey(truss.TrussInEntitiesID))
                                     {
                                         EntityStandard es = (EntityStandard)entities[truss.TrussInEntitiesID];
@@ -568,13 +565,11 @@ namespace openglFramework
                             }
                         }
                     }
-                    if (onlyOne)
+                    foreach (int i in selectedIDs)
                     {
-                        foreach (int i in selectedIDs)
-                        {
-                            EntityStandard es = (EntityStandard)entities[i];
-                            es.Selected = !es.Selected;
-                        }
+                        if (!entities.ContainsKey(i)) continue;
+                        EntityStandard es = (EntityStandard)entities[i];
+                        es.Selected = !es.Selected;
                     }
                     // This redraws with the normal colours so the ID colours never reach the
                     // screen.
@@ -632,14 +627,12 @@ namespace openglFramework
                             }
                         }
                     }
-                    if (onlyOne)
+                    foreach (int i in selectedIDs)
                     {
-                        foreach (int i in selectedIDs)
-                        {
-                            EntityStandard es = (EntityStandard)entities[i];
-                            EntityStandard.SelectedColor = Color.Yellow;
-                            es.Selected = true;
-                        }
+                        if (!entities.ContainsKey(i)) continue;
+                        EntityStandard es = (EntityStandard)entities[i];
+                        EntityStandard.SelectedColor = Color.Yellow;
+                        es.Selected = true;
                     }
                     DrawScene(false, true); // no repicking of the entities    
                 }

@@ -2,9 +2,6 @@ using System;
 using System.Collections.Generic;
 using System.Drawing;
 using OpenGL;
-using PWBGeometry3d;
-using PWBGeometry3d.Actions;
-using PWBGeometry3d.Actions.EntityModifiers;
 
 namespace openglFramework
 {

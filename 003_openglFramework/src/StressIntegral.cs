@@ -3,7 +3,6 @@ using System.Collections;
 using System.Collections.Generic;
 using System.Windows.Forms;
 using Geometry;
-using Calculation;
 using Color = System.Drawing.Color;
 using PointF = System.Drawing.PointF;
 

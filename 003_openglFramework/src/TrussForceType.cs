@@ -7,6 +7,8 @@ namespace openglFramework
     { 
         TRUSS_FORCE,
         TRUSS_STRESS,
-        TRUSS_STRAIN
+        TRUSS_STRAIN,
+        /// <summary>No truss result: trusses are drawn uncoloured.</summary>
+        None
     }
 }

@@ -1,9 +1,6 @@
 Imports Bridge3DShow.Bridge3DShow
 Partial Module mainprog3D
 
-    Public Const pi_2 As Single = 1.5707964F
-    Public Const WUCHA100 As Single = 0.005F
-
     '-----------拱形模型增加变量：QMXHLJM------------
     '拱形模型，已经找到的每道桥梁（弱桥）的所有相同弱信息的模型单元数量，
 

@@ -5,15 +5,6 @@ Imports GeometryPWB
 
 Partial Module mainprog3D
 
-    ''' <summary>
-    ''' Stored as Single, so only about 7 significant digits are kept.
-    ''' </summary>
-    Public Const pi As Single = 3.14159265358979
-    ''' <summary>
-    ''' Tolerance in model length units for coincident nodes and the on-edge test.
-    ''' </summary>
-    Public Const WUCHA100 As Single = 0.005
-
     Public Sub HeBingNode(ByVal i As Integer, ByVal j As Integer, ByVal ki As Integer, ByVal kj As Integer, ByRef Ele_Node(,) As Integer, ByRef HeBingYN(,) As Boolean, ByRef XYZ_Ele As XYZ_Element)
 
         '单元节点合并 单元的I或J节点的合并

@@ -7,12 +7,16 @@ Public Class MyDll
 
     '取得结构坐标单元数据
     Public Function GetModel(ByVal SOLID_YN As Boolean, ByVal Solid_LX As Integer, ByRef XYZ_Ele As Object) As Boolean
+        ' The licence check runs before the backup file is opened.
+        If JIAMI() = False Then Return False
+        Return GetModelM(SOLID_YN, Solid_LX, XYZ_Ele)
+    End Function
+
+    ' Any runtime error shows a message and returns False.
+    Friend Function GetModelM(ByVal SOLID_YN As Boolean, ByVal Solid_LX As Integer, ByRef XYZ_Ele As Object) As Boolean
         On Error GoTo L0
-        GetModel = False
-        ' The licence check runs before the backup file is opened. Any runtime error shows a
-        ' message and returns False.
-        If JIAMI() = False Then Exit Function
-        READWRITE.OpenBLTSAVEBAK()
+        GetModelM = False
+        If Not READWRITE.OpenBLTSAVEBAK() Then Exit Function
         SolidChange = True
         If Solid_LX = 1 Then SolidLX = True Else SolidLX = False
         ' LISANFA 0 selects beam elements and any other value solid elements. SOLID_YN adds node
@@ -25,7 +29,7 @@ Public Class MyDll
                 If Not OUTJFDJ.SetNodeFunction(XYZ_Ele) Then Exit Function
             End If
         End If
-        GetModel = True
+        GetModelM = True
         Exit Function
 L0:
         MsgBox("提取结构坐标单元数据时出错！请与开发商联系？", MsgBoxStyle.OkCancel, "控制参数转换有限元模型模块")
@@ -41,6 +45,15 @@ L0:
                               ByRef XIANSHU As Integer, ByRef JS0 As Integer, _
                               ByRef JBV0 As Integer, ByRef JVS() As Integer, _
                               ByRef SSC(,) As Double, ByVal JiemianTX(,) As Double) As Boolean
+        If Me.JIAMI = False Then Return False
+        Return CHANGEDXFM(dxfsign, JMH, XIANSHU, JS0, JBV0, JVS, SSC, JiemianTX)
+    End Function
+
+    Friend Function CHANGEDXFM( _
+            ByVal dxfsign As Boolean, ByVal JMH As Integer, _
+                              ByRef XIANSHU As Integer, ByRef JS0 As Integer, _
+                              ByRef JBV0 As Integer, ByRef JVS() As Integer, _
+                              ByRef SSC(,) As Double, ByVal JiemianTX(,) As Double) As Boolean
         Dim JMK(20) As Integer, XSH() As Double, gfp() As Double, Sjj(,,) As Double
         Dim N0, D3, i, j, k, kk, kk0, t, m, k2, q, jj, JS, JS1, ZZ, By0 As Integer
         Dim FL, fl0, zbj, wz, ab, ad As Double
@@ -50,9 +63,8 @@ L0:
         Dim fksj(20) As Double
         Dim ALONE(XIANSHU) As Boolean
 
-        CHANGEDXF = False
+        CHANGEDXFM = False
         On Error GoTo err1
-        If Me.JIAMI = False Then Exit Function
         '将JiemianTX(,)中的共线线段合并
         SolidEle.HeBingGongXian(XIANSHU, JiemianTX)
 
@@ -538,7 +550,7 @@ L0:
         ' new section's slot.
         JVS(JMH) = JMK(1)
 
-        CHANGEDXF = True
+        CHANGEDXFM = True
         Exit Function
 err1:
         MsgBox("将线段转换为变宽点截面信息时出错？", MsgBoxStyle.OkCancel, Title:="控制参数转换有限元模型模块")
@@ -1351,7 +1363,7 @@ L1:
     Public Function GetLoadS(ByRef LoadP As Object) As Boolean
         '取得荷载信息集合
 
-        OUTJFDJ.GetLoad(LoadP)
+        GetLoadS = OUTJFDJ.GetLoad(LoadP)
     End Function
 
     Public Function GetNode_ForceS(ByRef XYZ_Ele As Object, ByRef LoadP As Object, ByRef LoadF As Object) As Boolean
@@ -1406,7 +1418,7 @@ L1:
         ElseIf j9 = 1 Then
             If Drawpicture.GongXian3D(ZBXYH(kccc(0, 0), 1 - kccc(0, 1), 0), ZBXYH(kccc(0, 0), 1 - kccc(0, 1), 1), ZBXYH(kccc(1, 0), kccc(1, 1), 0), ZBXYH(kccc(1, 0), kccc(1, 1), 1), ZBXYH(kccc(1, 0), 1 - kccc(1, 1), 0), ZBXYH(kccc(1, 0), 1 - kccc(1, 1), 1)) Then
                 If ccccd > 0 Then
-                    If Drawpicture.GongXian3D(ZBXYH(KRLL(0), 0, 0), ZBXYH(KRLL(0), 0, 1), ZBXYH(KRLL(0), 1, 0), ZBXYH(1, kccc(1, 1), 1), ZBXYH(KRLL(ccccd), 1, 0), ZBXYH(KRLL(ccccd), 1, 1)) Then GoTo 2000
+                    If Drawpicture.GongXian3D(ZBXYH(KRLL(0), 0, 0), ZBXYH(KRLL(0), 0, 1), ZBXYH(KRLL(0), 1, 0), ZBXYH(KRLL(0), 1, 1), ZBXYH(KRLL(ccccd), 1, 0), ZBXYH(KRLL(ccccd), 1, 1)) Then GoTo 2000
                     fjz = FL * ZBXYH(k0, 2, 0) / (FL0 + FL1)
                     ZBXYH(Z0, 2, 0) = ZBXYH(Z0, 2, 0) + fjz
                     ZBXYH(Z1, 2, 0) = ZBXYH(Z1, 2, 0) + fjz

@@ -90,11 +90,15 @@ L100:
         SetNodeFunctionS = OUTJFDJ3D.SetNodeFunction(XYZ_Ele)
     End Function
 
-    Public Function GetModel(ByVal JDYSYNKZ As Boolean, ByVal Solid_LX As Integer, ByRef XYZ_Ele) As Boolean
+    Public Function GetModel(ByVal JDYSYNKZ As Boolean, ByVal Solid_LX As Integer, ByRef XYZ_Ele As Object) As Boolean
+        If JIAMI() = False Then Return False
+        Return GetModelM(JDYSYNKZ, Solid_LX, XYZ_Ele)
+    End Function
+
+    Friend Function GetModelM(ByVal JDYSYNKZ As Boolean, ByVal Solid_LX As Integer, ByRef XYZ_Ele As Object) As Boolean
         On Error GoTo L100
-        GetModel = False
-        If JIAMI() = False Then Exit Function
-        OpenSAVEBAK()
+        GetModelM = False
+        If Not OpenSAVEBAK() Then Exit Function
         JDYSYN = JDYSYNKZ
         If Solid_LX = 1 Then
             SolidLX = True
@@ -126,7 +130,7 @@ L100:
         SXZB = Nothing
         SXZB3 = Nothing
 100:
-        GetModel = True
+        GetModelM = True
         Exit Function
 L100:
         MsgBox("提取结构坐标单元数据时出错！请与开发着联系？", MsgBoxStyle.OkCancel, "桥梁参数有限元3D建模模块")
@@ -850,7 +854,7 @@ L2:
 
     End Function
 
-    Public Function SetJFJM(ByVal i As Integer, ByRef Y0 As Single, ByRef Y1 As Single, ByRef XIANSHUB As Integer, ByRef JiemianTX(,) As Single, ByVal ELE_ST) As Boolean
+    Public Function SetJFJM(ByVal i As Integer, ByRef Y0 As Single, ByRef Y1 As Single, ByRef XIANSHUB As Integer, ByRef JiemianTX(,) As Single, ByVal ELE_ST As Object) As Boolean
         Dim JiemianTX2(,) As Single
         Dim N1, N2, N3, N4, N5, N6, N7, NK, JB As Integer
         Dim XZZD(80) As Single, XZZD0(80) As Single, yzzD(18) As Single
@@ -999,7 +1003,7 @@ L100:
     End Function
 
 
-    Public Function ElementWebS(ByVal JDYSYNKZ As Boolean, ByVal SectZH_YN As Boolean, ByVal SolidChangeS As Boolean, ByVal DAOJIAOCCB As Single, ByVal NE As Integer, ByRef JMKS() As Integer, ByRef SXZBS(,,) As Single, ByVal ELE_ST) As Boolean
+    Public Function ElementWebS(ByVal JDYSYNKZ As Boolean, ByVal SectZH_YN As Boolean, ByVal SolidChangeS As Boolean, ByVal DAOJIAOCCB As Single, ByVal NE As Integer, ByRef JMKS() As Integer, ByRef SXZBS(,,) As Single, ByVal ELE_ST As Object) As Boolean
         Dim xa As Single
         Dim NSMY As Integer, NSky As Integer
         Dim JiemianTX3(0, 0) As Single
@@ -1163,7 +1167,7 @@ L100:
         ElementWebS = True
     End Function
 
-    Public Function SectionXLS(ByVal SolidChangeS As Boolean, ByVal NE As Integer, ByRef JMKS() As Integer, ByRef SXZBS(,,) As Single, ByVal ELE_ST) As Boolean
+    Public Function SectionXLS(ByVal SolidChangeS As Boolean, ByVal NE As Integer, ByRef JMKS() As Integer, ByRef SXZBS(,,) As Single, ByVal ELE_ST As Object) As Boolean
         Dim i, i2 As Integer
         On Error Resume Next
         SolidChange = SolidChangeS

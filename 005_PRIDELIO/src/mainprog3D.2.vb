@@ -1,8 +1,6 @@
 Imports System.Math
 
 Partial Module mainprog3D
-    Public Const WUCHA100 As Single = 0.005
-
 
     ''' <summary>
     ''' Tests each sub-tetrahedron that SETSBX loads into N4 and returns True at the first that

@@ -5,12 +5,6 @@ Imports Bridge3DShow.ReadINFORMATION
 Partial Friend Module mainprog3D
 
     ''' <summary>
-    ''' Absolute tolerance in model length units for the edge test. It does not scale with element
-    ''' size.
-    ''' </summary>
-    Public Const WUCHA100 As Single = 0.005#
-
-    ''' <summary>
     ''' Collects the nodes of the first (kj = 1) or last layer of the group numbered ki. It then
     ''' ties each node that lies on a face of group i to that face's corners.
     ''' </summary>

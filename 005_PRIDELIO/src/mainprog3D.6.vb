@@ -97,8 +97,6 @@ Partial Module mainprog3D
         Public X4 As New List(Of Single)
         Public Y4 As New List(Of Single)
     End Class
-    Public Const WUCHA100 As Single = 0.005!
-    Public Const ABSMAX As Single = 100000000.0!
     ''' <summary>
     ''' Ties Node, which lies on element NE, to a corner, edge or face of the matching solid or
     ''' shell group. Returns True when Node coincides with a corner and has been merged into it with

@@ -3,7 +3,6 @@ Imports GeometryPWB
 
 Partial Module mainprog3D
 
-    Public Const WUCHA100 As Single = 0.005
     '
     Public Function yylzbjs3D(ig As Integer, ByRef k As Integer, ByRef X() As Single, ByRef Y() As Single, ByRef Z() As Single) As Boolean
         Dim idx As Integer, jy As Integer, bj As Single, rip As Integer, lg As Integer, jd As Single, ya1() As Single, yd1() As Single, bchang As Single, ix As Integer, yb(3) As Single, dist As Single, ia As Integer, yd(3) As Single, yz(3) As Single

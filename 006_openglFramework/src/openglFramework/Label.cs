@@ -6,13 +6,14 @@ namespace openglFramework
 	[Serializable]
 	public class Label
 	{
-		public enum LeaderType { NODE, CELL, OTHERS  }
+		public enum LeaderType { NODE, CELL, OTHERS, BIAOZI }
 
-		protected string text;
+		protected internal string text;
 		protected int xPos;
 		protected int yPos;
 		public bool Visible;
-		public LeaderType leaderType;
+		public LeaderType leadType;
+		public System.Drawing.Color LabelColor = System.Drawing.Color.Black;
 		
 		public Label(string text)
 		{
@@ -57,6 +58,9 @@ namespace openglFramework
 			winY=(float)projY;
 			winZ=(float)projZ;
 		}
+
+		/// <summary>Projects the label's anchor; a plain label has none and keeps its position.</summary>
+		public virtual void UpdatePos() { }
 
 		public void UpdatePos(float x,float y,float z)
 		{
