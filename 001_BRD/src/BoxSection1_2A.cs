@@ -34,7 +34,6 @@ namespace BRD
         #region Constructors
         /// <summary>
         /// Defaults describe a section 5 high, 16 wide at the top and 8 wide at the bottom.
-        /// _hOfSection mirrors H only at construction, not when H is set later.
         /// </summary>
         public BoxSection1_2A()
             : base()
@@ -274,7 +273,7 @@ namespace BRD
         public float H
         {
             get { return _y1; }
-            set { _y1 = value; }
+            set { _y1 = value; _hOfSection = value; }
         }
         [System.ComponentModel.Category("Geometry")]
         public float H1

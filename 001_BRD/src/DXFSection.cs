@@ -1,7 +1,5 @@
 using System;
 using System.Collections.Generic;
-using BridgeRuntimeDevelopment;
-using DevExpress.XtraEditors;
 using System.Xml.Serialization;
 using Geometry;
 using openglFramework;
@@ -146,6 +144,7 @@ namespace BRD
             }
             ptTopCenter = Point3D.CenterPt(tempListTop[0], tempListTop[tempListTop.Count - 1]);//底部如果有两个以上点取中值
             ptBottomCenter = Point3D.CenterPt(tempListBottom[0], tempListBottom[tempListBottom.Count - 1]);//底部如果有两个以上点取中值
+            _hOfSection = ptTopCenter.y - ptBottomCenter.y;
         }
         #endregion
 

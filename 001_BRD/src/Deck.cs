@@ -1,11 +1,7 @@
 using System;
 using System.Collections.Generic;
 using System.Linq;
-using Point3DHashSpace;
 using Geometry;
-using Common;
-using CreateBridge;
-using JSelect;
 
 namespace BRD
 {

@@ -1,9 +1,6 @@
 using System;
 using System.Collections.Generic;
-using Common;
 using Geometry;
-using BridgeDesigner.GUI.InputControl;
-using BridgeDesigner;
 using System.Windows.Forms;
 
 namespace BRD

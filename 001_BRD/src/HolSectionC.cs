@@ -3,7 +3,6 @@ using System.Collections.Generic;
 using Geometry;
 using System.Windows.Forms;
 using System.ComponentModel;
-using DevExpress.XtraEditors;
 using System.Drawing.Design;
 
 namespace BRD

@@ -1,4 +1,3 @@
-using BASEDATECOM;
 using Geometry;
 using System;
 using System.Collections.Generic;

@@ -1,10 +1,6 @@
 using System;
 using System.Collections.Generic;
 using Geometry;
-using Common;
-using Calculate;
-using UnitGroup;
-using CivilStructure;
 using System.Collections;
 
 namespace BRD

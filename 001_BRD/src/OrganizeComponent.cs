@@ -1,6 +1,5 @@
 using System;
 using System.Collections.Generic;
-using BridgeRuntimeDevelopment;
 using Geometry;
 using openglFramework;
 
@@ -31,6 +30,11 @@ namespace BRD
         protected float columnBottomPos = 0;
 
         protected List<PointInfo> ptInfos;
+
+        /// <summary>
+        /// 下一个构件的起始编号；多跨桥逐跨生成时由上一跨接续
+        /// </summary>
+        public int UnitBeginIndex { get { return _unitBeginIndex; } set { _unitBeginIndex = value; } }
 
         public OrganizeComponent()
         {

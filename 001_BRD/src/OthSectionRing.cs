@@ -3,7 +3,6 @@ using System.Collections.Generic;
 using Geometry;
 using System.Windows.Forms;
 using System.ComponentModel;
-using DevExpress.XtraEditors;
 using System.Drawing.Design;
 
 namespace BRD
@@ -32,10 +31,11 @@ namespace BRD
 
         public OthSectionRing(List<Point3D> list)
         {
-            // Reads the outer and inner diameters from fixed indices, so the list must hold at
-            // least 13 points; halving gives radii.
+            // Reads the radii from fixed indices, so the list must hold at least 13 points: point 0
+            // is the top of the outer circle (y = 2*R1) and point 12 the top of the inner one
+            // (y = R1 + R2).
             _x1 = list[0].y / 2;
-            _x2 = list[12].y / 2;
+            _x2 = list[12].y - _x1;
             this.type = "环";
             _hOfSection = 2 * _x1;
         }
@@ -82,7 +82,7 @@ namespace BRD
         public float R1
         {
             get { return _x1; }
-            set { _x1 = value; }
+            set { _x1 = value; _hOfSection = 2 * _x1; }
         }
 
         [CategoryAttribute("Geometry")]

@@ -2,6 +2,7 @@ using System;
 using System.Collections.Generic;
 using System.ComponentModel;
 using System.Drawing;
+using Geometry;
 using System.Windows.Forms;
 
 namespace BRD

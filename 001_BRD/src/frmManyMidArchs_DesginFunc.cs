@@ -1,4 +1,3 @@
-using DevExpress.XtraEditors;
 using Geometry;
 using System;
 using System.Collections.Generic;

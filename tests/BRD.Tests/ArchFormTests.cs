@@ -1,0 +1,193 @@
+using System.Collections.Generic;
+using System.Linq;
+using System.Windows.Forms;
+using openglFramework;
+using Xunit;
+
+namespace BRD.Tests
+{
+    /// <summary>
+    /// Each design form takes a small arch bridge with the library's material and section, builds
+    /// its members, and on Confirm hands them to the main window's 3D view.
+    /// </summary>
+    public class ArchFormTests
+    {
+        private static void Confirm(BasicForm form)
+        {
+            FormHelper.Build(form);
+            form.Confirm();
+            BrModel.brm.QLJCDataLoad();
+        }
+
+        private static int UnitCount(IEnumerable<BasicElement> elements)
+        {
+            return elements.Sum(e => e.UnitGroup.UnitCount);
+        }
+
+        [Fact]
+        public void HalfThroughArch_BuildsMembersAndShowsThem()
+        {
+            BrModel main = FormHelper.Main();
+            frmMidArchBrd form = new frmMidArchBrd();
+            form.cBoxItemsReLoad();
+            form.archMaterial = form.deckMaterial = form.archCrossBeamMaterial = FormHelper.Concrete;
+            form.archSection1 = form.archCrossBeamSection = FormHelper.Rect;
+            FormHelper.FillGrid(FormHelper.Field<DataGridView>(form, "dgvLassoSet"), 3, 4);
+            FormHelper.FillGrid(FormHelper.Field<DataGridView>(form, "dgvColumnSet"), 4, 5);
+            FormHelper.FillGrid(FormHelper.Field<DataGridView>(form, "dgvColumnCrossBeam"), 2, 3);
+            FormHelper.FillGrid(FormHelper.Field<DataGridView>(form, "dgvLassoCoping"), 2, 3);
+            FormHelper.FillGrid(FormHelper.Field<DataGridView>(form, "dgvColumnCoping"), 2, 3);
+            FormHelper.Field<DataGridView>(form, "dgvDeckHoriSet").Rows[0].Cells[1].Tag = FormHelper.Rect;
+
+            Confirm(form);
+
+            List<BasicElement> built = main.CurrentElements;
+            Assert.IsType<DetailDeck>(built[0]);
+            Assert.IsType<DetailOneArch>(built[1]);
+            Assert.Contains(built, e => e is DetailLasso);
+            // The arch rib reaches the rise at mid-span: 10 m for the 45 m default span.
+            DetailOneArch arch = (DetailOneArch)built[1];
+            float top = Enumerable.Range(0, arch.UnitGroup.UnitCount).Max(i => arch.UnitGroup[i].jPt.y);
+            Assert.InRange(top, 9.5f, 10.01f);
+            // Every piece of every unit with a body is drawn; rigid arms have none.
+            int pieces = built.Sum(e => Enumerable.Range(0, e.UnitGroup.UnitCount).Sum(i => e.UnitGroup[i].UnitVolume.FaceList.Count / 2));
+            Assert.True(pieces >= UnitCount(built.Where(e => !(e is DetailGangBi))));
+            Assert.Equal(pieces, ((OpenGLControl)main.currentControl).entities.Count);
+        }
+        private static void FillDeck(Form form)
+        {
+            FormHelper.Field<DataGridView>(form, "dgvDeckHoriSet").Rows[0].Cells[1].Tag = FormHelper.Rect;
+        }
+
+        [Fact]
+        public void ThroughArch_TiesHangersBetweenDeckAndRib()
+        {
+            BrModel main = FormHelper.Main();
+            frmThroughTypeBrd form = new frmThroughTypeBrd();
+            form.cBoxItemsReLoad();
+            form.archMaterial = form.deckMaterial = form.crossBeamMaterial = FormHelper.Concrete;
+            form.archSection1 = form.crossBeamSection = FormHelper.Rect;
+            FormHelper.FillGrid(FormHelper.Field<DataGridView>(form, "dgvLasso"), 3, 4);
+            FormHelper.FillGrid(FormHelper.Field<DataGridView>(form, "dgvCopingSet"), 2, 3);
+            FillDeck(form);
+
+            Confirm(form);
+
+            List<BasicElement> built = main.CurrentElements;
+            DetailDeck deck = (DetailDeck)built[0];
+            DetailOneArch arch = (DetailOneArch)built[1];
+            // The rib springs from the deck ends.
+            Assert.Equal(deck.UnitGroup[0].iID, arch.UnitGroup[0].iID);
+            Assert.Equal(deck.UnitGroup[deck.UnitGroup.UnitCount - 1].jID, arch.UnitGroup[arch.UnitGroup.UnitCount - 1].jID);
+            List<DetailLasso> hangers = built.OfType<DetailLasso>().ToList();
+            Assert.NotEmpty(hangers);
+            Assert.All(hangers, h => Assert.True(h.UnitGroup[h.UnitGroup.UnitCount - 1].jPt.y > h.UnitGroup[0].iPt.y));
+        }
+
+        [Fact]
+        public void ManyThroughArches_BuildsEachSpanAndThePiers()
+        {
+            BrModel main = FormHelper.Main();
+            frmManyDownArchs form = new frmManyDownArchs();
+            form.cBoxItemsReLoad();
+            form.deckMaterial = form.archCrossBeamMaterial = FormHelper.Concrete;
+            form.archCrossBeamSection = FormHelper.Rect;
+            FormHelper.FillGrid(FormHelper.Field<DataGridView>(form, "dgvArchSet"), 3, 4);
+            FormHelper.FillGrid(FormHelper.Field<DataGridView>(form, "dgvLassoSet"), 3, 4);
+            FormHelper.FillGrid(FormHelper.Field<DataGridView>(form, "dgvCopingSet"), 2, 3);
+            FillDeck(form);
+            // The pier row is designed in the pier dialog, which writes it back on confirm.
+            DataGridView piers = FormHelper.Field<DataGridView>(form, "dgvPierSet");
+            frmPierDesign pier = new frmPierDesign(piers.Rows[0]);
+            foreach (string name in new[] { "cboxPierMaterial", "cboxPierSection1", "cboxPierSection2", "cboxPierSection3" })
+            {
+                FormHelper.Field<ComboBox>(pier, name).SelectedIndex = 0;
+            }
+            FormHelper.Field<TextBox>(pier, "txth1").Text = "4";
+            FormHelper.Field<TextBox>(pier, "txth2").Text = "18";
+            pier.Show();
+            FormHelper.Field<Button>(pier, "btnConfirm").PerformClick();
+            Assert.Equal(18f, piers.Rows[0].Cells[2].Value);
+            Assert.Same(FormHelper.Rect, ((List<Section>)piers.Rows[0].Cells[4].Tag)[2]);
+
+            Confirm(form);
+
+            List<BasicElement> built = main.CurrentElements;
+            Assert.Equal(2, built.OfType<DetailOneArch>().Count());
+            Assert.Single(built.OfType<DetailOnePier>());
+            Assert.NotEmpty(((OpenGLControl)main.currentControl).entities);
+        }
+
+        [Fact]
+        public void ManyHalfThroughArches_BuildsEachSpanAndThePiers()
+        {
+            BrModel main = FormHelper.Main();
+            frmManyMidArchs form = new frmManyMidArchs();
+            form.cBoxItemsReLoad();
+            form.deckMaterial = form.archCrossBeamMaterial = FormHelper.Concrete;
+            form.archCrossBeamSection = FormHelper.Rect;
+            FormHelper.FillGrid(FormHelper.Field<DataGridView>(form, "dgvArchSet"), 3, 4);
+            FormHelper.FillGrid(FormHelper.Field<DataGridView>(form, "dgvLassoSet"), 3, 4);
+            FormHelper.FillGrid(FormHelper.Field<DataGridView>(form, "dgvColumnSet"), 4, 5);
+            FormHelper.FillGrid(FormHelper.Field<DataGridView>(form, "dgvColumnCrossBeam"), 2, 3);
+            FormHelper.FillGrid(FormHelper.Field<DataGridView>(form, "dgvLassoCoping"), 2, 3);
+            FormHelper.FillGrid(FormHelper.Field<DataGridView>(form, "dgvColumnCoping"), 2, 3);
+            FormHelper.FillGrid(FormHelper.Field<DataGridView>(form, "dgvPierSet"), 3, 4);
+            FillDeck(form);
+
+            Confirm(form);
+
+            List<BasicElement> built = main.CurrentElements;
+            Assert.Equal(2, built.OfType<DetailOneArch>().Count());
+            Assert.Single(built.OfType<DetailOnePier>());
+            Assert.Contains(built, e => e is DetailLasso);
+            Assert.Contains(built, e => e is DetailOneColumn);
+        }
+
+        [Fact]
+        public void ManyDeckArches_StandTheDeckOnColumns()
+        {
+            BrModel main = FormHelper.Main();
+            frmManyUpArchs form = new frmManyUpArchs();
+            form.cBoxItemsReLoad();
+            foreach (string name in new[] { "cboxDeckMaterial", "cboxDeckSection", "cboxCrossBeamMaterial", "cboxCrossBeamSection" })
+            {
+                FormHelper.Field<ComboBox>(form, name).SelectedIndex = 0;
+            }
+            foreach (string name in new[] { "dgvArchSet", "dgvColumnSet", "dgvColumnCrossBeam", "dgvCopingSet" })
+            {
+                DataGridView dgv = FormHelper.Field<DataGridView>(form, name);
+                DataGridViewRow summary = dgv.Rows[dgv.Rows.Count - 1];
+                summary.Cells[dgv.Columns.Count - 2].Value = FormHelper.Concrete.GetID_Name();
+                summary.Cells[dgv.Columns.Count - 1].Value = FormHelper.Rect.GetID_Name();
+            }
+            FormHelper.FillGrid(FormHelper.Field<DataGridView>(form, "dgvPierSet"), 3, 4);
+
+            Confirm(form);
+
+            List<BasicElement> built = main.CurrentElements;
+            Assert.Equal(2, built.OfType<DetailOneArch>().Count());
+            Assert.Equal(18, built.OfType<DetailOneColumn>().Count());
+            Assert.Single(built.OfType<DetailOnePier>());
+            // The deck lies above the crowns: rise 8 plus 2.
+            Assert.All(built.OfType<DetailDeck>(), d => Assert.Equal(10f, d.UnitGroup[0].iPt.y));
+        }
+        [Fact]
+        public void HalfThroughArch_BadEntries_AreListedAndNothingIsBuilt()
+        {
+            FormHelper.Main();
+            frmMidArchBrd form = new frmMidArchBrd();
+            form.cBoxItemsReLoad();
+            FormHelper.Field<TextBox>(form, "txtShiGao").Text = "0";
+            FormHelper.Field<TextBox>(form, "txtArchMaxUL").Text = "x";
+
+            System.Exception e = Assert.ThrowsAny<System.Exception>(() => FormHelper.Build(form));
+            Assert.Contains("拱圈矢高必须为正数!", e.Message);
+            Assert.Contains("拱圈最大单元长度必须为正数!", e.Message);
+            // No material was chosen for the hangers.
+            Assert.Contains("吊杆设置表格:", e.Message);
+            Assert.Contains("材料未输入!", e.Message);
+            Assert.Empty(form.basicElements);
+        }
+    }
+}
