@@ -82,7 +82,7 @@ Partial Module Assistance
         READOUTFILE = False
         ' Order matters here: Readoutlx sets the counts and Showtype that choose the element
         ' reader below.
-        If Not SetCD() Then Exit Function
+        If Not SetCD_JF() Then Exit Function
         Initialhcl()
         If Not Readoutlx() Then Exit Function
         ReDim CedianRes(CDZS)

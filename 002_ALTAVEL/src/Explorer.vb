@@ -23,7 +23,7 @@ Public Class Explorer
     Private Sub mnuExitClick(ByVal sender As Object, ByVal e As EventArgs)
         Me.Close()
     End Sub
-    Private Sub lv1_VisibleChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub lv1_VisibleChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles lv1.VisibleChanged
         If lv1.Visible Then
             SystemImageListManager.SetListViewImageList(Me.lv1, True, False)
             SystemImageListManager.SetListViewImageList(Me.lv1, False, False)
@@ -53,7 +53,7 @@ Public Class Explorer
         ReDim adjugN(0)
     End Sub
 
-    Private Sub Explorer_Disposed(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Explorer_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
         SaveDocLayout(Me.Name.ToString)
     End Sub
     Private Sub FrmExplorerLike_DragLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.DragLeave

@@ -721,7 +721,7 @@ L0:
                 Px.X = 550
                 Px.Y = 150 + Huatubili * ((Pomg / 2 + 10 * Pomhzg))
 
-                Bmp2 = New Bitmap(500, Huatubili * ((Pomg + 50 * Pomhzg)))
+                Bmp2 = New Bitmap(500, CInt(Huatubili * ((Pomg + 50 * Pomhzg))))
 
                 If Huatubili * ((Pomg + 50 * Pomhzg)) > 296 Then
                     Zjzd.Y = 2

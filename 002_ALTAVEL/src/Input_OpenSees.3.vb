@@ -1,6 +1,6 @@
 Imports System.Math
 Imports System.Drawing.Graphics
-Imports ALTAVEL.Geometry
+Imports Geometry
 Partial Module Input_OpenSees
 
     Public Sub Input_OPSE_Truss(ByVal f As Integer, ByRef LkN As Integer, ByVal XYZ_Ele As Object, ByVal filename As String)

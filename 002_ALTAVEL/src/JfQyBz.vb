@@ -93,9 +93,9 @@ Public Class JfQyBz
         Dim Zs As Single
         ' The region is located by its midpoint. For example, stations 10 and 14 give Xs = 12, and
         ' Ys is the elevation at Xs plus the mean of the two deck distances.
-        Xs = 0.5 * (JfqyXXB.Cells(2, ijf).Value + JfqyXXB.Cells(3, ijf).Value)
-        Ys = LiMianZuoBiao_Z(LXJH, Xs) + 0.5 * (JfqyXXB.Cells(6, ijf).Value + JfqyXXB.Cells(7, ijf).Value)
-        Zs = 0.5 * (JfqyXXB.Cells(4, ijf).Value + JfqyXXB.Cells(5, ijf).Value)
+        Xs = 0.5 * (JfqyXXB.Item(2, ijf).Value + JfqyXXB.Item(3, ijf).Value)
+        Ys = LiMianZuoBiao_Z(LXJH, Xs) + 0.5 * (JfqyXXB.Item(6, ijf).Value + JfqyXXB.Item(7, ijf).Value)
+        Zs = 0.5 * (JfqyXXB.Item(4, ijf).Value + JfqyXXB.Item(5, ijf).Value)
         Dim Jm As Single
         Dim Pe As Single
         Dim I1 As Integer
@@ -150,14 +150,14 @@ Public Class JfQyBz
 
         ' Leaving here returns the default False, and nothing is drawn for this row.
         If Not ElementWeb0(row) Then Exit Function
-        BZYDS_xy(0, 0) = JfqyXXB.Cells(2, ijf).Value
-        BZYDS_xy(0, 1) = LiMianZuoBiao_Z(LXJH, BZYDS_xy(0, 0)) + JfqyXXB.Cells(6, ijf).Value
-        BZYDS_xy(1, 0) = JfqyXXB.Cells(3, ijf).Value
-        BZYDS_xy(1, 1) = LiMianZuoBiao_Z(LXJH, BZYDS_xy(0, 0)) + JfqyXXB.Cells(7, ijf).Value
+        BZYDS_xy(0, 0) = JfqyXXB.Item(2, ijf).Value
+        BZYDS_xy(0, 1) = LiMianZuoBiao_Z(LXJH, BZYDS_xy(0, 0)) + JfqyXXB.Item(6, ijf).Value
+        BZYDS_xy(1, 0) = JfqyXXB.Item(3, ijf).Value
+        BZYDS_xy(1, 1) = LiMianZuoBiao_Z(LXJH, BZYDS_xy(0, 0)) + JfqyXXB.Item(7, ijf).Value
         drawHDM(Qmax, row1, col2, Mi)
 
-        BZYDS_xy(2, 0) = JfqyXXB.Cells(4, ijf).Value
-        BZYDS_xy(3, 0) = JfqyXXB.Cells(5, ijf).Value
+        BZYDS_xy(2, 0) = JfqyXXB.Item(4, ijf).Value
+        BZYDS_xy(3, 0) = JfqyXXB.Item(5, ijf).Value
 
         ' The sign of each signed distance comes from whichever coordinate differs more from (Jm,
         ' Pe). For example, a point at (13, 1) with (Jm, Pe) = (10, 5) gives dx = 3 and dy = -4,
@@ -345,13 +345,13 @@ Public Class JfQyBz
         For j = 1 To row3
             JFQYXXS(j) = JfqyXXB.Rows(j - 1).Cells(1).Value
             For k = 0 To 5
-                JFQYXXD(j, k) = JfqyXXB.Cells(k + 2, j - 1).Value
+                JFQYXXD(j, k) = JfqyXXB.Item(k + 2, j - 1).Value
             Next k
             mins = 100000
             mind = 100000
 
-            xdj = 0.5 * (JfqyXXB.Cells(2, j - 1).Value + JfqyXXB.Cells(3, j - 1).Value)
-            ydj = LiMianZuoBiao_Z(LXJH, xdj) + 0.5 * (JfqyXXB.Cells(6, j - 1).Value + JfqyXXB.Cells(7, j - 1).Value)
+            xdj = 0.5 * (JfqyXXB.Item(2, j - 1).Value + JfqyXXB.Item(3, j - 1).Value)
+            ydj = LiMianZuoBiao_Z(LXJH, xdj) + 0.5 * (JfqyXXB.Item(6, j - 1).Value + JfqyXXB.Item(7, j - 1).Value)
             For k = 1 To JE0
                 If QUYU(xdj, ydj, SXZ(k, 1), SXZ(k, 3), SXZ(k, 5), SXZ(k, 7), SXZ(k, 6), SXZ(k, 8), SXZ(k, 2), SXZ(k, 4)) = True Then Exit For
                 If (k < JED) And (mind > SXZ(k, 3) - SXZ(k, 4)) Then mind = SXZ(k, 3) - SXZ(k, 4)
@@ -508,7 +508,7 @@ Public Class JfQyBz
                                     JfqyXXB.Rows(i - 1).Cells(0).Value = Format(i, "0")
                                     JfqyXXB.Rows(i - 1).Cells(1).Value = "积分区域" & i
                                     For j = 2 To 7
-                                        JfqyXXB.Rows(i - 1).Cells(j).Value = JfqyXXB.Cells(j, row2 - 1).Value
+                                        JfqyXXB.Rows(i - 1).Cells(j).Value = JfqyXXB.Item(j, row2 - 1).Value
                                     Next j
                                 Next i
                             End If

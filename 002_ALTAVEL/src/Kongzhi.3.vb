@@ -12,7 +12,7 @@ Partial Public Class Kongzhi
     ''' JSFANGAN comes from both options together: 0 static only, 1 modal only, 2 both, -1 neither.
     ''' The mode-count box is shown only when modal is on.
     ''' </summary>
-    Private Sub OptStatic_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub OptStatic_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles OptStatic.CheckedChanged
         On Error Resume Next
         If eventSender.Checked = True And OptModal.Checked = False Then
             JSFANGAN = 0
@@ -56,7 +56,7 @@ Partial Public Class Kongzhi
     ''' <summary>
     ''' Mirrors OptStatic_CheckedChanged, so JSFANGAN is the same whichever option changed last.
     ''' </summary>
-    Private Sub OptModal_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub OptModal_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles OptModal.CheckedChanged
         On Error Resume Next
         If eventSender.Checked = False And OptStatic.Checked = True Then
             JSFANGAN = 0
@@ -325,7 +325,7 @@ Oh:
                         Exit Sub
                     Else
                         If jfdj_opensees = 3 Then
-                            JFDJSTATIC_MODE()
+                            JFDJCAL()
                         End If
                         If jfdj_opensees = 1 Then
                             OPENSEESCAL()
@@ -341,7 +341,7 @@ Oh:
                     '正式版，非试验版
                     ' 结构计算
                     If jfdj_opensees = 3 Then
-                        JFDJSTATIC_MODE()
+                        JFDJCAL()
                     End If
                     If jfdj_opensees = 1 Then
                         OPENSEESCAL()
@@ -539,11 +539,11 @@ Oh:
         HotKey(System.Windows.Forms.Keys.F1)
     End Sub
 
-    Private Sub Lgjmcs_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Lgjmcs_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Lgjmcs.Click
         MainForm.ShowLGjmcs()
     End Sub
 
-    Private Sub kjzc_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub kjzc_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles kjzc.Click
         Dim Si As Single
         Dim Sj As Single
         If ZhiDianShow = 0 Then
@@ -563,19 +563,19 @@ Oh:
     ''' jfdj_opensees picks the solver in the compute branch: 1 OpenSees, 2 Sipesc, 3 JFDJ. Any
     ''' other value runs none.
     ''' </summary>
-    Private Sub RadioB_OS_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub RadioB_OS_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles RadioB_OS.CheckedChanged
         If RadioB_OS.Checked Then
             jfdj_opensees = 1
         End If
     End Sub
 
-    Private Sub RadioB_JFDJ_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub RadioB_JFDJ_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles RadioB_JFDJ.CheckedChanged
         If RadioB_JFDJ.Checked Then
             jfdj_opensees = 3
         End If
     End Sub
 
-    Private Sub RadioB_Sipesc_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub RadioB_Sipesc_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioB_Sipesc.CheckedChanged
         If RadioB_Sipesc.Checked Then
             jfdj_opensees = 2
         End If

@@ -52,9 +52,9 @@ Partial Public Class MainForm
                 End If
                 ' Open child forms are closed before the explorer is attached as an MDI child.
                 MyFormsClose()
-                ExplorerDir.MdiParent = Me
-                ExplorerDir.Show()
-                ' AliveControls runs after ExplorerDir.Show, so it acts once the explorer window
+                Explorer.MdiParent = Me
+                Explorer.Show()
+                ' AliveControls runs after Explorer.Show, so it acts once the explorer window
                 ' exists.
                 AliveControls()
             Case "新建(N)"
@@ -73,18 +73,15 @@ Partial Public Class MainForm
                     End If
                 End If
                 MyFormsClose()
-                ExplorerDir.MdiParent = Me
-                ExplorerDir.Show()
+                Explorer.MdiParent = Me
+                Explorer.Show()
             Case "保存(S)"
                 ' Every command guarded by Len(OUTPath) < 3 needs an open project and does nothing
                 ' without one.
                 If Len(OUTPath) < 3 Then Exit Sub
-                ' Forces a .BLT extension by replacing the last four characters. For example,
-                ' "D:\p\bridge.dat" becomes "D:\p\bridge.BLT". This assumes the name ends in a dot
-                ' plus three letters.
-                If InStr(filename, ".BLT") < 1 Then
-                    xuanxiang = Len(filename)
-                    filename = Mid(filename, 1, xuanxiang - 4) + ".BLT"
+                ' Forces a .BLT extension. For example, "D:\p\bridge.dat" becomes "D:\p\bridge.BLT".
+                If InStr(1, filename, ".BLT", CompareMethod.Text) < 1 Then
+                    filename = IO.Path.ChangeExtension(filename, ".BLT")
                 End If
                 ret = MsgBox("是否确定要保存当前数据到文件(" + filename + ")中?", vbYesNo, "桥梁荷载试验分析系统——BLT")
                 If ret = vbNo Then Exit Sub
@@ -98,9 +95,8 @@ Partial Public Class MainForm
                 End If
             Case "保存"
                 If Len(OUTPath) < 3 Then Exit Sub
-                If InStr(filename, ".BLT") < 1 Then
-                    fileCount = Len(filename)
-                    filename = Mid(filename, 1, fileCount - 4) + ".BLT"
+                If InStr(1, filename, ".BLT", CompareMethod.Text) < 1 Then
+                    filename = IO.Path.ChangeExtension(filename, ".BLT")
                 End If
                 ret = MsgBox("是否确定要保存当前数据到文件(" + filename + ")中?", vbYesNo, "桥梁荷载试验分析系统——BLT")
                 If ret = vbNo Then Exit Sub
@@ -342,15 +338,15 @@ Partial Public Class MainForm
                 ' The progress display starts only when Show3D is not already open. flags = 1
                 ' records that PROSTOP must run once the form is shown, and reopening an existing
                 ' preview skips both calls.
-                If My.Application.OpenForms("Show3D") Is Nothing Then
+                If My.Application.OpenForms("Show3D_JD") Is Nothing Then
                     flags = 1
                     PROSTART(101)
                 End If
                 ToolStripStatusLabel.Text = "三维预览开始，请稍后！"
                 If Len(OUTPath) < 3 Then Exit Sub
-                Show3D.MdiParent = Me
-                Show3D.Show()
-                Show3D.Focus()
+                Show3D_JD.MdiParent = Me
+                Show3D_JD.Show()
+                Show3D_JD.Focus()
                 If flags = 1 Then
                     PROSTOP()
                     Me.Cursor = Cursors.Default
@@ -726,7 +722,7 @@ Partial Public Class MainForm
                 If CheckJM() = False Then
                     Exit Sub
                 End If
-                If My.Application.OpenForms("Show3D") Is Nothing Then
+                If My.Application.OpenForms("Show3D_JD") Is Nothing Then
                     flags = 1
                     PROSTART(101)
                 End If
@@ -735,9 +731,9 @@ Partial Public Class MainForm
                     Exit Sub
                 End If
 
-                Show3D.MdiParent = Me
-                Show3D.Show()
-                Show3D.Focus()
+                Show3D_JD.MdiParent = Me
+                Show3D_JD.Show()
+                Show3D_JD.Focus()
                 If flags = 1 Then
                     PROSTOP()
                     Me.Cursor = Cursors.Default

@@ -59,7 +59,7 @@ Partial Public Class MainForm
         Feiqiaomianxi.Show()
         Feiqiaomianxi.Focus()
     End Sub
-    Private Sub MainForm_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs)
+    Private Sub MainForm_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         SaveDocLayout(My.Application.OpenForms.Item(My.Application.OpenForms.Count - 1).Name.ToString)
         SaveToolbarLayout()
         ' With no file open there is nothing to save, so the form closes without asking. Otherwise
@@ -125,7 +125,7 @@ Partial Public Class MainForm
             WritePrivateFileString("Compatibility", "ToolStripStatusLabe", ToolStripStatusLabeID, FL)
         End If
     End Sub
-    Private Sub MainForm_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub MainForm_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         On Error Resume Next
         ' Bit mask: Shift=1, Control=2, Alt=4. Example: Ctrl+Shift gives 3.
         key_code = If(e.Shift, 1, 0) + If(e.Alt, 4, 0) + If(e.Control, 2, 0)
@@ -161,7 +161,7 @@ Partial Public Class MainForm
 
 
     End Sub
-    Private Sub MainForm_KeyUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub MainForm_KeyUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyUp
         key_code = If(e.Shift, 1, 0) + If(e.Alt, 4, 0) + If(e.Control, 2, 0)
 
     End Sub
@@ -193,7 +193,7 @@ Partial Public Class MainForm
             UltraExplorerBar1.Groups(0).Items.Add("梁桥", "梁桥").Settings.AppearancesSmall.Appearance.Image = My.Resources.连续梁
         End If
     End Sub
-    Private Sub MainFormLoad(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub MainFormLoad(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Dim biao, FILENAME1, FILENAME2, A, B As String,  PICTURE_N As Integer '打开文件
         Dim FL As String, XS As Integer
         On Error GoTo 100
@@ -383,10 +383,9 @@ On100:
         If Len(filename) < 3 Then
             SaveFileDialog1.InitialDirectory = My.Computer.FileSystem.SpecialDirectories.MyDocuments
         Else
-            If InStr(filename, ".BLT") < 1 Then
-                ' The check is case-sensitive and assumes a 4-character extension. Example:
-                ' "D:\a.qjc" becomes "D:\a.BLT".
-                filename = Mid(filename, 1, Len(filename) - 4) & ".BLT"
+            If InStr(1, filename, ".BLT", CompareMethod.Text) < 1 Then
+                ' Any other extension is replaced. Example: "D:\a.qjc" becomes "D:\a.BLT".
+                filename = IO.Path.ChangeExtension(filename, ".BLT")
             End If
             SaveFileDialog1.InitialDirectory = filename
             SaveFileDialog1.FileName = Getnameofpath(filename)

@@ -316,7 +316,7 @@ Partial Public Class MainForm
                 Dim kaishi As Integer
                 ' PROSTART runs only when Show3D is not already open. kaishi records this, so
                 ' PROSTOP is called only to pair with it.
-                If My.Application.OpenForms.Item("Show3D") Is Nothing Then
+                If My.Application.OpenForms.Item("Show3D_JD") Is Nothing Then
 
                     kaishi = 1
 
@@ -326,9 +326,9 @@ Partial Public Class MainForm
                 If CheckJM() = False Then
                     Return
                 End If
-                Show3D.MdiParent = Me
-                Show3D.Show()
-                Show3D.Focus()
+                Show3D_JD.MdiParent = Me
+                Show3D_JD.Show()
+                Show3D_JD.Focus()
                 If kaishi = 1 Then
                     PROSTOP()
                     Cursor = Cursors.Default
@@ -439,9 +439,9 @@ Partial Public Class MainForm
         End If
 
 
-        If My.Application.OpenForms.Item("ExplorerDir") Is Nothing Then
+        If My.Application.OpenForms.Item("FrmExplorerLike") Is Nothing Then
         Else
-            ExplorerDir.Close()
+            Explorer.Close()
         End If
 
         If My.Application.OpenForms.Item("Feiqiaomianxi") Is Nothing Then
@@ -490,9 +490,9 @@ Partial Public Class MainForm
             qiaomianxi.Close()
         End If
 
-        If My.Application.OpenForms.Item("Show3D") Is Nothing Then
+        If My.Application.OpenForms.Item("Show3D_JD") Is Nothing Then
         Else
-            Show3D.Close()
+            Show3D_JD.Close()
         End If
 
         If My.Application.OpenForms.Item("ShowResult3D") Is Nothing Then

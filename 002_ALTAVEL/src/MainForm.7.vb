@@ -199,6 +199,19 @@ Partial Public Class MainForm
         ' The rectangle is centred on (x1,y1), with width x2 and height y2.
         e.Graphics.FillRectangle(New SolidBrush(MyColor), CSng(x1 - 0.5 * x2), CSng(y1 - 0.5 * y2), x2, y2)
     End Sub
+    '绘画实心斜四边形：中心(x1,y1)，宽 x2，高 y2，两侧边与桥轴线成 angle 度（斜交角，90 度时即 pFillRectangle）
+    Private Sub pFillRectangle2(ByVal ip As Integer, ByVal p As PictureBox, ByVal e As PaintEventArgs, ByVal x1 As Single, ByVal y1 As Single, ByVal x2 As Single, ByVal y2 As Single, ByVal angle As Single, ByVal MyColor As Color)
+        Dim RateX As Single, RateY As Single, dx As Single
+        RateX = p.Width / (XmaxA(ip) - XminA(ip))
+        RateY = p.Height / (YmaxA(ip) - YminA(ip))
+        If (RateX > RateY) Then RateX = RateY
+        x1 = 0.5 * p.Width + RateX * (x1 - 0.5 * (XmaxA(ip) + XminA(ip)))
+        y1 = 0.5 * p.Height - RateX * (y1 - 0.5 * (YmaxA(ip) + YminA(ip)))
+        x2 = RateX * x2
+        y2 = RateX * y2
+        If Math.Abs(angle - 90) > 1 And Math.Abs(angle) > 1 Then dx = 0.5 * y2 / Math.Tan(angle * 0.01745329)
+        e.Graphics.FillPolygon(New SolidBrush(MyColor), New PointF() {New PointF(x1 - 0.5 * x2 + dx, y1 - 0.5 * y2), New PointF(x1 + 0.5 * x2 + dx, y1 - 0.5 * y2), New PointF(x1 + 0.5 * x2 - dx, y1 + 0.5 * y2), New PointF(x1 - 0.5 * x2 - dx, y1 + 0.5 * y2)})
+    End Sub
     '输出字符串----------------------------------------------------------------------------------------------------------------------
     Private Sub pString_X_Y(ByVal ip As Integer, ByRef p As PictureBox, ByVal e As PaintEventArgs, ByVal s As String, ByVal x1 As Single, ByVal y1 As Single, ByVal MyColor As Color)
         Dim RateX As Single, RateY As Single

@@ -28,15 +28,14 @@ Partial Public Class MainForm
     Dim XYZ_True As Boolean
 
     ''' <summary>
-    ''' These arrays stay Nothing until they are sized, so indexing them before a ReDim throws
-    ''' NullReferenceException.
+    ''' View extents, one slot per drawing: 0 Picture1, 1 section1, 2 section2, 3 PicturePM.
     ''' </summary>
-    Public XminA() As Single
-    Public YminA() As Single
-    Public XmaxA() As Single
-    Public YmaxA() As Single
-    Public XM0() As Single
-    Public YM0() As Single
+    Public XminA(3) As Single
+    Public YminA(3) As Single
+    Public XmaxA(3) As Single
+    Public YmaxA(3) As Single
+    Public XM0(3) As Single
+    Public YM0(3) As Single
 
     Dim preEx As Integer
     Dim preEy As Integer

@@ -22,20 +22,18 @@ Partial Module READWRITE
 
         Do While Len(foc) > 0
             ma = Len(foc)
-            With VB.Strings
                 For kk = 1 To ma
-                    kk2 = .Mid(foc, kk, 1)
+                    kk2 = Mid(foc, kk, 1)
                     If kk2 = "," Or kk2 = "x" Or kk2 = " " Or kk2 = vbCr Or kk2 = vbLf Or kk2 = vbTab Then Exit For
                 Next
                 ' kk = 1 means the text starts with a separator, so repeated separators store
                 ' nothing.
                 If kk > 1 Then
                     J1 = J1 + 1
-                    TD(J1) = CDbl(.Mid(foc, 1, kk - 1))
+                    TD(J1) = CDbl(Mid(foc, 1, kk - 1))
                 End If
                 If kk = ma Then Exit Do
-                foc = VB.Trim(.Mid(foc, kk + 1, ma))
-            End With
+                foc = VB.Trim(Mid(foc, kk + 1, ma))
         Loop
         TD(J1 + 1) = 0
         Exit Sub
@@ -53,19 +51,17 @@ L0:
         Do While Len(foc) > 0
             ma = Len(foc)
 
-            With VB.Strings
                 For kk = 1 To ma
-                    kk2 = .Mid(foc, kk, 1)
+                    kk2 = Mid(foc, kk, 1)
                     If kk2 = "," Or kk2 = "x" Or kk2 = " " Or kk2 = vbCr Or kk2 = vbLf Or kk2 = vbTab Then Exit For
                 Next
                 If kk > 1 Then
                     J1 = J1 + 1
                     ' CInt rounds halves to even, so "2.5" stores 2.
-                    TD(J1) = CInt(.Mid(foc, 1, kk - 1))
+                    TD(J1) = CInt(Mid(foc, 1, kk - 1))
                 End If
                 If kk = ma Then Exit Do
-                foc = VB.Trim(.Mid(foc, kk + 1, ma))
-            End With
+                foc = VB.Trim(Mid(foc, kk + 1, ma))
         Loop
         TD(J1 + 1) = 0
         Exit Sub

@@ -241,7 +241,7 @@ Partial Module READWRITE
 					B1 = LineInput(f)
 					' The first three columns are skipped, and columns 4 to 7 fill LSDYXXD(II,
 					' 1..4).
-					Call str_DouAr(B1, " ", sArr)
+					Call str_DouAr(B1, " ", sArr, Li)
 					For JJ = 1 To 4
 						LSDYXXD(II, JJ) = sArr(JJ + 3)
 					Next JJ

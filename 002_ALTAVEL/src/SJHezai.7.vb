@@ -6,7 +6,7 @@ Partial Public Class SJHezai
     End Sub
 
     Private Sub CmdHELP_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdHELP.Click
-        HotKey(vbKeyF1)
+        HotKey(Keys.F1)
     End Sub
 
     Private Sub SJHZ_CellClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles SJHZ.CellClick

@@ -544,8 +544,8 @@ Partial Class Show3D_JD
         '
         'DataGridView4
         '
-        Me.DataGridView4.AutoSizeColumnsMode = System.Windows.Forms.DataGridViewAutoSizeColumnsMode.AllCells
         Me.DataGridView4.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.DataGridViewTextBoxColumn21, Me.DataGridViewTextBoxColumn22, Me.DataGridViewTextBoxColumn23, Me.DataGridViewTextBoxColumn24})
+        Me.DataGridView4.AutoSizeColumnsMode = System.Windows.Forms.DataGridViewAutoSizeColumnsMode.AllCells
         resources.ApplyResources(Me.DataGridView4, "DataGridView4")
         Me.DataGridView4.MultiSelect = False
         Me.DataGridView4.Name = "DataGridView4"
@@ -624,8 +624,8 @@ Partial Class Show3D_JD
         '
         'DataGridView5
         '
-        Me.DataGridView5.AutoSizeColumnsMode = System.Windows.Forms.DataGridViewAutoSizeColumnsMode.AllCells
         Me.DataGridView5.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.DataGridViewTextBoxColumn25, Me.DataGridViewTextBoxColumn26, Me.DataGridViewTextBoxColumn27, Me.DataGridViewTextBoxColumn28})
+        Me.DataGridView5.AutoSizeColumnsMode = System.Windows.Forms.DataGridViewAutoSizeColumnsMode.AllCells
         resources.ApplyResources(Me.DataGridView5, "DataGridView5")
         Me.DataGridView5.MultiSelect = False
         Me.DataGridView5.Name = "DataGridView5"

@@ -303,7 +303,7 @@ Public Class Show3D_JD
 
     Private Sub ToolStripButton10_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButtonWS.Click
         If Not OpenGLControlProfessional1 Is Nothing Then
-            OpenGLControlProfessional1.WNView()
+            OpenGLControlProfessional1.WSView()
         End If
     End Sub
 

@@ -376,7 +376,7 @@ l1:     sf.Close()
             ' Results are cleared and sized to CDZS before SetCD. Points are indexed from 1, so
             ' slot 0 is not read below.
             ReDim CedianRes(CDZS)
-            If Not SetCD() Then Exit Sub
+            If Not SetCD_JF() Then Exit Sub
             CDJS(stressState.TimeStep)
             Dim k As Integer = stressState.TimeStep - 1
             ' k below 1 means stage 1, which uses the total count instead of GKCD.

@@ -47,7 +47,7 @@ Partial Public Class ShowResult3D
     End Function
 
     '改变整个模型地尺寸后，重新设置其最佳观察视图
-    Private Sub ShowRedult3D_MaximumSizeChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ShowRedult3D_MaximumSizeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.MaximumSizeChanged
         ' Refits so the whole model stays in view after a size change.
         If Not ProgressBar Is Nothing Then
             ProgressBar.ZoomFit()

@@ -119,7 +119,7 @@ L0:
 
     End Sub
     
-    Private Sub ShowResult3D_Activated(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ShowResult3D_Activated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Activated
         ' When no saved layout exists for this form's name, the four section and elevation panes
         ' are closed.
         If Not LoadDockLayout(Me.Name.ToString) Then
@@ -133,7 +133,7 @@ L0:
     Private Sub ToolStripButton2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton2.Click
         If Not ProgressBar Is Nothing Then ProgressBar.ZoomFit()
     End Sub
-    Private Sub ShowResult3D_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub ShowResult3D_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         If e.KeyCode = Keys.F1 Then
             Dim helpPath As String
             helpPath = System.IO.Path.GetDirectoryName(Application.ExecutablePath) & "\BLT.chm"
@@ -448,10 +448,10 @@ L0:
             zfl.Visible = True
         End If
     End Sub
-    Private Sub CmsCopy_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CmsCopy_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmsCopy.Click
         System.Windows.Forms.Clipboard.SetDataObject(DataGridViewCD.GetClipboardContent())
     End Sub
-    Private Sub CmsPaste_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CmsPaste_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmsPaste.Click
         CmsPasteDo()
     End Sub
 End Class

@@ -92,7 +92,7 @@ Partial Public Class ShowResult3D
 
 #End Region
 
-    Private Sub CDShow_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CDShow_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CDShow.CheckedChanged
 
         ' Any runtime error in this handler jumps to Line1 and shows the radius warning, including
         ' errors raised by the redraw calls below.

@@ -10,7 +10,7 @@ Partial Module lineandface
     ''' their weights in thousandths, and 9 the neighbour count. On error it shows a message and
     ''' returns False.
     ''' </summary>
-    Public Function SetNodeFunction(ByRef NODEF As NodeFunction, ByVal XYZ_Ele) As Boolean
+    Public Function SetNodeFunction(ByRef NODEF As NodeFunction, ByVal XYZ_Ele As Object) As Boolean
         Dim i, j, k, m, n, p As Integer
         Dim law(0 To 4) As Integer
         Dim NeighborNode(0 To 3) As Integer
@@ -144,7 +144,7 @@ ErrorHandler:
         D = A / D1
         DianXianJu3D = D
     End Function
-    Public Function QUYUSJX(ByVal wucha As Single, ByVal xx As Single, ByVal yy As Single, ByVal zz As Single, ByVal k1 As Integer, ByVal k2 As Integer, ByVal k3 As Integer, ByRef XYZ_Ele) As Boolean
+    Public Function QUYUSJX(ByVal wucha As Single, ByVal xx As Single, ByVal yy As Single, ByVal zz As Single, ByVal k1 As Integer, ByVal k2 As Integer, ByVal k3 As Integer, ByRef XYZ_Ele As Object) As Boolean
         Dim s As Single
         Dim ao1, ao, abo, aco, bco As Vector
         Dim fa1 As Face

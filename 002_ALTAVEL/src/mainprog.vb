@@ -76,6 +76,10 @@ Module mainprog
     Public JIEDIAN As Boolean, GANGSHU As Boolean, SolidChange As Boolean, SolidGJ As Integer, XianShimodel As Integer
     Public JMWGLX As Integer, JDYS As Integer
     Public xuanzhongdanyuan As Integer, ww As Integer, col As Integer, row As Integer
+    ' ww 取值：当前编辑表格（XGL 批量修改对话框据此显示起止项名称）
+    Public Const prgID_钢筋 As Integer = 10, prgID_钢筋类型 As Integer = 20, prgID_导线点坐标 As Integer = 30
+    Public Const prgID_测点布置 As Integer = 101, prgID_测区布置 As Integer = 102
+    Public Const prgID_集中荷载布置 As Integer = 301, prgID_移动荷载布置 As Integer = 302, prgID_均布荷载布置 As Integer = 305
     Public col1 As Integer, row1 As Integer, col2 As Integer, row2 As Integer
     ' f_Output 文本输出
     Public YXX_YN As Boolean, SectWeb_YN As Boolean, SectZH_YN As Boolean, YYL_YN As Boolean
@@ -2450,5 +2454,10 @@ L_6:    AA1 = AA / HH '变化后相应信息存入SSC
         Public QCLSZS As Integer
         Public QCHZS() As Integer
         Public QCHZCSI(,) As Integer  ' 汽车荷载基本情况
+    End Structure
+    ' 节点约束方程：g(i,0) 节点，1-4 相邻节点，5-8 权重(千分之)，9 相邻节点数
+    Public Structure NodeFunction
+        Public NodeFunctionNo As Integer
+        Public g(,) As Integer
     End Structure
 End Module

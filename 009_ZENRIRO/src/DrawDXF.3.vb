@@ -263,4 +263,12 @@ Partial Module DrawDXF
 200:
         MsgBox(JDID & "号桥面系节段扭惯矩计算有误！", , TileName)
     End Function
+    ''' <summary>
+    ''' Torsion constant of the segment model just built from section 1: the polar moment
+    ''' IYY + IZZ of that section, the value LGXSECTION takes when segments are not divided.
+    ''' </summary>
+    Private Function Kangniuguanjujisuan(ByVal JDID As Integer) As Double
+        SectionCoordinate(1, QMXHXFDSHU)
+        Return Drawpicture.IYY(0) + Drawpicture.IZZ(0)
+    End Function
 End Module

@@ -19,6 +19,7 @@ Module Drawpicture
     Public Const MAXJM0 As Integer = 100
     Public Const MAXROWS As Integer = 500
     Public Const MAXDANYUAN As Integer = 2000
+    Public Const vbKeyLButton As Integer = 1
     Public DxfJM_True As Boolean
     Public PictureNew As Boolean
     Public PictureNewPM As Boolean
@@ -1045,7 +1046,7 @@ ERR1:
     ''' offset lies to the right of the direction of travel. AA returns the tangent bearing at the
     ''' point.
     ''' </summary>
-    Public Sub PingMianZuoBiao_X_Y(ByRef xx As Double, ByRef YY As Double, ByRef AA As Double, ByVal stake As Double, ByVal offset As Double)
+    Public Sub PingMianZuoBiao_X_Y(ByRef xx As Double, ByRef YY As Double, ByRef AA As Double, ByVal stake As Double, Optional ByVal offset As Double = 0)
         Dim I As Integer, xy(0, 1) As Double, k As Integer, k3 As Integer
         Dim dd As Double, A As Double, A1 As Double, sign1 As Double, RN As Double
         Dim xin1 As Double, xin2 As Double

@@ -90,6 +90,39 @@ Module GangXiangLiangData
     Public zhongfubanlei As jiajingleiType
 
     Public arrDaiLeiGangLiang() As daileigangliang        '带类型钢梁数组
+    ''' <summary>
+    ''' Builds the plate mid-lines of the steel box from the stored segment parameters, origin at
+    ''' the bottom centre: bottom plate b2 wide (t2), outer bottom plates rising h1 over b3 (t4),
+    ''' outer webs rising h2 to the top plate edge b1/2 (t3), top plate with crown i1 % (t1), and
+    ''' middle webs at the azn offsets from the centre with the atn thicknesses. Element 0 of each
+    ''' plate array stays unused, as addGXLJiemian expects.
+    ''' </summary>
+    Public Sub GXLPointInfo()
+        Dim yd As Double = h1 + h2, yc As Double = h1 + h2 + i1 * b1 / 200
+        Dim xw As Double = b2 / 2 + b3
+        Dim az() As String = azn.Split(","), at() As String = atn.Split(",")
+        Dim x As Double, yb As Double, k As Integer
+        arrBanDing = {Nothing, GXLBan(-b1 / 2, yd, 0, yc, t1), GXLBan(0, yc, b1 / 2, yd, t1)}
+        arrBanDi = {Nothing, GXLBan(-b2 / 2, 0, b2 / 2, 0, t2)}
+        arrBanWaidi = {Nothing, GXLBan(-b2 / 2, 0, -xw, h1, t4), GXLBan(b2 / 2, 0, xw, h1, t4)}
+        arrBanWaifu = {Nothing, GXLBan(-xw, h1, -b1 / 2, yd, t3), GXLBan(xw, h1, b1 / 2, yd, t3)}
+        ReDim arrBanZhongfu(0)
+        For i As Integer = 0 To az.Length - 1
+            x = x + Convert.ToDouble(az(i))
+            yb = If(x <= b2 / 2, 0, h1 * (x - b2 / 2) / b3)
+            k = arrBanZhongfu.Length
+            ReDim Preserve arrBanZhongfu(k + If(x = 0, 0, 1))
+            arrBanZhongfu(k) = GXLBan(x, yb, x, yc - x * i1 / 100, Convert.ToDouble(at(i)))
+            If x <> 0 Then arrBanZhongfu(k + 1) = GXLBan(-x, yb, -x, yc - x * i1 / 100, Convert.ToDouble(at(i)))
+        Next
+    End Sub
+
+    Private Function GXLBan(ByVal x1 As Double, ByVal y1 As Double, ByVal x2 As Double, ByVal y2 As Double, ByVal t As Double) As banjicun
+        GXLBan.p1.pX = x1 : GXLBan.p1.pY = y1
+        GXLBan.p2.pX = x2 : GXLBan.p2.pY = y2
+        GXLBan.banhou = t
+    End Function
+
     '距离钢相梁绘图功能,分别处理不同性质的板件.
     Function addGXLJiemian() As Integer
         ' Each plate array leaves element 0 unused, so it holds Length-1 plates, and each plate

@@ -38,38 +38,6 @@ Partial Module READWRITE
     End Structure
 
     ''' <summary>
-    ''' As with LuXianJiHeCanShu, arrays start as Nothing and copies share them.
-    ''' </summary>
-    Structure Element_Structure
-        Dim JED As Integer
-        Dim FJED As Integer
-        Dim JE0 As Integer
-        Dim JE1 As Integer
-        Dim JSCB As Integer
-        Dim JLB As Integer
-        Dim JS0 As Integer
-        Dim JBV0 As Integer
-        Dim QMXHLZS As Integer
-        Dim QMXHXFDSHU As Integer
-        Dim QMXHXFDJU As Double
-        Dim SHITIDYCC As Double
-        Dim JM0 As Integer
-        Dim JEOR(,) As Integer
-        Dim FQMXDYXXI(,) As Integer
-        Dim LSDYXXI(,) As Integer
-        Dim JVS() As Integer
-        Dim QMXHLCL() As Integer
-        Dim JLBR(,) As Integer
-        Dim SEG(,) As Double
-        Dim QMXHLZH() As Double
-        Dim SSC(,) As Double
-        Dim SXZ(,) As Double
-        Dim SSCL() As Double
-        Dim FQMXDYXXD(,) As Double
-        Dim LSDYXXD(,) As Double
-    End Structure
-
-    ''' <summary>
     ''' Row i is 1-based (grid row i - 1), but column j is used as-is from 0. With Option Strict Off
     ''' the cell's Object is converted at run time: a Nothing value gives 0, while DBNull or
     ''' non-numeric text throws.

@@ -1,8 +1,4 @@
 Partial Module READWRITE
-    Public Structure LuXianJiHeCanShu
-        Dim CuanLiSheBeiShu As Integer
-        Dim CuanLiSheXinXi() As Double
-    End Structure
     Public LXJH As LuXianJiHeCanShu
 
     ''' <summary>

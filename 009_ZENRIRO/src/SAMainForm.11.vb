@@ -162,6 +162,7 @@ Partial Public Class SAMainForm
         LISANFA = 1
         f = FreeFile()
         FileOpen(f, (Application.StartupPath & "\ZHUSHOUBAK.SBA"), OpenMode.Output, OpenAccess.Write)
+        FileClose(f)
         IsGetData = False
         Show3D_JD1 = New Show3D_JD
         Show3D_JD1.Text = "内插梁节段预览"

@@ -13,7 +13,7 @@ Partial Public Class SAMainForm
             Dim SaveDialog As New SaveFileDialog
             SaveDialog.Filter = "AST文件(*.ast)|*.ast"
 
-            If SaveDialog.ShowDialog() = Windows.Forms.DialogResult.Cancel Then Exit Sub
+            If SaveDialog.ShowDialog() = Windows.Forms.DialogResult.Cancel Then e.Cancel = True : Exit Sub
             ' GetFullPath turns the dialog result into an absolute path, and the confirmation
             ' message below shows that same path.
             Dim FileName As String = Path.GetFullPath(SaveDialog.FileName)

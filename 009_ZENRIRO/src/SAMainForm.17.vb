@@ -126,6 +126,81 @@ Partial Public Class SAMainForm
         Me.TreeView1.SelectedNode = Nothing
     End Sub
 
+    ''' <summary>
+    ''' The commands of the tree: the two dialogs, the four layout tabs (each once the step before
+    ''' it is saved, as the b_* flags record), the .SBA model file and the .ast project file.
+    ''' </summary>
+    Private Sub TreeView1_NodeMouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeNodeMouseClickEventArgs) Handles TreeView1.NodeMouseClick
+        Dim dlg As FileDialog
+        Select Case e.Node.Name
+            Case "pingzongxuxian"
+                Dim frm As New qiaomianquxian
+                frm.ShowDialog()
+            Case "jiemianbianji"
+                Dim frm As New Jiemian
+                frm.ShowDialog()
+            Case "nZongtibuzhixinxi"
+                ShowLayoutTab(tpgZT, True)
+            Case "nTadunbuzhixinxi"
+                ShowLayoutTab(tpgTD, b_tadunbuzhi)
+            Case "nJiajingliangbuzhixinxi"
+                ShowLayoutTab(tpgJJL, b_jiajingliang)
+            Case "nZhulandiaoganxinxi"
+                ShowLayoutTab(tpgZLDG, b_zhulandiaogan)
+            Case "nShengcheng", "nRead", "nSave"
+                If e.Node.Name = "nShengcheng" And Not b_saveStrucInfo Then MsgBox("请先保存主缆吊杆布置信息", , TileName) : Exit Sub
+                If e.Node.Name = "nRead" Then dlg = New OpenFileDialog Else dlg = New SaveFileDialog
+                dlg.Filter = If(e.Node.Name = "nShengcheng", "SBA文件(*.SBA)|*.SBA", "AST文件(*.ast)|*.ast")
+                If dlg.ShowDialog() <> Windows.Forms.DialogResult.OK Then Exit Sub
+                If e.Node.Name = "nShengcheng" AndAlso CreateSbaFile(dlg.FileName) Then MsgBox("数据成功保存在" & dlg.FileName, , TileName)
+                If e.Node.Name = "nRead" AndAlso Not ReadAstFile(dlg.FileName) Then MsgBox(dlg.FileName & "不是建模助手数据文件", , TileName)
+                If e.Node.Name = "nSave" Then SaveAstFile(dlg.FileName) : MsgBox("数据成功保存在" & dlg.FileName, , TileName)
+        End Select
+    End Sub
+
+    Private Sub ShowLayoutTab(ByVal tpg As TabPage, ByVal ready As Boolean)
+        If Not ready Then MsgBox("请先保存上一步的布置信息", , TileName) : Exit Sub
+        If Not TabControl1.TabPages.Contains(tpg) Then TabControl1.TabPages.Add(tpg)
+        TabControl1.SelectedTab = tpg
+    End Sub
+
+    ''' <summary>
+    ''' Builds the whole bridge from the saved tabs, as the previews do, and writes it as an SBNA
+    ''' model file. The sections are put back afterwards.
+    ''' </summary>
+    Friend Function CreateSbaFile(ByVal path As String) As Boolean
+        Dim fnumber As Integer
+        Call CopySbaJiemianToAst()
+        If AnalyticalSection() Then CreateSbaFile = If(saveerr3, CreateTotalSBAinfo(), CreateTotalLiangSBAInfo())
+        If CreateSbaFile Then
+            fnumber = FreeFile()
+            FileOpen(fnumber, path, OpenMode.Output, OpenAccess.Write)
+            Call WRITEDATAFILE2010(fnumber)
+            FileClose(fnumber)
+        End If
+        Call CopyAstJiemianToSba()
+    End Function
+
+    Friend Sub SaveAstFile(ByVal path As String)
+        Dim fnumber As Integer = FreeFile()
+        FileOpen(fnumber, path, OpenMode.Output, OpenAccess.Write)
+        WriteAstData(fnumber)
+        FileClose(fnumber)
+    End Sub
+
+    ''' <summary>
+    ''' Reads a project file and fills the tabs from it; False when the file is of another kind.
+    ''' </summary>
+    Friend Function ReadAstFile(ByVal path As String) As Boolean
+        Dim fnumber As Integer = FreeFile()
+        FileOpen(fnumber, path, OpenMode.Input)
+        ReadAstFile = ReadAstData(fnumber)
+        FileClose(fnumber)
+        If Not ReadAstFile Then Exit Function
+        ReDim Preserve arrRecordTa(0 To taCount)
+        Call AstFormLoad()
+    End Function
+
     Private Sub ZLDGrbtnlwu_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ZLDGrbtnlwu.CheckedChanged
 
     End Sub

@@ -43,6 +43,15 @@ Partial Public Class SAMainForm
 
 	Public Sub New()
 		InitializeComponent()
+		CmsCopy.Text = "将选定表格行列数据提取到剪贴板中"
+		CmsPaste.Text = "将剪贴板数据粘帖到选定表格相应行列中"
+		ContextMenuStrip1.Items.Add(CmsCopy)
+		ContextMenuStrip1.Items.Add(CmsPaste)
+		' the three rows of the anchor grid: stake, elevation and transverse spacing (arrMaoGuDian(side, row))
+		ZTdgv1.Rows.Add(3)
+		ZTdgv1.Rows(0).HeaderCell.Value = "桩号"
+		ZTdgv1.Rows(1).HeaderCell.Value = "高程"
+		ZTdgv1.Rows(2).HeaderCell.Value = "横向间距"
 	End Sub
 	
 	''' <summary>

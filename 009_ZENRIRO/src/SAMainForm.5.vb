@@ -8,7 +8,7 @@ Partial Public Class SAMainForm
     '***********************************窗体初始化过程***********************************
 
 
-    Sub AstFormLoad()
+    Sub AstFormLoad() Handles Me.Load
         ' With no sections defined, the method stops before any control, flag or list is touched.
         ' b_jieduanbaocun at the end is also left unchanged.
         If JS0 <= 0 Then
@@ -126,7 +126,7 @@ Partial Public Class SAMainForm
             JiaJingLiang.arrOldKua(k).arrHunningtu = JiaJingLiang.arrKua(k).arrHunningtu
             JiaJingLiang.arrOldKua(k).duanCount = JiaJingLiang.arrKua(k).duanCount
             JiaJingLiang.arrOldKua(k).gangliangbuzhi = JiaJingLiang.arrKua(k).gangliangbuzhi
-            JiaJingLiang.arrKua(k).liangType = JiaJingLiang.arrKua(k).liangType
+            JiaJingLiang.arrOldKua(k).liangType = JiaJingLiang.arrKua(k).liangType
             JiaJingLiang.arrOldKua(k).pianyijuli = JiaJingLiang.arrKua(k).pianyijuli
             JiaJingLiang.arrOldKua(k).youLiang = JiaJingLiang.arrKua(k).youLiang
 103:

@@ -117,6 +117,47 @@ Partial Public Class SAMainForm
         End If
     End Sub
 
+    ''' <summary>
+    ''' Reverse of showTadun: stores the tower tab into TaDunData.arrTa and marks the tower as
+    ''' entered. saveerr stays False when a value is missing or not a number.
+    ''' </summary>
+    Private Sub saveTadun()
+        Dim t As Integer, k As Integer, i As Integer
+        Dim tbB() As TextBox = Nothing, tbH() As TextBox = Nothing
+        saveerr = False
+        Try
+            t = Convert.ToInt32(TDcbTabianhao.Text)
+            If TDrbtnM1.Checked Then arrTa(t).typeTaDun = 1 : tbB = {tbM1b1, tbM1b2, tbM1b3} : tbH = {tbM1h1, tbM1h2}
+            If TDrbtnM2.Checked Then arrTa(t).typeTaDun = 2 : tbB = {tbM2b1, tbM2b2, tbM2b3, tbM2b4} : tbH = {tbM2h1, tbM2h2}
+            If TDrbtnM3.Checked Then arrTa(t).typeTaDun = 3 : tbB = {tbM3b1, tbM3b2, tbM3b3, tbM3b4, tbM3b5} : tbH = {tbM3h1, tbM3h2}
+            If TDrbtnA1.Checked Then arrTa(t).typeTaDun = 4 : tbB = {tbA1b1, tbA1b2} : tbH = {tbA1h1, tbA1h2}
+            If TDrbtnA2.Checked Then arrTa(t).typeTaDun = 5 : tbB = {tbA2b1, tbA2b2, tbA2b3} : tbH = {tbA2h1, tbA2h2}
+            If TDrbtnA3.Checked Then arrTa(t).typeTaDun = 6 : tbB = {tbA3b1, tbA3b2} : tbH = {tbA3h1, tbA3h2, tbA3h3}
+            If tbB Is Nothing Then MsgBox("请选择塔墩类型", , TileName) : Exit Sub
+            arrTa(t).id = t
+            arrTa(t).taDiBiaoGao = Convert.ToDouble(TDtbBiaogao.Text)
+            arrTa(t).suoZhongLiang = Convert.ToDouble(TDtbZhongliang.Text)
+            ReDim arrTa(t).B(tbB.Length - 1), arrTa(t).H(tbH.Length - 1)
+            For k = 0 To tbB.Length - 1 : arrTa(t).B(k) = Convert.ToDouble(tbB(k).Text) : Next
+            For k = 0 To tbH.Length - 1 : arrTa(t).H(k) = Convert.ToDouble(tbH(k).Text) : Next
+            ReDim arrTa(t).arrJieDuan(TDdgv1.RowCount - 1, 4)
+            For k = 0 To TDdgv1.RowCount - 1
+                For i = 0 To 4
+                    arrTa(t).arrJieDuan(k, i) = CStr(TDdgv1.Rows(k).Cells(i).Value)
+                    If arrTa(t).arrJieDuan(k, i) = "" Then MsgBox("表格不能为空!", , TileName) : Exit Sub
+                Next
+                For i = 1 To 2
+                    If CInt(arrTa(t).arrJieDuan(k, i)) < 1 Or CInt(arrTa(t).arrJieDuan(k, i)) > JS0 Then MsgBox("截面号只能在1~" & JS0 & "之间!", , TileName) : Exit Sub
+                Next
+            Next
+        Catch ex As Exception
+            MsgBox("塔墩布置信息输入有误：" & ex.Message, , TileName)
+            Exit Sub
+        End Try
+        arrRecordTa(t) = CStr(t)
+        saveerr = True
+    End Sub
+
     Private Sub TDcbTabianhao_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles TDcbTabianhao.MouseDown
         ' This runs on the mouse press, before another number is chosen, so the pier still shown
         ' is saved and mirrored first. A failed save also skips the mirror copy.
@@ -175,6 +216,7 @@ Partial Public Class SAMainForm
         ' their first item.
         If temp = "" Then
             b_jiajingliang = True
+            JJLcbjiemianhao_MouseDown(Nothing, Nothing) : JJLHGBjiemianhao_MouseDown(Nothing, Nothing)
             JJLcbjiemianhao.SelectedIndex = 0
             JJLHGBjiemianhao.SelectedIndex = 0
         Else

@@ -327,7 +327,7 @@ Public Class Show3D_JD
 
     Private Sub ToolStripButton10_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButtonWS.Click
         If Not (OpenGLControlProfessional1 Is Nothing) Then
-            OpenGLControlProfessional1.WNView()
+            OpenGLControlProfessional1.WSView()
         End If
     End Sub
 
@@ -367,7 +367,7 @@ Public Class Show3D_JD
 
     Private Sub ToolStripButton25_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButtonXY.Click
         If Not (OpenGLControlProfessional1 Is Nothing) Then
-            OpenGLControlProfessional1.ShadingMode = OpenGLControl.shadingType.Gouraud
+            OpenGLControlProfessional1.ShadingMode = OpenGLControl.shadingType.Smooth
         End If
     End Sub
 
@@ -479,7 +479,7 @@ Public Class Show3D_JD
             For Each oneLable In OpenGLControlProfessional1.labels.Values
                 ' The chosen colour is also stored in CellIDColor, but only when at least one
                 ' element label exists.
-                If oneLable.leadType = openglFramework.Label.LeaderType.ELEMET_ID Then
+                If oneLable.leadType = openglFramework.Label.LeaderType.CELL Then
                     oneLable.LabelColor = MyColor.Color
                     curElement.CellIDColor = MyColor.Color
                 End If
@@ -502,7 +502,7 @@ Public Class Show3D_JD
             For Each oneLable In OpenGLControlProfessional1.labels.Values
                 ' The chosen colour is stored in NodeIDColor only when at least one node label
                 ' exists.
-                If oneLable.leadType = openglFramework.Label.LeaderType.NODE_ID Then
+                If oneLable.leadType = openglFramework.Label.LeaderType.NODE Then
                     oneLable.LabelColor = MyColor.Color
                     curElement.NodeIDColor = MyColor.Color
                 End If

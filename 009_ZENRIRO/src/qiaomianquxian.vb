@@ -101,7 +101,6 @@ Partial Public Class qiaomianquxian
                 GoTo Err1
             End If
         Next
-        If Not IniPingQuXiax() Then GoTo Err1
         LXJH.dxdzs = CInt(Text22.Text)
         ReDim LXJH.xzh(LXJH.dxdzs)
         ReDim LXJH.zgc(LXJH.dxdzs)
@@ -134,6 +133,8 @@ Partial Public Class qiaomianquxian
             End If
         Next
 
+        ' The plan is set up once the profile is read: its first station starts the alignment.
+        If Not IniPingQuXiax() Then GoTo Err1
         ' This call is made only so daoxiandian_err is set from the new vertical data before any
         ' elevation is shifted; its result is overwritten on the next line.
         LXJH.rbj(1) = LiMianZuoBiao_Z(LXJH, SXZ(jj, 1))

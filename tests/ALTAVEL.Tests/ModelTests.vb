@@ -1,0 +1,45 @@
+' Model-input commands of the main window (issue: ALTAVEL model), run behind the licence and
+' login checks: the tests build MainForm without its Load (which asks for the login).
+Public Class ModelTests
+
+    ' 版本信息 opens the Welcome form inside the main window with the version set by the start.
+    <Fact>
+    Public Sub VersionCommandShowsWelcome()
+        ALTAVEL.mainprog.Vision = "V2.0.2"
+        ALTAVEL.mainprog.visionnum = "4.0.00715_S"
+        Dim f As New ALTAVEL.MainForm
+        Try
+            f.UltraToolbarsManager1.PerformToolClick(f.UltraToolbarsManager1.Tools("版本信息"))
+            Dim w = f.MdiChildren.OfType(Of ALTAVEL.Welcome)().Single()
+            Assert.Contains("V2.0.2", w.Label1.Text)
+        Finally
+            f.Dispose()
+        End Try
+    End Sub
+
+    ' The DXF section import (Dxf.JieMianRead, called by Jiemian, Jiegoucailiao and VarSection
+    ' with 6 arc and 12 circle segments): lines in the XZ plane keep x and z, a circle becomes
+    ' 12 chords.
+    <Fact>
+    Public Sub DxfSectionReadsLinesAndCircles()
+        Dim file As String = Path.Combine(Path.GetTempPath(), "altavel-section-" & Guid.NewGuid().ToString("N") & ".dxf")
+        IO.File.WriteAllLines(file, New String() {
+            "0", "SECTION", "2", "ENTITIES",
+            "0", "LINE", "8", "0", "10", "0.0", "20", "0.0", "30", "0.0", "11", "2.0", "21", "0.0", "31", "1.5",
+            "0", "CIRCLE", "8", "0", "10", "1.0", "20", "0.0", "30", "0.5", "40", "0.25",
+            "0", "ENDSEC", "0", "EOF"})
+        Dim d As New ALTAVEL.Dxf
+        Try
+            d.JieMianRead(file, 6, 12)
+            Assert.Equal(13, ALTAVEL.mainprog.XIANSHU)
+            Assert.Equal(2.0!, ALTAVEL.mainprog.JiemianTX(1, 3))
+            Assert.Equal(1.5!, ALTAVEL.mainprog.JiemianTX(1, 4))
+            ' first chord of the circle starts at angle 0: (x + r, z)
+            Assert.Equal(1.25!, ALTAVEL.mainprog.JiemianTX(2, 1), 3)
+            Assert.Equal(0.5!, ALTAVEL.mainprog.JiemianTX(2, 2), 3)
+        Finally
+            d.Dispose()
+            IO.File.Delete(file)
+        End Try
+    End Sub
+End Class

@@ -1,0 +1,53 @@
+Imports System.Reflection
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+' The overall layout tab and the tower tab of SAMainForm, driven through their own handlers with
+' the example data the tabs offer (a three-span bridge: two towers, 50,190,1080,190,50).
+Public Class LayoutTests
+
+    Friend Shared Sub Handler(ByVal f As Object, ByVal name As String)
+        f.GetType().GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, {Nothing, EventArgs.Empty})
+    End Sub
+
+    Friend Shared Function Field(ByVal f As Object, ByVal name As String) As Object
+        Return f.GetType().GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)
+    End Function
+
+    <Fact>
+    Public Sub OverallLayoutSavesSpansAndOpensTheTowerStep()
+        UiThread.Run(
+            Sub()
+                Using f As New SAMainForm
+                    Handler(f, "ZTbtnExam_Click")
+                    Handler(f, "ZTbtnSave_Click")
+                    Assert.Equal(2, ZongTi.taCount)
+                    Assert.Equal(1080.0, ZongTi.takuachangdu(2))
+                    Assert.Equal(1580.0, CDbl(f.ZTdgv1.Rows(0).Cells(1).Value))
+                    Assert.True(CBool(Field(f, "b_tadunbuzhi")))
+                End Using
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub TowerTabIsSavedAndShownBack()
+        UiThread.Run(
+            Sub()
+                Using f As New SAMainForm
+                    READWRITE.JS0 = 3
+                    Handler(f, "ZTbtnExam_Click")
+                    Handler(f, "ZTbtnSave_Click")
+                    Handler(f, "TDbtnExam_Click")
+                    f.GetType().GetMethod("saveTadun", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, Nothing)
+                    Assert.True(CBool(Field(f, "saveerr")))
+                    Assert.Equal(1, TaDunData.arrTa(1).typeTaDun)
+                    Assert.Equal(-17.0, TaDunData.arrTa(1).taDiBiaoGao)
+                    Assert.Equal(90.0, TaDunData.arrTa(1).H(1))
+                    Assert.Equal("C15", TaDunData.arrTa(1).arrJieDuan(0, 3))
+                    f.tbM1b1.Text = "0"
+                    f.GetType().GetMethod("showTadun", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, Nothing)
+                    Assert.Equal("60", f.tbM1b1.Text)
+                End Using
+            End Sub)
+    End Sub
+End Class

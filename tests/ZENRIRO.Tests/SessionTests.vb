@@ -1,0 +1,69 @@
+Imports System.Reflection
+
+' A small three-span bridge entered through the tabs' own handlers (a straight alignment, the
+' example data of each tab, four rectangular sections), then the .SBA model file written and read back. The tabs tell of
+' steps still missing with message boxes; a timer answers them so that none blocks.
+Public Class SessionTests
+
+    Private Shared Sub Rect(ByVal w As Double, ByVal h As Double)
+        Dim n As Integer = READWRITE.JBV0
+        ReDim Preserve READWRITE.JVS(READWRITE.JS0 + 1)
+        ReDim Preserve READWRITE.SSC(3, n + 5)
+        READWRITE.JVS(READWRITE.JS0 + 1) = 5
+        Dim xs() As Double = {-w / 2, -w / 2, w / 2, w / 2, -w / 2}, ys() As Double = {h, 0, 0, h, h}, cs() As Double = {2, 1, -1, -1, -1}
+        For i As Integer = 0 To 4
+            READWRITE.SSC(1, n + i + 1) = xs(i) : READWRITE.SSC(2, n + i + 1) = ys(i) : READWRITE.SSC(3, n + i + 1) = cs(i)
+        Next
+        READWRITE.JBV0 = n + 5 : READWRITE.JS0 += 1
+    End Sub
+
+    Private Shared Sub AnswerMessageBoxes(ByVal sender As Object, ByVal e As EventArgs)
+        For Each fo As Windows.Forms.Form In Windows.Forms.Application.OpenForms
+            If fo.GetType().Name.Contains("MessageBox") Then fo.Close() : Exit For
+        Next
+    End Sub
+
+    Friend Shared Function EnterBridge() As SAMainForm
+        Dim f As New SAMainForm
+        f.Show()
+        AlignmentTests.EnterStraightAlignment()
+        READWRITE.JS0 = 0 : READWRITE.JBV0 = 0 : ReDim READWRITE.JVS(0) : ReDim READWRITE.SSC(3, 0)
+        Rect(2, 3) : Rect(3, 4) : Rect(20, 3) : Rect(20, 0.3)
+        LayoutTests.Handler(f, "ZTbtnExam_Click") : LayoutTests.Handler(f, "ZTbtnSave_Click")
+        For t As Integer = 1 To ZongTi.taCount
+            f.TDcbTabianhao.SelectedIndex = t - 1
+            LayoutTests.Handler(f, "TDbtnExam_Click") : LayoutTests.Handler(f, "TDbtnSave_Click")
+        Next
+        For k As Integer = 1 To ZongTi.taCount + 1
+            f.JJLcbKuashu.SelectedIndex = k - 1
+            LayoutTests.Handler(f, "JJLbtnExam_Click") : LayoutTests.Handler(f, "JJLbtnSave_Click")
+        Next
+        LayoutTests.Handler(f, "ZLDGbtnexam_Click") : LayoutTests.Handler(f, "ZLDGbtnSave_Click")
+        Return f
+    End Function
+
+    <Fact>
+    Public Sub ThreeSpanBridgeGivesTheSbaModelFile()
+        UiThread.Run(
+            Sub()
+                Dim p As String = Path.Combine(Path.GetTempPath(), "zenriro-" & Guid.NewGuid().ToString("N") & ".SBA")
+                Dim tm As New Windows.Forms.Timer With {.Interval = 100}
+                AddHandler tm.Tick, AddressOf AnswerMessageBoxes
+                tm.Start()
+                Using f As SAMainForm = EnterBridge()
+                    Assert.Equal("10@36", JiaJingLiang.arrKua(2).arrHunningtu(0, 4))
+                    Assert.Equal("10@19", ZhuLanDiaoGan.leftLan.diaoganbuzhi)
+                    Assert.True(CBool(LayoutTests.Field(f, "b_saveStrucInfo")))
+                    Assert.True(f.CreateSbaFile(p))
+                    ' the sections are put back after the model is built
+                    Assert.Equal(4, READWRITE.JS0)
+                    READWRITE.filename = p : READWRITE.JED = 0
+                    f.GetType().GetMethod("Open_filename", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, Nothing)
+                    Assert.True(READWRITE.JED > 0)
+                    Assert.True(READWRITE.JEOR(READWRITE.JED, 2) > 0)
+                End Using
+                tm.Stop()
+                File.Delete(p)
+            End Sub)
+    End Sub
+End Class
