@@ -46,7 +46,7 @@ Partial Module Assistance
             g_3dWindow.rotAngle = Geometry.MU.degToRad(45.0F)
             g_3dWindow.UpdateCameraQuat(False)
             g_3dWindow.UpdateModelSize(True)
-            If LISANFA > 0 Then g_3dWindow.ShadingMode = openglFramework.OpenGLControl.shadingType.st_Flat
+            If LISANFA > 0 Then g_3dWindow.ShadingMode = openglFramework.OpenGLControl.shadingType.Flat
             ' The rendering context must be current before DrawScene, and ZoomFit then fits the
             ' drawn model.
             g_3dWindow.MakeRenderingContextCurrent()
@@ -103,7 +103,7 @@ Partial Module Assistance
         ShowResult3D.ProgressBar.rotAngle = Geometry.MU.degToRad(45.0F)
         ShowResult3D.ProgressBar.UpdateCameraQuat(False)
         ShowResult3D.ProgressBar.UpdateModelSize(True)
-        If LISANFA > 0 Then ShowResult3D.ProgressBar.ShadingMode = openglFramework.OpenGLControl.shadingType.st_Flat
+        If LISANFA > 0 Then ShowResult3D.ProgressBar.ShadingMode = openglFramework.OpenGLControl.shadingType.Flat
         ' ReDim without Preserve clears CedianRes again, so nothing written while the model was
         ' drawn carries into the load cases.
         ReDim CedianRes(CDZS)
@@ -134,9 +134,9 @@ Partial Module Assistance
                     CS = Format(JM / (20 * MAXDIS), "0.00")
                     curElement.UpdateQLJCModelWithStress(ShowResult3D.ProgressBar, CC, CS, 0, 0, 0, ST, ShowResult3D.ProgressBar1, False)
                     If CC > 1 Then
-                        ShowResult3D.ProgressBar.TypeNote = openglFramework.StressType.sx.ToString & "(MPa)  Cond " & CStr(CC - 1) & "       " & Time & "       BLT_" & Vision
+                        ShowResult3D.ProgressBar.TypeNote = openglFramework.StressType.X_STRESS.ToString & "(MPa)  Cond " & CStr(CC - 1) & "       " & Time & "       BLT_" & Vision
                     Else
-                        ShowResult3D.ProgressBar.TypeNote = openglFramework.StressType.sx.ToString & "(MPa)  Deadweight       " & Time & "       BLT_" & Vision
+                        ShowResult3D.ProgressBar.TypeNote = openglFramework.StressType.X_STRESS.ToString & "(MPa)  Deadweight       " & Time & "       BLT_" & Vision
                     End If
                     ShowResult3D.ProgressBar.MakeRenderingContextCurrent()
                     ShowResult3D.ProgressBar.DrawScene(False, False)

@@ -299,7 +299,7 @@ L0:     MsgBox("测点结果提取有误!", MsgBoxStyle.OkOnly, "结果查询模
         curElement.AddSolidSerie(1, "group 1")
         ' Encoding.Default is the system ANSI code page, so the Chinese markers in the solver
         ' output read correctly.
-        din = New StreamReader(filename, Encoding.Default) '判断文件编码，防止乱码
+        din = New StreamReader(filepath, Encoding.Default) '判断文件编码，防止乱码
         ReadNodePos_new(din)
         ReadElement_new(din)
         If curElement.Shelllist.Count > 0 Then

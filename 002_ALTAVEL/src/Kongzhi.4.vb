@@ -4,7 +4,7 @@ Partial Public Class Kongzhi
     ''' <summary>
     ''' 建立有限元计算模型：备份并转换当前数据后由 SET3D.GetModel 生成 XYZ_Ele，离散方案需要时再建立节点约束方程 NODEF。
     ''' </summary>
-    Private Function FEMMODEL() As Boolean
+    Friend Function FEMMODEL() As Boolean
         FEMMODEL = False
         On Error GoTo L0
         Call SAVEBAK()
@@ -31,7 +31,7 @@ L0:
     ''' <summary>
     ''' OpenSees 计算：写出 _OPENSEES.tcl（与“B”命令相同），再在程序目录下运行 OpenSees.exe 求解。
     ''' </summary>
-    Private Sub OPENSEESCAL()
+    Friend Sub OPENSEESCAL()
         Dim RNNF As Integer, tcl As String
         tcl = Strings.Left(filename, Len(filename) - 4) & "_OPENSEES.tcl"
         RNNF = FreeFile()

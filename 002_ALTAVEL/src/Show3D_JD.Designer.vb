@@ -679,7 +679,7 @@ Partial Class Show3D_JD
         Me.OpenGLControlProfessional1.SelectByBoxButtonDown = False
         Me.OpenGLControlProfessional1.SelectByPickButtonDown = False
         Me.OpenGLControlProfessional1.ShadingMode = openglFramework.OpenGLControl.shadingType.Smooth
-        Me.OpenGLControlProfessional1.ShadowMode = openglFramework.OpenGLControl.shadowType.NoShadow
+        Me.OpenGLControlProfessional1.ShadowMode = openglFramework.OpenGLControl.shadowType.None
         Me.OpenGLControlProfessional1.ShowBoletext = False
         Me.OpenGLControlProfessional1.ShowBoundingBox = False
         Me.OpenGLControlProfessional1.ShowLabels = True

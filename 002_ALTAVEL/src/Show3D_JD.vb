@@ -333,7 +333,7 @@ Public Class Show3D_JD
 
     Private Sub ToolStripButton24_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButtonXK.Click
         If Not OpenGLControlProfessional1 Is Nothing Then
-            OpenGLControlProfessional1.ShadingMode = openglFramework.OpenGLControl.shadingType.NoShading
+            OpenGLControlProfessional1.ShadingMode = openglFramework.OpenGLControl.shadingType.Wireframe
 
         End If
     End Sub

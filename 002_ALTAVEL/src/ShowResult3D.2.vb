@@ -73,7 +73,7 @@ Partial Public Class ShowResult3D
 
     Private Sub ToolStripButtonYY_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButtonYY.Click
         If Not ProgressBar Is Nothing Then
-            ProgressBar.ShadingMode = openglFramework.OpenGLControl.shadingType.Solid
+            ProgressBar.ShadingMode = openglFramework.OpenGLControl.shadingType.Flat
         End If
     End Sub
 
@@ -332,34 +332,34 @@ l1:     sf.Close()
     ''' </summary>
     Private Sub GetMaxandMinvalue(ByVal sType As openglFramework.StressType, ByRef maxstress As Single, ByRef minstress As Single)
         Select Case sType
-            Case openglFramework.StressType.Sxx
+            Case openglFramework.StressType.X_STRESS
                 maxstress = _stressMax.Sgmx
                 minstress = _stressMin.Sgmx
-            Case openglFramework.StressType.Syy
+            Case openglFramework.StressType.Y_STRESS
                 maxstress = _stressMax.Sgmy
                 minstress = _stressMin.Sgmy
-            Case openglFramework.StressType.Szz
+            Case openglFramework.StressType.Z_STRESS
                 maxstress = _stressMax.Sgmz
                 minstress = _stressMin.Sgmz
-            Case openglFramework.StressType.Sxy
+            Case openglFramework.StressType.XY_SHEAR
                 maxstress = _stressMax.Txy
                 minstress = _stressMin.Txy
-            Case openglFramework.StressType.Syx
+            Case openglFramework.StressType.XZ_SHEAR
                 maxstress = _stressMax.Tzx
                 minstress = _stressMin.Tzx
-            Case openglFramework.StressType.Syz
+            Case openglFramework.StressType.YZ_SHEAR
                 maxstress = _stressMax.Tyz
                 minstress = _stressMin.Tyz
-            Case openglFramework.StressType.Pressure
+            Case openglFramework.StressType.AVER_NORMAL_STRESS
                 maxstress = _stressMax.p
                 minstress = _stressMin.p
-            Case openglFramework.StressType.Principal1
+            Case openglFramework.StressType.PRIN_1_ST
                 maxstress = _stressMax.Principal_1st
                 minstress = _stressMin.Principal_1st
-            Case openglFramework.StressType.Principal2
+            Case openglFramework.StressType.PRIN_2_ST
                 maxstress = _stressMax.Principal_2nd
                 minstress = _stressMin.Principal_2nd
-            Case openglFramework.StressType.Principal3
+            Case openglFramework.StressType.PRIN_3_ST
                 maxstress = _stressMax.Principal_3rd
                 minstress = _stressMin.Principal_3rd
             Case Else

@@ -159,15 +159,15 @@ Partial Public Class ShowResult3D
 
     Private Sub ToolStripButton4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton4.Click
         If OpenGLDuanMian Is Nothing Then Exit Sub
-        OpenGLDuanMian.ShadingMode = openglFramework.OpenGLControl.shadingType.SMOOTH_SHADING
+        OpenGLDuanMian.ShadingMode = openglFramework.OpenGLControl.shadingType.Smooth
     End Sub
     Private Sub ToolStripButton5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton5.Click
         If OpenGLDuanMian Is Nothing Then Exit Sub
-        OpenGLDuanMian.ShadingMode = openglFramework.OpenGLControl.shadingType.WIRE_FRAME
+        OpenGLDuanMian.ShadingMode = openglFramework.OpenGLControl.shadingType.Wireframe
     End Sub
     Private Sub ToolStripButton6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton6.Click
         If OpenGLDuanMian Is Nothing Then Exit Sub
-        OpenGLDuanMian.ShadingMode = openglFramework.OpenGLControl.shadingType.FLAT_Shading
+        OpenGLDuanMian.ShadingMode = openglFramework.OpenGLControl.shadingType.Flat
     End Sub
     Private Sub ToolStripButton8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton8.Click
         If OpenGLDuanMian Is Nothing Then Exit Sub
@@ -258,7 +258,7 @@ Partial Public Class ShowResult3D
                 ' NodeIDColor is stored only inside the loop, so when no node labels exist the
                 ' chosen colour is not kept. One colour covers both free and reference node
                 ' labels.
-                If objj.leadType = openglFramework.Label.LeaderType.FreedomNodeLabel Or objj.leadType = openglFramework.Label.LeaderType.ReferNodeLabel Then
+                If objj.leadType = openglFramework.Label.LeaderType.NODE Or objj.leadType = openglFramework.Label.LeaderType.OTHERS Then
                     objj.LabelColor = ColorDia.Color
                     curElement.NodeIDColor = ColorDia.Color
                 End If
@@ -273,7 +273,7 @@ Partial Public Class ShowResult3D
             For Each objj As openglFramework.Label In ProgressBar.labels.Values
                 ' As with node labels, CellIDColor is kept only when at least one element
                 ' label exists.
-                If objj.leadType = openglFramework.Label.LeaderType.ElementLabel Then
+                If objj.leadType = openglFramework.Label.LeaderType.CELL Then
                     objj.LabelColor = ColorDia.Color
                     curElement.CellIDColor = ColorDia.Color
                 End If
@@ -365,11 +365,11 @@ Partial Public Class ShowResult3D
                         End If
                     Case "openglFramework.Line"
                         Dim lie As openglFramework.Line = CType(mainEnt, openglFramework.Line)
-                        If lie.ElemType = openglFramework.ElementType.BeamElem Then
+                        If lie.ElemType = openglFramework.ElementType.BEAM_ELEMENTS Then
                             Eletype = 1
                             UltraComboEditor1.Text = "梁单元"
                         End If
-                        If lie.ElemType = openglFramework.ElementType.TrussElem Then
+                        If lie.ElemType = openglFramework.ElementType.TRUSS_ELEMENTS Then
                             Eletype = 2
                             UltraComboEditor1.Text = "杆单元"
                         End If
@@ -379,11 +379,11 @@ Partial Public Class ShowResult3D
 
                     Case "openglFramework.Group"
                         Dim Groupelem As openglFramework.Group = CType(mainEnt, openglFramework.Group)
-                        If Groupelem.ElemType = openglFramework.ElementType.BeamElem Then
+                        If Groupelem.ElemType = openglFramework.ElementType.BEAM_ELEMENTS Then
                             Eletype = 1
                             UltraComboEditor1.Text = "梁单元"
                         End If
-                        If Groupelem.ElemType = openglFramework.ElementType.TrussElem Then
+                        If Groupelem.ElemType = openglFramework.ElementType.TRUSS_ELEMENTS Then
                             Eletype = 2
                             UltraComboEditor1.Text = "杆单元"
                         End If

@@ -4,6 +4,38 @@ Partial Public Class ShowResult3D
     ''' <summary>
     ''' 结果显示前复位进度条 ProgressBar1（READOUTFILE 在逐工况出图前调用）。
     ''' </summary>
+    ''' <summary>
+    ''' 结果查询窗口打开时：读结果文件 outfilename 中的模型（节点、单元组、单元）显示在 ProgressBar 中，
+    ''' 再选第一个查询项（有静力工况时为 X 向正应力，否则为模态图），由它读第 1 步结果并着色。
+    ''' </summary>
+    Private Sub ShowResult3D_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
+        JEGDIS = New JIEGUODINFOR(Color.White, 0, 0)
+        Try
+            Blength = GetBlenth()
+        Catch ex As Exception
+            Blength = 0
+        End Try
+        Initialhcl()
+        If Not Readoutlx() Then Exit Sub
+        If Showtype = 1 Then
+            If Not ReadEleandNodeinfor_OS() Then Exit Sub
+        Else
+            If Not ReadEleandNodeinfor_JFDJ() Then Exit Sub
+        End If
+        curElement.IsshowOrigianl = False
+        Dim outpaths(2) As Integer
+        outpaths(0) = 1
+        outpaths(1) = 1
+        ProgressBarinitil()
+        curElement.ShowModelWithResult(ProgressBar, outpaths)
+        ProgressBar.RotAxis = New Geometry.Vector(0.7!, 0.7!, 0.2!)
+        ProgressBar.rotAngle = Geometry.MU.degToRad(45.0F)
+        ProgressBar.UpdateCameraQuat(False)
+        ProgressBar.UpdateModelSize(True)
+        stressState.TimeStep = 1
+        If GKZS > 0 Then cboxAimstress.SelectedIndex = 0 Else cboxAimstress.SelectedIndex = 8
+    End Sub
+
     Public Sub ProgressBarinitil()
         ProgressBar1.Minimum = 0
         ProgressBar1.Value = 0

@@ -767,8 +767,8 @@ Partial Class ShowResult3D
         Me.ProgressBar.RotAxis = CType(resources.GetObject("ProgressBar.RotAxis"), Geometry.Vector)
         Me.ProgressBar.SelectByBoxButtonDown = False
         Me.ProgressBar.SelectByPickButtonDown = False
-        Me.ProgressBar.ShadingMode = openglFramework.OpenGLControl.shadingType.SmoothShaded
-        Me.ProgressBar.ShadowMode = openglFramework.OpenGLControl.shadowType.NoShadows
+        Me.ProgressBar.ShadingMode = openglFramework.OpenGLControl.shadingType.Smooth
+        Me.ProgressBar.ShadowMode = openglFramework.OpenGLControl.shadowType.None
         Me.ProgressBar.ShowBoletext = False
         Me.ProgressBar.ShowBoundingBox = False
         Me.ProgressBar.ShowLabels = True
@@ -1107,8 +1107,8 @@ Partial Class ShowResult3D
         Me.OpenGLDuanMian.RotAxis = CType(resources.GetObject("OpenGLDuanMian.RotAxis"), Geometry.Vector)
         Me.OpenGLDuanMian.SelectByBoxButtonDown = False
         Me.OpenGLDuanMian.SelectByPickButtonDown = False
-        Me.OpenGLDuanMian.ShadingMode = openglFramework.OpenGLControl.shadingType.SmoothShaded
-        Me.OpenGLDuanMian.ShadowMode = openglFramework.OpenGLControl.shadowType.NoShadows
+        Me.OpenGLDuanMian.ShadingMode = openglFramework.OpenGLControl.shadingType.Smooth
+        Me.OpenGLDuanMian.ShadowMode = openglFramework.OpenGLControl.shadowType.None
         Me.OpenGLDuanMian.ShowBoletext = False
         Me.OpenGLDuanMian.ShowBoundingBox = False
         Me.OpenGLDuanMian.ShowLabels = True

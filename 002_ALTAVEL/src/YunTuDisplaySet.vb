@@ -110,7 +110,7 @@ Public Class ExportData
         Me.BottomStress = -10000000
         Me.TimeStep = 0
         Me.Increasefactor = 0
-        Me.AimStress = openglFramework.StressType.Stress_X
+        Me.AimStress = openglFramework.StressType.X_STRESS
     End Sub
     ''' <summary>
     ''' Only the time step is parsed here. TopStress, BottomStress and Increasefactor stay 0 and
@@ -152,104 +152,105 @@ Public Class ExportData
     Public Sub GetLiangGeAimshtress(ByVal BeamType As String)
         Select Case BeamType
             Case "X方向剪力"
-                Me.BeamAimStress = openglFramework.BeamForceType.Shear_X
+                Me.BeamAimStress = openglFramework.BeamForceType.R_FORCE
             Case "Y方向剪力"
-                Me.BeamAimStress = openglFramework.BeamForceType.Shear_Y
+                Me.BeamAimStress = openglFramework.BeamForceType.S_FORCE
             Case "轴力"
-                Me.BeamAimStress = openglFramework.BeamForceType.Axialforce_f
+                Me.BeamAimStress = openglFramework.BeamForceType.T_FORCE
             Case "绕X轴弯矩"
-                Me.BeamAimStress = openglFramework.BeamForceType.Moment_X
+                Me.BeamAimStress = openglFramework.BeamForceType.R_MOMENT
             Case "绕Y轴弯矩"
-                Me.BeamAimStress = openglFramework.BeamForceType.Moment_Y
+                Me.BeamAimStress = openglFramework.BeamForceType.S_MOMENT
             Case "扭矩"
-                Me.BeamAimStress = openglFramework.BeamForceType.Torque
+                Me.BeamAimStress = openglFramework.BeamForceType.T_MOMENT
         End Select
     End Sub
 
     Public Sub GetTrussAimstress(ByVal TrussType As String)
         Select Case TrussType
             Case "桁架单元轴力"
-                Me.TrussAimStess = openglFramework.TrussForceType.force
+                Me.TrussAimStess = openglFramework.TrussForceType.TRUSS_FORCE
             Case "桁架单元应力"
-                Me.TrussAimStess = openglFramework.TrussForceType.stress
+                Me.TrussAimStess = openglFramework.TrussForceType.TRUSS_STRESS
             Case "桁架单元应变"
-                Me.TrussAimStess = openglFramework.TrussForceType.strain
+                Me.TrussAimStess = openglFramework.TrussForceType.TRUSS_STRAIN
         End Select
     End Sub
     ''' <summary>
     ''' Without shell output, indexes 0 to 7 map one to one and anything else, including -1 for no
-    ''' selection, gives Stress_Combined. With shell output, 0 to 5 set the vector, 6 to 13 set the
-    ''' strain and 14 to 21 set the stress. Only one of those fields changes per call, and an index
+    ''' selection, gives GENER_SHEAR_STRESS (the combined, equivalent stress q). With shell output,
+    ''' 0 to 5 set the vector, 6 to 13 set the strain and 14 to 21 set the stress, each member
+    ''' at the position the library reads the same index from. Only one of those fields changes per call, and an index
     ''' out of range changes none.
     ''' </summary>
     Public Sub GetAimstress(ByVal index As Integer, ByVal isshowshell As Boolean)
         If isshowshell = False Then
             Select Case index
                 Case 0
-                    Me.AimStress = openglFramework.StressType.Stress_X
+                    Me.AimStress = openglFramework.StressType.X_STRESS
                 Case 1
-                    Me.AimStress = openglFramework.StressType.Stress_Y
+                    Me.AimStress = openglFramework.StressType.Y_STRESS
                 Case 2
-                    Me.AimStress = openglFramework.StressType.Stress_Z
+                    Me.AimStress = openglFramework.StressType.Z_STRESS
                 Case 3
-                    Me.AimStress = openglFramework.StressType.Stress_tow
+                    Me.AimStress = openglFramework.StressType.PRIN_2_ST
                 Case 4
-                    Me.AimStress = openglFramework.StressType.Stress_three
+                    Me.AimStress = openglFramework.StressType.PRIN_3_ST
                 Case 5
-                    Me.AimStress = openglFramework.StressType.Stress_one
+                    Me.AimStress = openglFramework.StressType.PRIN_1_ST
                 Case 6
-                    Me.AimStress = openglFramework.StressType.displacement
+                    Me.AimStress = openglFramework.StressType.DISPLACEMENT
                 Case 7
-                    Me.AimStress = openglFramework.StressType.Coefficientofsafity
+                    Me.AimStress = openglFramework.StressType.SAFETY_FACTOR
                 Case Else
-                    Me.AimStress = openglFramework.StressType.Stress_Combined
+                    Me.AimStress = openglFramework.StressType.GENER_SHEAR_STRESS
             End Select
         Else
             Select Case index
                 Case 0
-                    Me.AimShellVector = openglFramework.ShellVectorType.resultx
+                    Me.AimShellVector = openglFramework.ShellVectorType.Px
                 Case 1
-                    Me.AimShellVector = openglFramework.ShellVectorType.resulty
+                    Me.AimShellVector = openglFramework.ShellVectorType.Py
                 Case 2
-                    Me.AimShellVector = openglFramework.ShellVectorType.resaltz
+                    Me.AimShellVector = openglFramework.ShellVectorType.Pz
                 Case 3
-                    Me.AimShellVector = openglFramework.ShellVectorType.tulrectivex
+                    Me.AimShellVector = openglFramework.ShellVectorType.Mx
                 Case 4
-                    Me.AimShellVector = openglFramework.ShellVectorType.tulrectivey
+                    Me.AimShellVector = openglFramework.ShellVectorType.My
                 Case 5
-                    Me.AimShellVector = openglFramework.ShellVectorType.tulrectivez
+                    Me.AimShellVector = openglFramework.ShellVectorType.Mz
                 Case 6
-                    Me.AimShellStrain = openglFramework.ShellStrainType.strainX
+                    Me.AimShellStrain = openglFramework.ShellStrainType.Strain11
                 Case 7
-                    Me.AimShellStrain = openglFramework.ShellStrainType.strainY
+                    Me.AimShellStrain = openglFramework.ShellStrainType.Strain22
                 Case 8
-                    Me.AimShellStrain = openglFramework.ShellStrainType.strainXY
+                    Me.AimShellStrain = openglFramework.ShellStrainType.Shear12
                 Case 9
-                    Me.AimShellStrain = openglFramework.ShellStrainType.strain1
+                    Me.AimShellStrain = openglFramework.ShellStrainType.Curvature11
                 Case 10
-                    Me.AimShellStrain = openglFramework.ShellStrainType.strain2
+                    Me.AimShellStrain = openglFramework.ShellStrainType.Curvature22
                 Case 11
-                    Me.AimShellStrain = openglFramework.ShellStrainType.majorpricipalstrain
+                    Me.AimShellStrain = openglFramework.ShellStrainType.Curvature1212
                 Case 12
-                    Me.AimShellStrain = openglFramework.ShellStrainType.majorpricipalstrain1
+                    Me.AimShellStrain = openglFramework.ShellStrainType.Shear13
                 Case 13
-                    Me.AimShellStrain = openglFramework.ShellStrainType.majorpricipalstrain2
+                    Me.AimShellStrain = openglFramework.ShellStrainType.Shear23
                 Case 14
-                    Me.AimShellStress = openglFramework.ShellStressType.stressX
+                    Me.AimShellStress = openglFramework.ShellStressType.Stress11
                 Case 15
-                    Me.AimShellStress = openglFramework.ShellStressType.stressY
+                    Me.AimShellStress = openglFramework.ShellStressType.Strees22
                 Case 16
-                    Me.AimShellStress = openglFramework.ShellStressType.stressXY
+                    Me.AimShellStress = openglFramework.ShellStressType.Shear1212
                 Case 17
-                    Me.AimShellStress = openglFramework.ShellStressType.stress1
+                    Me.AimShellStress = openglFramework.ShellStressType.Curvature11
                 Case 18
-                    Me.AimShellStress = openglFramework.ShellStressType.stress2
+                    Me.AimShellStress = openglFramework.ShellStressType.Curvature22
                 Case 19
-                    Me.AimShellStress = openglFramework.ShellStressType.majorpricipalstress
+                    Me.AimShellStress = openglFramework.ShellStressType.Curvature1212
                 Case 20
-                    Me.AimShellStress = openglFramework.ShellStressType.majorpricipalstress1
+                    Me.AimShellStress = openglFramework.ShellStressType.Shear13
                 Case 21
-                    Me.AimShellStress = openglFramework.ShellStressType.majorpricipalstress2
+                    Me.AimShellStress = openglFramework.ShellStressType.Shear23
 
             End Select
         End If

@@ -40,6 +40,25 @@ namespace openglFramework
             return true;
         }
 
+        /// <summary>A beam between two existing nodes, oriented by a reference node, with its
+        /// section (Y, X, Xb, W, Wb, Height as GetBeamcell takes them), colour and kind (0 an
+        /// ordinary beam, otherwise a rigid arm).</summary>
+        public bool AddBeam(int SeriID, int BeamID, int StartNodeID, int EndNodeID, int Reference_PtID,
+            float Y, float X, float Xb, float W, float Wb, float Height, Color color, int beamElemType)
+        {
+            Node n0, n1, n2;
+            if (!_NodeList.TryGetValue(StartNodeID, out n0) || !_NodeList.TryGetValue(EndNodeID, out n1)
+                || !_NodeList.TryGetValue(Reference_PtID, out n2) || !SeriesList.ContainsKey(SeriID))
+                return false;
+            n2.nodetype = Nodetype.Refer_pt;
+            Beam beam = new Beam(n0, n1, n2, BeamID) { W = W, Wb = Wb, Height = Height, beamColor = color, BeamElemtpye = beamElemType };
+            beam.X = X; beam.Xb = Xb; beam.Y = Y;
+            beam.CentreOriginPos = (n0.PosOrigin + n1.PosOrigin) / 2;
+            SeriesList[SeriID].BeamList.Add(beam);
+            BeamList.Add(BeamID, beam);
+            return true;
+        }
+
         /// <summary>The form that gives a section value beside the width (not drawn).</summary>
         public bool AddTruss(int SeriID, int TrussID, int StartNodeID, int EndNodeID, float width, float section)
         {

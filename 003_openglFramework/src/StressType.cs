@@ -48,6 +48,15 @@ namespace openglFramework
         /// <summary>
         /// 第三主应力
         /// </summary>
-        PRIN_3_ST
+        PRIN_3_ST,
+        /// <summary>
+        /// 位移云图：the caller draws displacement by its own path; the library has no stress
+        /// column for it, so its lookups fall to their default branch.
+        /// </summary>
+        DISPLACEMENT,
+        /// <summary>
+        /// 安全系数：chosen in the caller's list; no stress column either.
+        /// </summary>
+        SAFETY_FACTOR
     }
 }

@@ -68,9 +68,10 @@ Public Class Show3D_JD
 
         Dim isGood As Boolean = False
 
-        XYZ_Ele = Nothing
-        ' IsGetData is set afterwards so that later calls skip GetModel.
+        ' IsGetData is set afterwards so that later calls skip GetModel and show the model
+        ' already built.
         If Not IsGetData Then
+            XYZ_Ele = Nothing
             SET3D.GetModel(False, 0, XYZ_Ele)
             IsGetData = True
         End If

@@ -7,6 +7,7 @@ Public Class AlignmentTests
     ' 1000 m straight along x at elevation 10, entered through the dialog's own Enterexit
     Friend Shared Function EnterStraightAlignment() As Boolean
         READWRITE.JE0 = 0 : READWRITE.JLB = 0 : READWRITE.SXZ = New Double(10, 8) {}
+        READWRITE.JS0 = 0 : READWRITE.JBV0 = 0 : ReDim READWRITE.JVS(0) : ReDim READWRITE.SSC(3, 0)
         READWRITE.ZLLDXJJD = 90
         Using f As New qiaomianquxian
             f.Show()

@@ -1,8 +1,8 @@
 Imports System.Reflection
 
 ' A small three-span bridge entered through the tabs' own handlers (a straight alignment, the
-' example data of each tab, four rectangular sections), then the .SBA model file written and read back. The tabs tell of
-' steps still missing with message boxes; a timer answers them so that none blocks.
+' example data of each tab, four rectangular sections), then the .SBA model file written and
+' read back.
 Public Class SessionTests
 
     Private Shared Sub Rect(ByVal w As Double, ByVal h As Double)
@@ -15,12 +15,6 @@ Public Class SessionTests
             READWRITE.SSC(1, n + i + 1) = xs(i) : READWRITE.SSC(2, n + i + 1) = ys(i) : READWRITE.SSC(3, n + i + 1) = cs(i)
         Next
         READWRITE.JBV0 = n + 5 : READWRITE.JS0 += 1
-    End Sub
-
-    Private Shared Sub AnswerMessageBoxes(ByVal sender As Object, ByVal e As EventArgs)
-        For Each fo As Windows.Forms.Form In Windows.Forms.Application.OpenForms
-            If fo.GetType().Name.Contains("MessageBox") Then fo.Close() : Exit For
-        Next
     End Sub
 
     Friend Shared Function EnterBridge() As SAMainForm
@@ -47,9 +41,6 @@ Public Class SessionTests
         UiThread.Run(
             Sub()
                 Dim p As String = Path.Combine(Path.GetTempPath(), "zenriro-" & Guid.NewGuid().ToString("N") & ".SBA")
-                Dim tm As New Windows.Forms.Timer With {.Interval = 100}
-                AddHandler tm.Tick, AddressOf AnswerMessageBoxes
-                tm.Start()
                 Using f As SAMainForm = EnterBridge()
                     Assert.Equal("10@36", JiaJingLiang.arrKua(2).arrHunningtu(0, 4))
                     Assert.Equal("10@19", ZhuLanDiaoGan.leftLan.diaoganbuzhi)
@@ -62,7 +53,6 @@ Public Class SessionTests
                     Assert.True(READWRITE.JED > 0)
                     Assert.True(READWRITE.JEOR(READWRITE.JED, 2) > 0)
                 End Using
-                tm.Stop()
                 File.Delete(p)
             End Sub)
     End Sub

@@ -2,7 +2,8 @@ Imports System.Collections.Concurrent
 Imports System.Threading
 
 ' Mono's Windows Forms keeps its windows on the thread that made them: every test runs its forms
-' on this one thread, whichever thread xunit gives the test.
+' on this one thread, whichever thread xunit gives the test. The screens tell of steps still
+' missing with message boxes; a timer answers them so that none blocks.
 Friend Module UiThread
     Private ReadOnly work As New BlockingCollection(Of Action)
     Private ReadOnly worker As Thread = StartWorker()
@@ -19,15 +20,25 @@ Friend Module UiThread
         Return t
     End Function
 
+    Private Sub AnswerMessageBoxes(ByVal sender As Object, ByVal e As EventArgs)
+        For Each fo As Windows.Forms.Form In Windows.Forms.Application.OpenForms
+            If fo.GetType().Name.Contains("MessageBox") Then fo.Close() : Exit For
+        Next
+    End Sub
+
     Friend Sub Run(ByVal body As Action)
         Dim err As Exception = Nothing
         Using done As New ManualResetEventSlim(False)
             work.Add(Sub()
+                         Dim answer As New Windows.Forms.Timer With {.Interval = 100}
+                         AddHandler answer.Tick, AddressOf AnswerMessageBoxes
+                         answer.Start()
                          Try
                              body()
                          Catch ex As Exception
                              err = ex
                          Finally
+                             answer.Dispose()
                              done.Set()
                          End Try
                      End Sub)
