@@ -635,19 +635,19 @@ yyp1:
         xuanzhongdanyuan = NE
         If NE <= JED Then
             col1 = QMXHXFDSHU
-            col2 = JEOR(NE, 7)
+            col2 = col1
             Nmax = QMXHXFDJU
             Qmax = QMXHXFDJU
         End If
         If NE > JED And NE <= JE0 - JSCB Then
             col1 = FQMXDYXXI(NE - JED, 1)
-            col2 = JEOR(NE, 7)
+            col2 = col1
             Nmax = FQMXDYXXD(NE - JED, 1)
             Qmax = FQMXDYXXD(NE - JED, 2)
         End If
         If NE > JE0 - JSCB Then
             col1 = LSDYXXI(NE - JE0 + JSCB)
-            col2 = JEOR(NE, 7) '局部单元列号
+            col2 = col1 '局部单元列号
             Nmax = LSDYXXD(NE - JE0 + JSCB, 1)
             Qmax = LSDYXXD(NE - JE0 + JSCB, 2)
         End If

@@ -537,6 +537,6 @@ Partial Module READWRITE
     Public JFQYXXS() As String
     '=====================================隧道衬砌力学<<
 
-    Public Mypic_Path As String '设置Mypic_Path路径，方便存在结果
+    Public Mypic_Path As String = My.Computer.FileSystem.SpecialDirectories.MyPictures '设置Mypic_Path路径，方便存在结果
 
 End Module

@@ -75,6 +75,8 @@ Public Class Show3D_JD
             SET3D.GetModel(False, 0, XYZ_Ele)
             IsGetData = True
         End If
+        ' The previews build solid elements (LISANFA 1): the display labels them as such.
+        curElement.LISANFA = LISANFA
 
         NM = XYZ_Ele.Node
 

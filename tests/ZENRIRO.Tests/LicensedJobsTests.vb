@@ -1,0 +1,73 @@
+Imports System.Reflection
+
+' The two jobs that go through PRIDELIO's licence check (MyDll.JIAMI): the DXF section import and
+' the 3D preview. The check stays in force; these tests begin behind it with the routines it
+' guards (CHANGEDXFM, GetModelM).
+Public Class LicensedJobsTests
+
+    Private Shared Sub Run(ByVal f As Object, ByVal name As String)
+        f.GetType().GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, Nothing)
+    End Sub
+
+    <Fact>
+    Public Sub DxfRectangleBecomesSectionWidthPoints()
+        UiThread.Run(
+            Sub()
+                ' a 2 wide, 1 high rectangle drawn with four LINEs in the XY plane
+                Dim p As String = Path.Combine(Path.GetTempPath(), "zenriro-" & Guid.NewGuid().ToString("N") & ".dxf")
+                Dim dxf As New Text.StringBuilder("0" & vbCrLf & "SECTION" & vbCrLf & "2" & vbCrLf & "ENTITIES" & vbCrLf)
+                Dim pts(,) As Double = {{0, 0, 2, 0}, {2, 0, 2, 1}, {2, 1, 0, 1}, {0, 1, 0, 0}}
+                For i As Integer = 0 To 3
+                    dxf.Append("0" & vbCrLf & "LINE" & vbCrLf & "8" & vbCrLf & "0" & vbCrLf)
+                    dxf.Append(String.Format("10{4}{0}{4}20{4}{1}{4}30{4}0{4}11{4}{2}{4}21{4}{3}{4}31{4}0{4}", pts(i, 0), pts(i, 1), pts(i, 2), pts(i, 3), vbCrLf))
+                Next
+                dxf.Append("0" & vbCrLf & "ENDSEC" & vbCrLf & "0" & vbCrLf & "EOF" & vbCrLf)
+                File.WriteAllText(p, dxf.ToString())
+                ' section 1 holds two old points; the import replaces it
+                READWRITE.JS0 = 1 : READWRITE.JBV0 = 2 : READWRITE.JVS = {0, 2} : ReDim READWRITE.SSC(3, 2)
+                Using f As New Dxf
+                    f.Show()
+                    f.JieMianRead(p)
+                    Run(f, "FormLoad")
+                    Assert.Equal(4, Drawpicture.XIANSHU)
+                    Assert.Equal(4, f.JIEMIANBIAN.RowCount)
+                    Assert.Equal("2.000", CStr(f.JIEMIANBIAN.Rows(0).Cells(3).Value))
+                End Using
+                Assert.True(New PRIDELIO.MyDll().CHANGEDXFM(False, 1, Drawpicture.XIANSHU, READWRITE.JS0, READWRITE.JBV0, READWRITE.JVS, READWRITE.SSC, Drawpicture.JiemianTX))
+                Assert.Equal(2, READWRITE.JVS(1))
+                Assert.Equal({2.0, 0.0, 2.0, 1.0}, {READWRITE.SSC(1, 1), READWRITE.SSC(2, 1), READWRITE.SSC(1, 2), READWRITE.SSC(2, 2)})
+                File.Delete(p)
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub SolidModelBuiltFromTheBackupIsShownIn3D()
+        UiThread.Run(
+            Sub()
+                ' PRIDELIO's two-span solid test model (2 deck elements, one 1 x 1 section) as the
+                ' backup file that GetModel reads
+                Dim data As String = AppDomain.CurrentDomain.BaseDirectory
+                Do Until File.Exists(Path.Combine(data, "tests/PRIDELIO.Tests/Data/SOLID.BLT"))
+                    data = Path.GetDirectoryName(data)
+                Loop
+                Dim dir As String = Path.Combine(Path.GetTempPath(), "zenriro-" & Guid.NewGuid().ToString("N"))
+                Directory.CreateDirectory(Path.Combine(dir, "Data"))
+                File.Copy(Path.Combine(data, "tests/PRIDELIO.Tests/Data/SOLID.BLT"), Path.Combine(dir, "Data", "BLTSAVEBAK.BLT"))
+                PRIDELIO.mainprog.ALTAVEL_Path = dir
+                READWRITE.Mypic_Path = dir
+                Dim model As Object = Nothing
+                Assert.True(New PRIDELIO.MyDll().GetModelM(False, 0, model))
+                ' the preview shows the model already built instead of calling GetModel again; the
+                ' preview commands set LISANFA 1 (solid elements) before they open it
+                DrawDXF.XYZ_Ele = model : DrawDXF.IsGetData = True : READWRITE.LISANFA = 1
+                Using v As New Show3D_JD
+                    v.Show()
+                    Assert.Equal(CInt(model.Node), v.NM)
+                    Assert.Equal(CInt(model.Solid) + 1, v.EN)
+                    Assert.True(v.OpenGLControlProfessional1.entities.Count >= v.EN)
+                End Using
+                DrawDXF.IsGetData = False
+                Directory.Delete(dir, True)
+            End Sub)
+    End Sub
+End Class
