@@ -358,15 +358,11 @@ Partial Public Class MainForm
         IsAddswmy = False : IsAddAss = False : isAddBeam = False : IsAddQYJF = False
     End Sub
     Private Sub Laodname()
-        Dim MyString() As String
-        Dim dd As String = System.Environment.CommandLine
-        ' Splitting on quotes puts the second quoted token at index 3. Example: "C:\app.exe"
-        ' "D:\x.BLT" splits to "", C:\app.exe, " ", D:\x.BLT, "". A file opens here only when both
-        ' the program path and the argument are quoted.
-        MyString = dd.Split(ControlChars.Quote)
+        ' The first argument after the program path, quoted or not, is the file to open.
+        Dim MyString() As String = System.Environment.GetCommandLineArgs()
 
-        If MyString.Length > 3 Then
-            ReadText(MyString(3))
+        If MyString.Length > 1 Then
+            ReadText(MyString(1))
         End If
     End Sub
     Private Sub ReadText(ByVal PathFileName As String)
@@ -517,6 +513,7 @@ cut:
             PROSTOP()
             Me.Cursor = Cursors.Default
         Catch ex
+            FileClose(f)
             PROSTOP()
             MsgBox("文件有误，请您检查！", MsgBoxStyle.OkOnly, "桥梁荷载试验分析系统——BLT")
             Exit Sub
