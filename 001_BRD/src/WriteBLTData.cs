@@ -74,7 +74,7 @@ namespace BRD
                 d.JLBR[s, 3] = 0;
                 d.JLBR[s, 4] = 1;
                 d.SXZ[d.JED + s, 0] = pos;
-                d.SXZ[d.JED + s, 2] = h;
+                d.SXZ[d.JED + s, 2] = -h;
             }
 
             d.YXXJZQD = startPos;

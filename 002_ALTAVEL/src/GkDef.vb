@@ -826,11 +826,11 @@ reerr:
         End If
 
         ' New rows get their number in column 0. Columns 1 to 6 are copied from the row read at
-        ' GKDY.Rows.Count - 1. When the grid is empty, they stay Nothing.
+        ' GKDY.Rows.Count - 1. When the grid held no row before, they stay Nothing.
         For i = HZGKZS + 1 To CInt(Text1.Text)
             SetText(GKDY, i, 0, CStr(i))
             ReDim V(6)
-            If GKDY.Rows.Count > 0 Then
+            If GKDY.Rows.Count > 1 Then
                 For j = 1 To 6
                     V(j) = GetText(GKDY, GKDY.Rows.Count - 1, j)
                 Next j
@@ -846,6 +846,7 @@ reerr:
 
         HZGKZS = CInt(Text1.Text)
         ReDim Preserve QCLS(HZGKZS)
+        ReDim Preserve GKCD(HZGKZS)
         ReDim Preserve JZZLS(HZGKZS)
         ReDim Preserve QCHZS(HZGKZS)
         ReDim Preserve JBHZZS(HZGKZS)

@@ -92,10 +92,11 @@ Public Class JfQyBz
         Dim Ys As Single
         Dim Zs As Single
         ' The region is located by its midpoint. For example, stations 10 and 14 give Xs = 12, and
-        ' Ys is the elevation at Xs plus the mean of the two deck distances.
-        Xs = 0.5 * (JfqyXXB.Item(2, ijf).Value + JfqyXXB.Item(3, ijf).Value)
-        Ys = LiMianZuoBiao_Z(LXJH, Xs) + 0.5 * (JfqyXXB.Item(6, ijf).Value + JfqyXXB.Item(7, ijf).Value)
-        Zs = 0.5 * (JfqyXXB.Item(4, ijf).Value + JfqyXXB.Item(5, ijf).Value)
+        ' Ys is the elevation at Xs plus the mean of the two deck distances. Typed cells hold text,
+        ' so each is converted before adding ("10" + "14" would join to "1014").
+        Xs = 0.5 * (CSng(JfqyXXB.Item(2, ijf).Value) + CSng(JfqyXXB.Item(3, ijf).Value))
+        Ys = LiMianZuoBiao_Z(LXJH, Xs) + 0.5 * (CSng(JfqyXXB.Item(6, ijf).Value) + CSng(JfqyXXB.Item(7, ijf).Value))
+        Zs = 0.5 * (CSng(JfqyXXB.Item(4, ijf).Value) + CSng(JfqyXXB.Item(5, ijf).Value))
         Dim Jm As Single
         Dim Pe As Single
         Dim I1 As Integer
@@ -350,8 +351,8 @@ Public Class JfQyBz
             mins = 100000
             mind = 100000
 
-            xdj = 0.5 * (JfqyXXB.Item(2, j - 1).Value + JfqyXXB.Item(3, j - 1).Value)
-            ydj = LiMianZuoBiao_Z(LXJH, xdj) + 0.5 * (JfqyXXB.Item(6, j - 1).Value + JfqyXXB.Item(7, j - 1).Value)
+            xdj = 0.5 * (CSng(JfqyXXB.Item(2, j - 1).Value) + CSng(JfqyXXB.Item(3, j - 1).Value))
+            ydj = LiMianZuoBiao_Z(LXJH, xdj) + 0.5 * (CSng(JfqyXXB.Item(6, j - 1).Value) + CSng(JfqyXXB.Item(7, j - 1).Value))
             For k = 1 To JE0
                 If QUYU(xdj, ydj, SXZ(k, 1), SXZ(k, 3), SXZ(k, 5), SXZ(k, 7), SXZ(k, 6), SXZ(k, 8), SXZ(k, 2), SXZ(k, 4)) = True Then Exit For
                 If (k < JED) And (mind > SXZ(k, 3) - SXZ(k, 4)) Then mind = SXZ(k, 3) - SXZ(k, 4)

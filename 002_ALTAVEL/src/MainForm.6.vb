@@ -12,8 +12,9 @@ Partial Public Class MainForm
 
         On Error GoTo 100
         ' A failed start or a missing executable jumps to label 100, so this helper always ends
-        ' with either a clean return or the message box.
-        startinfo.FileName = ALTAVEL_Path & "\ABNASA_J\ZENRIRO.exe"
+        ' with either a clean return or the message box. The path is joined with the system's
+        ' separator: Mono takes the assistant's own folder (where its libraries are) from it.
+        startinfo.FileName = Path.Combine(ALTAVEL_Path, "ABNASA_J", "ZENRIRO.exe")
         startinfo.WorkingDirectory = Application.StartupPath
 
         pdrocess.StartInfo = startinfo
@@ -42,7 +43,7 @@ Partial Public Class MainForm
 
         On Error GoTo 100
         ' Same launch sequence as SetupSubrg. Only the executable path differs.
-        startinfo.FileName = ALTAVEL_Path & "\ABTAS_J\ABTAS.exe"
+        startinfo.FileName = Path.Combine(ALTAVEL_Path, "ABTAS_J", "ABTAS.exe")
         startinfo.WorkingDirectory = Application.StartupPath
 
         pdrocess.StartInfo = startinfo

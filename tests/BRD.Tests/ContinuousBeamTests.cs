@@ -36,7 +36,7 @@ namespace BRD.Tests
             Assert.Equal(new float[] { 0, 0, 0, -1.2f, 5, 5, 0, -1.2f }, Row(d.SXZ, 0));
             Assert.Equal(new[] { 1, 5, 11, 15 }, new[] { d.JLBR[0, 0], d.JLBR[1, 0], d.JLBR[2, 0], d.JLBR[3, 0] });
             Assert.Equal(new[] { 1, 0, 0, 0 }, new[] { d.JLBR[0, 1], d.JLBR[1, 1], d.JLBR[2, 1], d.JLBR[3, 1] });
-            Assert.Equal(50f, d.SXZ[d.JED + 2, 0]);
+            Assert.Equal(new[] { 50f, -1.2f }, new[] { d.SXZ[d.JED + 2, 0], d.SXZ[d.JED + 2, 2] });   // under the deck
             Assert.Equal(0f, d.YXXJZQD);
             Assert.Equal(70f, d.YXXJZZD);
             // The 2 m x 1.2 m rectangle: full width at the bottom and at the top, no hollow.

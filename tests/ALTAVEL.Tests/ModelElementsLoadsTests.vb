@@ -1,0 +1,641 @@
+Imports System.Windows.Forms
+
+' Elements, editing, loads and measuring points, and the bridge-type assistants (issues: ALTAVEL
+' model, BRD beam), run behind the licence and login checks: MainForm is built without its Load.
+Public Class ModelElementsLoadsTests
+    Implements IDisposable
+
+    Private ReadOnly dir As String = Path.Combine(Path.GetTempPath(), "altavel-elem-" & Guid.NewGuid().ToString("N"))
+    Private ReadOnly f As ALTAVEL.MainForm
+    Private ReadOnly drv As New DialogDriver
+
+    ' The dialogs call back into the program's default MainForm, so the tests use it too.
+    Public Sub New()
+        Directory.CreateDirectory(dir)
+        ALTAVEL.mainprog.Mypic_Path = dir
+        ALTAVEL.mainprog.ALTAVEL_Path = dir
+        ALTAVEL.mainprog.OUTPath = ""
+        ALTAVEL.mainprog.filename = ""
+        ALTAVEL.mainprog.Vision = "V2.0.2"
+        f = ALTAVEL.My.MyProject.Forms.MainForm
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        drv.Dispose()
+        ALTAVEL.My.MyProject.Forms.MainForm = Nothing
+        Directory.Delete(dir, True)
+    End Sub
+
+    ' 新建 through Newprogram: the one-span default model.
+    Private Sub NewProject()
+        drv.Answer(Of ALTAVEL.Newprogram)(
+            Sub(n)
+                n.Workfilename.Text = dir
+                n.Prgramname.Text = "bridge"
+                n.Create.PerformClick()
+            End Sub)
+        f.UltraToolbarsManager1.PerformToolClick(f.UltraToolbarsManager1.Tools("新建"))
+        Assert.Equal(1, ALTAVEL.mainprog.JED)
+        ' IniZchgj meshes the default model through the 3D modelling module, which the licence
+        ' check refuses: it may then tell that it can place no space supports.
+        drv.Messages.Clear()
+    End Sub
+
+    ' The messages shown, less the 3D modelling module's licence refusal (the check stays in
+    ' force: the screens go on without the solid mesh).
+    Private Function Said() As String()
+        Return drv.Messages.Where(Function(m) Not m.Contains("三维建模模块未经授权")).ToArray()
+    End Function
+
+    ' Opens an MDI screen from its explorer-bar item, then raises what showing and focusing it
+    ' raise inside a visible main window (Load, Activated): the screens fill their controls from
+    ' the model there.
+    Private Function Open(Of T As Form)(key As String) As T
+        ClickItem(f, key)
+        Return Shown(f.MdiChildren.OfType(Of T)().Single())
+    End Function
+
+    Private Shared Function Shown(Of T As Form)(s As T) As T
+        For Each m In {"OnLoad", "OnActivated"}
+            GetType(Form).GetMethod(m, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(s, {EventArgs.Empty})
+        Next
+        Return s
+    End Function
+
+    ' A button click on a screen inside the (hidden) main window: PerformClick needs a visible one.
+    Private Shared Sub Press(b As Control)
+        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(b, {EventArgs.Empty})
+    End Sub
+
+    ' A key pressed in a control of such a screen.
+    Private Shared Sub Key(c As Control, k As Keys)
+        GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(c, {New KeyEventArgs(k)})
+    End Sub
+
+    ' The edition set by VersionIntial leaves the 建模助手 group out (IsAddAss, isAddBeam False):
+    ' tests begin behind that, with the group AddModelass builds for an edition that has it.
+    Private Shared Sub AddAssistants(f As ALTAVEL.MainForm)
+        ALTAVEL.mainprog.IsAddAss = True
+        ALTAVEL.mainprog.isAddBeam = True
+        GetType(ALTAVEL.MainForm).GetMethod("AddModelass", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f, Nothing)
+    End Sub
+
+    Private Shared Sub ClickItem(f As ALTAVEL.MainForm, key As String)
+        For Each g In f.UltraExplorerBar1.Groups
+            For Each it In g.Items
+                If it.Key = key Then
+                    f.UltraExplorerBar1.PerformItemClick(it)
+                    Return
+                End If
+            Next
+        Next
+        Throw New ArgumentException(key)
+    End Sub
+
+    Private Shared Function Field(Of T)(o As Object, name As String) As T
+        Dim ty As Type = o.GetType()
+        While ty IsNot Nothing
+            Dim fi = ty.GetField(name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic)
+            If fi IsNot Nothing Then Return CType(fi.GetValue(o), T)
+            ty = ty.BaseType
+        End While
+        Throw New MissingFieldException(o.GetType().Name, name)
+    End Function
+
+    ' 梁桥 (setupbeambridge): the continuous-beam dialog takes spans 20+30+20 with a 2 m x 1.2 m
+    ' concrete rectangle; on Confirm the model holds its 14 deck elements and 4 supports and the
+    ' deck element screen opens on them.
+    <Fact>
+    Public Sub BeamBridgeAssistantCopiesTheThreeSpanBeam()
+        ' The library screen adds its first standard material (C30), then its first section type
+        ' (矩形, 2 m x 1.2 m).
+        drv.Answer(Of BRD.frmMaterialAndSection)(
+            Sub(m)
+                Field(Of Button)(m, "btnAddMaterial").PerformClick()
+                m.Close()
+            End Sub)
+        drv.Answer(Of BRD.frmMaterialAndSection)(
+            Sub(m)
+                Field(Of Button)(m, "btnAddSection").PerformClick()
+                m.Close()
+            End Sub)
+        drv.Answer(Of BRD.frmManyContinuous)(
+            Sub(d)
+                Field(Of TextBox)(d, "txtSpanArrange").Text = "20,30,20"
+                Field(Of TextBox)(d, "txtMaxUL").Text = "5"
+                Field(Of Button)(d, "btnMaterial").PerformClick()
+                Field(Of Button)(d, "btnSection").PerformClick()
+                Dim dgv = Field(Of DataGridView)(d, "dgvSpanSet")
+                dgv.Rows(3).Cells(2).Value = d.fmas.SelectedMaterials(0).GetID_Name()
+                dgv.Rows(3).Cells(3).Value = d.fmas.SelectedSections(0).GetID_Name()
+                Field(Of Button)(d, "btnConfirm").PerformClick()
+            End Sub)
+        AddAssistants(f)
+        ClickItem(f, "梁桥")
+        Assert.True(drv.Done)
+        Assert.Empty(Said())
+        Assert.Equal(14, ALTAVEL.mainprog.JED)
+        Assert.Equal(4, ALTAVEL.mainprog.JLB)
+        Assert.Equal(18, ALTAVEL.mainprog.JE1)
+        Assert.Equal(15, ALTAVEL.mainprog.JEOR(14, 2))
+        Assert.Equal(5.0!, CSng(ALTAVEL.mainprog.SXZ(1, 5)))
+        Assert.Equal(50.0!, CSng(ALTAVEL.mainprog.SXZ(17, 1)))
+        Assert.Equal(11, ALTAVEL.mainprog.JLBR(3, 1))
+        Assert.Equal(70.0!, CSng(ALTAVEL.mainprog.YXXJZZD))
+        Assert.True(f.MdiChildren.OfType(Of ALTAVEL.qiaomianxi)().Single().Visible)
+    End Sub
+
+    ' 桥面系单元 (qiaomianxi): the one-span deck of 10 m is cut into 4 elements; 保存 (Command3)
+    ' checks and takes the deck, elements chained node to node.
+    <Fact>
+    Public Sub DeckElementsScreenTakesElementCount()
+        NewProject()
+        Dim q = Open(Of ALTAVEL.qiaomianxi)("桥面系单元")
+        Assert.Equal("1", q.Text1.Text)
+        q.Text1.Text = "4"
+        q.danyuanxinxi.Rows(0).Cells(7).Value = "2.5"
+        Press(q.Command3)
+        Assert.Equal({"当前页面数据已经保存 !"}, Said())
+        Assert.Equal(4, ALTAVEL.mainprog.JED)
+        Assert.Equal(5, ALTAVEL.mainprog.JEOR(4, 2))
+        Assert.Equal(10.0!, CSng(ALTAVEL.mainprog.SXZ(4, 5)))
+    End Sub
+
+    ' 定义工况 (GkDef): one case, the moment at the j end of deck element 1, typed into the grid;
+    ' 保存 takes the case into the model.
+    Private Sub DefineCase()
+        Dim g = Open(Of ALTAVEL.GkDef)("定义工况")
+        g.Text1.Text = "1"
+        Key(g.Text1, Keys.Enter)
+        Dim row = g.GKDY.Rows(0)
+        row.Cells(1).Value = "桥面系"
+        row.Cells(2).Value = "1"
+        row.Cells(3).Value = "2"
+        row.Cells(4).Value = "负弯矩"
+        row.Cells(5).Value = "车辆荷载"
+        row.Cells(6).Value = "支点负弯矩"
+        Press(g.Command3)
+        Assert.Equal({"当前页面数据已经保存 !"}, Said())
+        drv.Messages.Clear()
+    End Sub
+
+    ' 定义试验荷载 (SYhezaiDef): one test vehicle from the 汽-20 preset; 保存 takes its axles.
+    Private Function DefineVehicle() As ALTAVEL.SYhezaiDef
+        Dim y = Open(Of ALTAVEL.SYhezaiDef)("定义试验荷载")
+        y.TextQCLX.Text = "1"
+        Key(y.TextQCLX, Keys.Enter)
+        y.QCLX.CurrentCell = y.QCLX.Rows(0).Cells(1)
+        Press(y.QiChe20B)
+        Press(y.Command6)
+        Assert.Equal({"当前页面数据已经保存 !"}, Said())
+        drv.Messages.Clear()
+        Return y
+    End Function
+
+    <Fact>
+    Public Sub LoadCaseScreenDefinesACase()
+        NewProject()
+        DefineCase()
+        Assert.Equal(1, ALTAVEL.mainprog.HZGKZS)
+        Assert.Equal({0, 1, 2, 0}, {ALTAVEL.mainprog.JTST(1, 1), ALTAVEL.mainprog.JTST(1, 2), ALTAVEL.mainprog.JTST(1, 3), ALTAVEL.mainprog.JTST(1, 4)})
+        Assert.Equal(2, CInt(ALTAVEL.Assistance.ZF(1)))
+        Assert.Equal("车辆荷载", ALTAVEL.Assistance.HZGKFS(1))
+    End Sub
+
+    <Fact>
+    Public Sub TestLoadScreenTakesAVehiclePreset()
+        NewProject()
+        Dim y = DefineVehicle()
+        Assert.Equal(1, ALTAVEL.mainprog.QCLXZS)
+        Assert.Equal({70.0!, 130.0!}, {CSng(ALTAVEL.mainprog.QCLXD(1, 2)), CSng(ALTAVEL.mainprog.QCLXD(1, 4))})
+        Assert.Equal(2, ALTAVEL.mainprog.QCLXI(1))
+        Assert.Equal("20", y.QCLX.Rows(0).Cells(11).Value.ToString())
+    End Sub
+
+    ' 试验荷载布置 (HZ): the case gets one vehicle of the defined type; Enter fills its row with
+    ' the defaults, the position is typed in and 保存 (Button4) takes the layout.
+    Private Function PlaceVehicle() As ALTAVEL.HZ
+        NewProject()
+        DefineCase()
+        DefineVehicle()
+        Dim h = Open(Of ALTAVEL.HZ)("试验荷载布置")
+        h.Text1.Text = "1"
+        Key(h, Keys.Enter)
+        Assert.Equal("向前", h.QCHZXX.Rows(0).Cells(2).Value)
+        h.QCHZXX.Rows(0).Cells(3).Value = "4.5"
+        Press(h.Button4)
+        Assert.Equal({"当前页面数据已经保存 !"}, Said())
+        drv.Messages.Clear()
+        Return h
+    End Function
+
+    <Fact>
+    Public Sub TestLoadLayoutPlacesTheVehicle()
+        PlaceVehicle()
+        Assert.Equal(1, ALTAVEL.mainprog.QCHZS(1))
+        Assert.Equal(1, ALTAVEL.mainprog.QCHZXXI(1, 1, 1))
+        Assert.Equal(-1, ALTAVEL.mainprog.QCHZXXI(1, 2, 1))
+        Assert.Equal(4.5!, CSng(ALTAVEL.mainprog.QCHZXXD(1, 1, 1)))
+    End Sub
+
+    ' 复制 on the layout (Copy): the vehicle is copied after itself, moved 10 m along the
+    ' bridge; 保存 takes both.
+    <Fact>
+    Public Sub LayoutCopyTranslatesTheVehicle()
+        Dim h = PlaceVehicle()
+        drv.Answer(Of ALTAVEL.Copy)(
+            Sub(c)
+                Assert.Equal({"1", "1", "1"}, {c.Text1.Text, c.Text2.Text, c.Text3.Text})
+                c.Text4.Text = "10"
+                c.Command1.PerformClick()
+            End Sub)
+        Press(h.Button3)
+        Assert.True(drv.Done)
+        Assert.Equal("2", h.Text1.Text)
+        Press(h.Button4)
+        Assert.Equal({"当前页面数据已经保存 !"}, Said())
+        Assert.Equal(2, ALTAVEL.mainprog.QCHZS(1))
+        Assert.Equal(14.5!, CSng(ALTAVEL.mainprog.QCHZXXD(2, 1, 1)))
+        Assert.Equal(-1, ALTAVEL.mainprog.QCHZXXI(2, 2, 1))
+    End Sub
+
+    ' 计算 on the layout (Button8, the load efficiency): the influence-line input for the case is
+    ' written to the data folder (WINHR_DATA), and the GQJS run behind it is refused by the
+    ' dongle check.
+    <Fact>
+    Public Sub LoadEfficiencyWritesInfluenceInputAndIsRefusedWithoutLicence()
+        Dim h = PlaceVehicle()
+        ALTAVEL.READWRITE.WritePrivateFileString("Compatibility", "WINHR_DATA", dir & "\", dir & "\ElmeBex.bmp")
+        ALTAVEL.mainprog.ZDCCMODE = False
+        Press(h.Button8)
+        Assert.Equal({"本程序不能正常运行，可能是未授权或授权已到期，请与开发商联系获取授权！"}, Said())
+        Assert.True(File.Exists(Path.Combine(dir, "GQJSD1.INP")))
+    End Sub
+
+    ' 测点布置 (Cedianbz): two displacement points for case 1, the second moved to station 5;
+    ' 确定 (Command3) checks that they lie on the structure and stores them.
+    <Fact>
+    Public Sub MeasuringPointsArePlacedOnTheCase()
+        NewProject()
+        DefineCase()
+        Dim c = Open(Of ALTAVEL.Cedianbz)("测点布置")
+        c.GKCOMBOX.Text = "1"
+        c.Text1.Text = "2"
+        Key(c, Keys.Enter)
+        Assert.Equal(2, c.CDBZXXB.RowCount)
+        c.CDBZXXB.Rows(1).Cells(3).Value = "5"
+        Press(c.Command3)
+        Assert.Equal({"当前页面数据已经保存 !"}, Said())
+        Assert.Equal(2, ALTAVEL.mainprog.CDZS)
+        Assert.Equal(2, ALTAVEL.Assistance.GKCD(1))
+        Assert.Equal({1, 1}, {ALTAVEL.mainprog.CedianXXG(1), ALTAVEL.mainprog.CedianXXG(2)})
+        Assert.Equal(2, ALTAVEL.mainprog.CedianXXI(2))
+        Assert.Equal(5.0!, CSng(ALTAVEL.mainprog.CedianXXD(2, 0)))
+    End Sub
+
+    ' 复制 on the deck screen (Fuzhi): element 1 is copied after itself, moved by the deck
+    ' length (the dialog's defaults), which doubles the one-span deck.
+    <Fact>
+    Public Sub ElementCopyDoublesTheDeck()
+        NewProject()
+        Dim q = Open(Of ALTAVEL.qiaomianxi)("桥面系单元")
+        drv.Answer(Of ALTAVEL.Fuzhi)(
+            Sub(z)
+                Assert.True(z.Option1.Checked)
+                Assert.Equal("10.000", z.Text4.Text)
+                z.Command1.PerformClick()
+            End Sub)
+        Press(q.Command9)
+        Assert.True(drv.Done)
+        Assert.Empty(Said())
+        Assert.Equal(2, ALTAVEL.mainprog.JED)
+        Assert.Equal({2, 3}, {ALTAVEL.mainprog.JEOR(2, 1), ALTAVEL.mainprog.JEOR(2, 2)})
+        Assert.Equal({10.0!, 20.0!}, {CSng(ALTAVEL.mainprog.SXZ(2, 1)), CSng(ALTAVEL.mainprog.SXZ(2, 5))})
+        Assert.Equal("2", q.Text1.Text)
+    End Sub
+
+    ' 合并 on the deck screen (Hbdy): of the deck cut into four 2.5 m elements, elements 1 and
+    ' 2 (the dialog's defaults at element 1) become one 5 m element.
+    <Fact>
+    Public Sub ElementMergeJoinsTwoElements()
+        NewProject()
+        Dim q = Open(Of ALTAVEL.qiaomianxi)("桥面系单元")
+        q.Text1.Text = "4"
+        q.danyuanxinxi.Rows(0).Cells(7).Value = "2.5"
+        Press(q.Command3)
+        drv.Messages.Clear()
+        drv.Answer(Of ALTAVEL.Hbdy)(
+            Sub(h)
+                Assert.Equal({"1", "2"}, {h.Text1.Text, h.Text2.Text})
+                h.Command1.PerformClick()
+            End Sub)
+        Press(q.Command11)
+        Assert.True(drv.Done)
+        Assert.Empty(Said())
+        Assert.Equal(3, ALTAVEL.mainprog.JED)
+        Assert.Equal({0.0!, 5.0!, 7.5!}, {CSng(ALTAVEL.mainprog.SXZ(1, 1)), CSng(ALTAVEL.mainprog.SXZ(1, 5)), CSng(ALTAVEL.mainprog.SXZ(2, 5))})
+        Assert.Equal("3", q.Text1.Text)
+    End Sub
+
+    ' Column edit on the deck grid (XGL, a double click in the length column): lengths of
+    ' elements 1 to 4 are filled from 2 m rising by 1 m; 保存 takes a 14 m deck.
+    <Fact>
+    Public Sub ColumnEditFillsRisingLengths()
+        NewProject()
+        Dim q = Open(Of ALTAVEL.qiaomianxi)("桥面系单元")
+        q.Text1.Text = "4"
+        q.danyuanxinxi.Rows(0).Cells(7).Value = "2.5"
+        Press(q.Command3)
+        drv.Messages.Clear()
+        drv.Answer(Of ALTAVEL.XGL)(
+            Sub(x)
+                Assert.Equal({"1", "4", "2.5"}, {x.Text1.Text, x.Text2.Text, x.Text3.Text})
+                x.RadioButton1.Checked = True
+                x.Text3.Text = "2"
+                x.Text4.Text = "1"
+                x.Command1.PerformClick()
+            End Sub)
+        Dim flags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
+        GetType(DataGridView).GetMethod("OnCellClick", flags).Invoke(q.danyuanxinxi, {New DataGridViewCellEventArgs(7, 0)})
+        GetType(DataGridView).GetMethod("OnCellDoubleClick", flags).Invoke(q.danyuanxinxi, {New DataGridViewCellEventArgs(7, 0)})
+        Assert.True(drv.Done)
+        Assert.Equal("5.000", q.danyuanxinxi.Rows(3).Cells(7).Value)
+        Press(q.Command3)
+        Assert.Equal({"当前页面数据已经保存 !"}, Said())
+        Assert.Equal(14.0!, CSng(ALTAVEL.mainprog.SXZ(4, 5)))
+    End Sub
+
+    ' 支撑单元 (Zcgan): on the deck cut into four 2.5 m elements, a third support is added
+    ' (copied from the last one) and moved to mid-span; 确定 (Ok) ties it to node 3. The section
+    ' outline comes from the 3D module, which the licence check refuses, so the deck has no
+    ' depth here: the supports are put at the deck line (桥面距 0).
+    <Fact>
+    Public Sub SupportScreenAddsAMidSpanSupport()
+        NewProject()
+        Dim q = Open(Of ALTAVEL.qiaomianxi)("桥面系单元")
+        q.Text1.Text = "4"
+        q.danyuanxinxi.Rows(0).Cells(7).Value = "2.5"
+        Press(q.Command3)
+        drv.Messages.Clear()
+        Dim z = Open(Of ALTAVEL.Zcgan)("支撑单元")
+        Assert.Equal("2", z.Text1.Text)
+        z.XINXI.Rows(0).Cells(7).Value = "0.000"
+        z.XINXI.Rows(1).Cells(7).Value = "0.000"
+        z.Text1.Text = "3"
+        Key(z.Text1, Keys.Enter)
+        z.XINXI.Rows(2).Cells(6).Value = "5.000"
+        Press(z.Ok)
+        Assert.Equal({"当前页面数据已经保存 !"}, Said())
+        Dim je0 As Integer = ALTAVEL.mainprog.JE0
+        Assert.Equal(3, ALTAVEL.mainprog.JLB)
+        Assert.Equal(3, ALTAVEL.mainprog.JLBR(3, 1))
+        Assert.Equal({5.0!, 0.0!}, {CSng(ALTAVEL.mainprog.SXZ(je0 + 3, 1)), CSng(ALTAVEL.mainprog.SXZ(je0 + 3, 3))})
+    End Sub
+
+    ' 悬索桥 / 拱桥: the main window starts the assistant the build lays out beside ALTAVEL
+    ' (ABNASA_J\ZENRIRO.exe, ABTAS_J\ABTAS.exe), hides while it runs and comes back when it
+    ' ends. The main window's Load (the login) is taken off: the test begins behind it.
+    Private Function RunAssistant(key As String) As String
+        Dim root = New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
+        Do Until Directory.Exists(Path.Combine(root.FullName, "002_ALTAVEL"))
+            root = root.Parent
+        Loop
+        Dim slot As String = Environment.GetEnvironmentVariable("BUILD_SLOT")
+        Dim bin = Directory.GetFiles(Path.Combine(root.FullName, "002_ALTAVEL", "src", "bin"), "ALTAVEL.exe", SearchOption.AllDirectories).
+            Select(Function(x) Path.GetDirectoryName(x)).OrderByDescending(Function(x) String.IsNullOrEmpty(slot) OrElse x.Contains(Path.DirectorySeparatorChar & slot & Path.DirectorySeparatorChar)).First()
+        ALTAVEL.mainprog.ALTAVEL_Path = bin
+        Dim load = GetType(ALTAVEL.MainForm).GetMethod("MainFormLoad", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+        RemoveHandler f.Load, CType([Delegate].CreateDelegate(GetType(EventHandler), f, load), EventHandler)
+        Dim field = GetType(ALTAVEL.MainForm).GetField("pdrocess", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+        Dim started As String = Nothing, hidden As Boolean
+        ' The assistant is closed from another thread once it runs (the main window waits on it).
+        Dim watch As New Threading.Thread(
+            Sub()
+                For i = 1 To 600
+                    Dim p = TryCast(field.GetValue(f), Process)
+                    Try
+                        If p IsNot Nothing AndAlso Not p.HasExited AndAlso Not f.Visible Then
+                            ' still running after a second: the assistant came up
+                            Threading.Thread.Sleep(1000)
+                            hidden = Not p.HasExited AndAlso Not f.Visible
+                            started = p.StartInfo.FileName
+                            p.Kill()
+                            Return
+                        End If
+                    Catch ex As InvalidOperationException
+                    End Try
+                    Threading.Thread.Sleep(100)
+                Next
+            End Sub)
+        watch.Start()
+        AddAssistants(f)
+        ClickItem(f, key)
+        watch.Join()
+        Assert.Empty(Said())
+        Assert.True(hidden)
+        Assert.True(f.Visible)
+        Return started
+    End Function
+
+    <Fact>
+    Public Sub SuspensionAssistantStartsZenriro()
+        Assert.EndsWith(Path.Combine("ABNASA_J", "ZENRIRO.exe"), RunAssistant("悬索桥"))
+    End Sub
+
+    <Fact>
+    Public Sub ArchAssistantStartsTheArchProgram()
+        Assert.EndsWith(Path.Combine("ABTAS_J", "ABTAS.exe"), RunAssistant("拱桥"))
+    End Sub
+
+    ' 铰缝/铺装 on the deck screen (JFPZ, Button1): a 0.1 m C30 paving layer 1 m wide over the
+    ' deck becomes one non-deck element per deck element, on a new section and the C30
+    ' material; the non-deck screen is then opened on it.
+    Private Function Pave() As ALTAVEL.Feiqiaomianxi
+        NewProject()
+        Dim q = Open(Of ALTAVEL.qiaomianxi)("桥面系单元")
+        drv.Answer(Of ALTAVEL.JFPZ)(
+            Sub(j)
+                Assert.True(j.OptionD.Checked)
+                Assert.Equal("C30", j.ComboBoxCL.Text)
+                j.Text1.Text = "0.1"
+                j.Text2.Text = "1"
+                j.Command1.PerformClick()
+            End Sub)
+        Press(q.Button1)
+        Assert.True(drv.Done)
+        Assert.Equal({"桥面系铰缝连接单元已经形成，存放在非桥面系1-1 单元，请查看非桥面系单元信息!"}, Said())
+        drv.Messages.Clear()
+        Return f.MdiChildren.OfType(Of ALTAVEL.Feiqiaomianxi)().Single()
+    End Function
+
+    <Fact>
+    Public Sub PavingBecomesNonDeckElements()
+        Pave()
+        Assert.Equal(1, ALTAVEL.mainprog.FJED)
+        Assert.Equal(2, ALTAVEL.mainprog.JS0)
+        Assert.Equal({1, 2, 2, 2}, {ALTAVEL.mainprog.JEOR(2, 1), ALTAVEL.mainprog.JEOR(2, 2), ALTAVEL.mainprog.JEOR(2, 3), ALTAVEL.mainprog.JEOR(2, 4)})
+        Assert.Equal({0.0!, 0.1!, 0.0!, 10.0!}, {CSng(ALTAVEL.mainprog.SXZ(2, 1)), CSng(ALTAVEL.mainprog.SXZ(2, 3)), CSng(ALTAVEL.mainprog.SXZ(2, 4)), CSng(ALTAVEL.mainprog.SXZ(2, 5))})
+    End Sub
+
+    ' 非桥面系单元 (Feiqiaomianxi): the paving element is listed; its top is raised to 0.15 m and
+    ' 确定 takes it.
+    <Fact>
+    Public Sub NonDeckScreenEditsTheElement()
+        Pave()
+        Dim n = Open(Of ALTAVEL.Feiqiaomianxi)("非桥面系单元")
+        Assert.Equal(1, n.FQMXDYXX.RowCount)
+        Assert.Equal("2", n.FQMXDYXX.Rows(0).Cells(0).Value)
+        n.FQMXDYXX.Rows(0).Cells(9).Value = "0.150"
+        Press(n.Command3)
+        Assert.Equal({"当前界面数据已经保存 !"}, Said())
+        Assert.Equal(0.15!, CSng(ALTAVEL.mainprog.SXZ(2, 3)))
+    End Sub
+
+    ' 拉索单元 (Lasuo): on the deck cut into four 2.5 m elements one cable is added (确定 with
+    ' the count 1), its ends typed in as coordinates and, with 坐标控制结点 (Option2), tied to the
+    ' nearest nodes 2 and 4.
+    <Fact>
+    Public Sub CableScreenTiesACableToTheNearestNodes()
+        NewProject()
+        Dim q = Open(Of ALTAVEL.qiaomianxi)("桥面系单元")
+        q.Text1.Text = "4"
+        q.danyuanxinxi.Rows(0).Cells(7).Value = "2.5"
+        Press(q.Command3)
+        drv.Messages.Clear()
+        Dim l = Open(Of ALTAVEL.Lasuo)("拉索单元")
+        l.Text1.Text = "1"
+        Press(l.Ok)
+        Assert.Equal(1, l.LSDYXX.RowCount)
+        Dim row = l.LSDYXX.Rows(0)
+        row.Cells(11).Value = "2.4"
+        row.Cells(12).Value = "0"
+        row.Cells(13).Value = "7.6"
+        row.Cells(14).Value = "0"
+        l.Option2.Checked = True
+        Press(l.Ok)
+        Assert.Equal({"当前页面数据已经保存 !", "当前页面数据已经保存 !"}, Said())
+        Dim e As Integer = ALTAVEL.mainprog.JE0
+        Assert.Equal(1, ALTAVEL.mainprog.JSCB)
+        Assert.Equal({2, 4}, {ALTAVEL.mainprog.JEOR(e, 1), ALTAVEL.mainprog.JEOR(e, 2)})
+        Assert.Equal({2.4!, 7.6!}, {CSng(ALTAVEL.mainprog.SXZ(e, 1)), CSng(ALTAVEL.mainprog.SXZ(e, 5))})
+    End Sub
+
+    ' 空间支撑 (kjzc, from the support screen): 自动生成 (Command3) places the space supports
+    ' under the two plane supports, two across the deck for each restrained direction
+    ' (support 1: 3 directions, support 2: 2), and 确定 (Ok) takes them. The model uses the
+    ' plain beam discretisation (LISANFA 0); the supports sit at the deck line (see above).
+    <Fact>
+    Public Sub SpaceSupportsAreGeneratedUnderThePlaneSupports()
+        NewProject()
+        ALTAVEL.mainprog.LISANFA = 0
+        Dim z = Open(Of ALTAVEL.Zcgan)("支撑单元")
+        z.XINXI.Rows(0).Cells(7).Value = "0.000"
+        z.XINXI.Rows(1).Cells(7).Value = "0.000"
+        Press(z.Ok)
+        drv.Messages.Clear()
+        Press(z.Command3)
+        Dim k = Shown(f.MdiChildren.OfType(Of ALTAVEL.kjzc)().Single())
+        Press(k.Command3)
+        Assert.Equal("10", k.Text2.Text)
+        Press(k.Ok)
+        Assert.Equal({"当前页面数据已经保存 !"}, Said())
+        Assert.Equal(10, ALTAVEL.mainprog.ZCHGJYZS)
+        Assert.Equal({0.0!, 10.0!}, {CSng(ALTAVEL.mainprog.ZCHGJYXXD(1, 1)), CSng(ALTAVEL.mainprog.ZCHGJYXXD(10, 1))})
+    End Sub
+
+    ' 定义设计荷载 (SJHezai): 公路I级(15) lane load without crowd load, one change point of the
+    ' lateral distribution (Text3, Enter) with factor 1 at station 0; 确定 (Ok) takes them.
+    <Fact>
+    Public Sub DesignLoadScreenTakesLaneLoad()
+        NewProject()
+        Dim j = Open(Of ALTAVEL.SJHezai)("定义设计荷载")
+        j.ComboBoxCDHZ.SelectedIndex = 0
+        j.ComboBoxCLHZ.SelectedIndex = 7
+        j.Text3.Text = "1"
+        Key(j.Text3, Keys.Enter)
+        Assert.Equal(1, j.HXFBXS.RowCount)
+        For c = 1 To 5
+            j.HXFBXS.Rows(0).Cells(c).Value = "1"
+        Next
+        j.HXFBXS.Rows(0).Cells(6).Value = "0"
+        Press(j.Ok)
+        Assert.Equal({"当前页面数据已经保存 !"}, Said())
+        Assert.Equal({11, 0}, {ALTAVEL.mainprog.JPQ(1), ALTAVEL.mainprog.JPQ(2)})
+        Assert.Equal(1, ALTAVEL.mainprog.JVET)
+        Assert.Equal(1.0!, CSng(ALTAVEL.mainprog.SETA1(1, 1)))
+    End Sub
+
+    ' 积分区域 (JfQyBz; the edition VersionIntial sets turns the item off at start, IsAddQYJF):
+    ' one region, Enter gives its default row, it is stretched over stations 2 to 8 and 确定
+    ' (Command3) checks that it lies on the structure and takes it.
+    <Fact>
+    Public Sub IntegrationRegionIsPlacedOnTheDeck()
+        NewProject()
+        Dim j = Open(Of ALTAVEL.JfQyBz)("积分区域")
+        j.Text1.Text = "1"
+        Key(j.Text1, Keys.Enter)
+        Assert.Equal("积分区域1", j.JfqyXXB.Rows(0).Cells(1).Value)
+        j.JfqyXXB.Rows(0).Cells(2).Value = "2"
+        j.JfqyXXB.Rows(0).Cells(3).Value = "8"
+        Press(j.Command3)
+        Assert.Equal({"当前页面数据已经保存 !"}, Said())
+        Assert.Equal(1, ALTAVEL.mainprog.JFQYZS)
+        Assert.Equal({2.0!, 8.0!}, {CSng(ALTAVEL.mainprog.JFQYXXD(1, 0)), CSng(ALTAVEL.mainprog.JFQYXXD(1, 1))})
+    End Sub
+End Class
+
+''' <summary>
+''' Answers the modal dialogs a command opens, from a timer that ticks inside their message loop:
+''' runs each given step once on the first open form of its type, and closes any message box with
+''' its first button (Yes/OK), keeping its text in Messages.
+''' </summary>
+Friend Class DialogDriver
+    Implements IDisposable
+    Private ReadOnly _timer As New Timer With {.Interval = 50}
+    Private ReadOnly _steps As New List(Of KeyValuePair(Of Type, Action(Of Form)))
+    Public ReadOnly Messages As New List(Of String)
+    Public Done As Boolean
+
+    Public Sub New()
+        AddHandler _timer.Tick, AddressOf Tick
+        _timer.Start()
+    End Sub
+
+    Public Sub Answer(Of T As Form)([step] As Action(Of T))
+        _steps.Add(New KeyValuePair(Of Type, Action(Of Form))(GetType(T), Sub(f) [step](DirectCast(f, T))))
+    End Sub
+
+    Private Sub Tick(sender As Object, e As EventArgs)
+        For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+            If f.GetType().Name.Contains("MessageBox") Then
+                Dim fi = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+                Messages.Add(If(fi IsNot Nothing, CStr(fi.GetValue(f)), f.Text))
+                Dim b As Button = f.Controls.OfType(Of Button)().OrderBy(Function(x) x.Left).FirstOrDefault()
+                If b IsNot Nothing Then b.PerformClick() Else f.Close()
+                Return
+            End If
+            Dim i As Integer = _steps.FindIndex(Function(s) s.Key.IsInstanceOfType(f))
+            If i >= 0 AndAlso f.Visible Then
+                ' Run the step from the dialog's own loop, so dialogs it opens are answered too.
+                Dim st As Action(Of Form) = _steps(i).Value
+                _steps.RemoveAt(i)
+                Done = _steps.Count = 0
+                f.BeginInvoke(New MethodInvoker(
+                    Sub()
+                        Try
+                            st(f)
+                        Catch ex As Exception
+                            Messages.Add(f.Name & ": " & ex.ToString())
+                            f.Close()
+                        End Try
+                    End Sub))
+                Return
+            End If
+        Next
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        _timer.Stop()
+        _timer.Dispose()
+    End Sub
+End Class
