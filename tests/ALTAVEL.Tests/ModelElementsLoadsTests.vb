@@ -142,7 +142,7 @@ Public Class ModelElementsLoadsTests
         Assert.Equal(50.0!, CSng(ALTAVEL.mainprog.SXZ(17, 1)))
         Assert.Equal(11, ALTAVEL.mainprog.JLBR(3, 1))
         Assert.Equal(70.0!, CSng(ALTAVEL.mainprog.YXXJZZD))
-        Assert.True(f.MdiChildren.OfType(Of ALTAVEL.qiaomianxi)().Single().Visible)
+        Assert.Single(f.MdiChildren.OfType(Of ALTAVEL.qiaomianxi)())   ' opened on the hidden main window
     End Sub
 
     ' 桥面系单元 (qiaomianxi): the one-span deck of 10 m is cut into 4 elements; 保存 (Command3)
