@@ -5,7 +5,7 @@ Partial Module Common
     Public jskjzc As Boolean
     Public ZDDY As Single
 
-    Public Declare Sub BeginDXFOut Lib "ExportDXF.dll" (ByRef DXFFilename As String)
+    Public Declare Sub BeginDXFOut Lib "ExportDXF.dll" (<System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.LPStr)> ByRef DXFFilename As String)
 
     Public Declare Sub EndDXFOut Lib "ExportDXF.dll" ()
 
@@ -13,25 +13,25 @@ Partial Module Common
 
     Public Declare Sub EndDXFDraw Lib "ExportDXF.dll" ()
 
-    Public Declare Sub AddLayer Lib "ExportDXF.dll" (ByRef name As String, ByVal color As Integer, ByVal HiddenLineType As Integer)
+    Public Declare Sub AddLayer Lib "ExportDXF.dll" (<System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.LPStr)> ByRef name As String, ByVal color As Integer, ByVal HiddenLineType As Integer)
 
-    Public Declare Sub AddLine Lib "ExportDXF.dll" (ByVal x0 As Double, ByVal y0 As Double, ByVal z0 As Double, ByVal x1 As Double, ByVal y1 As Double, ByVal z1 As Double, ByRef LAYER As String)
+    Public Declare Sub AddLine Lib "ExportDXF.dll" (ByVal x0 As Double, ByVal y0 As Double, ByVal z0 As Double, ByVal x1 As Double, ByVal y1 As Double, ByVal z1 As Double, <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.LPStr)> ByRef LAYER As String)
 
-    Public Declare Sub AddArc Lib "ExportDXF.dll" (ByVal x1 As Double, ByVal y1 As Double, ByVal x2 As Double, ByVal y2 As Double, ByVal x3 As Double, ByVal y3 As Double, ByRef LAYER As String)
+    Public Declare Sub AddArc Lib "ExportDXF.dll" (ByVal x1 As Double, ByVal y1 As Double, ByVal x2 As Double, ByVal y2 As Double, ByVal x3 As Double, ByVal y3 As Double, <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.LPStr)> ByRef LAYER As String)
 
-    Public Declare Sub AddCircle Lib "ExportDXF.dll" (ByVal x0 As Double, ByVal y0 As Double, ByVal R As Double, ByRef LAYER As String)
+    Public Declare Sub AddCircle Lib "ExportDXF.dll" (ByVal x0 As Double, ByVal y0 As Double, ByVal R As Double, <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.LPStr)> ByRef LAYER As String)
 
-    Public Declare Sub AddText Lib "ExportDXF.dll" (ByVal x0 As Double, ByVal y0 As Double, ByVal z0 As Double, ByVal height As Double, ByVal angle As Double, ByRef str As String, ByVal HMode As Integer, ByRef LAYER As String)
+    Public Declare Sub AddText Lib "ExportDXF.dll" (ByVal x0 As Double, ByVal y0 As Double, ByVal z0 As Double, ByVal height As Double, ByVal angle As Double, <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.LPStr)> ByRef str As String, ByVal HMode As Integer, <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.LPStr)> ByRef LAYER As String)
 
-    Public Declare Sub AddPline2D Lib "ExportDXF.dll" (ByVal x1 As Double, ByVal y1 As Double, ByVal x2 As Double, ByVal y2 As Double, ByVal bulge As Double, ByVal width As Double, ByRef LAYER As String)
+    Public Declare Sub AddPline2D Lib "ExportDXF.dll" (ByVal x1 As Double, ByVal y1 As Double, ByVal x2 As Double, ByVal y2 As Double, ByVal bulge As Double, ByVal width As Double, <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.LPStr)> ByRef LAYER As String)
 
-    Public Declare Sub AddPline Lib "ExportDXF.dll" (ByVal x0 As Double, ByVal YO As Double, ByVal bulge As Double, ByVal width As Double, ByVal n As Integer, ByVal closed As Integer, ByRef LAYER As String)
+    Public Declare Sub AddPline Lib "ExportDXF.dll" (ByVal x0 As Double, ByVal YO As Double, ByVal bulge As Double, ByVal width As Double, ByVal n As Integer, ByVal closed As Integer, <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.LPStr)> ByRef LAYER As String)
 
     Public Declare Sub Add3DFace Lib "ExportDXF.dll" (ByVal x0 As Double, ByVal y0 As Double, ByVal z0 As Double, _
                          ByVal x1 As Double, ByVal y1 As Double, ByVal z1 As Double, _
                          ByVal x2 As Double, ByVal y2 As Double, ByVal z2 As Double, _
                          ByVal x3 As Double, ByVal y3 As Double, ByVal Z3 As Double, _
-                         ByRef LAYER As String)
+                         <System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.LPStr)> ByRef LAYER As String)
 
     ''' <summary>
     ''' Shifts each girder section's heights (row 2 of SSC) so its highest point becomes zero, e.g.
