@@ -91,7 +91,7 @@ Partial Public Class ShowResult3D
     ''' BeamDefine must be set before use. The Boolean flags start False and the Integer fields
     ''' start at 0.
     ''' </summary>
-    Dim BeamDefine As CellSet
+    Dim BeamDefine As New CellSet(0.001, 0.001, Color.Red, Color.Green, Color.Green, Color.Green, 1, True, False)
     Dim _stressMin As openglFramework.StressVector
     Dim _stressMax As openglFramework.StressVector
     Dim yuntuset As YunTuDisplaySet
