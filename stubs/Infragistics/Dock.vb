@@ -33,32 +33,11 @@ Namespace Infragistics.Win.UltraWinDock
     End Enum
 
     Public Class DockablePanesCollection
-        Implements IEnumerable(Of DockablePaneBase)
-        Private ReadOnly _list As New List(Of DockablePaneBase)
+        Inherits ItemList(Of DockablePaneBase)
 
         Public Sub AddRange(panes As DockablePaneBase())
-            _list.AddRange(panes)
+            Items.AddRange(panes)
         End Sub
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return _list.Count
-            End Get
-        End Property
-
-        Default Public ReadOnly Property Item(index As Integer) As DockablePaneBase
-            Get
-                Return _list(index)
-            End Get
-        End Property
-
-        Public Function GetEnumerator() As IEnumerator(Of DockablePaneBase) Implements IEnumerable(Of DockablePaneBase).GetEnumerator
-            Return _list.GetEnumerator()
-        End Function
-
-        Private Function GetEnumerator1() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return _list.GetEnumerator()
-        End Function
     End Class
 
     ''' <summary>A pane: its key, caption text and whether it is closed.</summary>
@@ -157,71 +136,24 @@ Namespace Infragistics.Win.UltraWinDock
     End Class
 
     Public Class DockAreaPanesCollection
-        Implements IEnumerable(Of DockAreaPane)
-        Private ReadOnly _list As New List(Of DockAreaPane)
+        Inherits ItemList(Of DockAreaPane)
 
         Public Sub AddRange(areas As DockAreaPane())
-            _list.AddRange(areas)
+            Items.AddRange(areas)
         End Sub
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return _list.Count
-            End Get
-        End Property
-
-        Default Public ReadOnly Property Item(index As Integer) As DockAreaPane
-            Get
-                Return _list(index)
-            End Get
-        End Property
-
-        Public Function GetEnumerator() As IEnumerator(Of DockAreaPane) Implements IEnumerable(Of DockAreaPane).GetEnumerator
-            Return _list.GetEnumerator()
-        End Function
-
-        Private Function GetEnumerator1() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return _list.GetEnumerator()
-        End Function
     End Class
 
     ''' <summary>The control panes of a dock manager, by key or position.</summary>
     Public Class ControlPanesCollection
-        Implements IEnumerable(Of DockableControlPane)
-        Private ReadOnly _list As New List(Of DockableControlPane)
+        Inherits KeyedList(Of DockableControlPane)
 
-        Friend Sub Add(pane As DockableControlPane)
-            If Not _list.Contains(pane) Then _list.Add(pane)
+        Friend Sub New()
+            MyBase.New(Function(p) p.Key)
         End Sub
 
-        Public ReadOnly Property Count As Integer
-            Get
-                Return _list.Count
-            End Get
-        End Property
-
-        Default Public ReadOnly Property Item(index As Integer) As DockableControlPane
-            Get
-                Return _list(index)
-            End Get
-        End Property
-
-        Default Public ReadOnly Property Item(key As String) As DockableControlPane
-            Get
-                For Each p In _list
-                    If p.Key = key Then Return p
-                Next
-                Throw New KeyNotFoundException("Key not found: " & key)
-            End Get
-        End Property
-
-        Public Function GetEnumerator() As IEnumerator(Of DockableControlPane) Implements IEnumerable(Of DockableControlPane).GetEnumerator
-            Return _list.GetEnumerator()
-        End Function
-
-        Private Function GetEnumerator1() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return _list.GetEnumerator()
-        End Function
+        Friend Sub Add(pane As DockableControlPane)
+            If Not Items.Contains(pane) Then Items.Add(pane)
+        End Sub
     End Class
 
     Public Class NavigatorSettings

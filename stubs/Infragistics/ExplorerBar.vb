@@ -84,18 +84,18 @@ Namespace Infragistics.Win.UltraWinExplorerBar
     End Class
 
     Public Class UltraExplorerBarItemsCollection
-        Implements IEnumerable(Of UltraExplorerBarItem)
-        Private ReadOnly _list As New List(Of UltraExplorerBarItem)
+        Inherits KeyedList(Of UltraExplorerBarItem)
         Private ReadOnly _group As UltraExplorerBarGroup
 
         Friend Sub New(group As UltraExplorerBarGroup)
+            MyBase.New(Function(i) i.Key)
             _group = group
         End Sub
 
         Public Sub AddRange(items As UltraExplorerBarItem())
             For Each i In items
                 i.Group = _group
-                _list.Add(i)
+                Me.Items.Add(i)
             Next
             _group.Changed()
         End Sub
@@ -104,35 +104,6 @@ Namespace Infragistics.Win.UltraWinExplorerBar
             Dim item As New UltraExplorerBarItem(key, text)
             AddRange({item})
             Return item
-        End Function
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return _list.Count
-            End Get
-        End Property
-
-        Default Public ReadOnly Property Item(index As Integer) As UltraExplorerBarItem
-            Get
-                Return _list(index)
-            End Get
-        End Property
-
-        Default Public ReadOnly Property Item(key As String) As UltraExplorerBarItem
-            Get
-                For Each i In _list
-                    If i.Key = key Then Return i
-                Next
-                Throw New KeyNotFoundException("Key not found: " & key)
-            End Get
-        End Property
-
-        Public Function GetEnumerator() As IEnumerator(Of UltraExplorerBarItem) Implements IEnumerable(Of UltraExplorerBarItem).GetEnumerator
-            Return _list.GetEnumerator()
-        End Function
-
-        Private Function GetEnumerator1() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return _list.GetEnumerator()
         End Function
     End Class
 
@@ -180,56 +151,27 @@ Namespace Infragistics.Win.UltraWinExplorerBar
     End Class
 
     Public Class UltraExplorerBarGroupsCollection
-        Implements IEnumerable(Of UltraExplorerBarGroup)
-        Private ReadOnly _list As New List(Of UltraExplorerBarGroup)
+        Inherits KeyedList(Of UltraExplorerBarGroup)
         Private ReadOnly _bar As UltraExplorerBar
 
         Friend Sub New(bar As UltraExplorerBar)
+            MyBase.New(Function(g) g.Key)
             _bar = bar
         End Sub
 
         Public Sub AddRange(groups As UltraExplorerBarGroup())
             For Each g In groups
                 g.Bar = _bar
-                _list.Add(g)
+                Items.Add(g)
             Next
             _bar.RequestRebuild()
         End Sub
 
         Public Function Insert(index As Integer, key As String, text As String) As UltraExplorerBarGroup
             Dim group As New UltraExplorerBarGroup(key, text) With {.Bar = _bar}
-            _list.Insert(index, group)
+            Items.Insert(index, group)
             _bar.RequestRebuild()
             Return group
-        End Function
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return _list.Count
-            End Get
-        End Property
-
-        Default Public ReadOnly Property Item(index As Integer) As UltraExplorerBarGroup
-            Get
-                Return _list(index)
-            End Get
-        End Property
-
-        Default Public ReadOnly Property Item(key As String) As UltraExplorerBarGroup
-            Get
-                For Each g In _list
-                    If g.Key = key Then Return g
-                Next
-                Throw New KeyNotFoundException("Key not found: " & key)
-            End Get
-        End Property
-
-        Public Function GetEnumerator() As IEnumerator(Of UltraExplorerBarGroup) Implements IEnumerable(Of UltraExplorerBarGroup).GetEnumerator
-            Return _list.GetEnumerator()
-        End Function
-
-        Private Function GetEnumerator1() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return _list.GetEnumerator()
         End Function
     End Class
 

@@ -162,47 +162,18 @@ Namespace Infragistics.Win.UltraWinToolbars
 
     ''' <summary>Tools by position or by key.</summary>
     Public Class ToolsCollection
-        Implements IEnumerable(Of ToolBase)
-        Private ReadOnly _list As New List(Of ToolBase)
+        Inherits KeyedList(Of ToolBase)
 
-        Public Sub AddRange(tools As ToolBase())
-            _list.AddRange(tools)
+        Public Sub New()
+            MyBase.New(Function(t) t.Key)
         End Sub
 
-        Public ReadOnly Property Count As Integer
-            Get
-                Return _list.Count
-            End Get
-        End Property
-
-        Default Public ReadOnly Property Item(index As Integer) As ToolBase
-            Get
-                Return _list(index)
-            End Get
-        End Property
-
-        Default Public ReadOnly Property Item(key As String) As ToolBase
-            Get
-                For Each t In _list
-                    If t.Key = key Then Return t
-                Next
-                Throw New KeyNotFoundException("Key not found: " & key)
-            End Get
-        End Property
+        Public Sub AddRange(tools As ToolBase())
+            Items.AddRange(tools)
+        End Sub
 
         Friend Function Find(key As String) As ToolBase
-            For Each t In _list
-                If t.Key = key Then Return t
-            Next
-            Return Nothing
-        End Function
-
-        Public Function GetEnumerator() As IEnumerator(Of ToolBase) Implements IEnumerable(Of ToolBase).GetEnumerator
-            Return _list.GetEnumerator()
-        End Function
-
-        Private Function GetEnumerator1() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return _list.GetEnumerator()
+            Return Items.Find(Function(t) t.Key = key)
         End Function
     End Class
 
@@ -247,41 +218,15 @@ Namespace Infragistics.Win.UltraWinToolbars
     End Class
 
     Public Class UltraToolbarsCollection
-        Implements IEnumerable(Of UltraToolbar)
-        Private ReadOnly _list As New List(Of UltraToolbar)
+        Inherits KeyedList(Of UltraToolbar)
 
-        Public Sub AddRange(toolbars As UltraToolbar())
-            _list.AddRange(toolbars)
+        Public Sub New()
+            MyBase.New(Function(t) t.Key)
         End Sub
 
-        Public ReadOnly Property Count As Integer
-            Get
-                Return _list.Count
-            End Get
-        End Property
-
-        Default Public ReadOnly Property Item(index As Integer) As UltraToolbar
-            Get
-                Return _list(index)
-            End Get
-        End Property
-
-        Default Public ReadOnly Property Item(key As String) As UltraToolbar
-            Get
-                For Each t In _list
-                    If t.Key = key Then Return t
-                Next
-                Throw New KeyNotFoundException("Key not found: " & key)
-            End Get
-        End Property
-
-        Public Function GetEnumerator() As IEnumerator(Of UltraToolbar) Implements IEnumerable(Of UltraToolbar).GetEnumerator
-            Return _list.GetEnumerator()
-        End Function
-
-        Private Function GetEnumerator1() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return _list.GetEnumerator()
-        End Function
+        Public Sub AddRange(toolbars As UltraToolbar())
+            Items.AddRange(toolbars)
+        End Sub
     End Class
 
     Public Class ToolClickEventArgs

@@ -36,6 +36,51 @@ Namespace Infragistics.Win
         Xml = 1
     End Enum
 
+    ''' <summary>The parts of a stand-in control, by position; read only, as the callers read them.</summary>
+    Public Class ItemList(Of T)
+        Implements IEnumerable(Of T)
+        Protected ReadOnly Items As New List(Of T)
+
+        Public ReadOnly Property Count As Integer
+            Get
+                Return Items.Count
+            End Get
+        End Property
+
+        Default Public ReadOnly Property Item(index As Integer) As T
+            Get
+                Return Items(index)
+            End Get
+        End Property
+
+        Public Function GetEnumerator() As IEnumerator(Of T) Implements IEnumerable(Of T).GetEnumerator
+            Return Items.GetEnumerator()
+        End Function
+
+        Private Function GetEnumerator1() As IEnumerator Implements IEnumerable.GetEnumerator
+            Return Items.GetEnumerator()
+        End Function
+    End Class
+
+    ''' <summary>Parts that also go by their key.</summary>
+    Public Class KeyedList(Of T)
+        Inherits ItemList(Of T)
+        Private ReadOnly _keyOf As Func(Of T, String)
+
+        Protected Sub New(keyOf As Func(Of T, String))
+            _keyOf = keyOf
+        End Sub
+
+        Default Public Overloads ReadOnly Property Item(key As String) As T
+            Get
+                For Each i In Items
+                    If _keyOf(i) = key Then Return i
+                Next
+                Throw New KeyNotFoundException("Key not found: " & key)
+            End Get
+        End Property
+    End Class
+
     ''' <summary>Look of a tool, item or tab: the image is shown beside the caption.</summary>
     Public Class Appearance
         Public Property Image As Object
