@@ -383,7 +383,8 @@ On100:
                 ' Any other extension is replaced. Example: "D:\a.qjc" becomes "D:\a.BLT".
                 filename = IO.Path.ChangeExtension(filename, ".BLT")
             End If
-            SaveFileDialog1.InitialDirectory = filename
+            ' The dialog starts in the file's folder, the text up to the last backslash.
+            SaveFileDialog1.InitialDirectory = Mid(filename, 1, InStrRev(filename, "\"))
             SaveFileDialog1.FileName = Getnameofpath(filename)
         End If
         SaveFileDialog1.Filter = "ALTAVEL数据文件 (*.BLT)|*.BLT|所有类型文件 (*.*)|*.*"

@@ -1247,14 +1247,15 @@ LAND1:
         MsgBox("计算变宽点信息时出错，请检查有关数据！", MsgBoxStyle.OkOnly, "桥梁荷载试验分析系统——BLT")
     End Function
     ''' <summary>
-    ''' Returns the height range in row 2 of H over indices M..M+N. The starting values of ±1000
+    ''' Returns the height range in row 2 of H over the N points after offset M (a section's
+    ''' LeiJi), indices M+1..M+N. The starting values of ±1000
     ''' assume heights lie between -1000 and 1000.
     ''' </summary>
     Function JMGD(ByVal M As Integer, ByVal N As Integer, ByVal H(,) As Single) As Single
         Dim i As Integer
         Dim DMIN As Single, DMAX As Single
         DMIN = 1000 : DMAX = -DMIN
-        For i = M To M + N
+        For i = M + 1 To M + N
             If DMIN > H(2, i) Then DMIN = H(2, i)
             If DMAX < H(2, i) Then DMAX = H(2, i)
         Next i
