@@ -153,7 +153,7 @@ Partial Public Class HZ
         Me.Button7.Text = "→"
         Me.Button7.Location = New System.Drawing.Point(260, 78)
         Me.Button7.Size = New System.Drawing.Size(30, 23)
-        Me.Button8.Text = "工况设置"
+        Me.Button8.Text = "计算"
         Me.Button8.Location = New System.Drawing.Point(300, 78)
         Me.Button8.Size = New System.Drawing.Size(75, 25)
         Me.GroupBox4.Controls.AddRange(New Control() {Me.Label1, Me.jieduanhao, Me.Text3, Me.Command5, Me.Text7, Me.Command6, Me.Command7, Me.Label7, Me.Text4, Me.TextBox1, Me.TextBox2, Me.TextBox3, Me.ComboBox1, Me.PYFS, Me.PYLH, Me.Text6, Me.Button6, Me.Button7, Me.Button8})

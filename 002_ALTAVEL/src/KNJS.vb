@@ -1032,7 +1032,8 @@ AA44:
         Dim psi As System.Diagnostics.ProcessStartInfo = New System.Diagnostics.ProcessStartInfo()
 
         psi.FileName = ALTAVEL_Path + "\JFDJ32.exe"
-        ' Each argument is quoted so that paths with spaces reach the solver as single arguments.
+        ' Each argument is quoted so that paths with spaces reach the solver as single arguments; the
+        ' folder's closing backslash is doubled so that it does not escape the quote.
         psi.Arguments = """" + argv(0) & """ """ + argv(1) & """ """ + argv(2) & """"
         psi.WorkingDirectory = Application.StartupPath
         psi.WindowStyle = ProcessWindowStyle.Hidden

@@ -403,8 +403,9 @@ TUTUCS:
         Else
             PROINFO.FileName = (ALTAVEL_Path & "\JFDJ64.exe")
         End If
-        ' Input, output and scratch paths are quoted so paths with spaces stay single arguments.
-        PROINFO.Arguments = "" & """" & STRINGIN(0) & """" & " " & """" & STRINGIN(1) & """" & " " & """" & STRINGIN(2) & """"
+        ' Input, output and scratch paths are quoted so paths with spaces stay single arguments; the
+        ' scratch folder's closing backslash is doubled so that it does not escape the quote.
+        PROINFO.Arguments = "" & """" & STRINGIN(0) & """" & " " & """" & STRINGIN(1) & """" & " " & """" & STRINGIN(2) & "\"""
         PROINFO.WorkingDirectory = Application.StartupPath
         PROINFO.WindowStyle = ProcessWindowStyle.Hidden
         MyProcess.StartInfo = PROINFO

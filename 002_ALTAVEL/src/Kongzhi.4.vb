@@ -29,11 +29,12 @@ L0:
     End Function
 
     ''' <summary>
-    ''' OpenSees 计算：写出 _OPENSEES.tcl（与“B”命令相同），再在程序目录下运行 OpenSees.exe 求解。
+    ''' OpenSees 计算：写出 .tcl（与“B”命令同一写法），再在程序目录下运行 OpenSees.exe 求解；脚本的结果
+    ''' 写到与文件同名的 .out，即 JFDJ 的结果文件、结果查询（Readoutlx）所读的文件。
     ''' </summary>
     Friend Sub OPENSEESCAL()
         Dim RNNF As Integer, tcl As String
-        tcl = Strings.Left(filename, Len(filename) - 4) & "_OPENSEES.tcl"
+        tcl = Strings.Left(filename, Len(filename) - 4) & ".tcl"
         RNNF = FreeFile()
         FileOpen(RNNF, tcl, OpenMode.Output)
         OutOpenSees_new.openSeesDat(RNNF, tcl)

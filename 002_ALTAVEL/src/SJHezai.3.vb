@@ -552,7 +552,7 @@ L1:
         On Error Resume Next
         mainprog.jieduan = mainprog.ZhenXingNumber
         iHandle = FreeFile()
-        tempPathStr = mainprog.Mypic_Path & "\RenvetiaSoft.bmp"
+        tempPathStr = mainprog.Mypic_Path & "\ElmeBex.bmp"
         tempStr = READWRITE.GetPrivateFileString("Compatibility", "WINHR_DATA", tempPathStr)
         Dim i As Integer
         FileOpen(iHandle, tempStr & "QLJCJ.out", OpenMode.Input)

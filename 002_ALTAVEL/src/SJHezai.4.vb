@@ -37,8 +37,9 @@ Partial Public Class SJHezai
             Dim Pr1 As New Process
             Dim Pr1Info As New ProcessStartInfo
             Pr1Info.FileName = ALTAVEL_Path & "\" & "JFDJ32.exe"
-            ' Quoting keeps paths with spaces as single arguments.
-            Pr1Info.Arguments = """" & filename(0) & """ " & """" & filename(1) & """ " & """" & filename(2) & """"
+            ' Quoting keeps paths with spaces as single arguments; the folder's closing backslash is
+            ' doubled so that it does not escape the quote.
+            Pr1Info.Arguments = """" & filename(0) & """ " & """" & filename(1) & """ " & """" & filename(2) & "\"""
             Pr1Info.WorkingDirectory = Application.StartupPath
             Pr1Info.WindowStyle = ProcessWindowStyle.Hidden
             Pr1.StartInfo = Pr1Info
