@@ -117,7 +117,25 @@ namespace Geometry.Tests
             Assert.Equal(1f, Math.Abs(op.PolygonArea3D(op.Intersection(a, b))), 3);
             Assert.Equal(7f, Math.Abs(op.PolygonArea3D(op.Union(a, b))), 3);
             Assert.Equal(3f, Math.Abs(op.PolygonArea3D(op.Difference(a, b))), 3);
+            Assert.Equal(6f, Math.Abs(op.PolygonArea3D(op.EXclusiveOr(a, b))), 3);
             Assert.NotEqual(op.PointLocation(a, P(1, 1)), op.PointLocation(a, P(5, 5)));
+        }
+
+        [Fact]
+        public void FaceSetOperationsOnSquaresTouchingAtACorner()
+        {
+            Face a = Square(0, 0, 1);
+            Face b = Square(1, 1, 1);
+            Face op = new Face();
+            Face xor = op.EXclusiveOr(a, b);
+            DealFacewithHole rings = new DealFacewithHole();
+            rings.GetHole(xor);
+            Assert.Equal(2, rings.HoleList.Count);
+            Assert.All(rings.HoleList, r => Assert.Equal(1f, Math.Abs(op.PolygonArea3D(r)), 3));
+            Assert.Equal(2f, Math.Abs(op.PolygonArea3D(xor)), 3);
+            Assert.Equal(2f, Math.Abs(op.PolygonArea3D(op.Union(a, b))), 3);
+            Assert.Empty(op.Intersection(a, b).EdgeList);
+            Assert.Equal(1f, Math.Abs(op.PolygonArea3D(op.Difference(a, b))), 3);
         }
 
         static float BottomArea(Volume v)

@@ -48,7 +48,8 @@ namespace Geometry {
 																	List<Point3D> cell = new List<Point3D>();
 																	// Follows the edges whose begin point matches the
 																	// last end point and removes each one. The trace
-																	// stops when no remaining edge starts there.
+																	// stops back at its start, or when no remaining
+																	// edge starts there.
 																	GetAdjacencyEdge(start, ref faceTmp, ref cell);
 																	var tmpValue = new HoleCell();
 																	tmpValue.PointList = cell;
@@ -63,12 +64,21 @@ namespace Geometry {
 													}
 									}
 									private void GetAdjacencyEdge(Point3D pt, ref Face faceTmp, ref List<Point3D> ptList) {
+													// Back at a point it passed, the walk has closed a loop: at the
+													// start the trace ends, elsewhere that loop becomes a cell of its own.
+													int k = ptList.FindIndex(p => p == pt);
+													if (k == 0) { return; }
+													if (k > 0) {
+																	CellList.Add(new HoleCell { PointList = ptList.GetRange(k, ptList.Count - k) });
+																	ptList.RemoveRange(k, ptList.Count - k);
+													}
 													for (int i = 0; i < faceTmp.EdgeList.Count; i++) {
 																	if (faceTmp.EdgeList[ i ].beginPoint == pt) {
 																					pt = faceTmp.EdgeList[ i ].endPoint;
 																					ptList.Add(faceTmp.EdgeList[ i ].beginPoint);
 																					faceTmp.EdgeList.Remove(faceTmp.EdgeList[ i ]);
 																					GetAdjacencyEdge(pt, ref faceTmp, ref ptList);
+																					return;
 																	}
 													}
 									}
