@@ -190,14 +190,22 @@ namespace BRD
         /// </summary>
         protected Curve GetCurve(AxisType axisType)
         {
+            return GetCurve(axisType, _length, fShiGao);
+        }
+
+        /// <summary>
+        /// 跨径 span、矢高 rise 的拱轴线，起点在原点（单跨预览 WndGraph 也用它）
+        /// </summary>
+        public static Curve GetCurve(AxisType axisType, float span, float rise)
+        {
             switch (axisType)
             {
                 case AxisType.悬链线:
-                    return new CatenaryCurve(new Point3D(0, 0, 0), _length, fShiGao);
+                    return new CatenaryCurve(new Point3D(0, 0, 0), span, rise);
                 case AxisType.圆弧线:
-                    return new ArcCurve(new Point3D(0, 0, 0), _length, fShiGao);
+                    return new ArcCurve(new Point3D(0, 0, 0), span, rise);
                 default:
-                    return new ParabolaCurve(new Point3D(0, 0, 0), _length, fShiGao);
+                    return new ParabolaCurve(new Point3D(0, 0, 0), span, rise);
             }
         }
 

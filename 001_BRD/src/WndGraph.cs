@@ -8,12 +8,14 @@ namespace BRD
     /// <summary>
     /// 单跨拱桥设计窗口（frmMidArchBrd、frmThroughTypeBrd）的立面预览图。
     /// 由跨径、矢高、桥面高度和吊杆、立柱、横梁布置生成各部分的边，比例与绘图沿用 PboxGraph。
-    /// 拱脚在原点，拱轴按二次抛物线画出。
+    /// 拱脚在原点，拱轴按窗口选定的 axisType 画出。
     /// </summary>
     public class WndGraph : PboxGraph
     {
         public List<Edge> lassoEdges = new List<Edge>();
         public List<Point3D> archCrossBeamPoint = new List<Point3D>();
+        public AxisType axisType;
+        private Curve curve;
 
         public new enum Position
         {
@@ -42,12 +44,13 @@ namespace BRD
             if (!(archSpan > 0) || !(archShiGao > 0)) return;
             float deckY = archShiGao - disBetArchAndDeck;
             float deckX = startPosOfDeck - startPosOfArch;
+            curve = BasicElement.GetCurve(axisType, archSpan, archShiGao);
 
             int parts = 40;
             for (int i = 0; i < parts; i++)
             {
                 float x1 = archSpan * i / parts, x2 = archSpan * (i + 1) / parts;
-                archEdges.Add(new Edge(new Point3D(x1, ArchY(x1, archSpan, archShiGao), 0), new Point3D(x2, ArchY(x2, archSpan, archShiGao), 0)));
+                archEdges.Add(new Edge(new Point3D(x1, curve.GetYPos(x1), 0), new Point3D(x2, curve.GetYPos(x2), 0)));
             }
             deckEdge = new Edge(new Point3D(deckX, deckY, 0), new Point3D(deckX + deckLength, deckY, 0));
 
@@ -56,17 +59,17 @@ namespace BRD
             {
                 x += d;
                 if (x <= 0 || x >= archSpan) continue;
-                float y = ArchY(x, archSpan, archShiGao);
+                float y = curve.GetYPos(x);
                 if (y > deckY) lassoEdges.Add(new Edge(new Point3D(x, deckY, 0), new Point3D(x, y, 0)));
             }
             x = startPosOfColumn - startPosOfArch;
             foreach (float d in columnSet)
             {
                 x += d;
-                float y = (x > 0 && x < archSpan) ? ArchY(x, archSpan, archShiGao) : 0;
+                float y = (x > 0 && x < archSpan) ? curve.GetYPos(x) : 0;
                 if (y < deckY) beamEdges.Add(new Edge(new Point3D(x, deckY, 0), new Point3D(x, y, 0)));
             }
-            AddCrossBeamPoints(archCrossBeamSet, archSpan, archShiGao);
+            AddCrossBeamPoints(archCrossBeamSet, archSpan);
             Finish();
         }
 
@@ -80,14 +83,14 @@ namespace BRD
                 -disBetArchAndDeck, startPosOfLasso, startPos, archCrossBeamSet, bridgeType, deckLength);
         }
 
-        private void AddCrossBeamPoints(List<float> archCrossBeamSet, float archSpan, float archShiGao)
+        private void AddCrossBeamPoints(List<float> archCrossBeamSet, float archSpan)
         {
             float x = 0;
             foreach (float d in archCrossBeamSet)
             {
                 x += d;
                 if (x < 0 || x > archSpan) continue;
-                archCrossBeamPoint.Add(new Point3D(x, ArchY(x, archSpan, archShiGao), 0));
+                archCrossBeamPoint.Add(new Point3D(x, curve.GetYPos(x), 0));
             }
         }
 
@@ -98,11 +101,6 @@ namespace BRD
             edges.AddRange(lassoEdges);
             edges.AddRange(beamEdges);
             GetDrawingEdge(edges);
-        }
-
-        private static float ArchY(float x, float span, float rise)
-        {
-            return 4 * rise * x * (span - x) / (span * span);
         }
 
         public void DrawLine(Graphics g, Edge edge)

@@ -638,6 +638,7 @@ namespace BRD
             {
                 axisType = AxisType.悬链线;
             }
+            pBoxArch.Invalidate();
         }
 
         #endregion
@@ -1607,6 +1608,7 @@ namespace BRD
             // Each paint builds a fresh WndGraph from the current fields, so the preview shows the
             // last values the text handlers accepted.
             WndGraph wg = new WndGraph(new System.Drawing.Rectangle(0, 0, pBoxArch.Size.Width, pBoxArch.Height));
+            wg.axisType = axisType;
             wg.GetDrawingEdge(archShiGao, archSpan, startPosOfArch, this.columnSet, this.lassoSet, startPosOfDeck,
                 disBetArchAndDeck, startPosOfLasso, startPosOfColumn, archCrossBeamSet, BridgeType.中承式拱桥, deckLength);
             // Nothing at all is drawn when GetDrawingEdge produced no edges.
@@ -1712,6 +1714,7 @@ namespace BRD
         {
             Graphics g = e.Graphics;
             WndGraph wg = new WndGraph(new System.Drawing.Rectangle(0, 0, pBoxArch.Size.Width, pBoxArch.Height));
+            wg.axisType = axisType;
             wg.GetDrawingEdge(archShiGao, archSpan, startPosOfArch, columnSet, lassoSet, startPosOfDeck,
                 disBetArchAndDeck, startPosOfLasso, startPosOfColumn, archCrossBeamSet, BridgeType.中承式拱桥, deckLength);
             if (wg.allEdges.Count > 0)
@@ -1789,6 +1792,7 @@ namespace BRD
         {
             Graphics g = e.Graphics;
             WndGraph wg = new WndGraph(new System.Drawing.Rectangle(0, 0, pBoxArch.Size.Width, pBoxArch.Height));
+            wg.axisType = axisType;
             wg.GetDrawingEdge(archShiGao, archSpan, startPosOfArch, columnSet, lassoSet, startPosOfDeck,
             disBetArchAndDeck, startPosOfLasso, startPosOfColumn, archCrossBeamSet, BridgeType.中承式拱桥, deckLength);
             if (wg.allEdges.Count > 0)
@@ -1867,6 +1871,7 @@ namespace BRD
         {
             Graphics g = e.Graphics;
             WndGraph wg = new WndGraph(new System.Drawing.Rectangle(0, 0, pBoxArch.Size.Width, pBoxArch.Height));
+            wg.axisType = axisType;
             wg.GetDrawingEdge(archShiGao, archSpan, startPosOfArch, columnSet, lassoSet, startPosOfDeck,
             disBetArchAndDeck, startPosOfLasso, startPosOfColumn, archCrossBeamSet, BridgeType.中承式拱桥, deckLength);
             if (wg.allEdges.Count > 0)
@@ -1937,6 +1942,7 @@ namespace BRD
         {
             Graphics g = e.Graphics;
             WndGraph wg = new WndGraph(new System.Drawing.Rectangle(0, 0, pBoxArch.Size.Width, pBoxArch.Height));
+            wg.axisType = axisType;
             wg.GetDrawingEdge(archShiGao, archSpan, startPosOfArch, columnSet, lassoSet, startPosOfDeck,
             disBetArchAndDeck, startPosOfLasso, startPosOfColumn, archCrossBeamSet, BridgeType.中承式拱桥, deckLength);
             if (wg.allEdges.Count > 0)
@@ -2030,6 +2036,7 @@ namespace BRD
             Graphics g = e.Graphics;
             // This preview is sized from its own picture box.
             WndGraph wg = new WndGraph(new System.Drawing.Rectangle(0, 0, pictureBox3.Size.Width, pictureBox3.Height));
+            wg.axisType = axisType;
              wg.GetDrawingEdge(archShiGao, archSpan, startPosOfArch, columnSet, lassoSet, startPosOfDeck,
             disBetArchAndDeck, startPosOfLasso, startPosOfColumn, archCrossBeamSet, BridgeType.中承式拱桥, deckLength);
             if (wg.allEdges.Count > 0)

@@ -535,6 +535,7 @@ namespace BRD
         {
             Graphics g = e.Graphics;
             WndGraph wndGraph = new WndGraph(new Rectangle(0, 0, pboxArch.Size.Width, pboxArch.Height));
+            wndGraph.axisType = axisType;
             float tempBrdLength=0;
             tempBrdLength = brdLength;
             
@@ -600,6 +601,7 @@ namespace BRD
             {
                 axisType = AxisType.悬链线;
             }
+            this.pboxArch.Invalidate();
         }
 
         //拱圈材质选择
@@ -1018,6 +1020,7 @@ namespace BRD
         {
             Graphics g = e.Graphics;
             WndGraph wndGraph = new WndGraph(new Rectangle(0, 0, pboxLasso.Size.Width, pboxLasso.Size.Height));
+            wndGraph.axisType = axisType;
             float tempBrdLength = 0;
                 tempBrdLength = brdLength;
             
@@ -1069,6 +1072,7 @@ namespace BRD
         {
             Graphics g = e.Graphics;
             WndGraph wndGraph = new WndGraph(new Rectangle(0, 0, pboxCoping.Size.Width, pboxCoping.Size.Height));
+            wndGraph.axisType = axisType;
             float tempBrdLength = 0;
                 tempBrdLength = brdLength;
             
@@ -1116,6 +1120,7 @@ namespace BRD
         {
             Graphics g = e.Graphics;
             WndGraph wndGraph = new WndGraph(new Rectangle(0, 0, pictureBox1.Size.Width, pictureBox1.Height));
+            wndGraph.axisType = axisType;
             float tempBrdLength = 0;
                 tempBrdLength = brdLength;
             

@@ -54,6 +54,32 @@ namespace BRD.Tests
             Assert.True(pieces >= UnitCount(built.Where(e => !(e is DetailGangBi))));
             Assert.Equal(pieces, ((OpenGLControl)main.currentControl).entities.Count);
         }
+        [Fact]
+        public void HalfThroughArch_CatenaryChoice_PreviewFollowsCatenary()
+        {
+            FormHelper.Main();
+            frmMidArchBrd form = new frmMidArchBrd();
+            FormHelper.Field<ComboBox>(form, "cBoxAxisType").SelectedItem = "悬链线";
+            PictureBox box = FormHelper.Field<PictureBox>(form, "pBoxArch");
+            box.Dock = DockStyle.None;
+            box.Size = new System.Drawing.Size(4000, 1200);
+            System.Drawing.Bitmap bmp = new System.Drawing.Bitmap(box.Width, box.Height);
+            box.DrawToBitmap(bmp, box.ClientRectangle);
+
+            // The rib is the blue line: springing at its left end, crown at its top.
+            List<System.Drawing.Point> rib = new List<System.Drawing.Point>();
+            for (int x = 0; x < bmp.Width; x++)
+                for (int y = 0; y < bmp.Height; y++)
+                    if (bmp.GetPixel(x, y).ToArgb() == System.Drawing.Color.Blue.ToArgb()) rib.Add(new System.Drawing.Point(x, y));
+            int left = rib.Min(p => p.X), right = rib.Max(p => p.X), quarter = left + (right - left) / 4;
+            double spring = rib.Where(p => p.X == left).Average(p => p.Y), crown = rib.Min(p => p.Y);
+            double drawn = (spring - rib.Where(p => p.X == quarter).Average(p => p.Y)) / (spring - crown);
+            // Geometry's catenary of the default 45 m span and 10 m rise stands 0.761 of the rise at
+            // the quarter point; the parabola 0.75.
+            float catenary = new Geometry.CatenaryCurve(new Geometry.Point3D(0, 0, 0), 45, 10).GetYPos(45 / 4f) / 10;
+            Assert.InRange(drawn, catenary - 0.004f, catenary + 0.004f);
+        }
+
         private static void FillDeck(Form form)
         {
             FormHelper.Field<DataGridView>(form, "dgvDeckHoriSet").Rows[0].Cells[1].Tag = FormHelper.Rect;
