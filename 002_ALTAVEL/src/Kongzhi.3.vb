@@ -560,7 +560,7 @@ Oh:
     End Sub
 
     ''' <summary>
-    ''' jfdj_opensees picks the solver in the compute branch: 1 OpenSees, 2 Sipesc, 3 JFDJ. Any
+    ''' jfdj_opensees picks the solver in the compute branch: 1 OpenSees, 2 Sipesc, 3 JFDJ (32 or 64). Any
     ''' other value runs none.
     ''' </summary>
     Private Sub RadioB_OS_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles RadioB_OS.CheckedChanged
@@ -569,8 +569,8 @@ Oh:
         End If
     End Sub
 
-    Private Sub RadioB_JFDJ_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles RadioB_JFDJ.CheckedChanged
-        If RadioB_JFDJ.Checked Then
+    Private Sub RadioB_JFDJ_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles RadioB_JFDJ.CheckedChanged, RadioB_JFDJ64.CheckedChanged
+        If RadioB_JFDJ.Checked Or RadioB_JFDJ64.Checked Then
             jfdj_opensees = 3
         End If
     End Sub

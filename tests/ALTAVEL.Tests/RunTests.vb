@@ -70,6 +70,9 @@ Public Class RunTests
             Assert.Contains("element elasticBeamColumn   2  3  5", tcl)
             Assert.Contains("[open """ & (dir & "\bridge.out").Replace("\", "/") & """", tcl)
             Assert.Equal({"计算节点数：" & n & "，结构计算完毕 ！"}, drv.Messages)
+            ' JFDJ64 after OpenSees hands the run back to JFDJCAL (which starts JFDJ64.exe)
+            k.RadioB_JFDJ64.Checked = True
+            Assert.Equal(3, ALTAVEL.mainprog.JFDJ_OpenSees)
         End Using
     End Sub
 
