@@ -210,6 +210,7 @@ Partial Module Assistance
         MTZS = 0
         QQZS = 0
         GKZS = 0
+        ANTYPE = 0
         ' The result file sits beside the data file with the last four characters replaced, so
         ' bridge.dat becomes bridge.out. This assumes a three-letter extension.
         outfilename = Left(filename, Len(filename) - 4) & ".out"
@@ -250,9 +251,9 @@ Partial Module Assistance
                 End If
                 If (InStr(STRS, "(NMODE)") > 0) Then
                     BKKS = kNstr(STRS, "=") + 1
-                    ' ANTYPE comes from an earlier (IEIG) or (IMODS) line and is not reset per
-                    ' file. Those lines must therefore come before (NMODE) for ANTYPE to decide
-                    ' whether the count goes to QQZS (ANTYPE = 3) or to MTZS.
+                    ' ANTYPE comes from an earlier (IEIG) or (IMODS) line of this file. Those lines
+                    ' must therefore come before (NMODE) for ANTYPE to decide whether the count
+                    ' goes to QQZS (ANTYPE = 3) or to MTZS.
                     If ANTYPE = 3 Then
                         If QQZS = 0 Then QQZS = Mid(STRS, BKKS, 9)
                     Else

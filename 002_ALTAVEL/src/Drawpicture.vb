@@ -312,6 +312,7 @@ Module Drawpicture
         Dim b1 As Single, dc As Single
         PrintLine(f, "   编号       桩号         支距        桥面距      横向角度°    水平角度°      x            y            z           dx           dy           dz     类型  名称")
         ii2 = 0
+        ReDim pt(CDZS), Dirt(CDZS)
         For ii = 1 To HZGKZS
             If ii > UBound(GKCD) Then Exit For
             If GKCD(ii) > 0 Then
@@ -331,6 +332,7 @@ Module Drawpicture
                         Call XYZLXKJZBPYJS(ch, ZG, xd, yd, HD, b1)
                         HD = HD + ZD
                         CURLINE = CURLINE & FORMATR(xd, 13, 3) & FORMATR(yd, 13, 3) & FORMATR(HD, 13, 3)
+                        pt(i) = New Geometry.Point3D(xd, yd, HD)
                         ' 0.01745329 is pi/180; the transverse angle is added to the road tangent
                         ' angle.
                         b1 = b1 + CedianXXD(i, 3) * 0.01745329
@@ -345,6 +347,7 @@ Module Drawpicture
                             yd = Math.Sin(b1)
                         End If
                         CURLINE = CURLINE & FORMATR(xd, 13, 3) & FORMATR(yd, 13, 3) & FORMATR(dqz, 13, 3)
+                        Dirt(i) = New Geometry.Vector(xd, yd, dqz)
                         CURLINE = CURLINE & FORMATI(CedianXXI(i), 6) & ", " & CedianXXS(i)
                         PrintLine(f, CURLINE)
 
@@ -353,8 +356,8 @@ Module Drawpicture
             End If
         Next ii
         PrintLine(f, "内力积分区域总数：" & FORMATI(JFQYZS, 6))
-        ' The region count line is always written; region rows only when CDZS > 0.
-        If CDZS > 0 Then
+        ' The region count line is always written; region rows only when there are regions.
+        If JFQYZS > 0 Then
             PrintLine(f, "   编号       桩号1       桩号2        支距1        支距2       桥面距1       桥面距2      x            y            z              Ndx          Ndy          Ndz          Xdx          Xdy          Xdz         宽度         高度    名称")
 
             For i = 1 To JFQYZS

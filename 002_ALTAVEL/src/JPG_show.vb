@@ -22,7 +22,7 @@ Public Class JPG_show
             IsJPGPM = True
         End If
 
-        If (IsJM1 = True Or IsJM2 = True Or IsJPGLM = True Or IsJPGPM = True) Then
+        If (IsJPGJM1 = True Or IsJPGJM2 = True Or IsJPGLM = True Or IsJPGPM = True) Then
             ' Export runs before Close, so it reads the flags as set above; FormClosed then
             ' rewrites all four from the boxes.
             mainprog.OUT_JGJPG()

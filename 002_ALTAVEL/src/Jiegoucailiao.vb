@@ -156,7 +156,7 @@ Public Class Jiegoucailiao
         End If
         If J0 <> mainprog.JM0 Then
             ' Changing the count clears SEG. Every row is copied back from the grid just below.
-            ReDim mainprog.SEG(J0, 4)
+            ReDim mainprog.SEG(J0, 5)
         End If
         For i = 1 To J0
             mainprog.SEG(i, 2) = READWRITE.GetFloat(yibancailiao, i, 1)
@@ -223,7 +223,7 @@ Public Class Jiegoucailiao
         If jto < mainprog.JM0 Then
             ' ReDim without Preserve clears SEG. It is refilled from izz right after, and the grid
             ' is reloaded to show the merged list.
-            ReDim mainprog.SEG(jto, 4)
+            ReDim mainprog.SEG(jto, 5)
             mainprog.JM0 = jto
             For j = 1 To mainprog.JM0
                 For jj = 1 To 4

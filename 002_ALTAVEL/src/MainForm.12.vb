@@ -112,7 +112,7 @@ Partial Public Class MainForm
         mainprog.SSC(3, 2) = 0.0
         mainprog.JM0 = 1
 
-        ReDim mainprog.SEG(mainprog.JM0, 4)
+        ReDim mainprog.SEG(mainprog.JM0, 5)
 
         mainprog.SEG(mainprog.JM0, 1) = 32500.0
         mainprog.SEG(mainprog.JM0, 2) = 32500.0

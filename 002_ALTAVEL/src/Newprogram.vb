@@ -25,8 +25,8 @@ Partial Public Class Newprogram
 
         ' These shared values are set before the overwrite prompt, so they keep the new path even
         ' when the user answers No.
-        mainprog.OUTPath = Me.Workfilename.Text
-        mainprog.filename = mainprog.OUTPath + "\" + Me.Prgramname.Text + ".BLT"
+        mainprog.OUTPath = Me.Workfilename.Text + "\"
+        mainprog.filename = mainprog.OUTPath + Me.Prgramname.Text + ".BLT"
 
         If System.IO.File.Exists(mainprog.filename) Then
             If MsgBox("文件已存在，是否覆盖文件？", MsgBoxStyle.YesNo, "桥梁荷载试验分析系统——BLT") = MsgBoxResult.No Then

@@ -255,7 +255,9 @@ Module OUTJSS
             OutFN = OUTPath + "工况" & HZGK & "的第" & JTST(HZGK, 2) & "单元" & GeTDH(JTST(HZGK, 3)) & "端" & JTPSTR2(1, JTST(HZGK, 4)) & "影响线图.jpg"
             outbit = New Bitmap(MainForm.PicturePM.Width, MainForm.PicturePM.Height)
             MainForm.PicturePM.DrawToBitmap(outbit, New Rectangle(0, 0, outbit.Width, outbit.Height))
-            outbit.Save(OutFN, System.Drawing.Imaging.ImageFormat.Jpeg)
+            Using s As New IO.FileStream(OutFN, IO.FileMode.Create)
+                outbit.Save(s, System.Drawing.Imaging.ImageFormat.Jpeg)
+            End Using
             If Not YXXJPG.ContainsKey(HZGK) Then
                 YXXJPG.Add(HZGK, OutFN)
             End If
@@ -287,7 +289,9 @@ Module OUTJSS
                 outbit = New Bitmap(MainForm.Picture1.Width, MainForm.Picture1.Height)
                 MainForm.Picture1.DrawToBitmap(outbit, New Rectangle(0, 0, outbit.Width, outbit.Height))
 
-                outbit.Save(OutFN, System.Drawing.Imaging.ImageFormat.Jpeg)
+                Using s As New IO.FileStream(OutFN, IO.FileMode.Create)
+                    outbit.Save(s, System.Drawing.Imaging.ImageFormat.Jpeg)
+                End Using
                 If Not LMJPG.ContainsKey(HZGK) Then
                     LMJPG.Add(HZGK, OutFN)
                 End If
@@ -308,7 +312,9 @@ Module OUTJSS
             OutFN = OUTPath + "工况" & HZGK & "试验荷载布置平面图.jpg"
             outbit = New Bitmap(MainForm.PicturePM.Width, MainForm.PicturePM.Height)
             MainForm.PicturePM.DrawToBitmap(outbit, New Rectangle(0, 0, outbit.Width, outbit.Height))
-            outbit.Save(OutFN, System.Drawing.Imaging.ImageFormat.Jpeg)
+            Using s As New IO.FileStream(OutFN, IO.FileMode.Create)
+                outbit.Save(s, System.Drawing.Imaging.ImageFormat.Jpeg)
+            End Using
             If Not PMJPG.ContainsKey(HZGK) Then
                 PMJPG.Add(HZGK, OutFN)
             End If

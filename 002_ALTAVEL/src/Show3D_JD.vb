@@ -113,6 +113,8 @@ Public Class Show3D_JD
     Private Sub Show3D_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
 
         FileClose(f)
+        ' A section mesh handed in by VarSection is shown once.
+        XYZ_Ele_JD.Node = 0
         Dispose(True)
 
     End Sub
@@ -159,7 +161,14 @@ Public Class Show3D_JD
         OpenGLControlProfessional1.entities.Clear()
         READWRITE.SAVEBAK()
 
-        If Not ShowModel() Then Exit Sub
+        If XYZ_Ele_JD.Node > 0 Then
+            If Not ShowModel() Then Exit Sub
+        Else
+            ' From the main window (结构三维预览) no section mesh is handed in: the whole model is
+            ' read by the 3D display module, as for the 3D model picture (Assistance._3DMXOUT).
+            Assistance.curElement = curElement
+            If Not Assistance.OpenBack() OrElse Not Assistance.Get3DMxData() Then Exit Sub
+        End If
 
 
         '集中力---显示出荷载数值

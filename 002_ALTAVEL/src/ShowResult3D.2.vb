@@ -133,8 +133,12 @@ Partial Public Class ShowResult3D
                 YLMP(K)
             End If
             Assistance.curElement.initialDis()
+            ' 极值只取本步（否则前一步的极值留在色带范围内）
+            Assistance.curElement.initialExtreStress()
             Dim fator As Single
-            If Assistance.stressState.IsshowModal = False Then
+            If Assistance.stressState.IsShowBucklingCloud Then
+                ' 屈曲振型没有节点位移：极值由 UpdateQLJCModelWithBuckling 自取，自动比例为 0
+            ElseIf Assistance.stressState.IsshowModal = False Then
                 ' If no reference value is returned, the method exits before the repaint at the
                 ' end, so the old picture stays on screen.
                 If Not Assistance.curElement.Getwyjz(fator, Assistance.stressState.TimeStep) Then Exit Sub

@@ -262,6 +262,8 @@ Partial Public Class ShowResult3D
         End If
 
         ProfileInfor = New Dictionary(Of Integer, openglFramework.Rectangular)
+        ' 积分区域按当前模型与路线写入 CD_JF_3D.dat（与测点查询相同）
+        If Not SetCD_JF() Then Exit Sub
 
 
         temp100 = " "

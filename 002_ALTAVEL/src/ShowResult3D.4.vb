@@ -88,9 +88,9 @@ Partial Public Class ShowResult3D
             OpenGLDuanMian.TypeNote = stressState.AimStress.ToString + "(MPa)  Deadweight       " + Time + "       BLT_" + Vision
         End If
         Dim Interestplane As Rectangular = New Rectangular
-        Dim index As Integer = e.RowIndex
-        ' Grid rows are 0-based and ProfileInfor keys are 1-based, so row 0 reads key 1. The
-        ' same index + 1 numbers the section in ProSection and in the error message.
+        ' Column 0 holds the region number (a query need not start at region 1); index + 1 is the
+        ' ProfileInfor key and numbers the section in ProSection and in the error message.
+        Dim index As Integer = CInt(DataGridViewJF.Rows(e.RowIndex).Cells(0).Value) - 1
         ProfileInfor.TryGetValue(index + 1, Interestplane)
         Dim tp1 As New TriangularFace(Interestplane._n1, Interestplane._n2, Interestplane._n3, Color.Red)
         Dim tp2 As New TriangularFace(Interestplane._n3, Interestplane._n4, Interestplane._n1, Color.Red)

@@ -87,8 +87,8 @@ L0:
 
     ''' <summary>
     ''' Self-weight maps to 1 and load case n to n+1, with n taken from characters 3–4. For example,
-    ''' "工况05" gives 6. Otherwise, when MTZS &gt; 0, the whole string must be numeric; anything else
-    ''' returns 0.
+    ''' "工况05" gives 6. Otherwise, when MTZS or QQZS &gt; 0 (modes or buckling shapes), the whole
+    ''' string must be numeric; anything else returns 0.
     ''' </summary>
     Private Function GetkgID(ByVal str As String) As Integer
         GetkgID = 0
@@ -96,7 +96,7 @@ L0:
             GetkgID = 1
         ElseIf InStr(str, "工况") > 0 Then
             GetkgID = CInt(Mid(str, 3, 2)) + 1
-        ElseIf MTZS > 0 Then
+        ElseIf MTZS > 0 Or QQZS > 0 Then
             GetkgID = CInt(str)
         Else
             Exit Function

@@ -2,11 +2,8 @@ Partial Public Class ShowResult3D
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' 结果显示前复位进度条 ProgressBar1（READOUTFILE 在逐工况出图前调用）。
-    ''' </summary>
-    ''' <summary>
     ''' 结果查询窗口打开时：读结果文件 outfilename 中的模型（节点、单元组、单元）显示在 ProgressBar 中，
-    ''' 再选第一个查询项（有静力工况时为 X 向正应力，否则为模态图），由它读第 1 步结果并着色。
+    ''' 再选第一个查询项（有静力工况或屈曲振型时为第一项：X 向正应力，梁格为 X 方向剪力；否则为模态图），由它读第 1 步结果并着色。
     ''' </summary>
     Private Sub ShowResult3D_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
         JEGDIS = New JIEGUODINFOR(Color.White, 0, 0)
@@ -33,9 +30,23 @@ Partial Public Class ShowResult3D
         ProgressBar.UpdateCameraQuat(False)
         ProgressBar.UpdateModelSize(True)
         stressState.TimeStep = 1
-        If GKZS > 0 Then cboxAimstress.SelectedIndex = 0 Else cboxAimstress.SelectedIndex = 8
+        ' 新读入的模型：首次积分查询时剖分所查的积分区域，默认查全部区域
+        IsGetaimface = True
+        LabelJFZS.Text = "积分区域总数:" & JFQYZS
+        TextBoxJF.Text = "1-" & JFQYZS
+        If LISANFA = 0 Then
+            ' 梁格模型按梁端力（GetLiangGeAimshtress 的名称）、桁架单元（GetTrussAimstress）、位移与模态查询
+            cboxAimstress.Items.Clear()
+            cboxAimstress.Items.AddRange({"X方向剪力", "Y方向剪力", "轴力", "绕X轴弯矩", "绕Y轴弯矩", "扭矩"})
+            If curElement.TrussList.Count > 0 Then cboxAimstress.Items.AddRange({"桁架单元轴力", "桁架单元应力", "桁架单元应变"})
+            cboxAimstress.Items.AddRange({"位移云图", "模态图"})
+        End If
+        If GKZS > 0 Or QQZS > 0 Then cboxAimstress.SelectedIndex = 0 Else cboxAimstress.SelectedIndex = cboxAimstress.Items.Count - 1
     End Sub
 
+    ''' <summary>
+    ''' 结果显示前复位进度条 ProgressBar1（READOUTFILE 在逐工况出图前调用）。
+    ''' </summary>
     Public Sub ProgressBarinitil()
         ProgressBar1.Minimum = 0
         ProgressBar1.Value = 0

@@ -109,7 +109,7 @@ Partial Public Class ShowResult3D
     Dim jfdjshellshowtype As ShowResult3D.JFDJShellType
     Dim beamshowtype As ShowResult3D.BmshowType
     Dim trussshowtype As ShowResult3D.TrushowType
-    Dim CDrow As Integer
+    Dim CDrow As Integer = -1
     ''' <summary>
     ''' CD3D_Radius and Blength start at 0, and CD3D_Color starts as Color.Empty. A value read
     ''' before it is set is therefore zero-sized or empty, not a usable default.

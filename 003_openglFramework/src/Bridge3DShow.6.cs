@@ -101,9 +101,10 @@ namespace openglFramework
 
             if (Tris.Count != 0)
             {
-                // Integrated values are scaled by 1/1000, so 2500 becomes 2.5; axial force picks
-                // its result set by the _Isaddzz field, while torque below uses the isOS argument.
-                double Naxial = si.Axialforce(Tris, step, _Isaddzz) / 1000.0f;
+                // Integrated values are scaled by 1/1000, so 2500 becomes 2.5; axial force takes
+                // FStresses unless _Isaddzz (with self-weight) is set, while torque below uses
+                // the isOS argument.
+                double Naxial = si.Axialforce(Tris, step, !_Isaddzz) / 1000.0f;
                 double Qy = si.Shear(Tris, step, rectfa.Yaxis, true) / 1000.0f;
                 double Qz = si.Shear(Tris, step, rectfa.Xaxis, false) / 1000.0f;
 

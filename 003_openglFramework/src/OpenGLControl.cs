@@ -690,7 +690,8 @@ namespace openglFramework
                 if (bmp == null) return;
                 string ext = System.IO.Path.GetExtension(path).ToLowerInvariant();
                 ImageFormat f = ext == ".png" ? ImageFormat.Png : ext == ".bmp" ? ImageFormat.Bmp : ImageFormat.Jpeg;
-                bmp.Save(path, f);
+                // through System.IO, which maps the program's backslashed paths under Mono
+                using (System.IO.Stream s = System.IO.File.Create(path)) bmp.Save(s, f);
             }
         }
         #endregion

@@ -16,7 +16,7 @@ Public Class AnalysisTests
         End Using
     End Sub
 
-    Private Shared Function NewDir() As String
+    Friend Shared Function NewDir() As String
         Dim dir As String = Path.Combine(Path.GetTempPath(), "altavel-analysis-" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(dir)
         Return dir
@@ -24,7 +24,7 @@ Public Class AnalysisTests
 
     ' An OpenSees result file (BLTS) as the Tcl script of OutOpenSees_new/Input_OpenSees writes
     ' it: one 8-node brick, self-weight and one load case, displacements and solid stresses.
-    Private Shared Sub WriteBrickResult(ByVal file As String)
+    Friend Shared Sub WriteBrickResult(ByVal file As String)
         Dim xyz = {{0, 0, 0}, {1, 0, 0}, {1, 1, 0}, {0, 1, 0}, {0, 0, 1}, {1, 0, 1}, {1, 1, 1}, {0, 1, 1}}
         Dim w As New List(Of String) From {"结构非线性动静力分析系统  BLTS", "", "", " NODAL  COORDINATES", "", "NODE    Tag       X          Y          Z", ""}
         For i = 1 To 8

@@ -85,6 +85,7 @@ Public Class ModelFileViewTests
         NewProject("bridge")
         Dim expected As String = dir & "\bridge.BLT"
         Assert.Equal(expected, ALTAVEL.mainprog.filename)
+        Assert.Equal(dir & "\", ALTAVEL.mainprog.OUTPath)
         Assert.Equal(1, ALTAVEL.mainprog.JED)
         Assert.Equal(10.0!, ALTAVEL.mainprog.SXZ(1, 5))
         Assert.Contains(expected, f.Text)
@@ -157,7 +158,7 @@ Public Class ModelFileViewTests
     End Sub
 
     ' 材料: Jiegoucailiao lists the materials; three typed in, the third equal to the first, and
-    ' 确定 merges the equal pair on a Yes.
+    ' 确定 merges the equal pair on a Yes; the materials keep their five columns.
     <Fact>
     Public Sub MaterialsAreEnteredAndEqualOnesMerged()
         NewProject("bridge")
@@ -176,6 +177,9 @@ Public Class ModelFileViewTests
         Assert.Equal(2, ALTAVEL.mainprog.JM0)
         Assert.Equal(200000.0!, ALTAVEL.mainprog.SEG(2, 2))
         Assert.Equal(78.5!, ALTAVEL.mainprog.SEG(2, 3))
+        ' the conversion for the calculation fills each material's column 5
+        ALTAVEL.lineandface.Change_To_Gda()
+        Assert.Equal(18.4!, ALTAVEL.mainprog.SEG(2, 5))
     End Sub
 
     Private Function Snapshot(p As Control) As Bitmap
