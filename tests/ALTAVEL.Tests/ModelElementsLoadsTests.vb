@@ -3,43 +3,7 @@ Imports System.Windows.Forms
 ' Elements, editing, loads and measuring points, and the bridge-type assistants (issues: ALTAVEL
 ' model, BRD beam), run behind the licence and login checks: MainForm is built without its Load.
 Public Class ModelElementsLoadsTests
-    Implements IDisposable
-
-    Private ReadOnly dir As String = Path.Combine(Path.GetTempPath(), "altavel-elem-" & Guid.NewGuid().ToString("N"))
-    Private ReadOnly f As ALTAVEL.MainForm
-    Private ReadOnly drv As New DialogDriver
-
-    ' The dialogs call back into the program's default MainForm, so the tests use it too.
-    Public Sub New()
-        Directory.CreateDirectory(dir)
-        ALTAVEL.mainprog.Mypic_Path = dir
-        ALTAVEL.mainprog.ALTAVEL_Path = dir
-        ALTAVEL.mainprog.OUTPath = ""
-        ALTAVEL.mainprog.filename = ""
-        ALTAVEL.mainprog.Vision = "V2.0.2"
-        f = ALTAVEL.My.MyProject.Forms.MainForm
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        drv.Dispose()
-        ALTAVEL.My.MyProject.Forms.MainForm = Nothing
-        Directory.Delete(dir, True)
-    End Sub
-
-    ' 新建 through Newprogram: the one-span default model.
-    Private Sub NewProject()
-        drv.Answer(Of ALTAVEL.Newprogram)(
-            Sub(n)
-                n.Workfilename.Text = dir
-                n.Prgramname.Text = "bridge"
-                n.Create.PerformClick()
-            End Sub)
-        f.UltraToolbarsManager1.PerformToolClick(f.UltraToolbarsManager1.Tools("新建"))
-        Assert.Equal(1, ALTAVEL.mainprog.JED)
-        ' IniZchgj meshes the default model through the 3D modelling module, which the licence
-        ' check refuses: it may then tell that it can place no space supports.
-        drv.Messages.Clear()
-    End Sub
+    Inherits MainFormTest
 
     ' The messages shown, less the 3D modelling module's licence refusal (the check stays in
     ' force: the screens go on without the solid mesh).
@@ -47,49 +11,12 @@ Public Class ModelElementsLoadsTests
         Return drv.Messages.Where(Function(m) Not m.Contains("三维建模模块未经授权")).ToArray()
     End Function
 
-    ' Opens an MDI screen from its explorer-bar item, then raises what showing and focusing it
-    ' raise inside a visible main window (Load, Activated): the screens fill their controls from
-    ' the model there.
-    Private Function Open(Of T As Form)(key As String) As T
-        ClickItem(f, key)
-        Return Shown(f.MdiChildren.OfType(Of T)().Single())
-    End Function
-
-    Private Shared Function Shown(Of T As Form)(s As T) As T
-        For Each m In {"OnLoad", "OnActivated"}
-            GetType(Form).GetMethod(m, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(s, {EventArgs.Empty})
-        Next
-        Return s
-    End Function
-
-    ' A button click on a screen inside the (hidden) main window: PerformClick needs a visible one.
-    Private Shared Sub Press(b As Control)
-        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(b, {EventArgs.Empty})
-    End Sub
-
-    ' A key pressed in a control of such a screen.
-    Private Shared Sub Key(c As Control, k As Keys)
-        GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(c, {New KeyEventArgs(k)})
-    End Sub
-
     ' The edition set by VersionIntial leaves the 建模助手 group out (IsAddAss, isAddBeam False):
     ' tests begin behind that, with the group AddModelass builds for an edition that has it.
     Private Shared Sub AddAssistants(f As ALTAVEL.MainForm)
         ALTAVEL.mainprog.IsAddAss = True
         ALTAVEL.mainprog.isAddBeam = True
         GetType(ALTAVEL.MainForm).GetMethod("AddModelass", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f, Nothing)
-    End Sub
-
-    Private Shared Sub ClickItem(f As ALTAVEL.MainForm, key As String)
-        For Each g In f.UltraExplorerBar1.Groups
-            For Each it In g.Items
-                If it.Key = key Then
-                    f.UltraExplorerBar1.PerformItemClick(it)
-                    Return
-                End If
-            Next
-        Next
-        Throw New ArgumentException(key)
     End Sub
 
     Private Shared Function Field(Of T)(o As Object, name As String) As T

@@ -4,38 +4,13 @@ Imports System.Windows.Forms
 ' the variable-section split, run behind the login and dongle checks on the program's own
 ' MainForm (its default instance) without its Load (which asks for the login).
 Public Class ModelLeftTests
-    Implements IDisposable
-
-    Private ReadOnly dir As String = Path.Combine(Path.GetTempPath(), "altavel-left-" & Guid.NewGuid().ToString("N"))
-    Private ReadOnly f As ALTAVEL.MainForm
-    Private ReadOnly drv As New DialogDriver
-
-    Public Sub New()
-        Directory.CreateDirectory(dir)
-        ALTAVEL.mainprog.Mypic_Path = dir
-        ALTAVEL.mainprog.OUTPath = ""
-        ALTAVEL.mainprog.filename = ""
-        ALTAVEL.mainprog.ZDCCMODE = False
-        ALTAVEL.mainprog.Vision = "V2.0.2"
-        f = ALTAVEL.My.MyProject.Forms.MainForm
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        drv.Dispose()
-        ALTAVEL.My.MyProject.Forms.MainForm = Nothing
-        Directory.Delete(dir, True)
-    End Sub
-
-    Private Sub Click(key As String)
-        f.UltraToolbarsManager1.PerformToolClick(f.UltraToolbarsManager1.Tools(key))
-    End Sub
+    Inherits MainFormTest
 
     ' 状态栏 hides the status strip of the shown window and shows it again (the window is shown
     ' without its Load, which asks for the login).
     <Fact>
     Public Sub StatusBarCommandTogglesTheStrip()
-        RemoveHandler f.Load, CType([Delegate].CreateDelegate(GetType(EventHandler), f, "MainFormLoad"), EventHandler)
-        f.Show()
+        ShowWithoutLoad()
         Assert.True(f.StatusStrip.Visible)
         Click("状态栏")
         Assert.False(f.StatusStrip.Visible)
@@ -65,16 +40,6 @@ Public Class ModelLeftTests
         Assert.Equal(expected, ALTAVEL.READWRITE.GetPrivateFileString("Compatibility", "File1", dir & "\ElmeBex.bmp"))
         Assert.Contains(drv.Messages, Function(m) m.Contains("未授权或授权已到期"))
         Assert.False(File.Exists(expected))
-    End Sub
-
-    ' 新建 through Newprogram: folder and project name typed in, 创建 pressed.
-    Private Sub NewProject()
-        drv.Answer(Of ALTAVEL.Newprogram)(Sub(n)
-                                               n.Workfilename.Text = dir
-                                               n.Prgramname.Text = "bridge"
-                                               n.Create.PerformClick()
-                                           End Sub)
-        Click("新建")
     End Sub
 
     ' VarSection's 确定 (CmdEnsure, key E) splits deck element 1 (10 m, from a 2 m deep section 1 to

@@ -4,56 +4,30 @@ Imports System.Windows.Forms
 ' JPG, DXF and contour outputs (issue: ALTAVEL analysis), run from the main window's commands
 ' behind the login: the window is shown without its Load, which asks for the login.
 Public Class OutputTests
-    Implements IDisposable
-
-    Private ReadOnly dir As String = Path.Combine(Path.GetTempPath(), "altavel-out-" & Guid.NewGuid().ToString("N"))
-    Private ReadOnly f As ALTAVEL.MainForm
-    Private ReadOnly drv As New DialogDriver
+    Inherits MainFormTest
 
     Public Sub New()
-        Directory.CreateDirectory(dir)
-        ALTAVEL.mainprog.Mypic_Path = dir
-        ALTAVEL.mainprog.ALTAVEL_Path = dir
         ALTAVEL.mainprog.MyDoc_Path = dir
-        ALTAVEL.mainprog.OUTPath = ""
-        ALTAVEL.mainprog.filename = ""
-        ALTAVEL.mainprog.Vision = "V2.0.2"
         ALTAVEL.mainprog.IsJGJPG = False ' no design-load screen open (SJHezai sets it)
-        f = ALTAVEL.My.MyProject.Forms.MainForm
-        Dim load = GetType(ALTAVEL.MainForm).GetMethod("MainFormLoad", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
-        RemoveHandler f.Load, CType([Delegate].CreateDelegate(GetType(EventHandler), f, load), EventHandler)
     End Sub
 
-    Public Sub Dispose() Implements IDisposable.Dispose
-        drv.Dispose()
+    Public Overrides Sub Dispose()
         f.Dispose()
-        ALTAVEL.My.MyProject.Forms.MainForm = Nothing
-        Directory.Delete(dir, True)
+        MyBase.Dispose()
     End Sub
 
-    Private Sub Click(key As String)
-        f.UltraToolbarsManager1.PerformToolClick(f.UltraToolbarsManager1.Tools(key))
-    End Sub
-
-    ' 新建 through Newprogram (the one-span default model), in the shown main window.
-    Private Sub NewProject()
-        drv.Answer(Of ALTAVEL.Newprogram)(
-            Sub(n)
-                n.Workfilename.Text = dir
-                n.Prgramname.Text = "bridge"
-                n.Create.PerformClick()
-            End Sub)
-        Click("新建")
-        f.Show()
+    ' 新建 in the shown main window.
+    Private Sub NewShownProject()
+        NewProject()
+        ShowWithoutLoad()
         Application.DoEvents()
-        drv.Messages.Clear()
     End Sub
 
     ' JPG图形输出 → JPG_show: the ticked elevation is saved as a JPEG of the view's size. With a
     ' load case shown (as 定义设计荷载 leaves it) the command goes to HZFA_JPG: the case's layout.
     <Fact>
     Public Sub JpgOutputSavesTheChosenViews()
-        NewProject()
+        NewShownProject()
         drv.Answer(Of ALTAVEL.JPG_show)(
             Sub(d)
                 d.LMT.Checked = True
@@ -84,7 +58,7 @@ Public Class OutputTests
     ' whose licence check refuses: no file then.
     <Fact>
     Public Sub DxfOutputWritesThePlanModel()
-        NewProject()
+        NewShownProject()
         drv.Answer(Of ALTAVEL.DXF_show)(
             Sub(d)
                 d.LMT.Checked = True
@@ -105,7 +79,7 @@ Public Class OutputTests
     ' back to the window; 抓图 renders the shown contour off the screen into the JPG chosen.
     <Fact>
     Public Sub ContourSettingsAndCaptureOfTheResultView()
-        NewProject()
+        NewShownProject()
         AnalysisTests.WriteBrickResult(Path.Combine(dir, "bridge.out"))
         ALTAVEL.mainprog.LISANFA = 1
         ALTAVEL.mainprog.CDZS = 0

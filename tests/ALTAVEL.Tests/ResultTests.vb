@@ -29,11 +29,6 @@ Public Class ResultTests
         Return ALTAVEL.mainprog.outfilename
     End Function
 
-    ' A click on a button of a page that is not shown (PerformClick needs a visible one).
-    Private Shared Sub Press(b As Control)
-        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(b, {EventArgs.Empty})
-    End Sub
-
     ' 测点查询 (ButtonCD): a stress point in the middle of the brick read along x, and a
     ' displacement point near node 7 read vertically, both of load case 1; the query places them
     ' on the road (SetCD_JF) and takes their results from the model (CDJS), less self-weight.
@@ -56,7 +51,7 @@ Public Class ResultTests
         Try
             r.Show()
             r.jieduanhao.SelectedIndex = 1
-            Press(r.ButtonCD)
+            MainFormTest.Press(r.ButtonCD)
             ' the stress point: X stress of the cut through the middle, -750 to -3750 kPa, in MPa;
             ' the displacement point: node 7, 7 mm down
             Assert.Equal({-2.25!, -7.0!}, {ALTAVEL.mainprog.CedianRes(1), ALTAVEL.mainprog.CedianRes(2)})
@@ -96,7 +91,7 @@ Public Class ResultTests
             Assert.Equal("1-2", r.TextBoxJF.Text)
             r.jieduanhao.SelectedIndex = 1
             r.TextBoxJF.Text = "2"
-            Press(r.ButtonJF)
+            MainFormTest.Press(r.ButtonJF)
             Dim row = r.DataGridViewJF.Rows(0)
             Assert.Equal("mid", row.Cells(1).Value)
             Assert.Equal(-2.25, CDbl(row.Cells(2).Value), 3)

@@ -5,23 +5,12 @@ Imports System.Windows.Forms
 ' the checks guard; and the frequency run of the design-load screen, which has no check. The
 ' solvers are the stand-ins beside ALTAVEL.exe, which take their arguments and input and exit.
 Public Class RunTests
-    Implements IDisposable
-
-    Private ReadOnly dir As String = Path.Combine(Path.GetTempPath(), "altavel-run-" & Guid.NewGuid().ToString("N"))
-    Private ReadOnly drv As New DialogDriver
+    Inherits MainFormTest
 
     Public Sub New()
-        Directory.CreateDirectory(dir)
         ' the solver stand-ins sit beside ALTAVEL.exe, as the build lays them out
         ALTAVEL.mainprog.ALTAVEL_Path = AppDomain.CurrentDomain.BaseDirectory.TrimEnd("/"c, "\"c)
-        ALTAVEL.mainprog.Mypic_Path = dir
         ALTAVEL.mainprog.filename = dir & "\bridge.BLT"
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        drv.Dispose()
-        ALTAVEL.My.MyProject.Forms.MainForm = Nothing
-        Directory.Delete(dir, True)
     End Sub
 
     ' The FE model of the two-span test beam (tests/PRIDELIO.Tests/Data/SAVEBAK.G10), built by
@@ -79,38 +68,12 @@ Public Class RunTests
     ' 新建 through Newprogram, then the deck cut into ten 1 m elements on 桥面系单元 (11 nodes:
     ' the frequency needs 10 or more).
     Private Sub TenElementDeck()
-        drv.Answer(Of ALTAVEL.Newprogram)(
-            Sub(p)
-                p.Workfilename.Text = dir
-                p.Prgramname.Text = "bridge"
-                p.Create.PerformClick()
-            End Sub)
-        Dim f = ALTAVEL.My.MyProject.Forms.MainForm
-        f.UltraToolbarsManager1.PerformToolClick(f.UltraToolbarsManager1.Tools("新建"))
+        NewProject()
         Dim q = Open(Of ALTAVEL.qiaomianxi)("桥面系单元")
         q.Text1.Text = "10"
         q.danyuanxinxi.Rows(0).Cells(7).Value = "1"
-        Raise(q.Command3, "OnClick")
+        Press(q.Command3)
         Assert.Equal(10, ALTAVEL.mainprog.JED)
-    End Sub
-
-    ' Opens an MDI screen from its explorer-bar item and raises what showing it inside a visible
-    ' main window raises (Load, Activated).
-    Private Shared Function Open(Of T As Form)(key As String) As T
-        Dim f = ALTAVEL.My.MyProject.Forms.MainForm
-        For Each g In f.UltraExplorerBar1.Groups
-            For Each it In g.Items
-                If it.Key = key Then f.UltraExplorerBar1.PerformItemClick(it)
-            Next
-        Next
-        Dim s = f.MdiChildren.OfType(Of T)().Single()
-        Raise(s, "OnLoad")
-        Raise(s, "OnActivated")
-        Return s
-    End Function
-
-    Private Shared Sub Raise(c As Control, name As String)
-        c.GetType().GetMethod(name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic, Nothing, {GetType(EventArgs)}, Nothing).Invoke(c, {EventArgs.Empty})
     End Sub
 
     ' 基频 on 定义设计荷载 (SJHezai Command9, unguarded): the plane frame goes to QLJCJ.jfd in the
@@ -130,7 +93,7 @@ Public Class RunTests
         File.WriteAllLines(Path.Combine(dir, "QLJCJ.out"), out)
         Dim s = Open(Of ALTAVEL.SJHezai)("定义设计荷载")
         drv.Messages.Clear()
-        Raise(s.Command9, "OnClick")
+        Press(s.Command9)
         ' the frame's nodes and supports and a drawing node
         Assert.Matches("^ +15010101", File.ReadAllLines(Path.Combine(dir, "QLJCJ.jfd"))(1))
         Assert.Equal("计算分析完毕，请查看结果！", ALTAVEL.My.MyProject.Forms.MainForm.ToolStripStatusLabel.Text)
