@@ -90,6 +90,14 @@ Public Class AnalysisTests
             r.cboxAimstress.SelectedIndex = 6
             Assert.Equal(8.0, r.ProgressBar.StressMax, 3)
             Assert.Contains("Displace", r.ProgressBar.TypeNote)
+
+            ' the element-results page is told by its caption (ShowResult3D.resx): it brings up
+            ' the element picking tools and the element types
+            r.TabControlJF.SelectedTab = r.TabPageStress
+            Assert.True(r.SelectCellStripButton.Available)
+            Assert.Equal("实体单元", r.UltraComboEditor1.Text)
+            r.TabControlJF.SelectedTab = r.TabPageCD
+            Assert.False(r.SelectCellStripButton.Available)
         Finally
             r.Dispose()
         End Try
