@@ -402,7 +402,8 @@ Public Class HZSYFA
         If Len(filename) < 3 Then
             op.InitialDirectory = My.Computer.FileSystem.SpecialDirectories.MyDocuments
         Else
-            op.InitialDirectory = filename
+            ' The project's folder, the text up to the last backslash of its file name.
+            op.InitialDirectory = Mid(filename, 1, InStrRev(filename, "\"))
         End If
         Dim Excelmc As String
         op.Filter = "实测数据 (*.xls)|*.xls|实测数据(*.xlsx)|*.xlsx"
@@ -544,7 +545,9 @@ L0:
 
             LMPATH = dzts
 
-            Bmp2.Save(dzts, System.Drawing.Imaging.ImageFormat.Jpeg)
+            Using s As New IO.FileStream(dzts, IO.FileMode.Create)
+                Bmp2.Save(s, System.Drawing.Imaging.ImageFormat.Jpeg)
+            End Using
             MainForm.Picture1.Width = mkkka
             MainForm.Picture1.Height = laja
             CCBZTU = False
@@ -597,7 +600,9 @@ L0:
 
             LMPATH = dzts
 
-            Bmp2.Save(dzts, System.Drawing.Imaging.ImageFormat.Jpeg)
+            Using s As New IO.FileStream(dzts, IO.FileMode.Create)
+                Bmp2.Save(s, System.Drawing.Imaging.ImageFormat.Jpeg)
+            End Using
             MainForm.Picture1.Width = mkkka
             MainForm.Picture1.Height = laja
             CCBZTU2 = False
@@ -649,7 +654,9 @@ L0:
                 dzts = OUTPath & "\结构立面图\工况" & i & "测试断面图.jpg"
                 LMPATH = dzts
 
-                Bmp2.Save(dzts, System.Drawing.Imaging.ImageFormat.Jpeg)
+                Using s As New IO.FileStream(dzts, IO.FileMode.Create)
+                    Bmp2.Save(s, System.Drawing.Imaging.ImageFormat.Jpeg)
+                End Using
 
             Next
 
@@ -732,7 +739,9 @@ L0:
 
                 Bmp2 = BitmapCutImage(Zjzd, Px, Bmp)
 
-                Bmp2.Save(dzts, System.Drawing.Imaging.ImageFormat.Jpeg)
+                Using s As New IO.FileStream(dzts, IO.FileMode.Create)
+                    Bmp2.Save(s, System.Drawing.Imaging.ImageFormat.Jpeg)
+                End Using
 
             Next
 
@@ -896,7 +905,9 @@ L0:
                 Px.Y = 0.5 * Bmp.Height - Huatubili * (SXZBPM(JED, 8) - 3 * base - 0.5 * (MainForm.YmaxA(3) + MainForm.YminA(3)))
                 Bmp2 = BitmapCutImage(zjzd, Px, Bmp)
                 dzts = OUTPath & "\车辆布置\工况" & i & "车辆布置平面图.jpg"
-                Bmp2.Save(dzts, System.Drawing.Imaging.ImageFormat.Jpeg)
+                Using s As New IO.FileStream(dzts, IO.FileMode.Create)
+                    Bmp2.Save(s, System.Drawing.Imaging.ImageFormat.Jpeg)
+                End Using
             Next
             MainForm.PicturePM.Width = mkkka
             MainForm.PicturePM.Height = laja
@@ -1057,7 +1068,9 @@ L0:
                 End If
                 Bmp2 = BitmapCutImage(zjzd, Px, Bmp)
                 dzts = OUTPath & "\车辆布置\工况" & i & "车辆布置立面图.jpg"
-                Bmp2.Save(dzts, System.Drawing.Imaging.ImageFormat.Jpeg)
+                Using s As New IO.FileStream(dzts, IO.FileMode.Create)
+                    Bmp2.Save(s, System.Drawing.Imaging.ImageFormat.Jpeg)
+                End Using
             Next
             MainForm.Picture1.Width = mkkka
             MainForm.Picture1.Height = laja
@@ -1202,7 +1215,9 @@ L0:
                         End If
 
                         Bmp2 = BitmapCutImage(zjzd, Px, Bmp)
-                        Bmp2.Save(dzts, System.Drawing.Imaging.ImageFormat.Jpeg)
+                        Using s As New IO.FileStream(dzts, IO.FileMode.Create)
+                            Bmp2.Save(s, System.Drawing.Imaging.ImageFormat.Jpeg)
+                        End Using
                     Next
 
                 Next

@@ -323,6 +323,43 @@ Module OUTJSS
             isout = True
         End If
     End Function
+    ''' <summary>
+    ''' 输出计算书（结果窗口的“计算书”）：页眉、标题和日期，已输出的结构图、试验荷载布置图、影响线图和
+    ''' 三维模型图，结果窗口的测点表和积分区域表；存为 OUTPath 下的“项目名计算书.docx”（oFilePath）。
+    ''' </summary>
+    Public Sub OUTJSSDOC(ByVal frm As ShowResult3D)
+        Dim pics As New List(Of String)
+        Dim n As Integer = 0
+        oWordApplic = CreateObject("Word.Application")
+        oDoc = oWordApplic.Documents.Add()
+        SetYemei()
+        oWordApplic.ActiveWindow.View.SeekView = WdSeekView.wdSeekMainDocument
+        SetParagraph(Getnameofpath(filename) & "计算书", "center", 18, 1.5, 1)
+        SetParagraph(GetReportData(), "center", 12, 1.5, 0)
+        pics.AddRange(New String() {LMPATH, PMPATH, HDMPATH, Model3DJPG, ResultModel3D})
+        For Each jpg As Dictionary(Of Integer, String) In New Dictionary(Of Integer, String)() {LMJPG, PMJPG, YXXJPG}
+            If jpg IsNot Nothing Then pics.AddRange(jpg.Values)
+        Next
+        SetTile("一、", "结构及试验荷载布置图", "left", 14)
+        For Each pic As String In pics
+            If pic = "" OrElse Not File.Exists(pic) Then Continue For
+            n = n + 1
+            SetAlignment("center")
+            InsertPic(pic)
+            InsertLineBreak()
+            SetPicTile(n, Path.GetFileNameWithoutExtension(pic), "center", 10, "")
+        Next
+        SetTile("二、", "计算结果", "left", 14)
+        SetTabTile(1, "测点计算结果", "center", 10, "")
+        OutTable(frm.DataGridViewCD)
+        InsertLineBreak()
+        SetTabTile(2, "区域积分结果", "center", 10, "")
+        OutTable(frm.DataGridViewJF)
+        oFilePath = OUTPath & Getnameofpath(filename) & "计算书.docx"
+        oDoc.SaveAs(oFilePath)
+        oDoc.Close()
+        oWordApplic.Quit()
+    End Sub
     Public Sub InsertText(ByVal text As String)
         oWordApplic.Selection.TypeText(text)
     End Sub

@@ -33,9 +33,10 @@ Partial Public Class ShowResult3D
         Return Trushow_Type
     End Function
 
-    Private Sub Button_Word_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button_Word_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_Word.Click
         MainForm.ToolStripStatusLabel.Text = "计算书开始导出，请稍后！"
         If MsgBox("是否导出计算书？", MsgBoxStyle.YesNo, "桥梁荷载试验分析系统——BLT") = MsgBoxResult.Yes Then
+            OUTJSSDOC(Me)
             MainForm.ToolStripStatusLabel.Text = "计算书已导出！保存在：" & OFilePath
         Else
             MainForm.ToolStripStatusLabel.Text = "计算书没有导出！"

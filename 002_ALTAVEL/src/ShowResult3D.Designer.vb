@@ -101,6 +101,7 @@ Partial Class ShowResult3D
         Me.SelectCellStripButton = New System.Windows.Forms.ToolStripButton()
         Me.SelectCellsStripButton = New System.Windows.Forms.ToolStripButton()
         Me.screencaptureButton = New System.Windows.Forms.ToolStripButton()
+        Me.Button_Word = New System.Windows.Forms.ToolStripButton()
         Me.ToolStrip1 = New System.Windows.Forms.ToolStrip()
         Me.ToolStripButtonF = New System.Windows.Forms.ToolStripButton()
         Me.ToolStripButtonB = New System.Windows.Forms.ToolStripButton()
@@ -799,7 +800,7 @@ Partial Class ShowResult3D
         '
         Me.ToolStrip2.BackColor = System.Drawing.SystemColors.ControlLight
         resources.ApplyResources(Me.ToolStrip2, "ToolStrip2")
-        Me.ToolStrip2.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripButtonBC, Me.ToolStripButtonBX, Me.ToolStripButtonGC, Me.ToolStripSeparator3, Me.ToolStripButtonXK, Me.ToolStripButtonYY, Me.ToolStripButtonXY, Me.ToolStripSeparator2, Me.ToolStripButtonHY, Me.ToolStripButtonJD, Me.ToolStripButtonCDpt, Me.ToolStripButtonJDC, Me.ToolStripButtonDY, Me.ToolStripButtonDYC, Me.ToolStripButtonXYZ, Me.SelectCellStripButton, Me.SelectCellsStripButton, Me.screencaptureButton})
+        Me.ToolStrip2.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripButtonBC, Me.ToolStripButtonBX, Me.ToolStripButtonGC, Me.ToolStripSeparator3, Me.ToolStripButtonXK, Me.ToolStripButtonYY, Me.ToolStripButtonXY, Me.ToolStripSeparator2, Me.ToolStripButtonHY, Me.ToolStripButtonJD, Me.ToolStripButtonCDpt, Me.ToolStripButtonJDC, Me.ToolStripButtonDY, Me.ToolStripButtonDYC, Me.ToolStripButtonXYZ, Me.SelectCellStripButton, Me.SelectCellsStripButton, Me.screencaptureButton, Me.Button_Word})
         Me.ToolStrip2.Name = "ToolStrip2"
         '
         'ToolStripButtonBC
@@ -913,6 +914,11 @@ Partial Class ShowResult3D
         Me.screencaptureButton.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
         resources.ApplyResources(Me.screencaptureButton, "screencaptureButton")
         Me.screencaptureButton.Name = "screencaptureButton"
+        '
+        'Button_Word
+        '
+        Me.Button_Word.Name = "Button_Word"
+        Me.Button_Word.Text = "计算书"
         '
         'ToolStrip1
         '

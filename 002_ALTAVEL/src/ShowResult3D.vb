@@ -44,6 +44,7 @@ Partial Public Class ShowResult3D
     Friend WithEvents CD3D_TextBox As System.Windows.Forms.TextBox
     Friend WithEvents Label4 As System.Windows.Forms.Label
     Friend WithEvents screencaptureButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents Button_Word As System.Windows.Forms.ToolStripButton
     Friend WithEvents SaveFileDialog1 As System.Windows.Forms.SaveFileDialog
     Friend WithEvents ToolStripButton2 As System.Windows.Forms.ToolStripButton
     Friend WithEvents UltraComboEditor1 As System.Windows.Forms.ComboBox

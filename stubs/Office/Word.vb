@@ -703,7 +703,8 @@ Namespace Microsoft.Office.Interop.Word
         ''' <summary>Embeds a picture at its size, shrunk to a 15 cm wide page when wider.</summary>
         Private Sub AddPicture(run As XWPFRun, fileName As String)
             Dim widthPx, heightPx As Integer
-            Using img = System.Drawing.Image.FromFile(fileName)
+            ' Read through System.IO, which maps Windows paths under Mono (MONO_IOMAP); FromFile does not.
+            Using s As New FileStream(fileName, FileMode.Open, FileAccess.Read), img = System.Drawing.Image.FromStream(s)
                 widthPx = img.Width
                 heightPx = img.Height
             End Using

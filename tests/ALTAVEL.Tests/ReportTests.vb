@@ -1,0 +1,115 @@
+Imports System.Windows.Forms
+Imports NPOI.XWPF.UserModel
+
+' The load-test report (报告输出: HZSYFA, its data-entry dialog Dialog2) and the calculation
+' report (OUTJSS), run behind the login and dongle checks on the program's default MainForm
+' without its Load. The Word and Excel files are read back with NPOI.
+Public Class ReportTests
+    Inherits MainFormTest
+
+    ' The one-span default project with one case (moment at the j end of element 1), one 汽-20
+    ' vehicle at 4.5 m and two displacement points of that case at 2 m and 5 m.
+    Private Sub ModelWithCaseAndPoints()
+        NewProject()
+        Dim g = Open(Of ALTAVEL.GkDef)("定义工况")
+        g.Text1.Text = "1"
+        Key(g.Text1, Keys.Enter)
+        Dim cells = g.GKDY.Rows(0).Cells
+        cells(1).Value = "桥面系" : cells(2).Value = "1" : cells(3).Value = "2"
+        cells(4).Value = "负弯矩" : cells(5).Value = "车辆荷载" : cells(6).Value = "支点负弯矩"
+        Press(g.Command3)
+        Dim y = Open(Of ALTAVEL.SYhezaiDef)("定义试验荷载")
+        y.TextQCLX.Text = "1"
+        Key(y.TextQCLX, Keys.Enter)
+        y.QCLX.CurrentCell = y.QCLX.Rows(0).Cells(1)
+        Press(y.QiChe20B)
+        Press(y.Command6)
+        Dim h = Open(Of ALTAVEL.HZ)("试验荷载布置")
+        h.Text1.Text = "1"
+        Key(h, Keys.Enter)
+        h.QCHZXX.Rows(0).Cells(3).Value = "4.5"
+        Press(h.Button4)
+        Dim c = Open(Of ALTAVEL.Cedianbz)("测点布置")
+        c.GKCOMBOX.Text = "1"
+        c.Text1.Text = "2"
+        Key(c, Keys.Enter)
+        c.CDBZXXB.Rows(0).Cells(3).Value = "2"
+        c.CDBZXXB.Rows(1).Cells(3).Value = "5"
+        Press(c.Command3)
+        Assert.Equal(2, ALTAVEL.mainprog.CDZS)
+        ' The plan pane's coordinates, as its first paint in the shown main window leaves them.
+        ALTAVEL.Drawpicture.PMSXZB()
+        drv.Messages.Clear()
+    End Sub
+
+    ' 报告输出 → 导入实测数据 (Button3): Dialog2 chooses an existing Excel sheet, which is opened;
+    ' 生成试验报告 (Button6) reads its measured values (K) and check coefficients (L, =K/J) and
+    ' writes the report: the figures and the point table with calculated and measured values.
+    <Fact>
+    Public Sub LoadTestReportTakesTheImportedMeasurements()
+        ModelWithCaseAndPoints()
+        ALTAVEL.mainprog.CedianRes = {0!, 2.0!, 4.0!}
+        Dim pick = Path.Combine(dir, "实测.xlsx")
+        Dim book As New NPOI.XSSF.UserModel.XSSFWorkbook()
+        Dim sheet = book.CreateSheet("Sheet1")
+        For r = 1 To 2
+            Dim row = sheet.CreateRow(r)
+            row.CreateCell(9).SetCellValue(2.0 * r)
+            row.CreateCell(10).SetCellValue(1.5 * r)
+            row.CreateCell(11).SetCellFormula("K" & (r + 1) & "/J" & (r + 1))
+        Next
+        Using s As New FileStream(pick, FileMode.Create)
+            book.Write(s)
+        End Using
+        Dim report = Open(Of ALTAVEL.HZSYFA)("报告输出")
+        ' Dialog2 takes an existing sheet; Mono's file dialog gets its path and Open is pressed
+        drv.Answer(Of ALTAVEL.Dialog2)(Sub(d) d.OK_Button.PerformClick())
+        drv.Answer(Of Form)(
+            Sub(d)
+                Dim owner = d.GetType().GetField("owner", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(d)
+                Dim field = Function(name As String) GetType(FileDialog).GetField(name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(owner)
+                DirectCast(field("fileNameComboBox"), ComboBox).Text = pick
+                DirectCast(field("openSaveButton"), Button).PerformClick()
+            End Sub)
+        Press(report.Button3)
+        Press(report.Button6)
+        Dim docName = Path.Combine(ALTAVEL.mainprog.OUTPath, "bridge荷载试验报告.docx")
+        Assert.Contains("荷载试验报告已输出到 " & docName, drv.Messages)
+        Using s = File.OpenRead(docName)
+            Dim doc As New XWPFDocument(s)
+            Assert.Equal("bridge荷载试验报告", doc.Paragraphs(0).Text)
+            Assert.NotEmpty(doc.AllPictures)
+            Dim t = doc.Tables(0)
+            Assert.Equal({"编号", "名称", "工况", "类型", "桩号"}, t.GetRow(0).GetTableCells().Take(5).Select(Function(x) x.GetText()))
+            Assert.Equal({"1", "位移", "5", "4.000", "3", "0.75"}, {2, 3, 4, 9, 10, 11}.Select(Function(i) t.GetRow(2).GetCell(i).GetText()))
+        End Using
+    End Sub
+
+    ' 计算书 on the result window (Button_Word), answered Yes: the report holds the title, the
+    ' result picture taken before and the measuring-point table as the point query filled it.
+    <Fact>
+    Public Sub CalculationReportHoldsPicturesAndPointResults()
+        ALTAVEL.mainprog.OUTPath = dir & "\"
+        ALTAVEL.mainprog.filename = dir & "\bridge.BLT"
+        ALTAVEL.OUTJSS.ResultModel3D = Path.Combine(dir, "结果模型.jpg")
+        Using b As New Drawing.Bitmap(40, 30)
+            b.Save(ALTAVEL.OUTJSS.ResultModel3D, Drawing.Imaging.ImageFormat.Jpeg)
+        End Using
+        Dim r As New ALTAVEL.ShowResult3D
+        Try
+            r.DataGridViewCD.Rows.Add("1", "S1", "应力", "1", "0.5", "-0.5", "0.5", "0", "0", "-2.250", "", "")
+            r.Button_Word.PerformClick()
+        Finally
+            r.Dispose()
+        End Try
+        Assert.Equal({"是否导出计算书？"}, drv.Messages)
+        Assert.Equal("计算书已导出！保存在：" & dir & "\bridge计算书.docx", f.ToolStripStatusLabel.Text)
+        Using s = File.OpenRead(ALTAVEL.OUTJSS.oFilePath)
+            Dim doc As New XWPFDocument(s)
+            Assert.Contains("bridge计算书", doc.Paragraphs.Select(Function(p) p.Text))
+            Assert.Contains("图1结果模型", doc.Paragraphs.Select(Function(p) p.Text))
+            Assert.Single(doc.AllPictures)
+            Assert.Equal({"S1", "应力", "-2.250"}, {1, 2, 9}.Select(Function(i) doc.Tables(0).GetRow(1).GetCell(i).GetText()))
+        End Using
+    End Sub
+End Class
