@@ -195,6 +195,7 @@ Partial Public Class MainForm
         SaveFile5()
 
         DelJPG()
+        OutJPGinitial()
         IniZchgj()
 
 

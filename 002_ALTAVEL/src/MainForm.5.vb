@@ -211,6 +211,7 @@ Partial Public Class MainForm
         Mypic_Path = My.Computer.FileSystem.SpecialDirectories.MyPictures
         ALTAVEL_Path = Application.StartupPath
         MyDoc_Path = My.Computer.FileSystem.SpecialDirectories.MyDocuments
+        OutJPGinitial()
         ToolStripStatusLabel.Text = "请选择打开文件或新建！"
         XYZ_True = True
         jdwy_YN = False

@@ -51,6 +51,7 @@ Public Class OutputTests
         Using img = Image.FromFile(Path.Combine(dir, "工况1试验荷载布置立面图.jpg"))
             Assert.Equal(f.Picture1.Size, img.Size)
         End Using
+        Assert.Contains(drv.Messages, Function(m) m.Contains("工况1试验荷载布置立面图: 存放在"))
     End Sub
 
     ' DXF平面模型 → DXF_show: the elevation is written as DXF, its layers and the deck's
