@@ -545,9 +545,7 @@ L0:
 
             LMPATH = dzts
 
-            Using s As New IO.FileStream(dzts, IO.FileMode.Create)
-                Bmp2.Save(s, System.Drawing.Imaging.ImageFormat.Jpeg)
-            End Using
+            SaveJPG(Bmp2, dzts)
             MainForm.Picture1.Width = mkkka
             MainForm.Picture1.Height = laja
             CCBZTU = False
@@ -600,9 +598,7 @@ L0:
 
             LMPATH = dzts
 
-            Using s As New IO.FileStream(dzts, IO.FileMode.Create)
-                Bmp2.Save(s, System.Drawing.Imaging.ImageFormat.Jpeg)
-            End Using
+            SaveJPG(Bmp2, dzts)
             MainForm.Picture1.Width = mkkka
             MainForm.Picture1.Height = laja
             CCBZTU2 = False
@@ -654,9 +650,7 @@ L0:
                 dzts = OUTPath & "\结构立面图\工况" & i & "测试断面图.jpg"
                 LMPATH = dzts
 
-                Using s As New IO.FileStream(dzts, IO.FileMode.Create)
-                    Bmp2.Save(s, System.Drawing.Imaging.ImageFormat.Jpeg)
-                End Using
+                SaveJPG(Bmp2, dzts)
 
             Next
 
@@ -739,9 +733,7 @@ L0:
 
                 Bmp2 = BitmapCutImage(Zjzd, Px, Bmp)
 
-                Using s As New IO.FileStream(dzts, IO.FileMode.Create)
-                    Bmp2.Save(s, System.Drawing.Imaging.ImageFormat.Jpeg)
-                End Using
+                SaveJPG(Bmp2, dzts)
 
             Next
 
@@ -905,9 +897,7 @@ L0:
                 Px.Y = 0.5 * Bmp.Height - Huatubili * (SXZBPM(JED, 8) - 3 * base - 0.5 * (MainForm.YmaxA(3) + MainForm.YminA(3)))
                 Bmp2 = BitmapCutImage(zjzd, Px, Bmp)
                 dzts = OUTPath & "\车辆布置\工况" & i & "车辆布置平面图.jpg"
-                Using s As New IO.FileStream(dzts, IO.FileMode.Create)
-                    Bmp2.Save(s, System.Drawing.Imaging.ImageFormat.Jpeg)
-                End Using
+                SaveJPG(Bmp2, dzts)
             Next
             MainForm.PicturePM.Width = mkkka
             MainForm.PicturePM.Height = laja
@@ -1068,9 +1058,7 @@ L0:
                 End If
                 Bmp2 = BitmapCutImage(zjzd, Px, Bmp)
                 dzts = OUTPath & "\车辆布置\工况" & i & "车辆布置立面图.jpg"
-                Using s As New IO.FileStream(dzts, IO.FileMode.Create)
-                    Bmp2.Save(s, System.Drawing.Imaging.ImageFormat.Jpeg)
-                End Using
+                SaveJPG(Bmp2, dzts)
             Next
             MainForm.Picture1.Width = mkkka
             MainForm.Picture1.Height = laja
@@ -1215,9 +1203,7 @@ L0:
                         End If
 
                         Bmp2 = BitmapCutImage(zjzd, Px, Bmp)
-                        Using s As New IO.FileStream(dzts, IO.FileMode.Create)
-                            Bmp2.Save(s, System.Drawing.Imaging.ImageFormat.Jpeg)
-                        End Using
+                        SaveJPG(Bmp2, dzts)
                     Next
 
                 Next

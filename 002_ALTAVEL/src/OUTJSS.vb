@@ -255,9 +255,7 @@ Module OUTJSS
             OutFN = OUTPath + "工况" & HZGK & "的第" & JTST(HZGK, 2) & "单元" & GeTDH(JTST(HZGK, 3)) & "端" & JTPSTR2(1, JTST(HZGK, 4)) & "影响线图.jpg"
             outbit = New Bitmap(MainForm.PicturePM.Width, MainForm.PicturePM.Height)
             MainForm.PicturePM.DrawToBitmap(outbit, New Rectangle(0, 0, outbit.Width, outbit.Height))
-            Using s As New IO.FileStream(OutFN, IO.FileMode.Create)
-                outbit.Save(s, System.Drawing.Imaging.ImageFormat.Jpeg)
-            End Using
+            SaveJPG(outbit, OutFN)
             If Not YXXJPG.ContainsKey(HZGK) Then
                 YXXJPG.Add(HZGK, OutFN)
             End If
@@ -289,9 +287,7 @@ Module OUTJSS
                 outbit = New Bitmap(MainForm.Picture1.Width, MainForm.Picture1.Height)
                 MainForm.Picture1.DrawToBitmap(outbit, New Rectangle(0, 0, outbit.Width, outbit.Height))
 
-                Using s As New IO.FileStream(OutFN, IO.FileMode.Create)
-                    outbit.Save(s, System.Drawing.Imaging.ImageFormat.Jpeg)
-                End Using
+                SaveJPG(outbit, OutFN)
                 If Not LMJPG.ContainsKey(HZGK) Then
                     LMJPG.Add(HZGK, OutFN)
                 End If
@@ -312,9 +308,7 @@ Module OUTJSS
             OutFN = OUTPath + "工况" & HZGK & "试验荷载布置平面图.jpg"
             outbit = New Bitmap(MainForm.PicturePM.Width, MainForm.PicturePM.Height)
             MainForm.PicturePM.DrawToBitmap(outbit, New Rectangle(0, 0, outbit.Width, outbit.Height))
-            Using s As New IO.FileStream(OutFN, IO.FileMode.Create)
-                outbit.Save(s, System.Drawing.Imaging.ImageFormat.Jpeg)
-            End Using
+            SaveJPG(outbit, OutFN)
             If Not PMJPG.ContainsKey(HZGK) Then
                 PMJPG.Add(HZGK, OutFN)
             End If
@@ -359,6 +353,15 @@ Module OUTJSS
         oDoc.SaveAs(oFilePath)
         oDoc.Close()
         oWordApplic.Quit()
+    End Sub
+    ''' <summary>
+    ''' Saves a picture as JPEG through System.IO, which maps the program's backslashed paths under
+    ''' Mono (MONO_IOMAP); Image.Save(path) hands the path to libgdiplus unmapped.
+    ''' </summary>
+    Public Sub SaveJPG(ByVal picture As Image, ByVal fileName As String)
+        Using s As New IO.FileStream(fileName, IO.FileMode.Create)
+            picture.Save(s, System.Drawing.Imaging.ImageFormat.Jpeg)
+        End Using
     End Sub
     Public Sub InsertText(ByVal text As String)
         oWordApplic.Selection.TypeText(text)

@@ -2130,9 +2130,7 @@ L_6:    AA1 = AA / HH '变化后相应信息存入SSC
             MainForm.Picture1.DrawToBitmap(JPG1, New System.Drawing.Rectangle(0, 0, JPG1.Width, JPG1.Height))
             fn3d = OUTPath & "结构立面图.jpg"
             OUTJSS.LMPATH = fn3d
-            Using s As New IO.FileStream(fn3d, IO.FileMode.Create)
-                JPG1.Save(s, Drawing.Imaging.ImageFormat.Jpeg)
-            End Using
+            SaveJPG(JPG1, fn3d)
             str = str & "结构立面图存放在（" & OUTPath & "结构立面图.jpg）,"
             cd = True
         End If
@@ -2145,9 +2143,7 @@ L_6:    AA1 = AA / HH '变化后相应信息存入SSC
             CGZnamestr = CType(MainForm.UltraDockManager1.ControlPanes("结构平面"), Infragistics.Win.UltraWinDock.DockablePaneBase).Text
             fn3d = OUTPath & CGZnamestr & ".jpg"
             OUTJSS.PMPATH = fn3d
-            Using s As New IO.FileStream(fn3d, IO.FileMode.Create)
-                JPG1.Save(s, Drawing.Imaging.ImageFormat.Jpeg)
-            End Using
+            SaveJPG(JPG1, fn3d)
             str = str & CGZnamestr & "图存放在" & OUTPath & CGZnamestr & ".jpg）,"
             cd = True
         End If
@@ -2157,9 +2153,7 @@ L_6:    AA1 = AA / HH '变化后相应信息存入SSC
             MainForm.section1.DrawToBitmap(JPG1, New System.Drawing.Rectangle(0, 0, JPG1.Width, JPG1.Height))
             fn3d = OUTPath & "结构横断面图1.jpg"
             OUTJSS.HDMPATH = fn3d
-            Using s As New IO.FileStream(fn3d, IO.FileMode.Create)
-                JPG1.Save(s, Drawing.Imaging.ImageFormat.Jpeg)
-            End Using
+            SaveJPG(JPG1, fn3d)
             str = str & "结构横断面图1存放在" & OUTPath & "结构横断面图1.jpg）,"
             cd = True
         End If
@@ -2171,9 +2165,7 @@ L_6:    AA1 = AA / HH '变化后相应信息存入SSC
             ' Both cross-section images write OUTJSS.HDMPATH, so with both chosen it ends up
             ' pointing at image 2.
             OUTJSS.HDMPATH = fn3d
-            Using s As New IO.FileStream(fn3d, IO.FileMode.Create)
-                JPG1.Save(s, Drawing.Imaging.ImageFormat.Jpeg)
-            End Using
+            SaveJPG(JPG1, fn3d)
             str = str & "结构横断面图2存放在" & OUTPath & "结构横断面图2.jpg）,"
             cd = True
         End If
