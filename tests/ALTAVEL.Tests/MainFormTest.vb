@@ -85,6 +85,11 @@ Public MustInherit Class MainFormTest
         GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(b, {EventArgs.Empty})
     End Sub
 
+    ' A click on a cell of a grid (column, row).
+    Friend Shared Sub ClickCell(grid As DataGridView, column As Integer, row As Integer)
+        GetType(DataGridView).GetMethod("OnCellClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(grid, {New DataGridViewCellEventArgs(column, row)})
+    End Sub
+
     ' A key pressed in a control of such a screen.
     Protected Shared Sub Key(c As Control, k As Keys)
         GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(c, {New KeyEventArgs(k)})

@@ -283,7 +283,7 @@ Public Class ModelElementsLoadsTests
                 x.Command1.PerformClick()
             End Sub)
         Dim flags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
-        GetType(DataGridView).GetMethod("OnCellClick", flags).Invoke(q.danyuanxinxi, {New DataGridViewCellEventArgs(7, 0)})
+        ClickCell(q.danyuanxinxi, 7, 0)
         GetType(DataGridView).GetMethod("OnCellDoubleClick", flags).Invoke(q.danyuanxinxi, {New DataGridViewCellEventArgs(7, 0)})
         Assert.True(drv.Done)
         Assert.Equal("5.000", q.danyuanxinxi.Rows(3).Cells(7).Value)
@@ -530,6 +530,18 @@ Friend Class DialogDriver
 
     Public Sub Answer(Of T As Form)([step] As Action(Of T))
         _steps.Add(New KeyValuePair(Of Type, Action(Of Form))(GetType(T), Sub(f) [step](DirectCast(f, T))))
+    End Sub
+
+    ' Mono's file dialog (its form type is internal): the file name typed in and Open/Save pressed.
+    Public Sub AnswerFileDialog(fileName As String)
+        Dim dialogForm = GetType(CommonDialog).Assembly.GetType("System.Windows.Forms.CommonDialog+DialogForm")
+        Dim flags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
+        _steps.Add(New KeyValuePair(Of Type, Action(Of Form))(dialogForm,
+            Sub(d)
+                Dim owner = dialogForm.GetField("owner", flags).GetValue(d)
+                DirectCast(GetType(FileDialog).GetField("fileNameComboBox", flags).GetValue(owner), ComboBox).Text = fileName
+                DirectCast(GetType(FileDialog).GetField("openSaveButton", flags).GetValue(owner), Button).PerformClick()
+            End Sub))
     End Sub
 
     Private Sub Tick(sender As Object, e As EventArgs)

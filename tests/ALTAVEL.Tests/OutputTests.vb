@@ -100,17 +100,8 @@ Public Class OutputTests
 
             ' Mono's save dialog: the file name typed in the project folder and Save pressed
             Dim jpg = Path.Combine(dir, "cloud.jpg")
-            Dim sfd = r.SaveFileDialog1
-            sfd.InitialDirectory = dir
-            Dim field = Function(n As String) GetType(FileDialog).GetField(n, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(sfd)
-            Dim t As New Timer With {.Interval = 50}
-            AddHandler t.Tick, Sub()
-                                   If Not CType(field("form"), Form).Visible Then Exit Sub
-                                   t.Stop()
-                                   CType(field("fileNameComboBox"), ComboBox).Text = "cloud.jpg"
-                                   CType(field("openSaveButton"), Button).PerformClick()
-                               End Sub
-            t.Start()
+            r.SaveFileDialog1.InitialDirectory = dir
+            drv.AnswerFileDialog("cloud.jpg")
             r.screencaptureButton.PerformClick()
             Using img = New Bitmap(jpg)
                 Assert.Equal(r.ProgressBar.Size, img.Size)

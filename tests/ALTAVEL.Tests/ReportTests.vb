@@ -64,13 +64,7 @@ Public Class ReportTests
         Dim report = Open(Of ALTAVEL.HZSYFA)("报告输出")
         ' Dialog2 takes an existing sheet; Mono's file dialog gets its path and Open is pressed
         drv.Answer(Of ALTAVEL.Dialog2)(Sub(d) d.OK_Button.PerformClick())
-        drv.Answer(Of Form)(
-            Sub(d)
-                Dim owner = d.GetType().GetField("owner", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(d)
-                Dim field = Function(name As String) GetType(FileDialog).GetField(name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(owner)
-                DirectCast(field("fileNameComboBox"), ComboBox).Text = pick
-                DirectCast(field("openSaveButton"), Button).PerformClick()
-            End Sub)
+        drv.AnswerFileDialog(pick)
         Press(report.Button3)
         Press(report.Button6)
         Dim docName = Path.Combine(ALTAVEL.mainprog.OUTPath, "bridge荷载试验报告.docx")

@@ -58,7 +58,7 @@ Public Class ResultTests
             Assert.Equal(2, r.DataGridViewCD.Rows.Count)
             Assert.Equal({"S1", "0.5", "0.5", "0.5"}, {1, 9, 10, 11}.Select(Function(c) CStr(r.DataGridViewCD.Rows(0).Cells(c).Value)))
             ' 三维测点: the point chosen in the table is shown as a sphere of the radius given
-            GetType(DataGridView).GetMethod("OnCellClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(r.DataGridViewCD, {New DataGridViewCellEventArgs(1, 0)})
+            MainFormTest.ClickCell(r.DataGridViewCD, 1, 0)
             r.CD3D_TextBox.Text = "0.05"
             r.CDShow.Checked = True
             Dim ball = r.ProgressBar.entities.Values.OfType(Of openglFramework.Sphere)().Single(Function(b) b.Visible)
@@ -95,7 +95,7 @@ Public Class ResultTests
             Dim row = r.DataGridViewJF.Rows(0)
             Assert.Equal("mid", row.Cells(1).Value)
             Assert.Equal(-2.25, CDbl(row.Cells(2).Value), 3)
-            GetType(DataGridView).GetMethod("OnCellClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(r.DataGridViewJF, {New DataGridViewCellEventArgs(0, 0)})
+            MainFormTest.ClickCell(r.DataGridViewJF, 0, 0)
             Assert.Equal(1, r.TabControlTX.SelectedIndex)
             ' the cut is marked on the model at x = 0.5
             Assert.Equal(0.5!, r.ProgressBar.entities.Values.OfType(Of openglFramework.TriangularFace)().Last()._n1.PosOrigin.x, 3)
