@@ -108,7 +108,7 @@ namespace BRD
         [CategoryAttribute("Geometry")]
         public float H
         {
-            set { _y1 = value; }
+            set { _y1 = value; _hOfSection = value; }
             get { return _y1; }
         }
         [CategoryAttribute("Geometry")]

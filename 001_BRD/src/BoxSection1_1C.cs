@@ -60,8 +60,6 @@ namespace BRD
             _y10 = 0.2f;
             _y11 = 1f;
             type = "单箱单室3";
-            // The section height follows H only at construction; setting H later leaves
-            // _hOfSection unchanged.
             _hOfSection = _y1;
 
         }
@@ -315,7 +313,7 @@ namespace BRD
         public float H
         {
             get { return _y1; }
-            set { _y1 = Convert.ToSingle(Math.Round(value, 4)); }
+            set { _y1 = Convert.ToSingle(Math.Round(value, 4)); _hOfSection = _y1; }
         }
 
         /// <summary>

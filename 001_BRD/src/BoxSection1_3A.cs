@@ -167,7 +167,7 @@ namespace BRD
         public float H
         {
             get { return _y1; }
-            set { _y1 = value; }
+            set { _y1 = value; _hOfSection = value; }
         }
        
         private float _y2;
@@ -347,8 +347,6 @@ namespace BRD
             _x12 = 0.5f;
             _x13 = 2.7f;
             
-            // _hOfSection always mirrors H (_y1) when construction finishes, so assigning H later
-            // does not update it.
             _y0 = 0;
             _y1 = 8f;
             _y2 = 0.45f;

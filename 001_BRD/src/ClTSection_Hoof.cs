@@ -120,7 +120,7 @@ namespace BRD
         public float H
         {
             get { return _y1; }
-            set { _y1 = value; }
+            set { _y1 = value; _hOfSection = value; }
         }
         [Category("Geometry")]
         public float H1

@@ -167,7 +167,7 @@ namespace BRD
         public float H
         {
             get { return _y1; }
-            set { _y1 = value; }
+            set { _y1 = value; _hOfSection = value; }
         }
 
         [CategoryAttribute("Geometry")]

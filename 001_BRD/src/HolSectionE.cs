@@ -84,7 +84,7 @@ namespace BRD
         public float H
         {
             get { return _y1; }
-            set { _y1 = value; }
+            set { _y1 = value; _hOfSection = value; }
         }
 
         private float _y2;

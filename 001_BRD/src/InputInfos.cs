@@ -515,6 +515,7 @@ namespace BRD
             set
             {
                 _y1 = value;
+                _hOfSection = value;
             }
         }
         [System.ComponentModel.Category("Geometry")]
@@ -868,6 +869,7 @@ namespace BRD
             set
             {
                 _y1 = value;
+                _hOfSection = value;
             }
         }
         [System.ComponentModel.Category("Geometry")]

@@ -1,3 +1,4 @@
+using System.ComponentModel;
 using System.Windows.Forms;
 using Xunit;
 
@@ -48,6 +49,30 @@ namespace BRD.Tests
             Assert.Equal(25f, d.SEG[0, 2]);
             Assert.Equal(2, d.LXJH.dxdzs);
             Assert.Equal(70f, d.LXJH.xzh[1]);
+        }
+
+        [Fact]
+        public void EditedSectionHeight_GivesTheElementDepths()
+        {
+            frmMaterialAndSection library = FormHelper.Main().frmMS;
+            FormHelper.Field<ComboBox>(library, "cboxSectionType").SelectedIndex = 0;
+            PropertyGrid grid = FormHelper.Field<PropertyGrid>(library, "propertyGridSection");
+            TypeDescriptor.GetProperties(grid.SelectedObject)["H"].SetValue(grid.SelectedObject, 2.0f);
+            FormHelper.Field<TabControl>(library, "tabControl").SelectedIndex = 1;
+            library.Show();
+            FormHelper.Field<Button>(library, "btnAddSection").PerformClick();
+            library.Hide();
+            Section deep = library.SelectedSections[library.SelectedSections.Count - 1];
+
+            frmManyContinuous dlg = OpenDialog("20,30,20", "5");
+            DataGridView dgv = FormHelper.Field<DataGridView>(dlg, "dgvSpanSet");
+            dgv.Rows[3].Cells[2].Value = FormHelper.Concrete.GetID_Name();
+            dgv.Rows[3].Cells[3].Value = deep.GetID_Name();
+            dlg.Show();
+            FormHelper.Field<Button>(dlg, "btnConfirm").PerformClick();
+
+            BLTData d = dlg._writeBLTData.BLTD;
+            Assert.Equal(new[] { -2f, -2f }, new[] { d.SXZ[0, 3], d.SXZ[d.JED, 2] });
         }
 
         [Fact]
