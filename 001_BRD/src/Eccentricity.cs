@@ -15,9 +15,9 @@ namespace BRD
     /// </summary>
     public enum AxisType
     {
+        圆弧线,
         二次抛物线,
-        悬链线,
-        圆弧线
+        悬链线
     }
 
     /// <summary>

@@ -110,6 +110,28 @@ namespace BRD.Tests
             Assert.All(hangers, h => Assert.True(h.UnitGroup[h.UnitGroup.UnitCount - 1].jPt.y > h.UnitGroup[0].iPt.y));
         }
 
+        /// <summary>
+        /// Chooses an axis in each arch row and checks that each built rib follows the chosen curve.
+        /// </summary>
+        private static void ChooseAxes(DataGridView archs, params string[] axes)
+        {
+            for (int i = 0; i < axes.Length; i++) archs.Rows[i].Cells[1].Value = axes[i];
+        }
+
+        private static void AssertAxes(List<BasicElement> built, params string[] axes)
+        {
+            List<DetailOneArch> ribs = built.OfType<DetailOneArch>().ToList();
+            for (int i = 0; i < axes.Length; i++)
+            {
+                Geometry.Point3D o = new Geometry.Point3D(0, 0, 0);
+                float span = ribs[i].Length, rise = ribs[i].fShiGao;
+                Geometry.Curve curve = axes[i] == "悬链线" ? new Geometry.CatenaryCurve(o, span, rise)
+                    : axes[i] == "圆弧线" ? (Geometry.Curve)new Geometry.ArcCurve(o, span, rise) : new Geometry.ParabolaCurve(o, span, rise);
+                Geometry.Point3D start = ribs[i].UnitGroup[0].iPt, pt = ribs[i].UnitGroup[1].jPt;
+                Assert.Equal(curve.GetYPos(pt.z - start.z), pt.y - start.y, 2);
+            }
+        }
+
         [Fact]
         public void ManyThroughArches_BuildsEachSpanAndThePiers()
         {
@@ -119,6 +141,7 @@ namespace BRD.Tests
             form.deckMaterial = form.archCrossBeamMaterial = FormHelper.Concrete;
             form.archCrossBeamSection = FormHelper.Rect;
             FormHelper.FillGrid(FormHelper.Field<DataGridView>(form, "dgvArchSet"), 3, 4);
+            ChooseAxes(FormHelper.Field<DataGridView>(form, "dgvArchSet"), "二次抛物线", "悬链线");
             FormHelper.FillGrid(FormHelper.Field<DataGridView>(form, "dgvLassoSet"), 3, 4);
             FormHelper.FillGrid(FormHelper.Field<DataGridView>(form, "dgvCopingSet"), 2, 3);
             FillDeck(form);
@@ -141,6 +164,7 @@ namespace BRD.Tests
             List<BasicElement> built = main.CurrentElements;
             Assert.Equal(2, built.OfType<DetailOneArch>().Count());
             Assert.Single(built.OfType<DetailOnePier>());
+            AssertAxes(built, "二次抛物线", "悬链线");
             Assert.NotEmpty(((OpenGLControl)main.currentControl).entities);
         }
 
@@ -153,6 +177,7 @@ namespace BRD.Tests
             form.deckMaterial = form.archCrossBeamMaterial = FormHelper.Concrete;
             form.archCrossBeamSection = FormHelper.Rect;
             FormHelper.FillGrid(FormHelper.Field<DataGridView>(form, "dgvArchSet"), 3, 4);
+            ChooseAxes(FormHelper.Field<DataGridView>(form, "dgvArchSet"), "圆弧线", "二次抛物线");
             FormHelper.FillGrid(FormHelper.Field<DataGridView>(form, "dgvLassoSet"), 3, 4);
             FormHelper.FillGrid(FormHelper.Field<DataGridView>(form, "dgvColumnSet"), 4, 5);
             FormHelper.FillGrid(FormHelper.Field<DataGridView>(form, "dgvColumnCrossBeam"), 2, 3);
@@ -168,6 +193,7 @@ namespace BRD.Tests
             Assert.Single(built.OfType<DetailOnePier>());
             Assert.Contains(built, e => e is DetailLasso);
             Assert.Contains(built, e => e is DetailOneColumn);
+            AssertAxes(built, "圆弧线", "二次抛物线");
         }
 
         [Fact]
