@@ -53,6 +53,7 @@ namespace BRD
         #region 表格
         /// <summary>
         /// 按跨径、立柱布置重建表格行数：拱圈每跨一行，推力墩每两跨之间一行，立柱、横系梁、盖梁每根立柱一行。
+        /// 留下的行保留已输入的内容，只增删末尾的行和汇总行。
         /// </summary>
         private void RefreshGrids()
         {
@@ -74,9 +75,10 @@ namespace BRD
 
         private static void ResetRows(DataGridView dgv, object[] values, int count)
         {
-            dgv.Rows.Clear();
+            int keep = Math.Max(dgv.Rows.Count == count + 1 ? dgv.Rows.Count : Math.Min(dgv.Rows.Count - 1, count), 0);
+            while (dgv.Rows.Count > keep) dgv.Rows.RemoveAt(dgv.Rows.Count - 1);
             if (count == 0) return;
-            for (int i = 0; i <= count; i++)
+            for (int i = keep; i <= count; i++)
             {
                 object[] row = new object[values.Length + 1];
                 row[0] = i < count ? (i + 1).ToString() : "1～" + count;

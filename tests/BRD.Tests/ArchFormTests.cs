@@ -214,6 +214,8 @@ namespace BRD.Tests
                 summary.Cells[dgv.Columns.Count - 1].Value = FormHelper.Rect.GetID_Name();
             }
             FormHelper.FillGrid(FormHelper.Field<DataGridView>(form, "dgvPierSet"), 3, 4);
+            // A layout edit that keeps the row counts keeps the entries.
+            FormHelper.Field<TextBox>(form, "txtShiGao").Text = "9";
 
             Confirm(form);
 
@@ -221,8 +223,8 @@ namespace BRD.Tests
             Assert.Equal(2, built.OfType<DetailOneArch>().Count());
             Assert.Equal(18, built.OfType<DetailOneColumn>().Count());
             Assert.Single(built.OfType<DetailOnePier>());
-            // The deck lies above the crowns: rise 8 plus 2.
-            Assert.All(built.OfType<DetailDeck>(), d => Assert.Equal(10f, d.UnitGroup[0].iPt.y));
+            // The deck lies above the crowns: rise 9 plus 2.
+            Assert.All(built.OfType<DetailDeck>(), d => Assert.Equal(11f, d.UnitGroup[0].iPt.y));
         }
         [Fact]
         public void HalfThroughArch_BadEntries_AreListedAndNothingIsBuilt()
