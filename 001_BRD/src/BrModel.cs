@@ -60,10 +60,12 @@ namespace BRD
 
             OpenGLControl view = new OpenGLControlStandard();
             view.Dock = DockStyle.Fill;
-            // 斜视图，与桥梁荷载试验分析系统的三维窗口相同
-            view.RotAxis = new Vector(0.7f, 0.7f, 0.2f);
-            view.rotAngle = MU.degToRad(45);
+            // 斜视图：控件按 z 向上画，BRD 的高度为 y、桥轴为 z，故先绕 x 转回 y 向上，
+            // 再绕 y 转 60°、绕 x 俯 25°（合成为下面的轴和角）。左键拖动旋转，中键平移，滚轮缩放。
+            view.RotAxis = new Vector(0.8252f, 0.4764f, -0.3035f);
+            view.rotAngle = MU.degToRad(124.54f);
             view.UpdateCameraQuat(false);
+            view.RotateButtonDown = true;
             currentControl = view;
 
             Controls.Add(currentControl);

@@ -194,6 +194,16 @@ namespace BRD.Tests
             Assert.Contains(built, e => e is DetailLasso);
             Assert.Contains(built, e => e is DetailOneColumn);
             AssertAxes(built, "圆弧线", "二次抛物线");
+            // The view stands the bridge upright: its gray members spread wider than high.
+            System.Drawing.Bitmap shot = ((OpenGLControl)main.currentControl).GetPictrue();
+            List<System.Drawing.Point> gray = new List<System.Drawing.Point>();
+            for (int x = 0; x < shot.Width; x++)
+                for (int y = 0; y < shot.Height; y++)
+                {
+                    System.Drawing.Color c = shot.GetPixel(x, y);
+                    if (c.R < 200 && System.Math.Abs(c.R - c.G) < 8 && System.Math.Abs(c.G - c.B) < 8) gray.Add(new System.Drawing.Point(x, y));
+                }
+            Assert.True(gray.Max(p => p.X) - gray.Min(p => p.X) > 2 * (gray.Max(p => p.Y) - gray.Min(p => p.Y)));
         }
 
         [Fact]
