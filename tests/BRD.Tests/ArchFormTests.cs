@@ -110,6 +110,28 @@ namespace BRD.Tests
             Assert.All(hangers, h => Assert.True(h.UnitGroup[h.UnitGroup.UnitCount - 1].jPt.y > h.UnitGroup[0].iPt.y));
         }
 
+        /// <summary>
+        /// Chooses an axis in each arch row and checks that each built rib follows the chosen curve.
+        /// </summary>
+        private static void ChooseAxes(DataGridView archs, params string[] axes)
+        {
+            for (int i = 0; i < axes.Length; i++) archs.Rows[i].Cells[1].Value = axes[i];
+        }
+
+        private static void AssertAxes(List<BasicElement> built, params string[] axes)
+        {
+            List<DetailOneArch> ribs = built.OfType<DetailOneArch>().ToList();
+            for (int i = 0; i < axes.Length; i++)
+            {
+                Geometry.Point3D o = new Geometry.Point3D(0, 0, 0);
+                float span = ribs[i].Length, rise = ribs[i].fShiGao;
+                Geometry.Curve curve = axes[i] == "悬链线" ? new Geometry.CatenaryCurve(o, span, rise)
+                    : axes[i] == "圆弧线" ? (Geometry.Curve)new Geometry.ArcCurve(o, span, rise) : new Geometry.ParabolaCurve(o, span, rise);
+                Geometry.Point3D start = ribs[i].UnitGroup[0].iPt, pt = ribs[i].UnitGroup[1].jPt;
+                Assert.Equal(curve.GetYPos(pt.z - start.z), pt.y - start.y, 2);
+            }
+        }
+
         [Fact]
         public void ManyThroughArches_BuildsEachSpanAndThePiers()
         {
@@ -119,6 +141,7 @@ namespace BRD.Tests
             form.deckMaterial = form.archCrossBeamMaterial = FormHelper.Concrete;
             form.archCrossBeamSection = FormHelper.Rect;
             FormHelper.FillGrid(FormHelper.Field<DataGridView>(form, "dgvArchSet"), 3, 4);
+            ChooseAxes(FormHelper.Field<DataGridView>(form, "dgvArchSet"), "二次抛物线", "悬链线");
             FormHelper.FillGrid(FormHelper.Field<DataGridView>(form, "dgvLassoSet"), 3, 4);
             FormHelper.FillGrid(FormHelper.Field<DataGridView>(form, "dgvCopingSet"), 2, 3);
             FillDeck(form);
@@ -141,6 +164,7 @@ namespace BRD.Tests
             List<BasicElement> built = main.CurrentElements;
             Assert.Equal(2, built.OfType<DetailOneArch>().Count());
             Assert.Single(built.OfType<DetailOnePier>());
+            AssertAxes(built, "二次抛物线", "悬链线");
             Assert.NotEmpty(((OpenGLControl)main.currentControl).entities);
         }
 
@@ -153,6 +177,7 @@ namespace BRD.Tests
             form.deckMaterial = form.archCrossBeamMaterial = FormHelper.Concrete;
             form.archCrossBeamSection = FormHelper.Rect;
             FormHelper.FillGrid(FormHelper.Field<DataGridView>(form, "dgvArchSet"), 3, 4);
+            ChooseAxes(FormHelper.Field<DataGridView>(form, "dgvArchSet"), "圆弧线", "二次抛物线");
             FormHelper.FillGrid(FormHelper.Field<DataGridView>(form, "dgvLassoSet"), 3, 4);
             FormHelper.FillGrid(FormHelper.Field<DataGridView>(form, "dgvColumnSet"), 4, 5);
             FormHelper.FillGrid(FormHelper.Field<DataGridView>(form, "dgvColumnCrossBeam"), 2, 3);
@@ -168,6 +193,17 @@ namespace BRD.Tests
             Assert.Single(built.OfType<DetailOnePier>());
             Assert.Contains(built, e => e is DetailLasso);
             Assert.Contains(built, e => e is DetailOneColumn);
+            AssertAxes(built, "圆弧线", "二次抛物线");
+            // The view stands the bridge upright: its gray members spread wider than high.
+            System.Drawing.Bitmap shot = ((OpenGLControl)main.currentControl).GetPictrue();
+            List<System.Drawing.Point> gray = new List<System.Drawing.Point>();
+            for (int x = 0; x < shot.Width; x++)
+                for (int y = 0; y < shot.Height; y++)
+                {
+                    System.Drawing.Color c = shot.GetPixel(x, y);
+                    if (c.R < 200 && System.Math.Abs(c.R - c.G) < 8 && System.Math.Abs(c.G - c.B) < 8) gray.Add(new System.Drawing.Point(x, y));
+                }
+            Assert.True(gray.Max(p => p.X) - gray.Min(p => p.X) > 2 * (gray.Max(p => p.Y) - gray.Min(p => p.Y)));
         }
 
         [Fact]
@@ -188,6 +224,8 @@ namespace BRD.Tests
                 summary.Cells[dgv.Columns.Count - 1].Value = FormHelper.Rect.GetID_Name();
             }
             FormHelper.FillGrid(FormHelper.Field<DataGridView>(form, "dgvPierSet"), 3, 4);
+            // A layout edit that keeps the row counts keeps the entries.
+            FormHelper.Field<TextBox>(form, "txtShiGao").Text = "9";
 
             Confirm(form);
 
@@ -195,8 +233,8 @@ namespace BRD.Tests
             Assert.Equal(2, built.OfType<DetailOneArch>().Count());
             Assert.Equal(18, built.OfType<DetailOneColumn>().Count());
             Assert.Single(built.OfType<DetailOnePier>());
-            // The deck lies above the crowns: rise 8 plus 2.
-            Assert.All(built.OfType<DetailDeck>(), d => Assert.Equal(10f, d.UnitGroup[0].iPt.y));
+            // The deck lies above the crowns: rise 9 plus 2.
+            Assert.All(built.OfType<DetailDeck>(), d => Assert.Equal(11f, d.UnitGroup[0].iPt.y));
         }
         [Fact]
         public void HalfThroughArch_BadEntries_AreListedAndNothingIsBuilt()
