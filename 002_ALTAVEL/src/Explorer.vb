@@ -90,10 +90,10 @@ Public Class Explorer
         Dim StrRW, KK As String
         If File.Exists(IniFileStr) Then
             StrRW = GetPrivateFileString("Compatibility", "File1", IniFileStr)
-            ' Find the last backslash so only the folder part is kept, e.g. "C:\Data\a.gda" gives
-            ' "C:\Data\". With no backslash JJJ stays 0, KK is empty and nothing is expanded.
+            ' Find the last backslash or slash so only the folder part is kept, e.g. "C:\Data\a.gda" gives
+            ' "C:\Data\". With neither, JJJ stays 0, KK is empty and nothing is expanded.
             For I = 1 To Len(StrRW)
-                If Mid(StrRW, I, 1) = "\" Then JJJ = I
+                If Mid(StrRW, I, 1) = "\" Or Mid(StrRW, I, 1) = "/" Then JJJ = I
             Next
             KK = Mid(StrRW, 1, JJJ)
             If Directory.Exists(KK) Then ExpTree1.ExpandANode(KK)
@@ -331,7 +331,7 @@ Public Class Explorer
             JGJS = 0
 
             For ifhzg = 1 To Len(filename)
-                If Mid(filename, ifhzg, 1) = "\" Then j = ifhzg
+                If Mid(filename, ifhzg, 1) = "\" Or Mid(filename, ifhzg, 1) = "/" Then j = ifhzg
             Next
             ' OUTPath keeps the trailing backslash, e.g. "C:\x\a.gda" gives "C:\x\". Fileclick
             ' sets it to the full path instead.

@@ -402,8 +402,8 @@ Public Class HZSYFA
         If Len(filename) < 3 Then
             op.InitialDirectory = My.Computer.FileSystem.SpecialDirectories.MyDocuments
         Else
-            ' The project's folder, the text up to the last backslash of its file name.
-            op.InitialDirectory = Mid(filename, 1, InStrRev(filename, "\"))
+            ' The project's folder, the text up to the last backslash or slash of its file name.
+            op.InitialDirectory = Mid(filename, 1, Math.Max(InStrRev(filename, "\"), InStrRev(filename, "/")))
         End If
         Dim Excelmc As String
         op.Filter = "实测数据 (*.xls)|*.xls|实测数据(*.xlsx)|*.xlsx"

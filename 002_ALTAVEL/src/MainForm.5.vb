@@ -311,9 +311,9 @@ Partial Public Class MainForm
                     filename = DESCRIB
                     SAVEFILENAME = filename
                     For I = 1 To Len(filename)
-                        If Mid(filename, I, 1) = "\" Then XS = I
+                        If Mid(filename, I, 1) = "\" Or Mid(filename, I, 1) = "/" Then XS = I
                     Next
-                    ' Keep everything up to the last backslash. Example: "D:\a\b.BLT" gives XS=5
+                    ' Keep everything up to the last backslash or slash. Example: "D:\a\b.BLT" gives XS=5
                     ' and OUTPath "D:\a\".
                     OUTPath = Mid(filename, 1, XS)
                     PictureNew = True
@@ -384,8 +384,8 @@ On100:
                 ' Any other extension is replaced. Example: "D:\a.qjc" becomes "D:\a.BLT".
                 filename = IO.Path.ChangeExtension(filename, ".BLT")
             End If
-            ' The dialog starts in the file's folder, the text up to the last backslash.
-            SaveFileDialog1.InitialDirectory = Mid(filename, 1, InStrRev(filename, "\"))
+            ' The dialog starts in the file's folder, the text up to the last backslash or slash.
+            SaveFileDialog1.InitialDirectory = Mid(filename, 1, Math.Max(InStrRev(filename, "\"), InStrRev(filename, "/")))
             SaveFileDialog1.FileName = Getnameofpath(filename)
         End If
         SaveFileDialog1.Filter = "ALTAVEL数据文件 (*.BLT)|*.BLT|所有类型文件 (*.*)|*.*"
@@ -437,9 +437,9 @@ On100:
 
         End If
         For I = 1 To Len(filename)
-            If Mid(filename, I, 1) = "\" Then XS = I
+            If Mid(filename, I, 1) = "\" Or Mid(filename, I, 1) = "/" Then XS = I
         Next
-        ' Cut the last path to its folder for the dialog. With no backslash XS stays 0, the result
+        ' Cut the last path to its folder for the dialog. With neither XS stays 0, the result
         ' is empty, and the dialog starts in My Documents.
         filename = Mid(filename, 1, XS)
 
@@ -473,7 +473,7 @@ cut:
 
                 SAVEFILENAME = filename
                 For I = 1 To Len(filename)
-                    If Mid(filename, I, 1) = "\" Then XS = I
+                    If Mid(filename, I, 1) = "\" Or Mid(filename, I, 1) = "/" Then XS = I
                 Next
 
                 OUTPath = Mid(filename, 1, XS)

@@ -51,9 +51,9 @@ Partial Public Class Newprogram
         strVal = READWRITE.GetPrivateFileString("Compatibility", "FilePath", appName)
         Dim l1 As Integer = 1
         Dim l2, i1 As Integer
-        ' Afterwards i1 is the position of the last backslash in strVal.
+        ' Afterwards i1 is the position of the last backslash or slash in strVal.
         For l2 = l1 To Len(strVal)
-            If Mid(strVal, l2, 1) = "\" Then
+            If Mid(strVal, l2, 1) = "\" Or Mid(strVal, l2, 1) = "/" Then
                 i1 = l2
             End If
         Next

@@ -116,7 +116,7 @@ Module OUTJSS
     Function Getnameofpath(ByVal Path As String) As String
         Dim i As Integer, j As Integer
         For i = 1 To Len(Path)
-            If Mid(Path, i, 1) = "\" Then j = i
+            If Mid(Path, i, 1) = "\" Or Mid(Path, i, 1) = "/" Then j = i
 
         Next
         Getnameofpath = Mid(Path, j + 1, Len(Path) - 4 - j)

@@ -118,6 +118,26 @@ Public Class ModelFileViewTests
         Assert.Equal(dir & "\", ALTAVEL.mainprog.OUTPath)
     End Sub
 
+    ' 打开 through the file dialog, which returns the path with forward slashes under Mono: the
+    ' model is read in its project folder, the title names it and 材料 (guarded by OUTPath) opens.
+    <Fact>
+    Public Sub OpenFromFileDialogTakesTheProjectFolder()
+        NewProject("bridge")
+        ALTAVEL.mainprog.SXZ(1, 5) = 25.0!
+        WriteModel("liangqiao1.BLT")
+        ALTAVEL.mainprog.SXZ(1, 5) = 0
+        ALTAVEL.mainprog.OUTPath = ""
+        Using drv As New DialogDriver
+            drv.AnswerFileDialog(dir & "/liangqiao1.BLT")
+            Click("打开")
+        End Using
+        Assert.Equal(25.0!, ALTAVEL.mainprog.SXZ(1, 5))
+        Assert.Equal(dir & "/", ALTAVEL.mainprog.OUTPath)
+        Assert.Contains("liangqiao1.BLT", f.Text)
+        Click("材料")
+        Assert.Single(f.MdiChildren.OfType(Of ALTAVEL.Jiegoucailiao)())
+    End Sub
+
     ' An empty project file fails to read: Open_filename reports it and lets the file go, so it
     ' can be written again.
     <Fact>
