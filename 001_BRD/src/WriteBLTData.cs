@@ -99,12 +99,13 @@ namespace BRD
                 for (int k = 0; k < 3; k++) d.SSC[k, p] = points[p][k];
             }
 
+            // 材料：弹性模量由 kN/m2 换为桥梁荷载试验分析系统所用的 MPa
             d.JM0 = materials.Count;
             d.SEG = new float[d.JM0, 5];
             for (int m = 0; m < materials.Count; m++)
             {
-                d.SEG[m, 0] = materials[m].ElasticModulus;
-                d.SEG[m, 1] = materials[m].ElasticModulus;
+                d.SEG[m, 0] = materials[m].ElasticModulus / 1000;
+                d.SEG[m, 1] = materials[m].ElasticModulus / 1000;
                 d.SEG[m, 2] = materials[m].BulkDensity;
                 d.SEG[m, 3] = ExpansionCoefficient;
             }

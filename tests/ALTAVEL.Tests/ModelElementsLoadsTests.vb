@@ -29,13 +29,13 @@ Public Class ModelElementsLoadsTests
         Throw New MissingFieldException(o.GetType().Name, name)
     End Function
 
-    ' 梁桥 (setupbeambridge): the continuous-beam dialog takes spans 20+30+20 with a 2 m x 1.2 m
-    ' concrete rectangle; on Confirm the model holds its 14 deck elements and 4 supports and the
-    ' deck element screen opens on them.
+    ' 梁桥 (setupbeambridge): the continuous-beam dialog takes spans 20+30+20 with a 2 m x 1 m
+    ' concrete rectangle; on Confirm the model holds its 14 deck elements and 4 supports, 1 m deep,
+    ' the material's modulus in MPa, and the deck element screen opens on them.
     <Fact>
     Public Sub BeamBridgeAssistantCopiesTheThreeSpanBeam()
-        ' The library screen adds its first standard material (C30), then its first section type
-        ' (矩形, 2 m x 1.2 m).
+        ' The library screen adds its first standard material (C30, 3.0E+07 kN/m²), then its first
+        ' section type (矩形, 2 m x 1.2 m) with H set to 1 m in its property grid.
         drv.Answer(Of BRD.frmMaterialAndSection)(
             Sub(m)
                 Field(Of Button)(m, "btnAddMaterial").PerformClick()
@@ -43,6 +43,8 @@ Public Class ModelElementsLoadsTests
             End Sub)
         drv.Answer(Of BRD.frmMaterialAndSection)(
             Sub(m)
+                Dim s = Field(Of PropertyGrid)(m, "propertyGridSection").SelectedObject
+                System.ComponentModel.TypeDescriptor.GetProperties(s)("H").SetValue(s, 1.0!)
                 Field(Of Button)(m, "btnAddSection").PerformClick()
                 m.Close()
             End Sub)
@@ -66,6 +68,8 @@ Public Class ModelElementsLoadsTests
         Assert.Equal(18, ALTAVEL.mainprog.JE1)
         Assert.Equal(15, ALTAVEL.mainprog.JEOR(14, 2))
         Assert.Equal(5.0!, CSng(ALTAVEL.mainprog.SXZ(1, 5)))
+        Assert.Equal(30000.0!, CSng(ALTAVEL.mainprog.SEG(1, 1)))
+        Assert.Equal({-1.0!, -1.0!}, {CSng(ALTAVEL.mainprog.SXZ(1, 4)), CSng(ALTAVEL.mainprog.SXZ(1, 8))})
         Assert.Equal(50.0!, CSng(ALTAVEL.mainprog.SXZ(17, 1)))
         Assert.Equal(11, ALTAVEL.mainprog.JLBR(3, 1))
         Assert.Equal(70.0!, CSng(ALTAVEL.mainprog.YXXJZZD))

@@ -44,7 +44,7 @@ namespace BRD.Tests
             Assert.Equal(new[] { 2 }, d.JVS);
             Assert.Equal(new float[] { 2, 0, 0, 2, 1.2f, 0 }, new[] { d.SSC[0, 0], d.SSC[1, 0], d.SSC[2, 0], d.SSC[0, 1], d.SSC[1, 1], d.SSC[2, 1] });
             Assert.Equal(1, d.JM0);
-            Assert.Equal(3.25e7f, d.SEG[0, 0]);
+            Assert.Equal(32500f, d.SEG[0, 0]);      // MPa, as ALTAVEL reads it
             Assert.Equal(25f, d.SEG[0, 2]);
             Assert.Equal(2, d.LXJH.dxdzs);
             Assert.Equal(70f, d.LXJH.xzh[1]);
