@@ -89,8 +89,8 @@ Partial Public Class HZ
         Me.Button9.Text = "车辆布载"
         Me.Button10.Text = "效率计算"
         Me.Button3.Text = "复制"
-        Me.Button1.Text = "填充"
-        Me.Button4.Text = "Excel"
+        Me.Button1.Text = "还原"
+        Me.Button4.Text = "保存"
         Me.Button2.Text = "帮助"
         '
         'SplitContainer5：上方工况与截面设置，下方荷载表格

@@ -154,6 +154,7 @@ Public Class ModelElementsLoadsTests
         Key(h, Keys.Enter)
         Assert.Equal("向前", h.QCHZXX.Rows(0).Cells(2).Value)
         h.QCHZXX.Rows(0).Cells(3).Value = "4.5"
+        Assert.Equal("保存", h.Button4.Text)
         Press(h.Button4)
         Assert.Equal({"当前页面数据已经保存 !"}, Said())
         drv.Messages.Clear()
@@ -188,6 +189,25 @@ Public Class ModelElementsLoadsTests
         Assert.Equal(2, ALTAVEL.mainprog.QCHZS(1))
         Assert.Equal(14.5!, CSng(ALTAVEL.mainprog.QCHZXXD(2, 1, 1)))
         Assert.Equal(-1, ALTAVEL.mainprog.QCHZXXI(2, 2, 1))
+    End Sub
+
+    ' 还原 on the layout (Button1): on a Yes the page goes back to the one last saved, without
+    ' the copied vehicle.
+    <Fact>
+    Public Sub LayoutRestoreGoesBackToTheSavedPage()
+        Dim h = PlaceVehicle()
+        drv.Answer(Of ALTAVEL.Copy)(
+            Sub(c)
+                c.Text4.Text = "10"
+                c.Command1.PerformClick()
+            End Sub)
+        Press(h.Button3)
+        Assert.Equal("2", h.Text1.Text)
+        Assert.Equal("还原", h.Button1.Text)
+        Press(h.Button1)
+        Assert.Equal({"是否确定还原本页面数据？"}, Said())
+        Assert.Equal("1", h.Text1.Text)
+        Assert.Equal(1, h.QCHZXX.RowCount)
     End Sub
 
     ' 计算 on the layout (Button8, the load efficiency): the influence-line input for the case is
