@@ -107,11 +107,7 @@ Public Class ModelFileViewTests
     ' (file1, caption as MainFormLoad sets it) reads it back through Open_filename.
     <Fact>
     Public Sub SavedModelOpensFromRecentFileList()
-        NewProject("bridge")
-        ALTAVEL.mainprog.SXZ(1, 5) = 25.0!
-        WriteModel("bridge.BLT")
-        ALTAVEL.mainprog.SXZ(1, 5) = 0
-        ALTAVEL.mainprog.OUTPath = ""
+        SavedModel("bridge.BLT")
         f.UltraToolbarsManager1.Tools("file1").SharedProps.Caption = "&1   " & dir & "\bridge.BLT"
         Click("file1")
         Assert.Equal(25.0!, ALTAVEL.mainprog.SXZ(1, 5))
@@ -122,11 +118,7 @@ Public Class ModelFileViewTests
     ' model is read in its project folder, the title names it and 材料 (guarded by OUTPath) opens.
     <Fact>
     Public Sub OpenFromFileDialogTakesTheProjectFolder()
-        NewProject("bridge")
-        ALTAVEL.mainprog.SXZ(1, 5) = 25.0!
-        WriteModel("liangqiao1.BLT")
-        ALTAVEL.mainprog.SXZ(1, 5) = 0
-        ALTAVEL.mainprog.OUTPath = ""
+        SavedModel("liangqiao1.BLT")
         Using drv As New DialogDriver
             drv.AnswerFileDialog(dir & "/liangqiao1.BLT")
             Click("打开")
@@ -267,6 +259,15 @@ Public Class ModelFileViewTests
         Assert.Equal(3, ALTAVEL.mainprog.JBV0)
         Assert.Equal(2.0!, ALTAVEL.mainprog.SSC(1, 2))
         Assert.Equal(-2.0!, ALTAVEL.mainprog.SSC(2, 1))
+    End Sub
+
+    ' A new project whose model (SXZ(1, 5) = 25) is written as name, then cleared, with no project open.
+    Private Sub SavedModel(name As String)
+        NewProject("bridge")
+        ALTAVEL.mainprog.SXZ(1, 5) = 25.0!
+        WriteModel(name)
+        ALTAVEL.mainprog.SXZ(1, 5) = 0
+        ALTAVEL.mainprog.OUTPath = ""
     End Sub
 
     ' Writes the model as a .BLT file through the unguarded backup writer (see above).
