@@ -29,13 +29,13 @@ Public Class ModelElementsLoadsTests
         Throw New MissingFieldException(o.GetType().Name, name)
     End Function
 
-    ' 梁桥 (setupbeambridge): the continuous-beam dialog takes spans 20+30+20 with a 2 m x 1.2 m
-    ' concrete rectangle; on Confirm the model holds its 14 deck elements and 4 supports and the
-    ' deck element screen opens on them.
+    ' 梁桥 (setupbeambridge): the continuous-beam dialog takes spans 20+30+20 with a 2 m x 1 m
+    ' concrete rectangle; on Confirm the model holds its 14 deck elements and 4 supports, 1 m deep,
+    ' the material's modulus in MPa, and the deck element screen opens on them.
     <Fact>
     Public Sub BeamBridgeAssistantCopiesTheThreeSpanBeam()
-        ' The library screen adds its first standard material (C30), then its first section type
-        ' (矩形, 2 m x 1.2 m).
+        ' The library screen adds its first standard material (C30, 3.0E+07 kN/m²), then its first
+        ' section type (矩形, 2 m x 1.2 m) with H set to 1 m in its property grid.
         drv.Answer(Of BRD.frmMaterialAndSection)(
             Sub(m)
                 Field(Of Button)(m, "btnAddMaterial").PerformClick()
@@ -43,6 +43,8 @@ Public Class ModelElementsLoadsTests
             End Sub)
         drv.Answer(Of BRD.frmMaterialAndSection)(
             Sub(m)
+                Dim s = Field(Of PropertyGrid)(m, "propertyGridSection").SelectedObject
+                System.ComponentModel.TypeDescriptor.GetProperties(s)("H").SetValue(s, 1.0!)
                 Field(Of Button)(m, "btnAddSection").PerformClick()
                 m.Close()
             End Sub)
@@ -66,6 +68,8 @@ Public Class ModelElementsLoadsTests
         Assert.Equal(18, ALTAVEL.mainprog.JE1)
         Assert.Equal(15, ALTAVEL.mainprog.JEOR(14, 2))
         Assert.Equal(5.0!, CSng(ALTAVEL.mainprog.SXZ(1, 5)))
+        Assert.Equal(30000.0!, CSng(ALTAVEL.mainprog.SEG(1, 1)))
+        Assert.Equal({-1.0!, -1.0!}, {CSng(ALTAVEL.mainprog.SXZ(1, 4)), CSng(ALTAVEL.mainprog.SXZ(1, 8))})
         Assert.Equal(50.0!, CSng(ALTAVEL.mainprog.SXZ(17, 1)))
         Assert.Equal(11, ALTAVEL.mainprog.JLBR(3, 1))
         Assert.Equal(70.0!, CSng(ALTAVEL.mainprog.YXXJZZD))
@@ -150,6 +154,7 @@ Public Class ModelElementsLoadsTests
         Key(h, Keys.Enter)
         Assert.Equal("向前", h.QCHZXX.Rows(0).Cells(2).Value)
         h.QCHZXX.Rows(0).Cells(3).Value = "4.5"
+        Assert.Equal("保存", h.Button4.Text)
         Press(h.Button4)
         Assert.Equal({"当前页面数据已经保存 !"}, Said())
         drv.Messages.Clear()
@@ -184,6 +189,25 @@ Public Class ModelElementsLoadsTests
         Assert.Equal(2, ALTAVEL.mainprog.QCHZS(1))
         Assert.Equal(14.5!, CSng(ALTAVEL.mainprog.QCHZXXD(2, 1, 1)))
         Assert.Equal(-1, ALTAVEL.mainprog.QCHZXXI(2, 2, 1))
+    End Sub
+
+    ' 还原 on the layout (Button1): on a Yes the page goes back to the one last saved, without
+    ' the copied vehicle.
+    <Fact>
+    Public Sub LayoutRestoreGoesBackToTheSavedPage()
+        Dim h = PlaceVehicle()
+        drv.Answer(Of ALTAVEL.Copy)(
+            Sub(c)
+                c.Text4.Text = "10"
+                c.Command1.PerformClick()
+            End Sub)
+        Press(h.Button3)
+        Assert.Equal("2", h.Text1.Text)
+        Assert.Equal("还原", h.Button1.Text)
+        Press(h.Button1)
+        Assert.Equal({"是否确定还原本页面数据？"}, Said())
+        Assert.Equal("1", h.Text1.Text)
+        Assert.Equal(1, h.QCHZXX.RowCount)
     End Sub
 
     ' 计算 on the layout (Button8, the load efficiency): the influence-line input for the case is
