@@ -72,6 +72,7 @@ Partial Module Input_OpenSees
                 PrintLine(f, "element elasticBeamColumn   " & LkN & "  " & XYZ_ELE.BeamN3(k, 0) & "  " & XYZ_ELE.BeamN3(k, 1) & "  " & XYZ_ELE.BeamCJ(BeamCJi).A & "  " & XYZ_ELE.BeamCJ(BeamCJi).E & "  " & h & "  " & XYZ_ELE.BeamCJ(BeamCJi).J0 & "  " & XYZ_ELE.BeamCJ(BeamCJi).Jy & "  " & XYZ_ELE.BeamCJ(BeamCJi).Jx & " " & FOR_label & " -mass " & mass)
             Next
         Next
+        beamNumEnd = LkN
     End Sub
 
 End Module

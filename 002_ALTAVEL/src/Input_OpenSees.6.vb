@@ -49,9 +49,8 @@ Partial Module Input_OpenSees
 
                 If eleload.Count > 0 Then
                     For Potn = beamNumStart To beamNumEnd
-                        ' eleload is indexed by element tag directly, so it must hold an entry for
-                        ' every tag up to beamNumEnd.
-                        PrintLine(f, " eleLoad -ele " & Potn & " -type -beamUniform " & " 0.0 " & -eleload(Potn) & ";")
+                        ' eleload holds one entry a beam, in tag order from beamNumStart.
+                        PrintLine(f, " eleLoad -ele " & Potn & " -type -beamUniform " & " 0.0 " & -eleload(Potn - beamNumStart) & ";")
                     Next
                 End If
 
