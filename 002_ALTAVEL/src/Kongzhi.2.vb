@@ -11,6 +11,8 @@ Partial Public Class Kongzhi
     Public Sub JFDJCAL()
         Dim DIRERR As String
         Dim locatein As Integer
+        Call GetLoad(LoadP)
+        If GetNode_Force(XYZ_Ele, LoadP, LoadF) = False Then PROSTOP() : Exit Sub
         ' Any failing statement is skipped and execution continues with the next one.
         On Error Resume Next
         Dim FLENAMeTes As String

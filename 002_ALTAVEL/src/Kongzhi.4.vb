@@ -34,6 +34,8 @@ L0:
     ''' </summary>
     Friend Sub OPENSEESCAL()
         Dim RNNF As Integer, tcl As String
+        Call GetLoad(LoadP)
+        If GetNode_Force(XYZ_Ele, LoadP, LoadF) = False Then PROSTOP() : Exit Sub
         tcl = Strings.Left(filename, Len(filename) - 4) & ".tcl"
         RNNF = FreeFile()
         FileOpen(RNNF, tcl, OpenMode.Output)

@@ -29,19 +29,90 @@ Public Class RunTests
         Assert.True(GetType(PRIDELIO.MyDll3D).GetMethod("GetModelM", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(New PRIDELIO.MyDll3D, args))
         ALTAVEL.mainprog.XYZ_Ele = args(2)
         ALTAVEL.mainprog.LISANFA = 0
-        ALTAVEL.mainprog.JSFANGAN = 1
-        ALTAVEL.mainprog.ZhenXingNumberbak = 3
+        ALTAVEL.mainprog.JSFANGAN = 0
+        ALTAVEL.mainprog.ZIZHONG = 1
     End Sub
 
-    ' 计算 with JFDJ (Kongzhi key C, jfdj_opensees 3), then with OpenSees (1): JFDJCAL writes the
-    ' beam's nodes to <name>.jfd in the solver folder (WINHR_WIN, set when the licence is
-    ' registered) and starts JFDJ32 with input, output and scratch folder; OPENSEESCAL writes the
-    ' .tcl whose results go to <name>.out, the file the result query reads. Both report the run.
+    ' 新建, the deck cut into five 2 m elements, two vehicle cases with a 汽-20 at 3 m and at 7 m;
+    ' then FEMMODEL's steps for a static run (Enterexit's settings, the backups, the FE model).
+    ' Behind the checks: the section outline that PRIDELIO's ElementWebS hands the support and
+    ' wheel placing (a 1 m square, as the default section) is set here, since its licence check
+    ' refuses; the calculation runs only with the dongle found, so the G10 backup is written so;
+    ' and the model is built by GetModelM, behind SET3D.GetModel's licence check.
+    Private Sub TwoCaseModel()
+        ALTAVEL.mainprog.LoadF = Nothing   ' no loads left from a run before
+        ALTAVEL.mainprog.JMK = {1, 1}
+        ReDim ALTAVEL.mainprog.SXZB(1, 1, 8)
+        For i = 0 To 1
+            For Each p In {1, 7} : ALTAVEL.mainprog.SXZB(i, 1, p) = -0.5 : Next
+            For Each p In {3, 5} : ALTAVEL.mainprog.SXZB(i, 1, p) = 0.5 : Next
+            For Each p In {6, 8} : ALTAVEL.mainprog.SXZB(i, 1, p) = 1 : Next
+        Next
+        NewProject()
+        Dim q = Open(Of ALTAVEL.qiaomianxi)("桥面系单元")
+        q.Text1.Text = "5"
+        q.danyuanxinxi.Rows(0).Cells(7).Value = "2"
+        Press(q.Command3)
+        Dim g = Open(Of ALTAVEL.GkDef)("定义工况")
+        g.Text1.Text = "2"
+        Key(g.Text1, Keys.Enter)
+        For Each row As DataGridViewRow In g.GKDY.Rows
+            row.Cells(1).Value = "桥面系" : row.Cells(2).Value = "1" : row.Cells(3).Value = "2"
+            row.Cells(4).Value = "负弯矩" : row.Cells(5).Value = "车辆荷载" : row.Cells(6).Value = "支点负弯矩"
+        Next
+        Press(g.Command3)
+        Dim y = Open(Of ALTAVEL.SYhezaiDef)("定义试验荷载")
+        y.TextQCLX.Text = "1"
+        Key(y.TextQCLX, Keys.Enter)
+        y.QCLX.CurrentCell = y.QCLX.Rows(0).Cells(1)
+        Press(y.QiChe20B)
+        Press(y.Command6)
+        Dim h = Open(Of ALTAVEL.HZ)("试验荷载布置")
+        For c = 1 To 2
+            h.jieduanhao.SelectedIndex = c - 1
+            h.Text1.Text = "1"
+            Key(h, Keys.Enter)
+            h.QCHZXX.Rows(0).Cells(3).Value = (4 * c - 1).ToString()
+            Press(h.Button4)
+        Next
+        Assert.Equal({3.0!, 7.0!}, {CSng(ALTAVEL.mainprog.QCHZXXD(1, 1, 1)), CSng(ALTAVEL.mainprog.QCHZXXD(1, 1, 2))})
+        ' the plan coordinates, as the main window's first paint leaves them
+        ALTAVEL.Drawpicture.PMSXZB()
+        ALTAVEL.mainprog.JSFANGAN = 0
+        ALTAVEL.mainprog.ZIZHONG = 1
+        ALTAVEL.mainprog.ShiYan = 1
+        ALTAVEL.READWRITE.SAVEBAK()
+        ALTAVEL.lineandface.Change_To_Gda()
+        ALTAVEL.mainprog.ZDCCMODE = True
+        ALTAVEL.READWRITE.SAVEG10BAK()
+        ALTAVEL.mainprog.ZDCCMODE = False
+        ALTAVEL.READWRITE.OPENBLTBAK()
+        GetType(PRIDELIO.MyDll3D).Assembly.GetType("PRIDELIO.mainprog3D").GetField("File_Path").SetValue(Nothing, My.Computer.FileSystem.SpecialDirectories.MyPictures)
+        Dim args() As Object = {True, ALTAVEL.mainprog.JMWGLX, Nothing}
+        Assert.True(GetType(PRIDELIO.MyDll3D).GetMethod("GetModelM", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(New PRIDELIO.MyDll3D, args))
+        ALTAVEL.mainprog.XYZ_Ele = args(2)
+        ALTAVEL.mainprog.NODEF.NodeFunctionNo = 0
+        Assert.True(ALTAVEL.lineandface.SetNodeFunction(ALTAVEL.mainprog.NODEF, ALTAVEL.mainprog.XYZ_Ele))
+        drv.Messages.Clear()
+    End Sub
+
+    ' The messages shown, less PRIDELIO's licence refusal.
+    Private Function Said() As String()
+        Return drv.Messages.Where(Function(m) Not m.Contains("三维建模模块未经授权")).ToArray()
+    End Function
+
+    ' 计算 on the solid model (Kongzhi key C): with JFDJ (jfdj_opensees 3), JFDJCAL writes the
+    ' nodes and the load steps to <name>.jfd in the solver folder (WINHR_WIN, set when the
+    ' licence is registered): each case's wheel loads at its time (case 1 at 1.9, case 2 at 2.9),
+    ' then self-weight; and starts JFDJ32 with input, output and scratch folder. With OpenSees
+    ' (1), on the model built anew, OPENSEESCAL writes the .tcl: self-weight and the two cases
+    ' as three steps, its results to <name>.out, the file the result query reads. Both report
+    ' the run.
     <Fact>
     Public Sub AnalysisRunWritesTheModelAndStartsTheSolver()
-        BeamModel()
         Directory.CreateDirectory(dir & "\jfd")
         ALTAVEL.READWRITE.WritePrivateFileString("Compatibility", "WINHR_WIN", dir & "\jfd\", dir & "\ElmeBex.bmp")
+        TwoCaseModel()
         Using k As New ALTAVEL.Kongzhi
             k.RadioB_JFDJ.Checked = True
             k.JFDJCAL()
@@ -49,20 +120,41 @@ Public Class RunTests
             Dim jfd = File.ReadAllLines(Path.Combine(dir, "jfd", "bridge.jfd"))
             Assert.Contains(jfd, Function(l) l.StartsWith(ALTAVEL.Drawpicture.FORMATL(n, 6)) AndAlso l.Length = 66)
             Assert.Equal("stop", jfd.Last())
-            Assert.Matches("^计算节点数：" & n & "，结构计算时间:\d+秒。结构计算完毕 ！$", drv.Messages.Single())
+            Assert.Matches("^计算节点数：" & n & "，结构计算时间:\d+秒。结构计算完毕 ！$", Said().Single())
+            ' the wheel loads (MN) of each case: the front axle (70 kN) at 3 m, both (200 kN) at 7 m
+            Dim steps = jfd.Where(Function(l) l.Length = 36 AndAlso l.Substring(11, 5) = "    1").ToLookup(Function(l) l.Substring(26), Function(l) CSng(l.Substring(16, 10)))
+            Assert.Equal({"      1.90", "      2.90"}, steps.Select(Function(s) s.Key))
+            Assert.Equal(-70.0!, steps("      1.90").Sum(), 0)
+            Assert.Equal(-200.0!, steps("      2.90").Sum(), 0)
 
             drv.Messages.Clear()
+            TwoCaseModel()
             k.RadioB_OS.Checked = True
             k.OPENSEESCAL()
             Dim tcl = File.ReadAllText(Directory.GetFiles(dir, "*.tcl").Single())
             Assert.Matches("node +" & n & " ", tcl)
-            Assert.Contains("element elasticBeamColumn   2  3  5", tcl)
+            Assert.Contains("(NSTE)    =  3""", tcl)
+            Assert.Equal(steps.Sum(Function(s) s.Count()), Text.RegularExpressions.Regex.Matches(tcl, "\nload ").Count)
             Assert.Contains("[open """ & (dir & "\bridge.out").Replace("\", "/") & """", tcl)
-            Assert.Equal({"计算节点数：" & n & "，结构计算完毕 ！"}, drv.Messages)
+            Assert.Equal({"计算节点数：" & n & "，结构计算完毕 ！"}, Said())
             ' JFDJ64 after OpenSees hands the run back to JFDJCAL (which starts JFDJ64.exe)
             k.RadioB_JFDJ64.Checked = True
             Assert.Equal(3, ALTAVEL.mainprog.JFDJ_OpenSees)
         End Using
+    End Sub
+
+    ' The OpenSees input of a beam model (计算 with OpenSees on the two-span beam, static): every
+    ' beam takes its self-weight, and the beam forces are written for every beam.
+    <Fact>
+    Public Sub OpenSeesInputLoadsAndReportsEveryBeam()
+        BeamModel()
+        Using k As New ALTAVEL.Kongzhi
+            k.OPENSEESCAL()
+        End Using
+        Dim tcl = File.ReadAllText(Directory.GetFiles(dir, "*.tcl").Single())
+        Dim beams = ALTAVEL.mainprog.XYZ_Ele.Beam + 1
+        Assert.Contains("eleLoad -ele " & beams & " -type -beamUniform ", tcl)
+        Assert.Contains("set eleNumEnd " & beams & " ;", tcl)
     End Sub
 
     ' 新建 through Newprogram, then the deck cut into ten 1 m elements on 桥面系单元 (11 nodes:
