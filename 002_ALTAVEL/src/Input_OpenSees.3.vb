@@ -35,7 +35,7 @@ Partial Module Input_OpenSees
                 ' Mass per unit length (A*D/9.81) is used for the -rho value.
                 Gr1 = XYZ_Ele.TrussGroupA(Lk) * XYZ_Ele.TrussGroupD(Lk) / 9.81
                 PT1 = New Point3D(XYZ_Ele.X(XYZ_Ele.TrussN1(kG)), XYZ_Ele.Y(XYZ_Ele.TrussN1(kG)), XYZ_Ele.Z(XYZ_Ele.TrussN1(kG)))
-                PT2 = New Point3D(XYZ_Ele.X(XYZ_Ele.TrussN2(kG, 1)), XYZ_Ele.Y(XYZ_Ele.TrussN2(kG, 1)), XYZ_Ele.Z(XYZ_Ele.TrussN2(kG, 1)))
+                PT2 = New Point3D(XYZ_Ele.X(XYZ_Ele.TrussN2(kG)), XYZ_Ele.Y(XYZ_Ele.TrussN2(kG)), XYZ_Ele.Z(XYZ_Ele.TrussN2(kG)))
 
                 l0 = Calculate_Length(PT1, PT2)
 
@@ -53,9 +53,9 @@ Partial Module Input_OpenSees
                     End If
                 End If
                 For k = 0 To 1
-                    Dim tempNum As Integer = XYZ_Ele.TrussN2(kG, k)
+                    Dim tempNum As Integer = If(k = 0, XYZ_Ele.TrussN1(kG), XYZ_Ele.TrussN2(kG))
                     If Not dict_truss_gravity.ContainsKey(tempNum) Then
-                        ' Half of each member's weight goes to TrussN2(kG,0) and TrussN2(kG,1).
+                        ' Half of each member's weight goes to TrussN1(kG) and TrussN2(kG).
                         ' Gr1*9.81 gives back A*D, so with A=0.01, D=78.5 and l0=2 each node gets
                         ' 0.785.
                         dict_truss_gravity.Add(tempNum, l0 * Gr1 * 9.81 * 0.5)

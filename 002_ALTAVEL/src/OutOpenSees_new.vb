@@ -23,9 +23,9 @@ Module OutOpenSees_new
         PrintLine(f, "#*************************************************** ")
 
         PrintLine(f, "wipe")
-        ' Shadows the module-level ndf; 3 when solid elements exist, and this local value, not the
-        ' module one, goes to the model line and the load writer.
-        Dim ndf As Integer = 6     ''be applied to the case when node has no rotational inertia,such as truss.
+        ' The module-level ndf, which the node writer's fix lines read too; 3 when solid elements
+        ' exist.
+        ndf = 6     ''be applied to the case when node has no rotational inertia,such as truss.
 
         If XYZ_Ele.SolidGN <> -1 Then
             ndf = 3

@@ -33,26 +33,35 @@ Public Class RunTests
         ALTAVEL.mainprog.ZIZHONG = 1
     End Sub
 
-    ' 新建, the deck cut into five 2 m elements, two vehicle cases with a 汽-20 at 3 m and at 7 m;
-    ' then FEMMODEL's steps for a static run (Enterexit's settings, the backups, the FE model).
-    ' Behind the checks: the section outline that PRIDELIO's ElementWebS hands the support and
-    ' wheel placing (a 1 m square, as the default section) is set here, since its licence check
-    ' refuses; the calculation runs only with the dongle found, so the G10 backup is written so;
-    ' and the model is built by GetModelM, behind SET3D.GetModel's licence check.
+    ' 新建, the deck cut into five 2 m elements with a 1 m square section (an outline on 截面信息),
+    ' two vehicle cases with a 汽-20 at 3 m and at 7 m; then FEMMODEL's steps for a static run
+    ' (Enterexit's settings, the backups, the FE model). Behind the checks: the section outline
+    ' that PRIDELIO's ElementWebS hands the placing of the default supports and of the wheels is
+    ' set here, since its licence check refuses; the calculation runs only with the dongle found,
+    ' so the G10 backup is written so; and the model is built by GetModelM, behind
+    ' SET3D.GetModel's licence check.
     Private Sub TwoCaseModel()
         ALTAVEL.mainprog.LoadF = Nothing   ' no loads left from a run before
+        Dim square = {-0.5!, 0!, 0.5!, 0!, 0.5!, -1.0!, -0.5!, -1.0!}
         ALTAVEL.mainprog.JMK = {1, 1}
         ReDim ALTAVEL.mainprog.SXZB(1, 1, 8)
-        For i = 0 To 1
-            For Each p In {1, 7} : ALTAVEL.mainprog.SXZB(i, 1, p) = -0.5 : Next
-            For Each p In {3, 5} : ALTAVEL.mainprog.SXZB(i, 1, p) = 0.5 : Next
-            For Each p In {6, 8} : ALTAVEL.mainprog.SXZB(i, 1, p) = 1 : Next
+        For i = 1 To 8
+            ALTAVEL.mainprog.SXZB(0, 1, i) = square(i - 1)
+            ALTAVEL.mainprog.SXZB(1, 1, i) = square(i - 1)
         Next
         NewProject()
         Dim q = Open(Of ALTAVEL.qiaomianxi)("桥面系单元")
         q.Text1.Text = "5"
         q.danyuanxinxi.Rows(0).Cells(7).Value = "2"
         Press(q.Command3)
+        Dim j = Open(Of ALTAVEL.Jiemian)("截面信息")
+        j.biankuan.Rows.Clear()
+        For i = 0 To 8 Step 2
+            j.biankuan.Rows.Add(i \ 2 + 1, square(i Mod 8), square(i Mod 8 + 1), "-1")
+        Next
+        j.jieman.Rows(0).Cells(1).Value = "5"
+        Press(j.Ok)
+        Assert.Equal(-1.0!, CSng(ALTAVEL.mainprog.SXZ(1, 4)))
         Dim g = Open(Of ALTAVEL.GkDef)("定义工况")
         g.Text1.Text = "2"
         Key(g.Text1, Keys.Enter)
@@ -121,7 +130,7 @@ Public Class RunTests
             Assert.Contains(jfd, Function(l) l.StartsWith(ALTAVEL.Drawpicture.FORMATL(n, 6)) AndAlso l.Length = 66)
             Assert.Equal("stop", jfd.Last())
             Assert.Matches("^计算节点数：" & n & "，结构计算时间:\d+秒。结构计算完毕 ！$", Said().Single())
-            ' the wheel loads (MN) of each case: the front axle (70 kN) at 3 m, both (200 kN) at 7 m
+            ' the wheel loads (kN) of each case: the front axle (70 kN) at 3 m, both (200 kN) at 7 m
             Dim steps = jfd.Where(Function(l) l.Length = 36 AndAlso l.Substring(11, 5) = "    1").ToLookup(Function(l) l.Substring(26), Function(l) CSng(l.Substring(16, 10)))
             Assert.Equal({"      1.90", "      2.90"}, steps.Select(Function(s) s.Key))
             Assert.Equal(-70.0!, steps("      1.90").Sum(), 0)
@@ -134,13 +143,34 @@ Public Class RunTests
             Dim tcl = File.ReadAllText(Directory.GetFiles(dir, "*.tcl").Single())
             Assert.Matches("node +" & n & " ", tcl)
             Assert.Contains("(NSTE)    =  3""", tcl)
-            Assert.Equal(steps.Sum(Function(s) s.Count()), Text.RegularExpressions.Regex.Matches(tcl, "\nload ").Count)
+            Assert.Equal(steps.Sum(Function(s) s.Count()), Text.RegularExpressions.Regex.Matches(tcl, "\nload +\d+ 0  0  ").Count)
             Assert.Contains("[open """ & (dir & "\bridge.out").Replace("\", "/") & """", tcl)
             Assert.Equal({"计算节点数：" & n & "，结构计算完毕 ！"}, Said())
             ' JFDJ64 after OpenSees hands the run back to JFDJCAL (which starts JFDJ64.exe)
             k.RadioB_JFDJ64.Checked = True
             Assert.Equal(3, ALTAVEL.mainprog.JFDJ_OpenSees)
         End Using
+    End Sub
+
+    ' The supports of the solid model in the OpenSees input (计算 with OpenSees): the default
+    ' supports become strut elements from the deck to restrained nodes, which are fixed in the
+    ' three freedoms of the solid model's nodes.
+    <Fact>
+    Public Sub OpenSeesInputHoldsTheSolidDeckOnItsSupports()
+        TwoCaseModel()
+        Using k As New ALTAVEL.Kongzhi
+            k.OPENSEESCAL()
+        End Using
+        Dim tcl = File.ReadAllText(Directory.GetFiles(dir, "*.tcl").Single())
+        Dim x = ALTAVEL.mainprog.XYZ_Ele
+        Dim fixes = Text.RegularExpressions.Regex.Matches(tcl, "\nfix (\d+) 1 1 1 ?\r?\n").Cast(Of Text.RegularExpressions.Match).Select(Function(m) CInt(m.Groups(1).Value)).ToArray()
+        Assert.Equal(Enumerable.Range(1, x.Node).Where(Function(i) x.Restrict(i) < 0), fixes)
+        Assert.Contains("model BasicBuilder -ndm 3 -ndf 3", tcl)
+        Assert.Equal(10, x.Truss + 1)
+        For t = 0 To x.Truss
+            Assert.Contains("element truss " & t + 1 & " " & x.TrussN1(t) & " " & x.TrussN2(t) & " ", tcl)
+            Assert.Contains(CInt(x.TrussN2(t)), fixes)
+        Next
     End Sub
 
     ' The OpenSees input of a beam model (计算 with OpenSees on the two-span beam, static): every
