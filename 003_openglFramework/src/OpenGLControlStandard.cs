@@ -729,8 +729,8 @@ namespace openglFramework
         }
         public void BackView()
         {
-            rotAxis.x = -1.0f; rotAxis.y = 0.0f; rotAxis.z = 0.0f;
-            rotAngle = 0.0f;
+            rotAxis.x = 0.0f; rotAxis.y = 1.0f; rotAxis.z = 0.0f;
+            rotAngle = MU.degToRad(180);
             UpdateCameraQuat(false);
             ZoomFit();
         }

@@ -154,6 +154,19 @@ namespace openglFramework
 
         public TriangularFace(List<Node> three, Color color) : this(three[0], three[1], three[2], color) { }
 
+        /// <summary>Two triangles are equal when they have the same three nodes (Node ==, by
+        /// position) in any order, as a face cut from both elements beside it.</summary>
+        public static bool operator ==(TriangularFace a, TriangularFace b)
+        {
+            if (ReferenceEquals(a, b)) return true;
+            if (ReferenceEquals(a, null) || ReferenceEquals(b, null)) return false;
+            return a.nodes.TrueForAll(n => b.nodes.Exists(m => m == n)) && b.nodes.TrueForAll(n => a.nodes.Exists(m => m == n));
+        }
+
+        public static bool operator !=(TriangularFace a, TriangularFace b) { return !(a == b); }
+        public override bool Equals(object obj) { return base.Equals(obj); }
+        public override int GetHashCode() { return base.GetHashCode(); }
+
         /// <summary>Distance from pt to the triangle's centre.</summary>
         public float Ptprecision(Point3D pt)
         {

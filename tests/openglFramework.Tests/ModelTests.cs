@@ -11,14 +11,17 @@ namespace openglFramework.Tests
 {
     public class ModelTests
     {
-        /// <summary>A unit brick whose nodes carry the stress stress(node) for step 1.</summary>
-        static Bridge3DShow Brick(Func<Point3D, StressVector> stress)
+        /// <summary>A unit brick (with twoBricks a second one beside it, x from 1 to 2) whose
+        /// nodes carry the stress stress(node) for step 1.</summary>
+        static Bridge3DShow Brick(Func<Point3D, StressVector> stress, bool twoBricks = false)
         {
             Bridge3DShow m = new Bridge3DShow();
-            float[,] p = { { 0, 0, 0 }, { 1, 0, 0 }, { 1, 1, 0 }, { 0, 1, 0 }, { 0, 0, 1 }, { 1, 0, 1 }, { 1, 1, 1 }, { 0, 1, 1 } };
-            for (int i = 0; i < 8; i++) m.AddNodeValue(i + 1, new Point3D(p[i, 0], p[i, 1], p[i, 2]));
+            float[,] p = { { 0, 0, 0 }, { 1, 0, 0 }, { 1, 1, 0 }, { 0, 1, 0 }, { 0, 0, 1 }, { 1, 0, 1 }, { 1, 1, 1 }, { 0, 1, 1 },
+                           { 2, 0, 0 }, { 2, 1, 0 }, { 2, 0, 1 }, { 2, 1, 1 } };
+            for (int i = 0; i < (twoBricks ? 12 : 8); i++) m.AddNodeValue(i + 1, new Point3D(p[i, 0], p[i, 1], p[i, 2]));
             m.AddSolidSerie(1, "solid");
             Assert.True(m.AddSolid(1, 1, 1, 2, 3, 4, 5, 6, 7, 8, Color.Red));
+            if (twoBricks) Assert.True(m.AddSolid(1, 2, 2, 9, 10, 3, 6, 11, 12, 7, Color.Red));
             foreach (Node n in m.NodeList.Values)
                 n.TmpStress[1] = new List<StressVector> { stress(n.PosOrigin) };
             m.GetNodeStressByManyNodes(1);
@@ -40,6 +43,18 @@ namespace openglFramework.Tests
             OpenGLControlProfessional section = new OpenGLControlProfessional();
             Assert.True(m.ProSection(1, new Rectangular(centre, across, normal, 1, 1), StressType.X_STRESS, 1, section));
             Assert.Equal(2, section.entities.Values.OfType<TriangularFace>().Count());
+        }
+
+        [Fact]
+        public void SectionOnTheFaceBetweenTwoBricksCountsTheFaceOnce()
+        {
+            Bridge3DShow m = Brick(p => new StressVector(100, 0, 0, 0, 0, 0, 0, 0), true);
+            Point3D centre = new Point3D(1, 0.5f, 0.5f);
+            Vector normal = new Vector(1, 0, 0), across = new Vector(0, 1, 0);
+            m.GetsubdivisionCells(1, new Rectangular(centre, across, normal, 1, 1));
+            double n = 0, qx = 0, qy = 0, mx = 0, my = 0, m0 = 0;
+            Assert.True(m.SectionIntegral(1, normal, across, centre, 1, 1, 1, ref n, ref qx, ref qy, ref mx, ref my, ref m0));
+            Assert.Equal(0.1, n, 4);
         }
 
         [Fact]

@@ -262,6 +262,36 @@ namespace openglFramework.Tests
             }
         }
 
+        /// <summary>The mean x of the red (brick) pixels, as a share of the view's width.</summary>
+        static double RedCentre(Scene s)
+        {
+            s.View.MakeRenderingContextCurrent();
+            using (Bitmap b = s.View.GetPictrue())
+            {
+                double sum = 0; int n = 0;
+                for (int x = 0; x < b.Width; x++)
+                    for (int y = 0; y < b.Height; y++)
+                        if (Scene.Red(b.GetPixel(x, y))) { sum += x; n++; }
+                Assert.True(n > 500);
+                return sum / n / b.Width;
+            }
+        }
+
+        [Fact]
+        public void BackViewSeesTheModelFromBehind()
+        {
+            using (Scene s = new Scene())
+            {
+                s.Model.ShowModelWithoutResult(s.View, new ProgressBar(), Color.Black);
+                s.Fit();
+                // The brick (x 0 to 1) stands left of the beam and truss (x 2) from the front,
+                // right of them from behind.
+                Assert.True(RedCentre(s) < 0.45);
+                s.View.BackView();
+                Assert.True(RedCentre(s) > 0.55);
+            }
+        }
+
         [Fact]
         public void LabelsAndMeasuringPointsAreDrawn()
         {
