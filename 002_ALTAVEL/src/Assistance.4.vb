@@ -98,6 +98,9 @@ Partial Module Assistance
         outpaths(0) = 1
         outpaths(1) = 1
         ShowResult3D.ProgressBarinitil()
+        ' The window stays hidden and is never laid out, so its view takes the size of _3DMXOUT's.
+        ShowResult3D.ProgressBar.Dock = DockStyle.None
+        ShowResult3D.ProgressBar.Size = New Size(500, 300)
         curElement.ShowModelWithResult(ShowResult3D.ProgressBar, outpaths)
         ShowResult3D.ProgressBar.RotAxis = New Geometry.Vector(0.7!, 0.7!, 0.2!)
         ShowResult3D.ProgressBar.rotAngle = Geometry.MU.degToRad(45.0F)

@@ -193,9 +193,11 @@ namespace openglFramework
             base.OnHandleDestroyed(e);
         }
 
-        /// <summary>GL calls go to the current context; each control makes its own current first.</summary>
+        /// <summary>GL calls go to the current context; each control makes its own current first
+        /// (a control not shown yet gets its window and context here, as for GetPictrue).</summary>
         public void MakeRenderingContextCurrent()
         {
+            if (!IsHandleCreated) CreateHandle();
             renderingContext.MakeCurrent();
         }
 

@@ -23,26 +23,28 @@ Public Class AnalysisTests
     End Function
 
     ' An OpenSees result file (BLTS) as the Tcl script of OutOpenSees_new/Input_OpenSees writes
-    ' it: one 8-node brick, self-weight and one load case, displacements and solid stresses.
-    Friend Shared Sub WriteBrickResult(ByVal file As String)
+    ' it: one 8-node brick, self-weight and one load case (or two), displacements and solid
+    ' stresses.
+    Friend Shared Sub WriteBrickResult(ByVal file As String, Optional ByVal cases As Integer = 1)
         Dim xyz = {{0, 0, 0}, {1, 0, 0}, {1, 1, 0}, {0, 1, 0}, {0, 0, 1}, {1, 0, 1}, {1, 1, 1}, {0, 1, 1}}
         Dim w As New List(Of String) From {"结构非线性动静力分析系统  BLTS", "", "", " NODAL  COORDINATES", "", "NODE    Tag       X          Y          Z", ""}
         For i = 1 To 8
             w.Add(String.Format("node {0,5} {1,10:F4} {2,10:F4} {3,10:F4} ", i, xyz(i - 1, 0), xyz(i - 1, 1), xyz(i - 1, 2)))
         Next
         w.AddRange({"ELEMENT      TYPE     TAG    II    JJ    KK    LL    MM     NN    PP    QQ", "", "element stdBrick  1 1 2 3 4 5 6 7 8", "",
-                    "NUMBER OF TIME STEPS . . . . . . . . . . . .(NSTE)    =  2"})
-        For stp = 0 To 1
-            w.AddRange({"", If(stp = 0, "  ANALYSIS RESULTS FOR LOADCASE GRAVITY ", "  ANALYSIS RESULTS FOR LOADCASE  1"), "", "", "", "  D I S P L A C E M E N T S", "",
+                    "NUMBER OF TIME STEPS . . . . . . . . . . . .(NSTE)    =  " & (cases + 1)})
+        For stp = 0 To cases
+            w.AddRange({"", If(stp = 0, "  ANALYSIS RESULTS FOR LOADCASE GRAVITY ", "  ANALYSIS RESULTS FOR LOADCASE  " & stp), "", "", "", "  D I S P L A C E M E N T S", "",
                         "NODE             X-DISPLACEMENT    Y-DISPLACEMENT    Z-DISPLACEMENT    X-ROTATION    Y-ROTATION    Z-ROTATION", ""})
             ' self-weight: every node 1 mm down; load case: node i goes down i mm more
             For i = 1 To 8
                 w.Add(String.Format("node {0,5} 0.000000E+00 0.000000E+00 {1:E6} 0.000000E+00 0.000000E+00 0.000000E+00 ", i, -0.001 * (1 + stp * i)))
             Next
             w.AddRange({"", "", " S T R E S S   C A L C U L A T I O N S   F O R    S O L I D   E L E M E N T ", ""})
-            ' sx in kPa at point i: -1000 under self-weight, -1000 - 500 i with the load case
+            ' sx in kPa at point i: -1000 under self-weight, -1000 - 500 i with load case 1
+            ' (case 2: -1000 - 500 (9 - i))
             For i = 1 To 8
-                w.Add(String.Format("1 {0} {1} 0 0 0 0 0", i, -1000 - stp * 500 * i))
+                w.Add(String.Format("1 {0} {1} 0 0 0 0 0", i, -1000 - Math.Sign(stp) * 500 * If(stp = 2, 9 - i, i)))
             Next
             w.Add("")
         Next

@@ -79,6 +79,28 @@ Public Class ReportTests
         End Using
     End Sub
 
+    ' 导入实测数据 → 生成试验数据表 first reads the results (READOUTFILE), which renders each load
+    ' case's contours in the hidden result window for the report: each picture shows the model
+    ' at a readable size (most of it off the background), coloured for its case.
+    <Fact>
+    Public Sub ReportContoursShowTheModelOfEachCase()
+        AnalysisTests.WriteBrickResult(ResultTests.Project(dir), 2)
+        Assert.True(ALTAVEL.Assistance.READOUTFILE())
+        Dim pics = {1, 2}.Select(Function(c) New Drawing.Bitmap(Path.Combine(dir, "结构应力云图(X向)", "工况" & c & "应力云图(X向).jpg"))).ToArray()
+        Dim bg = Drawing.Color.MidnightBlue, model = 0, differ = 0
+        For x = 0 To pics(0).Width - 1
+            For y = 0 To pics(0).Height - 1
+                Dim a = pics(0).GetPixel(x, y), b = pics(1).GetPixel(x, y)
+                If Math.Abs(CInt(a.R) - bg.R) + Math.Abs(CInt(a.G) - bg.G) + Math.Abs(CInt(a.B) - bg.B) > 60 Then model += 1
+                If Math.Abs(CInt(a.R) - b.R) + Math.Abs(CInt(a.G) - b.G) + Math.Abs(CInt(a.B) - b.B) > 60 Then differ += 1
+            Next
+        Next
+        Assert.True(pics(0).Width >= 400, pics(0).Size.ToString())
+        Assert.True(model > pics(0).Width * pics(0).Height \ 4, model.ToString())
+        Assert.True(differ > pics(0).Width * pics(0).Height \ 10, differ.ToString())
+        For Each p In pics : p.Dispose() : Next
+    End Sub
+
     ' 计算书 on the result window (Button_Word), answered Yes: the report holds the title, the
     ' result picture taken before and the measuring-point table as the point query filled it.
     <Fact>

@@ -9,7 +9,7 @@ Public Class ResultTests
     ' level road along x (stake s, offset o lie at x = s, y = -o), no measuring points or regions,
     ' and no deck elements (so the automatic deformation scale, deck length / 20 over the largest
     ' displacement, is 0: the original structure is shown).
-    Private Shared Function Project(dir As String) As String
+    Friend Shared Function Project(dir As String) As String
         ALTAVEL.mainprog.OUTPath = dir & "\"
         ALTAVEL.mainprog.filename = Path.Combine(dir, "bridge.BLT")
         ALTAVEL.mainprog.outfilename = Path.Combine(dir, "bridge.out")
