@@ -401,6 +401,8 @@ l1:     sf.Close()
             End If
             DataGridViewCD.Visible = True
             DataGridViewCD.Rows.Clear()
+            ' 类型列的名称，与测点布置窗口相同
+            LeiXing(1) = "应力" : LeiXing(2) = "位移"
             For i As Integer = 1 To CDZS
                 ' Stage 1 lists every point. Later stages list only the points whose CedianXXG
                 ' equals TimeStep-1.

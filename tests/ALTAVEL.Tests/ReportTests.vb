@@ -102,18 +102,25 @@ Public Class ReportTests
     End Sub
 
     ' 计算书 on the result window (Button_Word), answered Yes: the report holds the title, the
-    ' result picture taken before and the measuring-point table as the point query filled it.
+    ' result picture taken before and the measuring-point table as the point query (测点查询 of
+    ' a stress point of load case 1 in the brick of ResultTests) filled it.
     <Fact>
     Public Sub CalculationReportHoldsPicturesAndPointResults()
-        ALTAVEL.mainprog.OUTPath = dir & "\"
+        AnalysisTests.WriteBrickResult(ResultTests.Project(dir))
         ALTAVEL.mainprog.filename = dir & "\bridge.BLT"
+        ALTAVEL.mainprog.CDZS = 1
+        ALTAVEL.Assistance.GKCD = {0, 1}
+        ALTAVEL.mainprog.CedianXXD = New Single(1, 4) {{0, 0, 0, 0, 0}, {0.5, -0.5, 0.5, 0, 0}}
+        ALTAVEL.mainprog.CedianXXI = {0, 1} : ALTAVEL.mainprog.CedianXXG = {0, 1} : ALTAVEL.mainprog.CedianXXS = {"", "S1"}
         ALTAVEL.OUTJSS.ResultModel3D = Path.Combine(dir, "结果模型.jpg")
         Using b As New Drawing.Bitmap(40, 30)
             b.Save(ALTAVEL.OUTJSS.ResultModel3D, Drawing.Imaging.ImageFormat.Jpeg)
         End Using
         Dim r As New ALTAVEL.ShowResult3D
         Try
-            r.DataGridViewCD.Rows.Add("1", "S1", "应力", "1", "0.5", "-0.5", "0.5", "0", "0", "-2.250", "", "")
+            r.Show()
+            r.jieduanhao.SelectedIndex = 1
+            Press(r.ButtonCD)
             r.Button_Word.PerformClick()
         Finally
             r.Dispose()
@@ -125,7 +132,7 @@ Public Class ReportTests
             Assert.Contains("bridge计算书", doc.Paragraphs.Select(Function(p) p.Text))
             Assert.Contains("图1结果模型", doc.Paragraphs.Select(Function(p) p.Text))
             Assert.Single(doc.AllPictures)
-            Assert.Equal({"S1", "应力", "-2.250"}, {1, 2, 9}.Select(Function(i) doc.Tables(0).GetRow(1).GetCell(i).GetText()))
+            Assert.Equal({"S1", "-2.250", "应力"}, {1, 2, 3}.Select(Function(i) doc.Tables(0).GetRow(1).GetCell(i).GetText()))
         End Using
     End Sub
 End Class
