@@ -127,6 +127,8 @@ namespace openglFramework
 
         #region GL state
         protected RenderingContext renderingContext = new RenderingContext();
+        /// <summary>Counts the scenes drawn, so that OnPaint knows whether a Paint handler drew.</summary>
+        int scenesDrawn;
         protected uint[] texNames = new uint[2];
         protected int stencilBits;
         const uint FontBase = 1000, BoldFontBase = 1256;
@@ -410,15 +412,22 @@ namespace openglFramework
         #region drawing
         protected override void OnPaintBackground(PaintEventArgs e) { }
 
+        /// <summary>Raises Paint; a handler may draw the scene itself (into the back buffer),
+        /// else the control draws it. Then the buffers are swapped.</summary>
         protected override void OnPaint(PaintEventArgs e)
         {
-            if (renderingContext.IsValid) DrawScene(false, true);
-            else base.OnPaint(e);
+            int drawn = scenesDrawn;
+            base.OnPaint(e);
+            if (!renderingContext.IsValid) return;
+            if (scenesDrawn == drawn) DrawScene(false, false);
+            renderingContext.SwapBuffers();
         }
 
+        /// <summary>A swap has the GL driver take the window's new size for the next draw.</summary>
         protected override void OnResize(EventArgs e)
         {
             base.OnResize(e);
+            if (renderingContext.MakeCurrent()) renderingContext.SwapBuffers();
             Invalidate();
         }
 
@@ -485,6 +494,7 @@ namespace openglFramework
             if (action == actionType.ZoomWindow) DrawZoomWindowBox();
             gl.Enable(GL.DEPTH_TEST);
             gl.Finish();
+            scenesDrawn++;
             if (swap) renderingContext.SwapBuffers();
         }
 

@@ -70,6 +70,35 @@ Public Class ResultTests
         End Try
     End Sub
 
+    ' The window shown: its 3D view, laid out after it was made, draws the model over its whole
+    ' area (MidnightBlue around it), none of it left black.
+    <Fact>
+    Public Sub ResultWindowDrawsItsViewOnceShown()
+        AnalysisTests.WriteBrickResult(Project(AnalysisTests.NewDir()))
+        Dim r As New ALTAVEL.ShowResult3D
+        Try
+            r.Show()
+            For i = 1 To 5
+                Application.DoEvents()
+                Threading.Thread.Sleep(50)
+            Next
+            Dim v = r.ProgressBar, black = 0
+            Using b As New Drawing.Bitmap(v.Width, v.Height)
+                Using g = Drawing.Graphics.FromImage(b)
+                    g.CopyFromScreen(v.PointToScreen(Drawing.Point.Empty), Drawing.Point.Empty, b.Size)
+                End Using
+                For x = 0 To b.Width - 1 Step 4
+                    For y = 0 To b.Height - 1 Step 4
+                        If b.GetPixel(x, y).ToArgb() = Drawing.Color.Black.ToArgb() Then black += 1
+                    Next
+                Next
+            End Using
+            Assert.True(v.Width > 400 AndAlso black < 100, black.ToString())
+        Finally
+            r.Dispose()
+        End Try
+    End Sub
+
     ' 积分查询 (ButtonJF) of region 2, across the brick at stake 0.5 (offsets 0 to -1, deck
     ' distances 0 to 1): the X stress of load case 1 less self-weight falls linearly from -750 to
     ' -3750 kPa over the cut, so the axial force is -2.25 MN. A click on its row (section cut)

@@ -262,6 +262,37 @@ namespace openglFramework.Tests
             }
         }
 
+        /// <summary>The red pixels the screen shows in the view.</summary>
+        static int RedOnScreen(Scene s)
+        {
+            Application.DoEvents();
+            using (Bitmap b = new Bitmap(s.View.Width, s.View.Height))
+            {
+                using (Graphics g = Graphics.FromImage(b)) g.CopyFromScreen(s.View.PointToScreen(System.Drawing.Point.Empty), System.Drawing.Point.Empty, b.Size);
+                int n = 0;
+                for (int x = 0; x < b.Width; x++)
+                    for (int y = 0; y < b.Height; y++)
+                        if (Scene.Red(b.GetPixel(x, y))) n++;
+                return n;
+            }
+        }
+
+        [Fact]
+        public void PaintRaisesThePaintEventAndTheShownWindowShowsTheModel()
+        {
+            using (Scene s = new Scene())
+            {
+                s.Form.Hide();
+                int painted = 0;
+                s.View.Paint += (o, e) => painted++;
+                s.Model.ShowModelWithoutResult(s.View, new ProgressBar(), Color.Black);
+                s.Fit();
+                s.Form.Show();
+                Assert.True(RedOnScreen(s) > 2000);
+                Assert.True(painted > 0);
+            }
+        }
+
         /// <summary>The mean x of the red (brick) pixels, as a share of the view's width.</summary>
         static double RedCentre(Scene s)
         {
