@@ -31,30 +31,22 @@ namespace openglFramework.Tests
         [Fact]
         public void SectionIntegralGivesTheAxialForceOfAUniformStress()
         {
-            Bridge3DShow m = Brick(p => new StressVector(100, 0, 0, 0, 0, 0, 0, 0));
-            Point3D centre = new Point3D(0.5f, 0.5f, 0.5f);
             Vector normal = new Vector(1, 0, 0), across = new Vector(0, 1, 0);
-            m.GetsubdivisionCells(1, new Rectangular(centre, across, normal, 1, 1));
-            double n = 0, qx = 0, qy = 0, mx = 0, my = 0, m0 = 0;
-            Assert.True(m.SectionIntegral(1, normal, across, centre, 1, 1, 1, ref n, ref qx, ref qy, ref mx, ref my, ref m0));
-            Assert.Equal(0.1, n, 4);
-            Assert.Equal(0, qx, 4);
-            // The cut, drawn in a section view: two triangles over the unit square.
-            OpenGLControlProfessional section = new OpenGLControlProfessional();
-            Assert.True(m.ProSection(1, new Rectangular(centre, across, normal, 1, 1), StressType.X_STRESS, 1, section));
-            Assert.Equal(2, section.entities.Values.OfType<TriangularFace>().Count());
-        }
-
-        [Fact]
-        public void SectionOnTheFaceBetweenTwoBricksCountsTheFaceOnce()
-        {
-            Bridge3DShow m = Brick(p => new StressVector(100, 0, 0, 0, 0, 0, 0, 0), true);
-            Point3D centre = new Point3D(1, 0.5f, 0.5f);
-            Vector normal = new Vector(1, 0, 0), across = new Vector(0, 1, 0);
-            m.GetsubdivisionCells(1, new Rectangular(centre, across, normal, 1, 1));
-            double n = 0, qx = 0, qy = 0, mx = 0, my = 0, m0 = 0;
-            Assert.True(m.SectionIntegral(1, normal, across, centre, 1, 1, 1, ref n, ref qx, ref qy, ref mx, ref my, ref m0));
-            Assert.Equal(0.1, n, 4);
+            // Across a brick, and on the face between two bricks, which counts once.
+            foreach (float x in new[] { 0.5f, 1f })
+            {
+                Bridge3DShow m = Brick(p => new StressVector(100, 0, 0, 0, 0, 0, 0, 0), x == 1);
+                Point3D centre = new Point3D(x, 0.5f, 0.5f);
+                m.GetsubdivisionCells(1, new Rectangular(centre, across, normal, 1, 1));
+                double n = 0, qx = 0, qy = 0, mx = 0, my = 0, m0 = 0;
+                Assert.True(m.SectionIntegral(1, normal, across, centre, 1, 1, 1, ref n, ref qx, ref qy, ref mx, ref my, ref m0));
+                Assert.Equal(0.1, n, 4);
+                Assert.Equal(0, qx, 4);
+                // The cut, drawn in a section view: two triangles over the unit square.
+                OpenGLControlProfessional section = new OpenGLControlProfessional();
+                Assert.True(m.ProSection(1, new Rectangular(centre, across, normal, 1, 1), StressType.X_STRESS, 1, section));
+                Assert.Equal(2, section.entities.Values.OfType<TriangularFace>().Count());
+            }
         }
 
         [Fact]
