@@ -9,7 +9,7 @@ Public Class ResultTests
     ' level road along x (stake s, offset o lie at x = s, y = -o), no measuring points or regions,
     ' and no deck elements (so the automatic deformation scale, deck length / 20 over the largest
     ' displacement, is 0: the original structure is shown).
-    Private Shared Function Project(dir As String) As String
+    Friend Shared Function Project(dir As String) As String
         ALTAVEL.mainprog.OUTPath = dir & "\"
         ALTAVEL.mainprog.filename = Path.Combine(dir, "bridge.BLT")
         ALTAVEL.mainprog.outfilename = Path.Combine(dir, "bridge.out")
@@ -67,6 +67,35 @@ Public Class ResultTests
         Finally
             r.Dispose()
             drv.Dispose()
+        End Try
+    End Sub
+
+    ' The window shown: its 3D view, laid out after it was made, draws the model over its whole
+    ' area (MidnightBlue around it), none of it left black.
+    <Fact>
+    Public Sub ResultWindowDrawsItsViewOnceShown()
+        AnalysisTests.WriteBrickResult(Project(AnalysisTests.NewDir()))
+        Dim r As New ALTAVEL.ShowResult3D
+        Try
+            r.Show()
+            For i = 1 To 5
+                Application.DoEvents()
+                Threading.Thread.Sleep(50)
+            Next
+            Dim v = r.ProgressBar, black = 0
+            Using b As New Drawing.Bitmap(v.Width, v.Height)
+                Using g = Drawing.Graphics.FromImage(b)
+                    g.CopyFromScreen(v.PointToScreen(Drawing.Point.Empty), Drawing.Point.Empty, b.Size)
+                End Using
+                For x = 0 To b.Width - 1 Step 4
+                    For y = 0 To b.Height - 1 Step 4
+                        If b.GetPixel(x, y).ToArgb() = Drawing.Color.Black.ToArgb() Then black += 1
+                    Next
+                Next
+            End Using
+            Assert.True(v.Width > 400 AndAlso black < 100, black.ToString())
+        Finally
+            r.Dispose()
         End Try
     End Sub
 
