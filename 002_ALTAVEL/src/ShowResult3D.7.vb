@@ -29,6 +29,9 @@ Partial Public Class ShowResult3D
         ProgressBar.rotAngle = Geometry.MU.degToRad(45.0F)
         ProgressBar.UpdateCameraQuat(False)
         ProgressBar.UpdateModelSize(True)
+        ProgressBar.MakeRenderingContextCurrent()
+        ProgressBar.DrawScene(False, False)
+        ProgressBar.ZoomFit()
         stressState.TimeStep = 1
         ' 新读入的模型：首次积分查询时剖分所查的积分区域，默认查全部区域
         IsGetaimface = True
