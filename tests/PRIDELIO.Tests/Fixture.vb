@@ -20,12 +20,17 @@ Public MustInherit Class Fixture
         Written.Add(codePath)
     End Sub
 
-    ''' <summary>A solid model: solids 0..last, each with eight corners among the nodes 1..nodes.</summary>
-    Protected Shared Sub AssertSolidsOnNodes(last As Integer, n8(,) As Integer, nodes As Integer)
+    ''' <summary>
+    ''' A solid model: solids 0..last, each with eight corners among the nodes 1..nodes, and every
+    ''' corner at a finite point (x, y, z).
+    ''' </summary>
+    Protected Shared Sub AssertSolidsOnNodes(last As Integer, n8(,) As Integer, nodes As Integer, x As Object, y As Object, z As Object)
         Assert.True(last > 0)
         For i = 0 To last
             For j = 0 To 7
                 Assert.InRange(n8(i, j), 1, nodes)
+                Dim s As Double = x(n8(i, j)) + y(n8(i, j)) + z(n8(i, j))
+                Assert.False(Double.IsNaN(s) Or Double.IsInfinity(s), "solid " & i & " corner " & j & " is not a point")
             Next
         Next
     End Sub

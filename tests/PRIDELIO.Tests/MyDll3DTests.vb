@@ -39,7 +39,7 @@ Public Class MyDll3DTests
         Assert.True(New MyDll3D().GetModelM(True, 1, xyz))
         Dim m As mainprog3D.XYZ_Element = xyz
         Assert.Equal(-1, m.Beam)
-        AssertSolidsOnNodes(m.Solid, m.SolidN8, m.Node)
+        AssertSolidsOnNodes(m.Solid, m.SolidN8, m.Node, m.X, m.Y, m.Z)
     End Sub
 
     <Fact>

@@ -35,7 +35,7 @@ Public Class MyDllTests
     Public Sub GetModelBuildsTheSolidModelOfTheBackup()
         Dim m = Model("SOLID.BLT", True)
         Assert.Equal(-1, m.Beam)
-        AssertSolidsOnNodes(m.Solid, m.SolidN8, m.Node)
+        AssertSolidsOnNodes(m.Solid, m.SolidN8, m.Node, m.X, m.Y, m.Z)
     End Sub
 
     <Fact>
