@@ -496,7 +496,7 @@ Partial Module READWRITE
     Public QMXHLCL() As Integer 'INTEGER(QMXHLZS+1) '每根缆索去被设计为一个绳索杆件单元
 
     '***********************快接连杆（螺母）数据文件读入参数>>************************
-    Public ZLLDXJJD As Double '快接联结端到计算中所用截面积所在处，两端由(BE-DH)/2，得到点
+    Public ZLLDXJJD As Double = 90.0 '快接联结端到计算中所用截面积所在处，两端由(BE-DH)/2，得到点
     Public KJLGJM As Integer '快接连杆 接头模式，1-塞头（全截面），2.螺母（空心），3-半螺母（非全截面）
     Public KJLGXXI(,) As Integer '快接连杆信息-整数，数组下标，第一维：(节点-单元段),第二维：（1,节点号，2,-元段方向号）0）快接连杆 名称编号
     Public KJLGXXSTR() As String '快接连杆信息-字符,数组下标：（快接连杆 名称编号）,1-1单元编号（如'1-1'）

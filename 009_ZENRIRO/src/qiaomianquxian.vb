@@ -137,7 +137,7 @@ Partial Public Class qiaomianquxian
         If Not IniPingQuXiax() Then GoTo Err1
         ' This call is made only so daoxiandian_err is set from the new vertical data before any
         ' elevation is shifted; its result is overwritten on the next line.
-        LXJH.rbj(1) = LiMianZuoBiao_Z(LXJH, SXZ(jj, 1))
+        LXJH.rbj(1) = LiMianZuoBiao_Z(LXJH, LXJH.xzh(1))
         If daoxiandian_err Then GoTo Err1
         ' End points carry no vertical radius; the checks above only demand a positive radius for
         ' interior points.

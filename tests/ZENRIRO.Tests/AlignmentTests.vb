@@ -4,11 +4,11 @@ Imports System.Reflection
 ' the dialog and used by the plan coordinates that the plan previews draw.
 Public Class AlignmentTests
 
-    ' 1000 m straight along x at elevation 10, entered through the dialog's own Enterexit
+    ' 1000 m straight along x at elevation 10, entered through the dialog's own Enterexit as the
+    ' first page of a session: no model has been built yet
     Friend Shared Function EnterStraightAlignment() As Boolean
-        READWRITE.JE0 = 0 : READWRITE.JLB = 0 : READWRITE.SXZ = New Double(10, 8) {}
+        READWRITE.JE0 = 0 : READWRITE.JLB = 0 : READWRITE.SXZ = Nothing
         READWRITE.JS0 = 0 : READWRITE.JBV0 = 0 : ReDim READWRITE.JVS(0) : ReDim READWRITE.SSC(3, 0)
-        READWRITE.ZLLDXJJD = 90
         Using f As New qiaomianquxian
             f.Show()
             f.Text1.Text = "2" : f.Text22.Text = "2"
