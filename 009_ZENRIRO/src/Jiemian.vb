@@ -560,6 +560,7 @@ On Error Resume Next
         Next
         JMS = jieman.RowCount
         Text1.Text = jieman.RowCount
+        Text7.Text = jieman.Rows(DRAWPicture.JieMianShow - 1).Cells(1).Value
         Call BiankuanData(DRAWPicture.JieMianShow)
 
     End Sub
@@ -759,13 +760,6 @@ On Error Resume Next
             End If
             j = Text1.Text
             If j <> READWRITE.JS0 Then
-                DRAWPicture.JieMianShow = 1 : ISTART = 0
-                Call BiankuanData(DRAWPicture.JieMianShow)
-                Label2.Text = DRAWPicture.JieMianShow & "号截面点数"
-                Text7.Text = READWRITE.JVS(DRAWPicture.JieMianShow)
-                DRAWPicture.row1 = DRAWPicture.JieMianShow
-                Call DRAWPicture.SectionIni1(section1, 0, 1)
-
                 If j < 1 Then
                     MsgBox("几何截面类型数至少应为1!", , DRAWPicture.TileName)
                     Exit Sub
@@ -804,6 +798,12 @@ On Error Resume Next
                     End If
 
                 Next
+                DRAWPicture.JieMianShow = 1 : ISTART = 0
+                Label2.Text = DRAWPicture.JieMianShow & "号截面点数"
+                Text7.Text = READWRITE.JVS(DRAWPicture.JieMianShow)
+                Call BiankuanData(DRAWPicture.JieMianShow)
+                DRAWPicture.row1 = DRAWPicture.JieMianShow
+                Call DRAWPicture.SectionIni1(section1, 0, 1)
 
                 Call SaveData()
             End If

@@ -26,4 +26,52 @@ Public Class SectionTests
                 Directory.Delete(dir, True)
             End Sub)
     End Sub
+
+    Private Shared Function Run(ByVal f As Jiemian, ByVal name As String, ByVal ParamArray args() As Object) As Object
+        Return f.GetType().GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, args)
+    End Function
+
+    ' The sections page as the first page of a session: the typed section count makes the
+    ' sections, and after a feature-parameter section is added through 编辑特征参数截面 the page
+    ' still takes 确定.
+    <Fact>
+    Public Sub SectionsAreMadeInAFreshSession()
+        UiThread.Run(
+            Sub()
+                READWRITE.JS0 = 0 : READWRITE.JBV0 = 0 : READWRITE.JVS = Nothing : READWRITE.SSC = Nothing
+                JieMianData.Issave = False : JieMianData.ACJS0 = 0 : JieMianData.ACJBV0 = 0
+                Using f As New Jiemian
+                    f.Show()
+                    f.Text1.Text = "2"
+                    Run(f, "Text1_KeyDown", f.Text1, New Windows.Forms.KeyEventArgs(Windows.Forms.Keys.Enter))
+                    Assert.Equal(2, READWRITE.JS0)
+                    Assert.Equal("2", f.Text7.Text)
+                    Assert.True(CBool(Run(f, "Enterexit", True)))
+                End Using
+                READWRITE.JS0 = 0 : READWRITE.JBV0 = 0 : READWRITE.JVS = Nothing : READWRITE.SSC = Nothing
+                Using f As New Jiemian
+                    f.Show()
+                    Dim drive As New Windows.Forms.Timer With {.Interval = 100}
+                    AddHandler drive.Tick,
+                        Sub()
+                            For Each c As Windows.Forms.Form In Windows.Forms.Application.OpenForms
+                                If TypeOf c Is changyongjiemian Then
+                                    drive.Stop()
+                                    CType(c, changyongjiemian).RadioButton1.Checked = True
+                                    CType(c, changyongjiemian).tbtbpg1R.Text = "1"
+                                    LayoutTests.Handler(c, "btn_Save_Click")
+                                    c.Close()
+                                    Exit For
+                                End If
+                            Next
+                        End Sub
+                    drive.Start()
+                    LayoutTests.Handler(f, "Command8_Click")
+                    drive.Dispose()
+                    Assert.Equal(1, READWRITE.JS0)
+                    Assert.Equal("1", f.Text7.Text)
+                    Assert.True(CBool(Run(f, "Enterexit", True)))
+                End Using
+            End Sub)
+    End Sub
 End Class
