@@ -4,7 +4,7 @@ Option Explicit On
 Partial Module CreateSBAStructure
     '计算斜拉索两根拉索端点处的主梁单元节点编号及坐标'
     Private Sub ChaZhaoLanDuanJieDianInfo()
-        Dim tu_bian As Double
+        Dim tu_bian As Double, c As Integer
         '求第一跨的塔锚拉索下沿节点信息'按照缆索如上悬挂的形式来做
         Dim XITA_Z As Double = ZongTi.arrMaoGuDian(0, 0) + ZongTi.takuachangdu(0)
         Dim XLTA_Z As Double

@@ -185,6 +185,7 @@ Partial Public Class SAMainForm
         Dim fnumber As Integer = FreeFile()
         FileOpen(fnumber, path, OpenMode.Output, OpenAccess.Write)
         WriteAstData(fnumber)
+        WriteLine(fnumber, saveerr3)
         FileClose(fnumber)
     End Sub
 
@@ -195,6 +196,7 @@ Partial Public Class SAMainForm
         Dim fnumber As Integer = FreeFile()
         FileOpen(fnumber, path, OpenMode.Input)
         ReadAstFile = ReadAstData(fnumber)
+        If ReadAstFile Then Input(fnumber, saveerr3)
         FileClose(fnumber)
         If Not ReadAstFile Then Exit Function
         ReDim Preserve arrRecordTa(0 To taCount)

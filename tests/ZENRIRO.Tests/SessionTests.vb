@@ -1,4 +1,5 @@
 Imports System.Reflection
+Imports System.Linq
 
 ' A small three-span bridge entered through the tabs' own handlers (a straight alignment, the
 ' example data of each tab, four rectangular sections), then the .SBA model file written and
@@ -52,8 +53,62 @@ Public Class SessionTests
                     f.GetType().GetMethod("Open_filename", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, Nothing)
                     Assert.True(READWRITE.JED > 0)
                     Assert.True(READWRITE.JEOR(READWRITE.JED, 2) > 0)
+                    Assert.True(READWRITE.JSCB > 0)
+                    ' towers, their cross-beams and the saddle elements stay between the lowest
+                    ' tower base and the highest tower top
+                    Dim lo As Double = Double.MaxValue, hi As Double = Double.MinValue
+                    For t As Integer = 1 To ZongTi.taCount
+                        lo = Math.Min(lo, TaDunData.arrTa(t).taDiBiaoGao)
+                        hi = Math.Max(hi, TaDunData.arrTa(t).taDiBiaoGao + TaDunData.arrTa(t).H.Sum())
+                    Next
+                    For i As Integer = READWRITE.JED + 1 To READWRITE.JED + READWRITE.FJED
+                        For Each c As Integer In {3, 4, 7, 8}
+                            Assert.InRange(READWRITE.SXZ(i, c), lo, hi)
+                        Next
+                    Next
                 End Using
                 File.Delete(p)
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub TowerAndGirderPlanPreviewsHavePoints()
+        UiThread.Run(
+            Sub()
+                Using f As SAMainForm = EnterBridge()
+                    For Each h As String In {"Button1_Click", "jjlbtnpm_Click"}
+                        LayoutTests.Handler(f, h)
+                        f.PMSXZB()
+                        Dim pm(,) As Double = LayoutTests.Field(f, "SXZBPM")
+                        Assert.True(pm.GetLength(0) > 1)
+                        For Each v As Double In pm
+                            Assert.False(Double.IsNaN(v) Or Double.IsInfinity(v), h)
+                        Next
+                    Next
+                End Using
+            End Sub)
+    End Sub
+
+    ' The project file saved, then read into a new main window with the tabs' data gone, as after
+    ' a restart: the model file it gives is the one given before the save.
+    <Fact>
+    Public Sub ProjectReadInANewSessionGivesTheSameSbaModelFile()
+        UiThread.Run(
+            Sub()
+                Dim p As String = Path.Combine(Path.GetTempPath(), "zenriro-" & Guid.NewGuid().ToString("N"))
+                Using f As SAMainForm = EnterBridge()
+                    Assert.True(f.CreateSbaFile(p & "-1.SBA"))
+                    f.SaveAstFile(p & ".ast")
+                End Using
+                ZongTi.kuaBuZhi = "" : TaDunData.arrTa = Nothing : JiaJingLiang.arrKua = Nothing : ZhuLanDiaoGan.arrMidLan = Nothing
+                Using g As New SAMainForm
+                    Assert.True(g.ReadAstFile(p & ".ast"))
+                    Assert.True(g.CreateSbaFile(p & "-2.SBA"))
+                End Using
+                Assert.Equal(File.ReadAllText(p & "-1.SBA"), File.ReadAllText(p & "-2.SBA"))
+                For Each e As String In {"-1.SBA", "-2.SBA", ".ast"}
+                    File.Delete(p & e)
+                Next
             End Sub)
     End Sub
 End Class
