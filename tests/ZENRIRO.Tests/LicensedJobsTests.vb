@@ -40,31 +40,38 @@ Public Class LicensedJobsTests
             End Sub)
     End Sub
 
+    ' The tower preview of the three-span bridge (塔墩形状预览): the backup ZENRIRO writes for it
+    ' is built into solids by PRIDELIO's GetModel and shown by Show3D_JD.
     <Fact>
-    Public Sub SolidModelBuiltFromTheBackupIsShownIn3D()
+    Public Sub TowerPreviewBackupIsBuiltIntoSolidsAndShownIn3D()
         UiThread.Run(
             Sub()
-                ' PRIDELIO's two-span solid test model (2 deck elements, one 1 x 1 section) as the
-                ' backup file that GetModel reads
-                Dim data As String = AppDomain.CurrentDomain.BaseDirectory
-                Do Until File.Exists(Path.Combine(data, "tests/PRIDELIO.Tests/Data/SOLID.BLT"))
-                    data = Path.GetDirectoryName(data)
-                Loop
                 Dim dir As String = Path.Combine(Path.GetTempPath(), "zenriro-" & Guid.NewGuid().ToString("N"))
                 Directory.CreateDirectory(Path.Combine(dir, "Data"))
-                File.Copy(Path.Combine(data, "tests/PRIDELIO.Tests/Data/SOLID.BLT"), Path.Combine(dir, "Data", "BLTSAVEBAK.BLT"))
                 PRIDELIO.mainprog.ALTAVEL_Path = dir
                 READWRITE.Mypic_Path = dir
-                Dim model As Object = Nothing
-                Assert.True(New PRIDELIO.MyDll().GetModelM(False, 0, model))
-                ' the preview shows the model already built instead of calling GetModel again; the
-                ' preview commands set LISANFA 1 (solid elements) before they open it
-                DrawDXF.XYZ_Ele = model : DrawDXF.IsGetData = True : READWRITE.LISANFA = 1
-                Using v As New Show3D_JD
-                    v.Show()
-                    Assert.Equal(CInt(model.Node), v.NM)
-                    Assert.Equal(CInt(model.Solid) + 1, v.EN)
-                    Assert.True(v.OpenGLControlProfessional1.entities.Count >= v.EN)
+                Using f As SAMainForm = SessionTests.EnterBridge()
+                    ' as 塔墩形状预览 does before it opens the preview, whose Load writes the backup
+                    JieMianData.CopySbaJiemianToAst()
+                    Assert.True(JieMianData.AnalyticalSection())
+                    Assert.True(TaDunData.CurrentTadunControlUnit(1))
+                    READWRITE.SAVEBAK()
+                    Dim model As Object = Nothing
+                    Assert.True(New PRIDELIO.MyDll().GetModelM(False, 0, model))
+                    Assert.True(model.Solid > 0)
+                    For i As Integer = 1 To model.Node
+                        Dim s As Double = model.X(i) + model.Y(i) + model.Z(i)
+                        Assert.False(Double.IsNaN(s) Or Double.IsInfinity(s), "node " & i)
+                    Next
+                    ' the preview shows the model already built instead of calling GetModel again
+                    DrawDXF.XYZ_Ele = model : DrawDXF.IsGetData = True
+                    Using v As New Show3D_JD
+                        v.Show()
+                        Assert.Equal(CInt(model.Node), v.NM)
+                        Assert.Equal(CInt(model.Solid) + 1, v.EN)
+                        Assert.True(v.OpenGLControlProfessional1.entities.Count >= v.EN)
+                    End Using
+                    JieMianData.CopyAstJiemianToSba()
                 End Using
                 DrawDXF.IsGetData = False
                 Directory.Delete(dir, True)
