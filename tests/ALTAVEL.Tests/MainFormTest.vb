@@ -94,4 +94,15 @@ Public MustInherit Class MainFormTest
     Protected Shared Sub Key(c As Control, k As Keys)
         GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(c, {New KeyEventArgs(k)})
     End Sub
+
+    ' 定义试验荷载 (SYhezaiDef): one test vehicle from the 汽-20 preset; 保存 takes its axles.
+    Protected Function DefineVehicle() As ALTAVEL.SYhezaiDef
+        Dim y = Open(Of ALTAVEL.SYhezaiDef)("定义试验荷载")
+        y.TextQCLX.Text = "1"
+        Key(y.TextQCLX, Keys.Enter)
+        y.QCLX.CurrentCell = y.QCLX.Rows(0).Cells(1)
+        Press(y.QiChe20B)
+        Press(y.Command6)
+        Return y
+    End Function
 End Class

@@ -110,14 +110,9 @@ Public Class ModelElementsLoadsTests
         drv.Messages.Clear()
     End Sub
 
-    ' 定义试验荷载 (SYhezaiDef): one test vehicle from the 汽-20 preset; 保存 takes its axles.
-    Private Function DefineVehicle() As ALTAVEL.SYhezaiDef
-        Dim y = Open(Of ALTAVEL.SYhezaiDef)("定义试验荷载")
-        y.TextQCLX.Text = "1"
-        Key(y.TextQCLX, Keys.Enter)
-        y.QCLX.CurrentCell = y.QCLX.Rows(0).Cells(1)
-        Press(y.QiChe20B)
-        Press(y.Command6)
+    ' The 汽-20 vehicle of the base; 保存 says the page is saved.
+    Private Function DefineSavedVehicle() As ALTAVEL.SYhezaiDef
+        Dim y = DefineVehicle()
         Assert.Equal({"当前页面数据已经保存 !"}, Said())
         drv.Messages.Clear()
         Return y
@@ -136,7 +131,7 @@ Public Class ModelElementsLoadsTests
     <Fact>
     Public Sub TestLoadScreenTakesAVehiclePreset()
         NewProject()
-        Dim y = DefineVehicle()
+        Dim y = DefineSavedVehicle()
         Assert.Equal(1, ALTAVEL.mainprog.QCLXZS)
         Assert.Equal({70.0!, 130.0!}, {CSng(ALTAVEL.mainprog.QCLXD(1, 2)), CSng(ALTAVEL.mainprog.QCLXD(1, 4))})
         Assert.Equal(2, ALTAVEL.mainprog.QCLXI(1))
@@ -148,7 +143,7 @@ Public Class ModelElementsLoadsTests
     Private Function PlaceVehicle() As ALTAVEL.HZ
         NewProject()
         DefineCase()
-        DefineVehicle()
+        DefineSavedVehicle()
         Dim h = Open(Of ALTAVEL.HZ)("试验荷载布置")
         h.Text1.Text = "1"
         Key(h, Keys.Enter)

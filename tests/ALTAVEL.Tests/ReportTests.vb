@@ -18,12 +18,7 @@ Public Class ReportTests
         cells(1).Value = "桥面系" : cells(2).Value = "1" : cells(3).Value = "2"
         cells(4).Value = "负弯矩" : cells(5).Value = "车辆荷载" : cells(6).Value = "支点负弯矩"
         Press(g.Command3)
-        Dim y = Open(Of ALTAVEL.SYhezaiDef)("定义试验荷载")
-        y.TextQCLX.Text = "1"
-        Key(y.TextQCLX, Keys.Enter)
-        y.QCLX.CurrentCell = y.QCLX.Rows(0).Cells(1)
-        Press(y.QiChe20B)
-        Press(y.Command6)
+        DefineVehicle()
         Dim h = Open(Of ALTAVEL.HZ)("试验荷载布置")
         h.Text1.Text = "1"
         Key(h, Keys.Enter)

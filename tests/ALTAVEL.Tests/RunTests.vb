@@ -70,12 +70,7 @@ Public Class RunTests
             row.Cells(4).Value = "负弯矩" : row.Cells(5).Value = "车辆荷载" : row.Cells(6).Value = "支点负弯矩"
         Next
         Press(g.Command3)
-        Dim y = Open(Of ALTAVEL.SYhezaiDef)("定义试验荷载")
-        y.TextQCLX.Text = "1"
-        Key(y.TextQCLX, Keys.Enter)
-        y.QCLX.CurrentCell = y.QCLX.Rows(0).Cells(1)
-        Press(y.QiChe20B)
-        Press(y.Command6)
+        DefineVehicle()
         Dim h = Open(Of ALTAVEL.HZ)("试验荷载布置")
         For c = 1 To 2
             h.jieduanhao.SelectedIndex = c - 1
