@@ -168,8 +168,7 @@ Partial Module READWRITE
             PrintLine(F, " 序号   累计单元号 横向段数     j端中距     i端索距     j端索距        张拉力")
             For I = 1 To JSCB
                 ZFC = FORMATI(I, 5) & FORMATI(JE0 - JSCB + I, 11)
-                ' Each cable always gets one transverse segment.
-                ZFC = ZFC + FORMATI(1, 9)
+                ZFC = ZFC + FORMATI(LSDYXXI(I, 1), 9)
                 For J = 1 To 4
                     ZFC = ZFC & FORMATR(LSDYXXD(I, J), 12, 4)
                 Next J

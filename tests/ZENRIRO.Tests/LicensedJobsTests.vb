@@ -77,4 +77,29 @@ Public Class LicensedJobsTests
                 Directory.Delete(dir, True)
             End Sub)
     End Sub
+
+    ' The backup of the whole bridge hands PRIDELIO each cable's transverse count, as the model
+    ' file holds it: the main cables are two, one on each side.
+    <Fact>
+    Public Sub BackupCarriesTheCablesTransverseCount()
+        UiThread.Run(
+            Sub()
+                Dim dir As String = Path.Combine(Path.GetTempPath(), "zenriro-" & Guid.NewGuid().ToString("N"))
+                Directory.CreateDirectory(Path.Combine(dir, "Data"))
+                PRIDELIO.mainprog.ALTAVEL_Path = dir
+                READWRITE.Mypic_Path = dir
+                Using f As SAMainForm = SessionTests.EnterBridge()
+                    READWRITE.filename = Path.Combine(dir, "bridge.SBA")
+                    Assert.True(f.CreateSbaFile(READWRITE.filename))
+                    Run(f, "Open_filename")
+                End Using
+                READWRITE.SAVEBAK()
+                Assert.True(PRIDELIO.READWRITE.OpenBLTSAVEBAK())
+                Assert.Equal(2, PRIDELIO.mainprog.LSDYXXI(1))
+                For i As Integer = 1 To READWRITE.JSCB
+                    Assert.Equal(READWRITE.LSDYXXI(i, 1), PRIDELIO.mainprog.LSDYXXI(i))
+                Next
+                Directory.Delete(dir, True)
+            End Sub)
+    End Sub
 End Class
