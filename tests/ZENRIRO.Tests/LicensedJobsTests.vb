@@ -9,6 +9,15 @@ Public Class LicensedJobsTests
         f.GetType().GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, Nothing)
     End Sub
 
+    ' A new folder where ZENRIRO writes the backup and PRIDELIO reads it.
+    Private Shared Function BackupFolder() As String
+        Dim dir As String = Path.Combine(Path.GetTempPath(), "zenriro-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(Path.Combine(dir, "Data"))
+        PRIDELIO.mainprog.ALTAVEL_Path = dir
+        READWRITE.Mypic_Path = dir
+        Return dir
+    End Function
+
     <Fact>
     Public Sub DxfRectangleBecomesSectionWidthPoints()
         UiThread.Run(
@@ -46,10 +55,7 @@ Public Class LicensedJobsTests
     Public Sub TowerPreviewBackupIsBuiltIntoSolidsAndShownIn3D()
         UiThread.Run(
             Sub()
-                Dim dir As String = Path.Combine(Path.GetTempPath(), "zenriro-" & Guid.NewGuid().ToString("N"))
-                Directory.CreateDirectory(Path.Combine(dir, "Data"))
-                PRIDELIO.mainprog.ALTAVEL_Path = dir
-                READWRITE.Mypic_Path = dir
+                Dim dir As String = BackupFolder()
                 Using f As SAMainForm = SessionTests.EnterBridge()
                     ' as 塔墩形状预览 does before it opens the preview, whose Load writes the backup
                     JieMianData.CopySbaJiemianToAst()
@@ -84,10 +90,7 @@ Public Class LicensedJobsTests
     Public Sub BackupCarriesTheCablesTransverseCount()
         UiThread.Run(
             Sub()
-                Dim dir As String = Path.Combine(Path.GetTempPath(), "zenriro-" & Guid.NewGuid().ToString("N"))
-                Directory.CreateDirectory(Path.Combine(dir, "Data"))
-                PRIDELIO.mainprog.ALTAVEL_Path = dir
-                READWRITE.Mypic_Path = dir
+                Dim dir As String = BackupFolder()
                 Using f As SAMainForm = SessionTests.EnterBridge()
                     READWRITE.filename = Path.Combine(dir, "bridge.SBA")
                     Assert.True(f.CreateSbaFile(READWRITE.filename))
