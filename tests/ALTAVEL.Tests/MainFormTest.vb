@@ -105,4 +105,13 @@ Public MustInherit Class MainFormTest
         Press(y.Command6)
         Return y
     End Function
+
+    ' 桥面系单元 (qiaomianxi): the deck cut into count elements of the given length, 确定 pressed.
+    Protected Function CutDeck(count As String, length As String) As ALTAVEL.qiaomianxi
+        Dim q = Open(Of ALTAVEL.qiaomianxi)("桥面系单元")
+        q.Text1.Text = count
+        q.danyuanxinxi.Rows(0).Cells(7).Value = length
+        Press(q.Command3)
+        Return q
+    End Function
 End Class

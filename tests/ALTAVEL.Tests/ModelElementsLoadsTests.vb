@@ -265,10 +265,7 @@ Public Class ModelElementsLoadsTests
     <Fact>
     Public Sub ElementMergeJoinsTwoElements()
         NewProject()
-        Dim q = Open(Of ALTAVEL.qiaomianxi)("桥面系单元")
-        q.Text1.Text = "4"
-        q.danyuanxinxi.Rows(0).Cells(7).Value = "2.5"
-        Press(q.Command3)
+        Dim q = CutDeck("4", "2.5")
         drv.Messages.Clear()
         drv.Answer(Of ALTAVEL.Hbdy)(
             Sub(h)
@@ -288,10 +285,7 @@ Public Class ModelElementsLoadsTests
     <Fact>
     Public Sub ColumnEditFillsRisingLengths()
         NewProject()
-        Dim q = Open(Of ALTAVEL.qiaomianxi)("桥面系单元")
-        q.Text1.Text = "4"
-        q.danyuanxinxi.Rows(0).Cells(7).Value = "2.5"
-        Press(q.Command3)
+        Dim q = CutDeck("4", "2.5")
         drv.Messages.Clear()
         drv.Answer(Of ALTAVEL.XGL)(
             Sub(x)
@@ -318,10 +312,7 @@ Public Class ModelElementsLoadsTests
     <Fact>
     Public Sub SupportScreenAddsAMidSpanSupport()
         NewProject()
-        Dim q = Open(Of ALTAVEL.qiaomianxi)("桥面系单元")
-        q.Text1.Text = "4"
-        q.danyuanxinxi.Rows(0).Cells(7).Value = "2.5"
-        Press(q.Command3)
+        Dim q = CutDeck("4", "2.5")
         drv.Messages.Clear()
         Dim z = Open(Of ALTAVEL.Zcgan)("支撑单元")
         Assert.Equal("2", z.Text1.Text)
@@ -443,10 +434,7 @@ Public Class ModelElementsLoadsTests
     <Fact>
     Public Sub CableScreenTiesACableToTheNearestNodes()
         NewProject()
-        Dim q = Open(Of ALTAVEL.qiaomianxi)("桥面系单元")
-        q.Text1.Text = "4"
-        q.danyuanxinxi.Rows(0).Cells(7).Value = "2.5"
-        Press(q.Command3)
+        Dim q = CutDeck("4", "2.5")
         drv.Messages.Clear()
         Dim l = Open(Of ALTAVEL.Lasuo)("拉索单元")
         l.Text1.Text = "1"

@@ -50,10 +50,7 @@ Public Class RunTests
             ALTAVEL.mainprog.SXZB(1, 1, i) = square(i - 1)
         Next
         NewProject()
-        Dim q = Open(Of ALTAVEL.qiaomianxi)("桥面系单元")
-        q.Text1.Text = "5"
-        q.danyuanxinxi.Rows(0).Cells(7).Value = "2"
-        Press(q.Command3)
+        Dim q = CutDeck("5", "2")
         Dim j = Open(Of ALTAVEL.Jiemian)("截面信息")
         j.biankuan.Rows.Clear()
         For i = 0 To 8 Step 2
@@ -186,10 +183,7 @@ Public Class RunTests
     ' the frequency needs 10 or more).
     Private Sub TenElementDeck()
         NewProject()
-        Dim q = Open(Of ALTAVEL.qiaomianxi)("桥面系单元")
-        q.Text1.Text = "10"
-        q.danyuanxinxi.Rows(0).Cells(7).Value = "1"
-        Press(q.Command3)
+        Dim q = CutDeck("10", "1")
         Assert.Equal(10, ALTAVEL.mainprog.JED)
     End Sub
 
