@@ -75,7 +75,8 @@ Public Class ResultTests
     <Fact>
     Public Sub ResultWindowDrawsItsViewOnceShown()
         AnalysisTests.WriteBrickResult(Project(AnalysisTests.NewDir()))
-        Dim r As New ALTAVEL.ShowResult3D
+        ' placed at the screen's corner: a default-placed window may reach past the screen, which X can't copy
+        Dim r As New ALTAVEL.ShowResult3D With {.StartPosition = FormStartPosition.Manual, .Location = Drawing.Point.Empty}
         Try
             r.Show()
             For i = 1 To 5
