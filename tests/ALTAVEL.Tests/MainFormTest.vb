@@ -20,6 +20,9 @@ Public MustInherit Class MainFormTest
         ALTAVEL.mainprog.filename = ""
         ALTAVEL.mainprog.ZDCCMODE = False
         ALTAVEL.mainprog.Vision = "V2.0.2"
+        ' No load layout (HZ) is shown: a former test's screens stay open, and the main window's
+        ' paint would draw that test's vehicles over this project's types (a message box a paint).
+        ALTAVEL.Assistance.HZ_Show = False
         f = ALTAVEL.My.MyProject.Forms.MainForm
     End Sub
 
