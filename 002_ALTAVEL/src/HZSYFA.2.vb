@@ -55,6 +55,9 @@ Partial Public Class HZSYFA
                 InsertLineBreak(1)
                 oTable = oDoc.Tables.Add(oWord.Selection.Range, CDZS + 1, 12)
                 Dim head() As String = {"编号", "名称", "工况", "类型", "桩号", "支距", "桥面距", "轴偏角", "水平角", "计算值", "实测值", "校验系数"}
+                For j As Integer = 0 To 11
+                    oTable.Cell(1, j + 1).Range.Text = head(j)
+                Next
                 For i As Integer = 1 To CDZS
                     Dim g As Integer = CedianXXG(i)
                     Dim cells() As String = {i, CedianXXS(i), g, If(CedianXXI(i) = 1, "应力", "位移"), CedianXXD(i, 0), GetCDZDJ(CedianXXD(i, 1), g, i), GetCDXYJ(CedianXXD(i, 2), g, i), GetCDZD(CedianXXD(i, 3)), GetCDSD(CedianXXD(i, 4)), Format(CedianRes(i), "0.000"), "", ""}
@@ -63,7 +66,6 @@ Partial Public Class HZSYFA
                         cells(11) = If(IsNumeric(Jiaoyan(i, 1)), Format(Jiaoyan(i, 1), "0.00"), "-")
                     End If
                     For j As Integer = 0 To 11
-                        oTable.Cell(1, j + 1).Range.Text = head(j)
                         oTable.Cell(i + 1, j + 1).Range.Text = cells(j)
                     Next
                 Next
