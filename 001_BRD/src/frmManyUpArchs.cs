@@ -18,6 +18,7 @@ namespace BRD
         public frmMaterialAndSection fmas;
         public List<Material> materialList;
         public List<Section> sectionList;
+        private bool resetting;
 
         public frmManyUpArchs()
         {
@@ -53,24 +54,34 @@ namespace BRD
         #region 表格
         /// <summary>
         /// 按跨径、立柱布置重建表格行数：拱圈每跨一行，推力墩每两跨之间一行，立柱、横系梁、盖梁每根立柱一行。
-        /// 留下的行保留已输入的内容，只增删末尾的行和汇总行。
+        /// 留下的行保留已输入的内容，只增删末尾的行和汇总行；布置文本不能解析时（如输入途中的“2@”）表格不变。
         /// </summary>
         private void RefreshGrids()
         {
-            int spans = SafeValues(txtSpanArrange.Text).Count;
-            int columns = SafeValues(txtColumnSet.Text).Count;
-            ResetRows(dgvArchSet, new object[] { "二次抛物线", "0" }, spans);
-            ResetRows(dgvPierSet, new object[] { "5", "20" }, Math.Max(spans - 1, 0));
-            ResetRows(dgvColumnSet, new object[] { "1", "0", "10" }, columns);
-            ResetRows(dgvColumnCrossBeam, new object[] { "0" }, columns);
-            ResetRows(dgvCopingSet, new object[] { "2" }, columns);
+            List<float> spans = SafeValues(txtSpanArrange.Text), columns = SafeValues(txtColumnSet.Text);
+            resetting = true;
+            if (spans != null)
+            {
+                ResetRows(dgvArchSet, new object[] { "二次抛物线", "0" }, spans.Count);
+                ResetRows(dgvPierSet, new object[] { "5", "20" }, Math.Max(spans.Count - 1, 0));
+            }
+            if (columns != null)
+            {
+                ResetRows(dgvColumnSet, new object[] { "1", "0", "10" }, columns.Count);
+                ResetRows(dgvColumnCrossBeam, new object[] { "0" }, columns.Count);
+                ResetRows(dgvCopingSet, new object[] { "2" }, columns.Count);
+            }
+            resetting = false;
             pboxBridge.Invalidate();
         }
 
+        /// <summary>
+        /// 解析布置文本；不能解析时为 null。
+        /// </summary>
         private static List<float> SafeValues(string text)
         {
             try { return OrganizeComponent.GetValueFromStr(text); }
-            catch (Exception) { return new List<float>(); }
+            catch (Exception) { return null; }
         }
 
         private static void ResetRows(DataGridView dgv, object[] values, int count)
@@ -93,7 +104,7 @@ namespace BRD
         }
 
         /// <summary>
-        /// 材料、截面列记下所选对象（Tag）；汇总行的修改写到所有行。
+        /// 材料、截面列记下所选对象（Tag）；汇总行的修改写到所有行（重建行数时新加的行不算）。
         /// </summary>
         private void dgv_CellValueChanged(object sender, DataGridViewCellEventArgs e)
         {
@@ -104,7 +115,7 @@ namespace BRD
                 cell.Tag = materialList == null ? null : materialList.Find(m => m.GetID_Name() == (string)cell.Value);
             else if (e.ColumnIndex == dgv.Columns.Count - 1 && dgv.Columns[e.ColumnIndex] is DataGridViewComboBoxColumn)
                 cell.Tag = sectionList == null ? null : sectionList.Find(s => s.GetID_Name() == (string)cell.Value);
-            if (e.RowIndex == dgv.Rows.Count - 1)
+            if (e.RowIndex == dgv.Rows.Count - 1 && !resetting)
             {
                 for (int i = 0; i < dgv.Rows.Count - 1; i++)
                 {
@@ -358,9 +369,9 @@ namespace BRD
         private void pboxBridge_Paint(object sender, PaintEventArgs e)
         {
             List<float> spans = SafeValues(txtSpanArrange.Text);
-            List<float> columnSet = SafeValues(txtColumnSet.Text);
+            List<float> columnSet = SafeValues(txtColumnSet.Text) ?? new List<float>();
             float deckStart, deckLength, archStart, shiGao, dis;
-            if (spans.Count == 0 || !float.TryParse(txtDeckStartPos.Text, out deckStart) || !float.TryParse(txtDeckLength.Text, out deckLength)
+            if (spans == null || spans.Count == 0 || !float.TryParse(txtDeckStartPos.Text, out deckStart) || !float.TryParse(txtDeckLength.Text, out deckLength)
                 || !float.TryParse(txtArchStartPos.Text, out archStart) || !float.TryParse(txtShiGao.Text, out shiGao)
                 || !float.TryParse(txtDistanceArchAndDeck.Text, out dis) || !(deckLength > 0) || !(shiGao > 0)) return;
             List<Edge> edges = new List<Edge>();

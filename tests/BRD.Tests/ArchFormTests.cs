@@ -132,6 +132,23 @@ namespace BRD.Tests
             }
         }
 
+        /// <summary>
+        /// The pier row is designed in the pier dialog, which writes it back on confirm.
+        /// </summary>
+        private static void DesignPier(DataGridView piers)
+        {
+            frmPierDesign pier = new frmPierDesign(piers.Rows[0]);
+            foreach (string name in new[] { "cboxPierMaterial", "cboxPierSection1", "cboxPierSection2", "cboxPierSection3" })
+            {
+                FormHelper.Field<ComboBox>(pier, name).SelectedIndex = 0;
+            }
+            FormHelper.Field<TextBox>(pier, "txth1").Text = "4";
+            FormHelper.Field<TextBox>(pier, "txth2").Text = "18";
+            pier.Show();
+            FormHelper.Field<Button>(pier, "btnConfirm").PerformClick();
+            Assert.Equal(18f, piers.Rows[0].Cells[2].Value);
+        }
+
         [Fact]
         public void ManyThroughArches_BuildsEachSpanAndThePiers()
         {
@@ -145,18 +162,8 @@ namespace BRD.Tests
             FormHelper.FillGrid(FormHelper.Field<DataGridView>(form, "dgvLassoSet"), 3, 4);
             FormHelper.FillGrid(FormHelper.Field<DataGridView>(form, "dgvCopingSet"), 2, 3);
             FillDeck(form);
-            // The pier row is designed in the pier dialog, which writes it back on confirm.
             DataGridView piers = FormHelper.Field<DataGridView>(form, "dgvPierSet");
-            frmPierDesign pier = new frmPierDesign(piers.Rows[0]);
-            foreach (string name in new[] { "cboxPierMaterial", "cboxPierSection1", "cboxPierSection2", "cboxPierSection3" })
-            {
-                FormHelper.Field<ComboBox>(pier, name).SelectedIndex = 0;
-            }
-            FormHelper.Field<TextBox>(pier, "txth1").Text = "4";
-            FormHelper.Field<TextBox>(pier, "txth2").Text = "18";
-            pier.Show();
-            FormHelper.Field<Button>(pier, "btnConfirm").PerformClick();
-            Assert.Equal(18f, piers.Rows[0].Cells[2].Value);
+            DesignPier(piers);
             Assert.Same(FormHelper.Rect, ((List<Section>)piers.Rows[0].Cells[4].Tag)[2]);
 
             Confirm(form);
@@ -223,9 +230,15 @@ namespace BRD.Tests
                 summary.Cells[dgv.Columns.Count - 2].Value = FormHelper.Concrete.GetID_Name();
                 summary.Cells[dgv.Columns.Count - 1].Value = FormHelper.Rect.GetID_Name();
             }
-            FormHelper.FillGrid(FormHelper.Field<DataGridView>(form, "dgvPierSet"), 3, 4);
-            // A layout edit that keeps the row counts keeps the entries.
+            ChooseAxes(FormHelper.Field<DataGridView>(form, "dgvArchSet"), "圆弧线", "悬链线");
+            DesignPier(FormHelper.Field<DataGridView>(form, "dgvPierSet"));
+            // Layout edits keep the entries of the rows that stay: the rise, a span appended, and the
+            // spans retyped through texts that do not parse.
             FormHelper.Field<TextBox>(form, "txtShiGao").Text = "9";
+            foreach (string spans in new[] { "2@40,", "2@40,40", "2@40,", "2@", "2@40" })
+            {
+                FormHelper.Field<TextBox>(form, "txtSpanArrange").Text = spans;
+            }
 
             Confirm(form);
 
@@ -233,6 +246,7 @@ namespace BRD.Tests
             Assert.Equal(2, built.OfType<DetailOneArch>().Count());
             Assert.Equal(18, built.OfType<DetailOneColumn>().Count());
             Assert.Single(built.OfType<DetailOnePier>());
+            AssertAxes(built, "圆弧线", "悬链线");
             // The deck lies above the crowns: rise 9 plus 2.
             Assert.All(built.OfType<DetailDeck>(), d => Assert.Equal(11f, d.UnitGroup[0].iPt.y));
         }
