@@ -161,14 +161,19 @@ namespace BRD
                 DataGridViewRow row = dgvArchSet.Rows[i];
                 DgvArchInfo info = new DgvArchInfo();
                 info.ID = i + 1;
-                string axis = Convert.ToString(row.Cells[1].Value);
-                info.AxisType = axis == "悬链线" ? AxisType.悬链线 : axis == "圆弧线" ? AxisType.圆弧线 : AxisType.二次抛物线;
+                info.AxisType = AxisOf(row);
                 info.Offset = Convert.ToSingle(row.Cells[2].Value);
                 info.Material = row.Cells[3].Tag as Material;
                 info.Section = row.Cells[4].Tag as Section;
                 list.Add(info);
             }
             return list;
+        }
+
+        private static AxisType AxisOf(DataGridViewRow row)
+        {
+            string axis = Convert.ToString(row.Cells[1].Value);
+            return axis == "悬链线" ? AxisType.悬链线 : axis == "圆弧线" ? AxisType.圆弧线 : AxisType.二次抛物线;
         }
 
         private List<DgvColumnInfo> GetDgvColumnInfo()
@@ -364,7 +369,7 @@ namespace BRD
 
         #region 预览
         /// <summary>
-        /// 立面预览：各跨拱轴、桥面系和立柱
+        /// 立面预览：各跨拱轴（按拱圈表格所选线形）、桥面系和立柱
         /// </summary>
         private void pboxBridge_Paint(object sender, PaintEventArgs e)
         {
@@ -378,11 +383,13 @@ namespace BRD
             float deckY = shiGao + dis;
             edges.Add(new Edge(new Point3D(deckStart, deckY, 0), new Point3D(deckStart + deckLength, deckY, 0)));
             List<float> begins = new List<float>();
+            List<Curve> curves = new List<Curve>();
             float pos = archStart;
             foreach (float span in spans)
             {
                 begins.Add(pos);
-                ParabolaCurve curve = new ParabolaCurve(new Point3D(0, 0, 0), span, shiGao);
+                Curve curve = BasicElement.GetCurve(AxisOf(dgvArchSet.Rows[curves.Count]), span, shiGao);
+                curves.Add(curve);
                 for (int k = 0; k < 20; k++)
                 {
                     float z1 = span * k / 20, z2 = span * (k + 1) / 20;
@@ -397,7 +404,7 @@ namespace BRD
                 float y = 0;
                 for (int i = 0; i < spans.Count; i++)
                 {
-                    if (x > begins[i] && x < begins[i] + spans[i]) y = new ParabolaCurve(new Point3D(0, 0, 0), spans[i], shiGao).GetYPos(x - begins[i]);
+                    if (x > begins[i] && x < begins[i] + spans[i]) y = curves[i].GetYPos(x - begins[i]);
                 }
                 edges.Add(new Edge(new Point3D(x, deckY, 0), new Point3D(x, y, 0)));
             }

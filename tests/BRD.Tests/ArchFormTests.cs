@@ -54,6 +54,21 @@ namespace BRD.Tests
             Assert.True(pieces >= UnitCount(built.Where(e => !(e is DetailGangBi))));
             Assert.Equal(pieces, ((OpenGLControl)main.currentControl).entities.Count);
         }
+        /// <summary>
+        /// Draws the preview 4000 by 1200 and gives the pixels drawn in the colour.
+        /// </summary>
+        private static List<System.Drawing.Point> Drawn(PictureBox box, System.Drawing.Color color)
+        {
+            box.Size = new System.Drawing.Size(4000, 1200);
+            System.Drawing.Bitmap bmp = new System.Drawing.Bitmap(box.Width, box.Height);
+            box.DrawToBitmap(bmp, box.ClientRectangle);
+            List<System.Drawing.Point> drawn = new List<System.Drawing.Point>();
+            for (int x = 0; x < bmp.Width; x++)
+                for (int y = 0; y < bmp.Height; y++)
+                    if (bmp.GetPixel(x, y).ToArgb() == color.ToArgb()) drawn.Add(new System.Drawing.Point(x, y));
+            return drawn;
+        }
+
         [Fact]
         public void HalfThroughArch_CatenaryChoice_PreviewFollowsCatenary()
         {
@@ -62,15 +77,9 @@ namespace BRD.Tests
             FormHelper.Field<ComboBox>(form, "cBoxAxisType").SelectedItem = "悬链线";
             PictureBox box = FormHelper.Field<PictureBox>(form, "pBoxArch");
             box.Dock = DockStyle.None;
-            box.Size = new System.Drawing.Size(4000, 1200);
-            System.Drawing.Bitmap bmp = new System.Drawing.Bitmap(box.Width, box.Height);
-            box.DrawToBitmap(bmp, box.ClientRectangle);
 
             // The rib is the blue line: springing at its left end, crown at its top.
-            List<System.Drawing.Point> rib = new List<System.Drawing.Point>();
-            for (int x = 0; x < bmp.Width; x++)
-                for (int y = 0; y < bmp.Height; y++)
-                    if (bmp.GetPixel(x, y).ToArgb() == System.Drawing.Color.Blue.ToArgb()) rib.Add(new System.Drawing.Point(x, y));
+            List<System.Drawing.Point> rib = Drawn(box, System.Drawing.Color.Blue);
             int left = rib.Min(p => p.X), right = rib.Max(p => p.X), quarter = left + (right - left) / 4;
             double spring = rib.Where(p => p.X == left).Average(p => p.Y), crown = rib.Min(p => p.Y);
             double drawn = (spring - rib.Where(p => p.X == quarter).Average(p => p.Y)) / (spring - crown);
@@ -239,6 +248,15 @@ namespace BRD.Tests
             {
                 FormHelper.Field<TextBox>(form, "txtSpanArrange").Text = spans;
             }
+
+            // The preview draws the chosen axes: at its quarter point the 40 m arc of rise 9 stands 0.784 of
+            // the rise (a parabola 0.75). The arch is the lowest line in span 1, the deck's left half.
+            List<System.Drawing.Point> lines = Drawn(FormHelper.Field<PictureBox>(form, "pboxBridge"), System.Drawing.Color.DarkGreen);
+            int left = lines.Min(p => p.X), right = lines.Max(p => p.X);
+            System.Func<int, double> bottom = x => lines.Where(p => p.X == x).Max(p => p.Y);
+            double drawn = (bottom(left) - bottom(left + (right - left) / 8)) / (bottom(left) - bottom(left + (right - left) / 4));
+            float arc = new Geometry.ArcCurve(new Geometry.Point3D(0, 0, 0), 40, 9).GetYPos(10) / 9;
+            Assert.InRange(drawn, arc - 0.004f, arc + 0.004f);
 
             Confirm(form);
 
