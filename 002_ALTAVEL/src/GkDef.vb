@@ -524,11 +524,13 @@ Public Class GkDef
                 SetText(GKDY, 3, 5, "车辆荷载")
                 SetText(GKDY, 3, 6, "主塔塔顶纵桥向最大水平变形工况")
         End Select
-        ' All per-case arrays are recreated empty at the new count (ReDim without Preserve). Under
+        ' All per-case arrays are recreated empty at the new count (ReDim without Preserve), but the
+        ' point counts GKCD keep theirs, as typed cases do (测点布置 reads them). Under
         ' Option Strict Off, the text in Text1 converts to the bound. Each case gets up to 100
         ' entries in the first dimension of the three-dimensional arrays.
         If CInt(Text1.Text) > 0 Then
             ReDim QCLS(Text1.Text)
+            ReDim Preserve GKCD(Text1.Text)
             ReDim JZZLS(Text1.Text)
             ReDim QCHZS(Text1.Text)
             ReDim JBHZZS(Text1.Text)

@@ -239,6 +239,28 @@ Public Class ModelElementsLoadsTests
         Assert.Equal(5.0!, CSng(ALTAVEL.mainprog.CedianXXD(2, 0)))
     End Sub
 
+    ' 推荐工况 (Button1) on the 简支梁桥 deck of four elements fills three cases; 确定 takes them,
+    ' and 测点布置 then places points on case 3 as on a typed case.
+    <Fact>
+    Public Sub MeasuringPointsArePlacedOnARecommendedCase()
+        NewProject()
+        CutDeck("4", "2.5")
+        drv.Messages.Clear()
+        Dim g = Open(Of ALTAVEL.GkDef)("定义工况")
+        g.ComboBox2.SelectedIndex = 0
+        Press(g.Button1)
+        Press(g.Command3)
+        Assert.Equal({"是否自动推荐工况？", "当前页面数据已经保存 !"}, Said())
+        drv.Messages.Clear()
+        Assert.Equal(3, ALTAVEL.mainprog.HZGKZS)
+        Dim c = Open(Of ALTAVEL.Cedianbz)("测点布置")
+        c.GKCOMBOX.Text = "3"
+        c.Text1.Text = "2"
+        Key(c, Keys.Enter)
+        Assert.Empty(Said())
+        Assert.Equal(2, c.CDBZXXB.RowCount)
+    End Sub
+
     ' 复制 on the deck screen (Fuzhi): element 1 is copied after itself, moved by the deck
     ' length (the dialog's defaults), which doubles the one-span deck.
     <Fact>
