@@ -206,10 +206,12 @@ Public Class GkDef
                 ZF(3) = 1
             Case "连续梁桥"
                 Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
+                ' A refused engine run (i = -1) leaves the cases as they were.
+                Call CZZDM(XF(1), XF(2), 1, i, k)
+                If i = -1 Then Me.Cursor = System.Windows.Forms.Cursors.Default : Exit Sub
                 Text1.Text = 3
                 ReDim ZF(3)
                 Call GKDYChange()
-                Call CZZDM(XF(1), XF(2), 1, i, k)
                 SetText(GKDY, 1, 0, Drawpicture.FORMATI(1, 5))
                 SetText(GKDY, 1, 1, "桥面系")
                 SetText(GKDY, 1, 2, i)
@@ -561,7 +563,8 @@ Public Class GkDef
 
     ''' <summary>
     ''' Finds the deck element whose first-end or second-end value is most extreme for a trial
-    ''' single case, and returns its element number in n and the winning end (1 or 2) in m. It
+    ''' single case, and returns its element number in n (-1 when the engine run is refused) and
+    ''' the winning end (1 or 2) in m. It
     ''' temporarily replaces the shared case, support and SETA1/SXET1 state, runs Sjhzjs on each
     ''' candidate, and puts that state back after the loop. Any code added between the save and the
     ''' restore must leave those globals as it found them.
@@ -628,7 +631,7 @@ Public Class GkDef
                 JTST(1, 2) = i
                 JTST(1, 3) = 1
                 JTST(1, 4) = 0   '挠度
-                If Not Sjhzjs(k, zd1, zd2) Then Exit Sub
+                If Not Sjhzjs(k, zd1, zd2) Then n = -1 : Exit For
                 ' The larger of the two end results is kept, and f records which end gave it. That
                 ' end number goes into the grid's 单元端号 column.
                 If zd1 >= zd2 Then
@@ -670,6 +673,7 @@ Public Class GkDef
             Next f
             SXET1(i) = savesxet1(i)
         Next i
+        If n = -1 Then Exit Sub
 
         ' zd is still 0 when no element fell inside [z0, z1] or every result was 0. The caller
         ' then receives n = 0 and m = 1.

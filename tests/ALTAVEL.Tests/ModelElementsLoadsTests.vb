@@ -261,6 +261,21 @@ Public Class ModelElementsLoadsTests
         Assert.Equal(2, c.CDBZXXB.RowCount)
     End Sub
 
+    ' 推荐工况 on 连续梁桥 runs the engine (GQJS), which the dongle check refuses: the model keeps
+    ' its typed case and its design load (none: no lateral factors, no vehicle class).
+    <Fact>
+    Public Sub RefusedRecommendedCasesLeaveTheModel()
+        NewProject()
+        DefineCase()
+        ALTAVEL.READWRITE.WritePrivateFileString("Compatibility", "WINHR_DATA", dir & "\", dir & "\ElmeBex.bmp")
+        Dim g = Open(Of ALTAVEL.GkDef)("定义工况")
+        g.ComboBox2.SelectedIndex = 1
+        Press(g.Button1)
+        Assert.Equal({"是否自动推荐工况？", "本程序不能正常运行，可能是未授权或授权已到期，请与开发商联系获取授权！"}, Said())
+        Assert.Equal({0, 0}, {ALTAVEL.mainprog.JVET, ALTAVEL.mainprog.JPQ(1)})
+        Assert.Equal({1, 1, 2}, {ALTAVEL.mainprog.HZGKZS, ALTAVEL.mainprog.JTST(1, 2), CInt(ALTAVEL.Assistance.ZF(1))})
+    End Sub
+
     ' 复制 on the deck screen (Fuzhi): element 1 is copied after itself, moved by the deck
     ' length (the dialog's defaults), which doubles the one-span deck.
     <Fact>
