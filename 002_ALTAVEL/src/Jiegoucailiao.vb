@@ -154,6 +154,11 @@ Public Class Jiegoucailiao
             Text1.Focus()
             Exit Function
         End If
+        ' The rows are read once before SEG changes, so a typing slip leaves the materials as
+        ' they were.
+        For i = 1 To J0
+            READWRITE.GetFloat(yibancailiao, i, 1) : READWRITE.GetFloat(yibancailiao, i, 2)
+        Next i
         If J0 <> mainprog.JM0 Then
             ' Changing the count clears SEG. Every row is copied back from the grid just below.
             ReDim mainprog.SEG(J0, 5)

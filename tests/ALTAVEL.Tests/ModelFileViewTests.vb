@@ -194,6 +194,25 @@ Public Class ModelFileViewTests
         Assert.Equal(18.4!, ALTAVEL.mainprog.SEG(2, 5))
     End Sub
 
+    ' 材料 with a second material added and a typing slip in the first one's modulus: 确定 says
+    ' so, and the materials stay as they were.
+    <Fact>
+    Public Sub MaterialSlipLeavesTheMaterials()
+        NewProject("bridge")
+        Click("材料")
+        Dim m = ALTAVEL.My.MyProject.Forms.Jiegoucailiao
+        Activate(m)
+        Dim modulus = ALTAVEL.mainprog.SEG(1, 2)
+        m.Text1.Text = "2"
+        m.yibancailiao.RowCount = 2
+        m.yibancailiao.Rows(0).Cells(1).Value = "30500q"
+        Modal(Sub() Raise(m.Ok, "OnClick"))
+        Assert.Equal("输入数据有误 !", messages.Last())
+        Assert.Equal(1, ALTAVEL.mainprog.JM0)
+        Assert.NotEqual(0!, modulus)
+        Assert.Equal(modulus, ALTAVEL.mainprog.SEG(1, 2))
+    End Sub
+
     Private Function Snapshot(p As Control) As Bitmap
         Dim b As New Bitmap(p.Width, p.Height)
         p.DrawToBitmap(b, New Rectangle(0, 0, p.Width, p.Height))
