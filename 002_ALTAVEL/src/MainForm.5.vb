@@ -317,7 +317,9 @@ Partial Public Class MainForm
                     ' and OUTPath "D:\a\".
                     OUTPath = Mid(filename, 1, XS)
                     PictureNew = True
-                    Open_filename()
+                    ' The backup's data is kept: the views and title are set as Open_filename sets
+                    ' them, without reading the saved file over it.
+                    VewOpen()
                     qiaomianxi.MdiParent = Me
                     qiaomianxi.Show()
                     AliveControls()

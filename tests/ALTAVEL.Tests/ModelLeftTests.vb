@@ -72,4 +72,31 @@ Public Class ModelLeftTests
         Assert.Equal(-1.5!, ALTAVEL.mainprog.SXZ(3, 4))
         Assert.Equal(-1.0!, ALTAVEL.mainprog.SXZ(4, 8))
     End Sub
+
+    ' Crash recovery in the main window's Load, behind the login (the sign-in stand-in refuses
+    ' every account, so the test closes the login dialog as passed): bridge.BLT was saved with
+    ' E 30500, the backup in <MyPictures>\Data holds 31000; Yes to 恢复上次修改的数据 gives back
+    ' the backup's model, titled and placed as the saved file.
+    <Fact>
+    Public Sub CrashRecoveryRestoresTheBackup()
+        NewProject()
+        ALTAVEL.mainprog.SEG(1, 2) = 30500
+        ALTAVEL.READWRITE.SAVEBAK()
+        File.WriteAllLines(dir & "/bridge.BLT", File.ReadAllLines(dir & "/Data/BLTSAVEBAK.BLT").Skip(1))
+        ALTAVEL.mainprog.SEG(1, 2) = 31000
+        ALTAVEL.READWRITE.SAVEBAK()
+        ALTAVEL.mainprog.SEG(1, 2) = 0
+        ALTAVEL.mainprog.OUTPath = ""
+        drv.Answer(Of ALTAVEL.LoginForm)(Sub(l) l.DialogResult = DialogResult.OK)
+        Environment.SetEnvironmentVariable("XDG_PICTURES_DIR", dir)
+        Try
+            f.Show()
+        Finally
+            Environment.SetEnvironmentVariable("XDG_PICTURES_DIR", Nothing)
+        End Try
+        Assert.Contains(drv.Messages, Function(m) m.StartsWith("上次执行ALTAVEL时异常退出"))
+        Assert.Equal(31000.0!, ALTAVEL.mainprog.SEG(1, 2))
+        Assert.Equal(dir & "\", ALTAVEL.mainprog.OUTPath)
+        Assert.Contains(dir & "\bridge.BLT", f.Text)
+    End Sub
 End Class
