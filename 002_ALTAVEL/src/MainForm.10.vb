@@ -71,12 +71,12 @@ Partial Public Class MainForm
         X1 = SXZBPM(JED, 7) : EH = SXZBPM(JED, 8)
         Call DrawDIM(3, p, e, 1, X1 + BH, EH, Ld, 180 - ZLLDXJJD)
         If JIEDIAN = True And JDWY_YN = False Then
-            ' A node is placed at the average of the end midpoints of the displayed elements that
-            ' start or end at it. A node with no such element (kkk = 0) is skipped, which also
-            ' avoids dividing by zero.
+            ' A node is placed at the average of the end midpoints of the displayed deck elements
+            ' (the ones with plan coordinates) that start or end at it. A node with no such element
+            ' (kkk = 0) is skipped, which also avoids dividing by zero.
             For l1 = 1 To JL0
                 X1 = 0 : EH = 0 : kkk = 0
-                For m1 = 1 To JE0
+                For m1 = 1 To JED
                     If JEOR(m1, 6) > 0 Then
                         If JEOR(m1, 1) = l1 Then X1 = X1 + (SXZBPM(m1, 1) + SXZBPM(m1, 3)) / 2 : EH = EH + (SXZBPM(m1, 2) + SXZBPM(m1, 4)) / 2 : kkk = kkk + 1
                         If JEOR(m1, 2) = l1 Then X1 = X1 + (SXZBPM(m1, 7) + SXZBPM(m1, 5)) / 2 : EH = EH + (SXZBPM(m1, 6) + SXZBPM(m1, 8)) / 2 : kkk = kkk + 1

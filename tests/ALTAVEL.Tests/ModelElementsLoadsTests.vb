@@ -451,6 +451,25 @@ Public Class ModelElementsLoadsTests
         Assert.Equal({0.0!, 0.1!, 0.0!, 10.0!}, {CSng(ALTAVEL.mainprog.SXZ(2, 1)), CSng(ALTAVEL.mainprog.SXZ(2, 3)), CSng(ALTAVEL.mainprog.SXZ(2, 4)), CSng(ALTAVEL.mainprog.SXZ(2, 5))})
     End Sub
 
+    ' The plan (PicturePM) with 节点编号: the paving element on nodes 1 and 2 has no plan
+    ' coordinates, so the node numbers stand as they stand with it taken out of the shown stage.
+    <Fact>
+    Public Sub PlanNodeNumbersStandAtTheirNodes()
+        Pave()
+        ALTAVEL.mainprog.JIEDIAN = True
+        Dim shots As New List(Of String)
+        For Each stage In {1, 0}
+            ALTAVEL.mainprog.JEOR(2, 6) = stage
+            Using b As New Drawing.Bitmap(f.PicturePM.Width, f.PicturePM.Height), m As New MemoryStream()
+                f.PicturePM.DrawToBitmap(b, New Drawing.Rectangle(0, 0, b.Width, b.Height))
+                b.Save(m, Drawing.Imaging.ImageFormat.Bmp)
+                shots.Add(Convert.ToBase64String(m.ToArray()))
+            End Using
+        Next
+        ALTAVEL.mainprog.JIEDIAN = False
+        Assert.Equal(shots(0), shots(1))
+    End Sub
+
     ' 非桥面系单元 (Feiqiaomianxi): the paving element is listed; its top is raised to 0.15 m and
     ' 确定 takes it.
     <Fact>
