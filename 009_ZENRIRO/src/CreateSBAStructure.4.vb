@@ -493,6 +493,11 @@ Partial Module CreateSBAStructure
             FQMXDYXXI(1 + AFJED, 1) = 2
             FQMXDYXXI(1 + AFJED, 2) = 0
             FQMXDYXXI(1 + AFJED, 3) = 0
+            ' The tower's top cross-beam moves from the lower end of the tower's last element to
+            ' the lower end of this one, the tower top.
+            For k = 1 To AFJED
+                If JEOR(AJED + k, 2) = JEOR(AJED + 1 + AFJED, 1) Then FQMXDYXXI(1 + AFJED, 2) = FQMXDYXXI(k, 2) : FQMXDYXXI(k, 2) = 0
+            Next
             FQMXDYXXD(1 + AFJED, 1) = ChaZhaoTaDingJieDianJianJu(CType(TaDingJieDingInfo(Inc, 1), Integer))
 
             ' The last tower takes rightLan.d2 and the others take arrMidLan(Inc).d1.
@@ -652,8 +657,8 @@ Partial Module CreateSBAStructure
             End If
 
             ' The top z comes from the girder: the last element's end for the last support,
-            ' element 1 for the first, and otherwise the element before the girder node that
-            ' ChaZhiZuoLiangJieDian returns.
+            ' element 1's start for the first, and otherwise the element before the girder node
+            ' that ChaZhiZuoLiangJieDian returns.
             If kk = ZhiZuoCount Then
                 SXZ(AJED + kk + AFJED, 8) = SXZ(AJED, 8)
                 SXZ(AJED + kk + AFJED, 7) = SXZ(AJED + kk + AFJED, 8)
@@ -661,7 +666,7 @@ Partial Module CreateSBAStructure
 
                 If kk = 1 Then
 
-                    SXZ(AJED + kk + AFJED, 8) = SXZ(1, 8)
+                    SXZ(AJED + kk + AFJED, 8) = SXZ(1, 4)
                     SXZ(AJED + kk + AFJED, 7) = SXZ(AJED + kk + AFJED, 8)
 
                 Else

@@ -1060,7 +1060,7 @@ ERR1:
             I = 0
         Else : I = (LXJH.jdzs - 2) * 4
         End If
-100:    k = I \ 4 : k3 = I - k * 4 : dd = stake
+100:    k = I \ 4 : k3 = I - k * 4 : stake = stake - LXJH.zh(I) : dd = stake
         ' The turn sign exists only when there is at least one interior vertex, so with two
         ' vertices sign1 stays 0.
         If LXJH.jdzs > 2 Then : sign1 = Math.Sign(LXJH.jj(k))

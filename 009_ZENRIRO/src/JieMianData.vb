@@ -624,8 +624,7 @@ end1:
             For j = 1 To 3
                 If j = 3 Then
                     If (JiaoDu = 1) Then
-                        ' Row 3 of point 1 is 2 here, against 1 in the other generators.
-                        ATSSC(j, JiaoDu) = 2                          '材料类型
+                        ATSSC(j, JiaoDu) = 1                          '材料类型
                     ElseIf (JiaoDu = 2) Then
                         ATSSC(j, JiaoDu) = e                      '惯性矩半径的平方
                     Else

@@ -428,7 +428,7 @@ Partial Module READWRITE
         '        跨中悬臂梁单元号
         '*************************************************************************
         '         跨中悬臂梁的单元个数：JC0
-        s = LineInput(F) : s = LineInput(F) : s = LineInput(F) : s = LineInput(F) : s = LineInput(F) : s = LineInput(F)
+        Do While InStr(s, "钢筋总数") = 0 : s = LineInput(F) : Loop
         k = Len(s) : JC0 = CInt(Mid$(s, k - 4, 5))
 
         If JC0 > 0 Then

@@ -141,13 +141,13 @@ Module TaDunData
                     End If
                 End If
                 ' Rows 2 and 3 of arrJieDuan give the section attached at the top of sections 0
-                ' and 1, so the table needs at least four rows for this shape.
-                If j = duanshu Then
-                    If idiao = 0 Then
-                        FQMXDYXXI(j + AFJED, 2) = arrTa(tabh).arrJieDuan(1 + (idiao + 1), 1)
-                    ElseIf idiao = 1 Then
-                        FQMXDYXXI(j + AFJED, 2) = arrTa(tabh).arrJieDuan(1 + (idiao + 1), 1)
-                    End If
+                ' and 1, so the table needs at least four rows for this shape. A cross-beam stands
+                ' at an element's lower end: X1 on section 1's first element; X2 on its last,
+                ' from where the full model's saddle carries it to the tower top.
+                If j = duanshu And idiao = 1 Then
+                    FQMXDYXXI(j + AFJED, 2) = arrTa(tabh).arrJieDuan(3, 1)
+                ElseIf j = 1 And idiao = 1 Then
+                    FQMXDYXXI(j + AFJED, 2) = arrTa(tabh).arrJieDuan(2, 1)
                 Else
                     FQMXDYXXI(j + AFJED, 3) = 0
                 End If
@@ -203,8 +203,8 @@ Module TaDunData
                         SXZ(AJED + j + AFJED, 7) = arrTa(tabh).taDiBiaoGao + arrTa(tabh).H(1) + arrTa(tabh).H(0)
                         SXZ(AJED + j + AFJED, 8) = SXZ(AJED + j + AFJED, 7)
                     Else
-                        SXZ(AJED + j + AFJED, 7) = arrTa(tabh).taDiBiaoGao + (j * zhichenggao + zongChangDu(0)) * (B2Bu / Math.Sqrt(1 + Math.Pow(B2Bu, 2)))
-                        SXZ(AJED + j + AFJED, 8) = arrTa(tabh).taDiBiaoGao + (j * zhichenggao + zongChangDu(0)) * (B2Bu / Math.Sqrt(1 + Math.Pow(B2Bu, 2)))
+                        SXZ(AJED + j + AFJED, 7) = arrTa(tabh).taDiBiaoGao + arrTa(tabh).H(0) + j * zhichenggao * (B2Bu / Math.Sqrt(1 + Math.Pow(B2Bu, 2)))
+                        SXZ(AJED + j + AFJED, 8) = arrTa(tabh).taDiBiaoGao + arrTa(tabh).H(0) + j * zhichenggao * (B2Bu / Math.Sqrt(1 + Math.Pow(B2Bu, 2)))
                     End If
 
                 End If
