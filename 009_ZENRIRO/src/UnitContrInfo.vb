@@ -586,6 +586,8 @@ Module UnitContrInfo
                         ' a2 = 0.4.
                         a2 = ((Drawpicture.TKZ(0) - a1) / 2)
                         HengGeBanBuZhiCaiFenFunction(JiaJingLiang.arrKua(I).arrHunningtu(zhonghounodesnum, 6))
+                        ' A diaphragm section of 0 means the segment has none.
+                        If Convert.ToInt32(JiaJingLiang.arrKua(I).arrHunningtu(zhonghounodesnum, 5)) = 0 Then ReDim HengGeBanBuZhi(-1)
                         For currenthengbannode = 1 To HengGeBanBuZhi.Length
                             ' The first diaphragm sits JuLi of entry 0 from the segment start.
                             ' Each later one adds the next entry's JuLi, so JuLi is the spacing

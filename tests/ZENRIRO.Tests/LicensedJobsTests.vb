@@ -1,7 +1,7 @@
 Imports System.Reflection
 
 ' The two jobs that go through PRIDELIO's licence check (MyDll.JIAMI): the DXF section import and
-' the 3D preview. The check stays in force; these tests begin behind it with the routines it
+' the 3D previews. The check stays in force; these tests begin behind it with the routines it
 ' guards (CHANGEDXFM, GetModelM).
 Public Class LicensedJobsTests
 
@@ -80,6 +80,36 @@ Public Class LicensedJobsTests
                     JieMianData.CopyAstJiemianToSba()
                 End Using
                 DrawDXF.IsGetData = False
+                Directory.Delete(dir, True)
+            End Sub)
+    End Sub
+
+    ' The girder preview of span 1 (内插梁节段预览) with diaphragm section 0, which the girder page
+    ' takes as no diaphragm: the backup holds the girder alone and PRIDELIO builds it. No page
+    ' sets the solid mesh (0 and 0, which PRIDELIO reads as 1.0 and 1.0); 1.0 and 4 keep it small.
+    <Fact>
+    Public Sub GirderPreviewWithoutDiaphragmsIsBuiltIntoSolids()
+        UiThread.Run(
+            Sub()
+                Dim dir As String = BackupFolder()
+                Using f As SAMainForm = SessionTests.EnterBridge()
+                    f.JJLcbKuashu.SelectedIndex = 0
+                    For r As Integer = 1 To f.JJLdgv1.RowCount
+                        READWRITE.SetText(f.JJLdgv1, r, 4, "1@5") : READWRITE.SetText(f.JJLdgv1, r, 5, "0") : READWRITE.SetText(f.JJLdgv1, r, 6, "2#0.2")
+                    Next
+                    LayoutTests.Handler(f, "JJLbtnSave_Click")
+                    ' as 预览 does before it opens the preview, whose Load writes the backup
+                    JieMianData.CopySbaJiemianToAst()
+                    Assert.True(JieMianData.AnalyticalSection())
+                    UnitContrInfo.CurrentLiangControlUnit(1)
+                    READWRITE.LISANFA = 1 : READWRITE.SHITIDYCC = 1 : READWRITE.SHITIDYCD = 4
+                    READWRITE.SAVEBAK()
+                    Dim model As Object = Nothing
+                    Assert.True(New PRIDELIO.MyDll().GetModelM(False, 0, model))
+                    Assert.True(model.Solid > 0)
+                    JieMianData.CopyAstJiemianToSba()
+                End Using
+                READWRITE.SHITIDYCC = 0 : READWRITE.SHITIDYCD = 0
                 Directory.Delete(dir, True)
             End Sub)
     End Sub
