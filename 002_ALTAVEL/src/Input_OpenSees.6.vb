@@ -112,9 +112,9 @@ Partial Module Input_OpenSees
                     For I = 1 To LoadF.QCHZS(kpp)
 
                         IOD = IOD + 1
-                        ' The value is negated and divided by 1000 before GetOSLoadDir places it
-                        ' in the load line.
-                        PrintLine(f, "load " & FORMATL(LoadF.QCHZCSI(IOD, 0), 6) & GetOSLoadDir(LoadF.QCHZCSI(IOD, 1), -LoadF.QCHZCSI(IOD, 2) / 1000))
+                        ' The value (downward negative, as in the .jfd) is divided by 1000 before
+                        ' GetOSLoadDir places it in the load line.
+                        PrintLine(f, "load " & FORMATL(LoadF.QCHZCSI(IOD, 0), 6) & GetOSLoadDir(LoadF.QCHZCSI(IOD, 1), LoadF.QCHZCSI(IOD, 2) / 1000))
 
                     Next
 
@@ -123,7 +123,7 @@ Partial Module Input_OpenSees
 
                         IOI = IOI + 1
 
-                        PrintLine(f, "load " & FORMATL(LoadF.JZLCSI(IOI, 0), 6) & GetOSLoadDir(LoadF.JZLCSI(IOI, 1), -LoadF.JZLCSI(IOI, 2) / 1000))
+                        PrintLine(f, "load " & FORMATL(LoadF.JZLCSI(IOI, 0), 6) & GetOSLoadDir(LoadF.JZLCSI(IOI, 1), LoadF.JZLCSI(IOI, 2) / 1000))
 
                     Next
 

@@ -73,7 +73,7 @@ Partial Public Class Kongzhi
         Next
         PrintLine(FILENO, FORMATL(XYZ_Ele.Node, 6) & "000000" _
                 & FORMATL(JDians, 4) & FORMATL(QTNF, 4) _
-                & "    1" & FORMATL(1, 5) _
+                & "    1" & FORMATL(If(JSFANGAN = 0, ZIZHONG + If(ShiYan = 1, LoadF.HZGKZS, 0), 1), 5) _
                 & "       1.0       0.0    1" & FORMATL(0, 15))
         PrintLine(FILENO, " ")
         If JSFANGAN = 0 Then

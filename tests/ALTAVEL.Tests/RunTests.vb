@@ -104,10 +104,10 @@ Public Class RunTests
 
     ' 计算 on the solid model (Kongzhi key C): with JFDJ (jfdj_opensees 3), JFDJCAL writes the
     ' nodes and the load steps to <name>.jfd in the solver folder (WINHR_WIN, set when the
-    ' licence is registered): each case's wheel loads at its time (case 1 at 1.9, case 2 at 2.9),
-    ' then self-weight; and starts JFDJ32 with input, output and scratch folder. With OpenSees
+    ' licence is registered): a header that counts the three steps, each case's wheel loads at
+    ' its time (case 1 at 1.9, case 2 at 2.9), then self-weight; and starts JFDJ32 with input, output and scratch folder. With OpenSees
     ' (1), on the model built anew, OPENSEESCAL writes the .tcl: self-weight and the two cases
-    ' as three steps, its results to <name>.out, the file the result query reads. Both report
+    ' as three steps, the wheels pushing down as self-weight does, its results to <name>.out, the file the result query reads. Both report
     ' the run.
     <Fact>
     Public Sub AnalysisRunWritesTheModelAndStartsTheSolver()
@@ -127,6 +127,8 @@ Public Class RunTests
             Assert.Equal({"      1.90", "      2.90"}, steps.Select(Function(s) s.Key))
             Assert.Equal(-70.0!, steps("      1.90").Sum(), 0)
             Assert.Equal(-200.0!, steps("      2.90").Sum(), 0)
+            ' the header's step count (after the truss-group count) reaches the last case's time
+            Assert.Equal(CInt(Math.Ceiling(steps.Max(Function(s) CSng(s.Key)))), CInt(jfd(1).Substring(25, 5)))
 
             drv.Messages.Clear()
             TwoCaseModel()
@@ -135,7 +137,11 @@ Public Class RunTests
             Dim tcl = File.ReadAllText(Directory.GetFiles(dir, "*.tcl").Single())
             Assert.Matches("node +" & n & " ", tcl)
             Assert.Contains("(NSTE)    =  3""", tcl)
-            Assert.Equal(steps.Sum(Function(s) s.Count()), Text.RegularExpressions.Regex.Matches(tcl, "\nload +\d+ 0  0  ").Count)
+            ' the wheel loads act as the bricks' self-weight does (downward)
+            Dim weight = CSng(Text.RegularExpressions.Regex.Match(tcl, "\nelement stdBrick .*   0   0   (\S+)\r?\n").Groups(1).Value)
+            Dim wheels = Text.RegularExpressions.Regex.Matches(tcl, "\nload +\d+ 0  0  (\S+) ").Cast(Of Text.RegularExpressions.Match).Select(Function(m) CSng(m.Groups(1).Value)).ToArray()
+            Assert.Equal(steps.Sum(Function(s) s.Count()), wheels.Length)
+            Assert.All(wheels, Sub(w) Assert.Equal(Math.Sign(weight), Math.Sign(w)))
             Assert.Contains("[open """ & (dir & "\bridge.out").Replace("\", "/") & """", tcl)
             Assert.Equal({"计算节点数：" & n & "，结构计算完毕 ！"}, Said())
             ' JFDJ64 after OpenSees hands the run back to JFDJCAL (which starts JFDJ64.exe)
