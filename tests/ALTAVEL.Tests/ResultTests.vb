@@ -71,7 +71,7 @@ Public Class ResultTests
     End Sub
 
     ' The window shown: its 3D view, laid out after it was made, draws the model over its whole
-    ' area (MidnightBlue around it), none of it left black.
+    ' area (MidnightBlue around it), none of it left undrawn.
     <Fact>
     Public Sub ResultWindowDrawsItsViewOnceShown()
         AnalysisTests.WriteBrickResult(Project(AnalysisTests.NewDir()))
@@ -83,18 +83,25 @@ Public Class ResultTests
                 Application.DoEvents()
                 Threading.Thread.Sleep(50)
             Next
-            Dim v = r.ProgressBar, black = 0
+            Dim v = r.ProgressBar, black = 0, blue = 0, model = 0
             Using b As New Drawing.Bitmap(v.Width, v.Height)
                 Using g = Drawing.Graphics.FromImage(b)
                     g.CopyFromScreen(v.PointToScreen(Drawing.Point.Empty), Drawing.Point.Empty, b.Size)
                 End Using
                 For x = 0 To b.Width - 1 Step 4
                     For y = 0 To b.Height - 1 Step 4
-                        If b.GetPixel(x, y).ToArgb() = Drawing.Color.Black.ToArgb() Then black += 1
+                        Select Case b.GetPixel(x, y).ToArgb()
+                            Case Drawing.Color.Black.ToArgb() : black += 1
+                            Case Drawing.Color.MidnightBlue.ToArgb() : blue += 1
+                            Case Else : model += 1
+                        End Select
                     Next
                 Next
             End Using
-            Assert.True(v.Width > 400 AndAlso black < 100, black.ToString())
+            ' the model fills much of the view, with MidnightBlue around it (an undrawn view, black
+            ' or grey, has none)
+            Dim samples = black + blue + model
+            Assert.True(v.Width > 400 AndAlso black < 100 AndAlso blue > samples \ 10 AndAlso model > samples \ 4, black & " black, " & blue & " blue, " & model & " other")
         Finally
             r.Dispose()
         End Try
