@@ -293,8 +293,9 @@ namespace openglFramework.Tests
             }
         }
 
-        /// <summary>The mean x of the red (brick) pixels, as a share of the view's width.</summary>
-        static double RedCentre(Scene s)
+        /// <summary>The mean x of the pixels of a colour, as a share of the view's width; or,
+        /// down, their mean y from the top, as a share of its height.</summary>
+        static double Centre(Scene s, Func<Color, bool> colour, bool down = false)
         {
             s.View.MakeRenderingContextCurrent();
             using (Bitmap b = s.View.GetPictrue())
@@ -302,9 +303,9 @@ namespace openglFramework.Tests
                 double sum = 0; int n = 0;
                 for (int x = 0; x < b.Width; x++)
                     for (int y = 0; y < b.Height; y++)
-                        if (Scene.Red(b.GetPixel(x, y))) { sum += x; n++; }
-                Assert.True(n > 500);
-                return sum / n / b.Width;
+                        if (colour(b.GetPixel(x, y))) { sum += down ? y : x; n++; }
+                Assert.True(n > 100);
+                return sum / n / (down ? b.Height : b.Width);
             }
         }
 
@@ -316,10 +317,14 @@ namespace openglFramework.Tests
                 s.Model.ShowModelWithoutResult(s.View, new ProgressBar(), Color.Black);
                 s.Fit();
                 // The brick (x 0 to 1) stands left of the beam and truss (x 2) from the front,
-                // right of them from behind.
-                Assert.True(RedCentre(s) < 0.45);
+                // right of them from behind, where the blue truss (z 1) still tops the beam, so
+                // their pixels lie mostly in the upper half (an upside-down turn also moves the
+                // brick to the right).
+                Assert.True(Centre(s, Scene.Red) < 0.45);
                 s.View.BackView();
-                Assert.True(RedCentre(s) > 0.55);
+                Assert.True(Centre(s, Scene.Red) > 0.55);
+                double blue = Centre(s, Scene.Blue, true);
+                Assert.True(blue < 0.5, blue.ToString());
             }
         }
 
