@@ -105,9 +105,10 @@ Public Class RunTests
     ' 计算 on the solid model (Kongzhi key C): with JFDJ (jfdj_opensees 3), JFDJCAL writes the
     ' nodes and the load steps to <name>.jfd in the solver folder (WINHR_WIN, set when the
     ' licence is registered): a header that counts the three steps, each case's wheel loads at
-    ' its time (case 1 at 1.9, case 2 at 2.9), then self-weight; and starts JFDJ32 with input, output and scratch folder. With OpenSees
-    ' (1), on the model built anew, OPENSEESCAL writes the .tcl: self-weight and the two cases
-    ' as three steps, the wheels pushing down as self-weight does, its results to <name>.out, the file the result query reads. Both report
+    ' its time (case 1 at 1.9, case 2 at 2.9), then self-weight; and starts JFDJ32 with input,
+    ' output and scratch folder. With OpenSees (1), on the model built anew, OPENSEESCAL writes
+    ' the .tcl: self-weight and the two cases as three steps, the wheels pushing down as
+    ' self-weight does, its results to <name>.out, the file the result query reads. Both report
     ' the run.
     <Fact>
     Public Sub AnalysisRunWritesTheModelAndStartsTheSolver()

@@ -293,9 +293,9 @@ namespace openglFramework.Tests
             }
         }
 
-        /// <summary>The mean x of the pixels of a colour, as a share of the view's width; or,
-        /// down, their mean y from the top, as a share of its height.</summary>
-        static double Centre(Scene s, Func<Color, bool> colour, bool down = false)
+        /// <summary>The mean x of the pixels of a colour (at least <paramref name="least"/> of them), as a
+        /// share of the view's width; or, down, their mean y from the top, as a share of its height.</summary>
+        static double Centre(Scene s, Func<Color, bool> colour, bool down = false, int least = 500)
         {
             s.View.MakeRenderingContextCurrent();
             using (Bitmap b = s.View.GetPictrue())
@@ -304,7 +304,7 @@ namespace openglFramework.Tests
                 for (int x = 0; x < b.Width; x++)
                     for (int y = 0; y < b.Height; y++)
                         if (colour(b.GetPixel(x, y))) { sum += down ? y : x; n++; }
-                Assert.True(n > 100);
+                Assert.True(n > least, n.ToString());
                 return sum / n / (down ? b.Height : b.Width);
             }
         }
@@ -323,7 +323,7 @@ namespace openglFramework.Tests
                 Assert.True(Centre(s, Scene.Red) < 0.45);
                 s.View.BackView();
                 Assert.True(Centre(s, Scene.Red) > 0.55);
-                double blue = Centre(s, Scene.Blue, true);
+                double blue = Centre(s, Scene.Blue, true, 100);
                 Assert.True(blue < 0.5, blue.ToString());
             }
         }
