@@ -375,7 +375,7 @@ namespace BRD
         {
             List<float> spans = SafeValues(txtSpanArrange.Text);
             List<float> columnSet = SafeValues(txtColumnSet.Text) ?? new List<float>();
-            float deckStart, deckLength, archStart, shiGao, dis;
+            float deckStart, deckLength, archStart, shiGao, dis, offset;
             if (spans == null || spans.Count == 0 || !float.TryParse(txtDeckStartPos.Text, out deckStart) || !float.TryParse(txtDeckLength.Text, out deckLength)
                 || !float.TryParse(txtArchStartPos.Text, out archStart) || !float.TryParse(txtShiGao.Text, out shiGao)
                 || !float.TryParse(txtDistanceArchAndDeck.Text, out dis) || !(deckLength > 0) || !(shiGao > 0)) return;
@@ -387,6 +387,8 @@ namespace BRD
             float pos = archStart;
             foreach (float span in spans)
             {
+                float.TryParse(Convert.ToString(dgvArchSet.Rows[curves.Count].Cells[2].Value), out offset);
+                pos += offset;
                 begins.Add(pos);
                 Curve curve = BasicElement.GetCurve(AxisOf(dgvArchSet.Rows[curves.Count]), span, shiGao);
                 curves.Add(curve);
