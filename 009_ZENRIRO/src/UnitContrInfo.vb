@@ -577,7 +577,7 @@ Module UnitContrInfo
                     Next
                     totallen = 0
                     For zhonghounodesnum = 0 To JiaJingLiang.arrKua(I).duanCount - 1
-                        DrawDXF.SectionCoordinate(Convert.ToInt32(JiaJingLiang.arrKua(I).arrHunningtu(zhonghounodesnum, 5)), 1)
+                        If Convert.ToInt32(JiaJingLiang.arrKua(I).arrHunningtu(zhonghounodesnum, 5)) <> 0 Then DrawDXF.SectionCoordinate(Convert.ToInt32(JiaJingLiang.arrKua(I).arrHunningtu(zhonghounodesnum, 5)), 1)
                         a1 = Drawpicture.TKZ(0)
                         DrawDXF.SectionCoordinate(Convert.ToInt32(JiaJingLiang.arrKua(I).arrHunningtu(zhonghounodesnum, 3)), 1)
                         ' a1 is TKZ(0) of the diaphragm section, column 5. a2 is half the

@@ -85,14 +85,16 @@ Public Class LicensedJobsTests
     End Sub
 
     ' The girder preview of span 1 (内插梁节段预览) with diaphragm section 0, which the girder page
-    ' takes as no diaphragm: the backup holds the girder alone and PRIDELIO builds it. No page
-    ' sets the solid mesh (0 and 0, which PRIDELIO reads as 1.0 and 1.0); 1.0 and 4 keep it small.
+    ' takes as no diaphragm: no message box, the backup holds the girder alone and PRIDELIO builds
+    ' it. No page sets the solid mesh (0 and 0, which PRIDELIO reads as 1.0 and 1.0); 1.0 and 4
+    ' keep it small.
     <Fact>
     Public Sub GirderPreviewWithoutDiaphragmsIsBuiltIntoSolids()
         UiThread.Run(
             Sub()
                 Dim dir As String = BackupFolder()
                 Using f As SAMainForm = SessionTests.EnterBridge()
+                    UiThread.Answered.Clear()
                     f.JJLcbKuashu.SelectedIndex = 0
                     For r As Integer = 1 To f.JJLdgv1.RowCount
                         READWRITE.SetText(f.JJLdgv1, r, 4, "1@5") : READWRITE.SetText(f.JJLdgv1, r, 5, "0") : READWRITE.SetText(f.JJLdgv1, r, 6, "2#0.2")
@@ -109,6 +111,7 @@ Public Class LicensedJobsTests
                     Assert.True(model.Solid > 0)
                     JieMianData.CopyAstJiemianToSba()
                 End Using
+                Assert.Empty(UiThread.Answered)
                 READWRITE.SHITIDYCC = 0 : READWRITE.SHITIDYCD = 0
                 Directory.Delete(dir, True)
             End Sub)

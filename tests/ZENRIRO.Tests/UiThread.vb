@@ -3,8 +3,9 @@ Imports System.Threading
 
 ' Mono's Windows Forms keeps its windows on the thread that made them: every test runs its forms
 ' on this one thread, whichever thread xunit gives the test. The screens tell of steps still
-' missing with message boxes; a timer answers them so that none blocks.
+' missing with message boxes; a timer answers them so that none blocks, and keeps their texts.
 Friend Module UiThread
+    Friend ReadOnly Answered As New List(Of String)
     Private ReadOnly work As New BlockingCollection(Of Action)
     Private ReadOnly worker As Thread = StartWorker()
 
@@ -22,7 +23,10 @@ Friend Module UiThread
 
     Private Sub AnswerMessageBoxes(ByVal sender As Object, ByVal e As EventArgs)
         For Each fo As Windows.Forms.Form In Windows.Forms.Application.OpenForms
-            If fo.GetType().Name.Contains("MessageBox") Then fo.Close() : Exit For
+            If fo.GetType().Name.Contains("MessageBox") Then
+                Answered.Add(CStr(fo.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(fo)))
+                fo.Close() : Exit For
+            End If
         Next
     End Sub
 
