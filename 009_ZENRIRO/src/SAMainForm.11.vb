@@ -159,6 +159,7 @@ Partial Public Class SAMainForm
             Exit Sub
         End If
         CurrentLiangControlUnit(aa)  '根据界面上选择,调整控制单元，用于砼徐变计算
+        Dim lsf As Integer = LISANFA
         LISANFA = 1
         f = FreeFile()
         FileOpen(f, (Application.StartupPath & "\ZHUSHOUBAK.SBA"), OpenMode.Output, OpenAccess.Write)
@@ -167,6 +168,7 @@ Partial Public Class SAMainForm
         Show3D_JD1 = New Show3D_JD
         Show3D_JD1.Text = "内插梁节段预览"
         Show3D_JD1.ShowDialog()
+        LISANFA = lsf
         Call CopyAstJiemianToSba()
     End Sub
 

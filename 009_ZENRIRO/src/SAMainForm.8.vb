@@ -437,7 +437,8 @@ Partial Public Class SAMainForm
         Dim ff As Integer = FreeFile()
         ' OpenMode.Output creates or truncates the backup file. It is closed on both paths below.
         FileOpen(ff, Application.StartupPath & "\ZHUSHOUBAK.SBA", OpenMode.Output)
-        If Not CurrentTadunControlUnit(tt) Then FileClose(ff) : Exit Sub
+        Dim lsf As Integer = LISANFA
+        If Not CurrentTadunControlUnit(tt) Then FileClose(ff) : LISANFA = lsf : Exit Sub
         FileClose(ff)
 
         Dim frmDXF As Show3D_JD
@@ -445,6 +446,7 @@ Partial Public Class SAMainForm
         frmDXF = New Show3D_JD
         frmDXF.Text = "桥墩三维预览"
         frmDXF.ShowDialog()
+        LISANFA = lsf
         ' Exits taken before the dialog skip this copy back.
         Call CopyAstJiemianToSba()
     End Sub

@@ -31,8 +31,8 @@ Public Class SessionTests
     Friend Shared Function EnterBridge() As SAMainForm
         Dim f As New SAMainForm
         f.Show()
-        ' a new session's model title
-        READWRITE.DESCRIB = ""
+        ' a new session's model title and discretisation
+        READWRITE.DESCRIB = "" : READWRITE.LISANFA = 0
         ' from station 15 a straight, an R 2000 curve and a straight; level at 10 between the
         ' towers (stations 260 and 1340), falling 1 m to each end
         AlignmentTests.EnterAlignment({"0,0,0", "900,0,2000", "1700,300,0"}, {"15,9,0", "260,10,1", "1340,10,1", "1800,9,0"})
@@ -142,8 +142,9 @@ Public Class SessionTests
             End Sub)
     End Sub
 
-    ' A plan preview, then the project file saved and read into a new main window with the tabs'
-    ' data gone, as after a restart: the model file is the one given before the preview.
+    ' A plan preview and the tower's and girder's 3D previews (each closed as it opens), then the
+    ' project file saved and read into a new main window with the tabs' data gone, as after a
+    ' restart: the model file is the one given before the previews.
     <Fact>
     Public Sub ProjectReadInANewSessionGivesTheSameSbaModelFile()
         UiThread.Run(
@@ -153,6 +154,16 @@ Public Class SessionTests
                     Assert.True(f.CreateSbaFile(p & "-0.SBA"))
                     ' the girder's plan preview writes and reads back a model file of its own
                     LayoutTests.Handler(f, "jjlbtnpm_Click")
+                    Dim shut As New Windows.Forms.Timer With {.Interval = 100}
+                    AddHandler shut.Tick,
+                        Sub()
+                            For Each c As Windows.Forms.Form In Windows.Forms.Application.OpenForms
+                                If TypeOf c Is Show3D_JD Then c.Close() : Exit For
+                            Next
+                        End Sub
+                    shut.Start()
+                    LayoutTests.Handler(f, "TDbtnTaDunYuLan_Click") : LayoutTests.Handler(f, "JJLbtnYulan_Click")
+                    shut.Dispose()
                     Assert.True(f.CreateSbaFile(p & "-1.SBA"))
                     f.SaveAstFile(p & ".ast")
                 End Using
