@@ -446,9 +446,9 @@ Partial Public Class SAMainForm
         frmDXF = New Show3D_JD
         frmDXF.Text = "桥墩三维预览"
         frmDXF.ShowDialog()
-        LISANFA = lsf
         ' Exits taken before the dialog skip this copy back.
         Call CopyAstJiemianToSba()
+        LISANFA = lsf
     End Sub
 
 End Class
