@@ -590,8 +590,9 @@ Public Class GkDef
         zf = HZGK : s = HZGKZS : j1 = JVET
         ReDim JTSTI(HZGKZS, 4)
         ReDim jpqi(5)
-        ReDim saveseta1(1, 5)
-        ReDim savesxet1(1)
+        ' the design load's rows as they are (every one of the JVET, all columns): the ReDims below
+        ' give SETA1 and SXET1 new arrays
+        saveseta1 = SETA1 : savesxet1 = SXET1
         On Error GoTo reerr
 
         For i = 1 To HZGKZS
@@ -602,13 +603,6 @@ Public Class GkDef
 
         For i = 1 To 5
             jpqi(i) = JPQ(i)
-        Next i
-
-        For i = 1 To JVET
-            For f = 1 To 5
-                saveseta1(i, f) = SETA1(i, f)
-            Next f
-            savesxet1(i) = SXET1(i)
         Next i
 
         ' From here until the restore below, the shared state describes exactly one case (HZGKZS =
@@ -667,12 +661,7 @@ Public Class GkDef
 
         HZGK = zf
         JVET = j1
-        For i = 1 To JVET
-            For f = 1 To 5
-                SETA1(i, f) = saveseta1(i, f)
-            Next f
-            SXET1(i) = savesxet1(i)
-        Next i
+        SETA1 = saveseta1 : SXET1 = savesxet1
         If n = -1 Then Exit Sub
 
         ' zd is still 0 when no element fell inside [z0, z1] or every result was 0. The caller

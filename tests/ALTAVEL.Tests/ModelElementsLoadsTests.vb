@@ -262,17 +262,29 @@ Public Class ModelElementsLoadsTests
     End Sub
 
     ' 推荐工况 on 连续梁桥 runs the engine (GQJS), which the dongle check refuses: the model keeps
-    ' its typed case and its design load (none: no lateral factors, no vehicle class).
+    ' its typed case and its design load of two lateral-factor points (1.0 at 0, 0.9 at 30).
     <Fact>
     Public Sub RefusedRecommendedCasesLeaveTheModel()
         NewProject()
         DefineCase()
+        Dim j = Open(Of ALTAVEL.SJHezai)("定义设计荷载")
+        j.ComboBoxCDHZ.SelectedIndex = 0
+        j.Text3.Text = "2"
+        Key(j.Text3, Keys.Enter)
+        For c = 1 To 6
+            j.HXFBXS.Rows(0).Cells(c).Value = If(c = 6, "0", "1")
+            j.HXFBXS.Rows(1).Cells(c).Value = If(c = 6, "30", "0.9")
+        Next
+        Press(j.Ok)
+        Assert.Equal({"当前页面数据已经保存 !"}, Said())
+        drv.Messages.Clear()
         ALTAVEL.READWRITE.WritePrivateFileString("Compatibility", "WINHR_DATA", dir & "\", dir & "\ElmeBex.bmp")
         Dim g = Open(Of ALTAVEL.GkDef)("定义工况")
         g.ComboBox2.SelectedIndex = 1
         Press(g.Button1)
         Assert.Equal({"是否自动推荐工况？", "本程序不能正常运行，可能是未授权或授权已到期，请与开发商联系获取授权！"}, Said())
-        Assert.Equal({0, 0}, {ALTAVEL.mainprog.JVET, ALTAVEL.mainprog.JPQ(1)})
+        Assert.Equal({2, 11}, {ALTAVEL.mainprog.JVET, ALTAVEL.mainprog.JPQ(1)})
+        Assert.Equal({1.0!, 0.9!, 30.0!}, {CSng(ALTAVEL.mainprog.SETA1(1, 1)), CSng(ALTAVEL.mainprog.SETA1(2, 5)), CSng(ALTAVEL.mainprog.SXET1(2))})
         Assert.Equal({1, 1, 2}, {ALTAVEL.mainprog.HZGKZS, ALTAVEL.mainprog.JTST(1, 2), CInt(ALTAVEL.Assistance.ZF(1))})
     End Sub
 
