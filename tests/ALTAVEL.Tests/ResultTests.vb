@@ -99,9 +99,10 @@ Public Class ResultTests
                 Next
             End Using
             ' the model fills much of the view, with MidnightBlue around it (an undrawn view, black
-            ' or grey, has none)
+            ' or grey, has none); black is only the text (title, legend, labels), whose length moves
+            ' with the title's version and time: an undrawn black view is nearly all black
             Dim samples = black + blue + model
-            Assert.True(v.Width > 400 AndAlso black < 100 AndAlso blue > samples \ 10 AndAlso model > samples \ 4, black & " black, " & blue & " blue, " & model & " other")
+            Assert.True(v.Width > 400 AndAlso black < samples \ 20 AndAlso blue > samples \ 10 AndAlso model > samples \ 4, black & " black, " & blue & " blue, " & model & " other")
         Finally
             r.Dispose()
         End Try
