@@ -181,15 +181,17 @@ namespace openglFramework
             return pos && neg;
         }
 
-        /// <summary>True when the rectangle's plane cuts the cell inside the rectangle.</summary>
+        /// <summary>True when the rectangle's plane cuts the cell inside the rectangle: the cut's
+        /// centre lies in it, so the cut counts in one of the regions that tile a section, and in
+        /// none that only touches it.</summary>
         public bool IsCellIntersectofRecPlane(Rectangular rect)
         {
             List<Node> cut;
             if (!Cut(rect.OrignPt, rect.Normal, out cut)) return false;
-            foreach (Node n in cut)
-                if (rect.Contains(n.PosOrigin)) return true;
-            // The rectangle may lie wholly inside the cell's cut.
-            return IsincludePt(rect.OrignPt);
+            Point3D c = Mean(cut.ConvertAll(n => n.PosOrigin));
+            // A centre on the edge that two regions share goes to one of them: it is moved a hair
+            // along a fixed slant.
+            return rect.Contains(c + 1e-3f * Point3D.Distance(c, cut[0].PosOrigin) * new Vector(1, 0.31f, 0.17f));
         }
 
         /// <summary>The points where the plane cuts the cell's edges, as nodes that carry the

@@ -111,24 +111,26 @@ Public Class ResultTests
     ' 积分查询 (ButtonJF) of region 2, across the brick at stake 0.5 (offsets 0 to -1, deck
     ' distances 0 to 1): the X stress of load case 1 less self-weight falls linearly from -750 to
     ' -3750 kPa over the cut, so the axial force is -2.25 MN. A click on its row (section cut)
-    ' draws that cut, coloured by X stress, in the section view.
+    ' draws that cut, coloured by X stress, in the section view. Region 3, above the brick
+    ' (deck distances 1 to 2), only touches its top face: it cuts no cell, as the query tells.
     <Fact>
     Public Sub IntegrationRegionGivesTheSectionForceAndCut()
         Dim dir = AnalysisTests.NewDir()
         AnalysisTests.WriteBrickResult(Project(dir))
-        ALTAVEL.mainprog.JFQYZS = 2
-        ReDim ALTAVEL.mainprog.JFQYXXD(2, 5), ALTAVEL.mainprog.JFQYXXS(2)
+        ALTAVEL.mainprog.JFQYZS = 3
+        ReDim ALTAVEL.mainprog.JFQYXXD(3, 5), ALTAVEL.mainprog.JFQYXXS(3)
         For j = 0 To 5
             ALTAVEL.mainprog.JFQYXXD(1, j) = {0.25, 0.25, 0, -1, 0, 1}(j)
             ALTAVEL.mainprog.JFQYXXD(2, j) = {0.5, 0.5, 0, -1, 0, 1}(j)
+            ALTAVEL.mainprog.JFQYXXD(3, j) = {0.5, 0.5, 0, -1, 1, 2}(j)
         Next
-        ALTAVEL.mainprog.JFQYXXS(1) = "quarter" : ALTAVEL.mainprog.JFQYXXS(2) = "mid"
+        ALTAVEL.mainprog.JFQYXXS(1) = "quarter" : ALTAVEL.mainprog.JFQYXXS(2) = "mid" : ALTAVEL.mainprog.JFQYXXS(3) = "top"
         Dim drv As New DialogDriver, r As New ALTAVEL.ShowResult3D
         Try
             r.Show()
-            Assert.Equal("1-2", r.TextBoxJF.Text)
+            Assert.Equal("1-3", r.TextBoxJF.Text)
             r.jieduanhao.SelectedIndex = 1
-            r.TextBoxJF.Text = "2"
+            r.TextBoxJF.Text = "2-3"
             MainFormTest.Press(r.ButtonJF)
             Dim row = r.DataGridViewJF.Rows(0)
             Assert.Equal("mid", row.Cells(1).Value)
@@ -139,7 +141,7 @@ Public Class ResultTests
             Assert.Equal(0.5!, r.ProgressBar.entities.Values.OfType(Of openglFramework.TriangularFace)().Last()._n1.PosOrigin.x, 3)
             Assert.Equal(2, r.OpenGLDuanMian.entities.Values.OfType(Of openglFramework.TriangularFace)().Count())
             Assert.Equal({-0.5, -4.0}, {r.OpenGLDuanMian.StressMax, r.OpenGLDuanMian.StressMin})
-            Assert.Empty(drv.Messages)
+            Assert.Equal({"截面内力计算有误！没有获得剖分三角形单元", "3截面内力积分计算错误!"}, drv.Messages)
         Finally
             r.Dispose()
             drv.Dispose()

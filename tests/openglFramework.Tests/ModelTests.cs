@@ -47,6 +47,26 @@ namespace openglFramework.Tests
                 Assert.True(m.ProSection(1, new Rectangular(centre, across, normal, 1, 1), StressType.X_STRESS, 1, section));
                 Assert.Equal(2, section.entities.Values.OfType<TriangularFace>().Count());
             }
+            // Across both bricks (the plane z = 0.5), two regions that meet along the mesh line
+            // x = 1, and two that meet at x = 1.5, across the second brick's centre: each brick's
+            // cut counts once.
+            Bridge3DShow two = Brick(p => new StressVector(0, 0, 100, 0, 0, 0, 0, 0), true);
+            Vector up = new Vector(0, 0, 1);
+            int k = 0;
+            foreach (float edge in new[] { 1f, 1.5f })
+            {
+                double sum = 0;
+                foreach (float[] xs in new[] { new[] { 0, edge }, new[] { edge, 2 } })
+                {
+                    k++;
+                    Point3D centre = new Point3D((xs[0] + xs[1]) / 2, 0.5f, 0.5f);
+                    two.GetsubdivisionCells(k, new Rectangular(centre, normal, up, 1, xs[1] - xs[0]));
+                    double n = 0, qx = 0, qy = 0, mx = 0, my = 0, m0 = 0;
+                    Assert.True(two.SectionIntegral(k, up, normal, centre, xs[1] - xs[0], 1, 1, ref n, ref qx, ref qy, ref mx, ref my, ref m0));
+                    sum += n;
+                }
+                Assert.Equal(0.2, sum, 4);
+            }
         }
 
         [Fact]
