@@ -31,6 +31,11 @@ Partial Public Class SJHezai
         ' From here on, a failed CDbl/CInt on non-numeric text jumps to L0. Errors before this
         ' line reach the caller.
         On Error GoTo L0
+        ' The rows are read once before SETA1 changes, so a typing slip leaves the design load as
+        ' it was.
+        For i = 1 To Mainprog.JVET
+            For j = 1 To 6 : GetFloat(HXFBXS, i, j) : Next j
+        Next i
         ReDim Mainprog.SETA1(Mainprog.JVET, 6)
         For i = 1 To Mainprog.JVET
             For j = 1 To 6

@@ -567,6 +567,28 @@ Public Class ModelElementsLoadsTests
         Assert.Equal(1.0!, CSng(ALTAVEL.mainprog.SETA1(1, 1)))
     End Sub
 
+    ' A slip ("abc" in the second of three points) on 定义设计荷载: 输入数据有误 ! and the
+    ' design load stays as it was taken (row i: factors i, station 10i).
+    <Fact>
+    Public Sub DesignLoadSlipLeavesTheDesignLoad()
+        NewProject()
+        Dim j = Open(Of ALTAVEL.SJHezai)("定义设计荷载")
+        j.ComboBoxCDHZ.SelectedIndex = 0
+        j.Text3.Text = "3"
+        Key(j.Text3, Keys.Enter)
+        For r = 1 To 3
+            For c = 1 To 6
+                j.HXFBXS.Rows(r - 1).Cells(c).Value = CStr(If(c = 6, 10 * r, r))
+            Next
+        Next
+        Press(j.Ok)
+        j.HXFBXS.Rows(1).Cells(2).Value = "abc"
+        Press(j.Ok)
+        Assert.Equal({"当前页面数据已经保存 !", "输入数据有误 !"}, Said())
+        Assert.Equal(3, ALTAVEL.mainprog.JVET)
+        Assert.Equal({2.0!, 2.0!, 3.0!, 30.0!, 30.0!}, {ALTAVEL.mainprog.SETA1(2, 1), ALTAVEL.mainprog.SETA1(2, 2), ALTAVEL.mainprog.SETA1(3, 5), ALTAVEL.mainprog.SETA1(3, 6), ALTAVEL.mainprog.SXET1(3)})
+    End Sub
+
     ' 积分区域 (JfQyBz; the edition VersionIntial sets turns the item off at start, IsAddQYJF):
     ' one region, Enter gives its default row, it is stretched over stations 2 to 8 and 确定
     ' (Command3) checks that it lies on the structure and takes it.
