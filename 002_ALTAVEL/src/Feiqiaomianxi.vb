@@ -128,6 +128,7 @@ L0:
             MainForm.UltraDockManager1.ControlPanes.Item("结构平面").Show()
         End If
         DanYuanShow = JED + 1
+        FormLoad()
         PictureNew = True
         PictureNewPM = True
         BackupEle()

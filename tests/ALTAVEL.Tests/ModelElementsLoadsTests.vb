@@ -496,6 +496,23 @@ Public Class ModelElementsLoadsTests
         Assert.Equal(0.15!, CSng(ALTAVEL.mainprog.SXZ(2, 3)))
     End Sub
 
+    ' A second 铰缝铺装 with the non-deck screen open: shown again (Activated), it lists both
+    ' paving elements, and 确定 takes them as the model holds them.
+    <Fact>
+    Public Sub SecondPavingIsListedOnTheOpenNonDeckScreen()
+        Dim n = Shown(Pave())
+        Dim q = f.MdiChildren.OfType(Of ALTAVEL.qiaomianxi)().Single()
+        drv.Answer(Of ALTAVEL.JFPZ)(Sub(j) j.Command1.PerformClick())
+        Press(q.Button1)
+        drv.Messages.Clear()
+        Dim held = Enumerable.Range(1, 6).Select(Function(c) ALTAVEL.mainprog.JEOR(3, c)).ToArray()
+        GetType(Form).GetMethod("OnActivated", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(n, {EventArgs.Empty})
+        Press(n.Command3)
+        Assert.Equal({"当前界面数据已经保存 !"}, Said())
+        Assert.Equal(2, n.FQMXDYXX.RowCount)
+        Assert.Equal(held, Enumerable.Range(1, 6).Select(Function(c) ALTAVEL.mainprog.JEOR(3, c)).ToArray())
+    End Sub
+
     ' 拉索单元 (Lasuo): on the deck cut into four 2.5 m elements one cable is added (确定 with
     ' the count 1), its ends typed in as coordinates and, with 坐标控制结点 (Option2), tied to the
     ' nearest nodes 2 and 4.
