@@ -505,12 +505,12 @@ Public Class ModelElementsLoadsTests
         drv.Answer(Of ALTAVEL.JFPZ)(Sub(j) j.Command1.PerformClick())
         Press(q.Button1)
         drv.Messages.Clear()
-        Dim held = Enumerable.Range(1, 6).Select(Function(c) ALTAVEL.mainprog.JEOR(3, c)).ToArray()
+        Dim held = Enumerable.Range(0, 18).Select(Function(i) ALTAVEL.mainprog.JEOR(1 + i \ 6, 1 + i Mod 6)).ToArray()
         GetType(Form).GetMethod("OnActivated", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(n, {EventArgs.Empty})
         Press(n.Command3)
         Assert.Equal({"当前界面数据已经保存 !"}, Said())
         Assert.Equal(2, n.FQMXDYXX.RowCount)
-        Assert.Equal(held, Enumerable.Range(1, 6).Select(Function(c) ALTAVEL.mainprog.JEOR(3, c)).ToArray())
+        Assert.Equal(held, Enumerable.Range(0, 18).Select(Function(i) ALTAVEL.mainprog.JEOR(1 + i \ 6, 1 + i Mod 6)).ToArray())
     End Sub
 
     ' 拉索单元 (Lasuo): on the deck cut into four 2.5 m elements one cable is added (确定 with
