@@ -399,11 +399,12 @@ namespace BRD
                 }
                 pos += span;
             }
-            float x = deckStart;
-            foreach (float d in columnSet)
+            float x = deckStart, height;
+            for (int c = 0; c < columnSet.Count; c++)
             {
-                x += d;
-                float y = 0;
+                x += columnSet[c];
+                float.TryParse(Convert.ToString(dgvColumnSet.Rows[c].Cells[3].Value), out height);
+                float y = deckY - height;
                 for (int i = 0; i < spans.Count; i++)
                 {
                     if (x > begins[i] && x < begins[i] + spans[i]) y = curves[i].GetYPos(x - begins[i]);

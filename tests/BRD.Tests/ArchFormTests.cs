@@ -257,16 +257,17 @@ namespace BRD.Tests
             double drawn = (bottom(left) - bottom(left + (right - left) / 8)) / (bottom(left) - bottom(left + (right - left) / 4));
             float arc = new Geometry.ArcCurve(new Geometry.Point3D(0, 0, 0), 40, 9).GetYPos(10) / 9;
             Assert.InRange(drawn, arc - 0.004f, arc + 0.004f);
-            // An offset of 1 on span 2 leaves a gap for the thrust pier and moves span 2, with the feet of
-            // its columns, 1 m on. The preview's metre is the deck's height (11) above the springings; the
-            // tenth column is span 2's first.
-            FormHelper.Field<DataGridView>(form, "dgvArchSet").Rows[1].Cells[2].Value = "1";
+            // An offset of 6 on span 2 leaves a gap for the thrust pier and moves span 2, with the feet of
+            // its columns, 6 m on. The preview's metre is the deck's height (11) above the springings; the
+            // tenth column stands in the gap, the eleventh is span 2's first.
+            FormHelper.Field<DataGridView>(form, "dgvArchSet").Rows[1].Cells[2].Value = "6";
             lines = Drawn(FormHelper.Field<PictureBox>(form, "pboxBridge"), System.Drawing.Color.DarkGreen);
             int ground = lines.Max(p => p.Y), deck = lines.Min(p => p.Y);
             float metre = (ground - deck) / 11f;
             List<int> columns = lines.GroupBy(p => p.X).Where(g => g.Count() > metre).Select(g => g.Key).OrderBy(x => x).ToList();
-            List<int> springs = lines.Where(p => p.Y == ground && p.X > columns[8] && p.X < columns[9]).Select(p => p.X).ToList();
-            double gap = (springs.Max() - springs.Min()) / metre, columnLength = (bottom(columns[9]) - deck) / metre;
+            List<int> springs = lines.Where(p => p.Y == ground && p.X > columns[8] && p.X < columns[10]).Select(p => p.X).ToList();
+            double gap = (springs.Max() - springs.Min()) / metre;
+            double[] columnLengths = { (bottom(columns[9]) - deck) / metre, (bottom(columns[10]) - deck) / metre };
 
             Confirm(form);
 
@@ -280,9 +281,12 @@ namespace BRD.Tests
             List<DetailOneArch> ribs = built.OfType<DetailOneArch>().ToList();
             float pierGap = ribs[1].StartPt.z - ribs[0].StartPt.z - ribs[0].Length;
             Assert.InRange(gap, pierGap - 0.05f, pierGap + 0.05f);
-            UnitGroup column = built.OfType<DetailOneColumn>().ElementAt(9).UnitGroup;
-            float foot = Enumerable.Range(0, column.UnitCount).Min(i => System.Math.Min(column[i].iPt.y, column[i].jPt.y));
-            Assert.InRange(columnLength, 11 - foot - 0.05f, 11 - foot + 0.05f);
+            for (int k = 9; k <= 10; k++)
+            {
+                UnitGroup column = built.OfType<DetailOneColumn>().ElementAt(k).UnitGroup;
+                float foot = Enumerable.Range(0, column.UnitCount).Min(i => System.Math.Min(column[i].iPt.y, column[i].jPt.y));
+                Assert.InRange(columnLengths[k - 9], 11 - foot - 0.05f, 11 - foot + 0.05f);
+            }
         }
         [Fact]
         public void HalfThroughArch_BadEntries_AreListedAndNothingIsBuilt()
