@@ -322,8 +322,6 @@ Partial Public Class ShowResult3D
                             Dim rtg As New openglFramework.Rectangular(pt, prxz, nodenormal, Result(16), Result(15))
                             ' Dictionary.Add throws when the same ID matches twice.
                             ProfileInfor.Add(JFelemID, rtg)
-                            ' IsGetaimface is cleared at every normal exit, so subdivision runs
-                            ' for one query only.
                             If IsGetaimface Then
                                 Assistance.curElement.GetsubdivisionCells(JFelemID, rtg)
                             End If
@@ -335,7 +333,6 @@ Partial Public Class ShowResult3D
 
                                 MsgBox(CStr(JFelemID) & "截面内力积分计算错误!", , "结果查询模块")
                                 FileClose(F)
-                                IsGetaimface = False
                                 Exit Sub
                             End If
                             DataGridViewJF.Rows(row).Cells(2).Value = FORMATR(Sx, 12, 2)
@@ -351,7 +348,6 @@ Partial Public Class ShowResult3D
         Loop
 loopexit:
         FileClose(F)
-        IsGetaimface = False
         Me.Cursor = Cursors.Default
         Exit Sub
 errGoTo1:

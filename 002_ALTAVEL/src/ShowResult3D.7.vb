@@ -33,7 +33,7 @@ Partial Public Class ShowResult3D
         ProgressBar.DrawScene(False, False)
         ProgressBar.ZoomFit()
         stressState.TimeStep = 1
-        ' 新读入的模型：首次积分查询时剖分所查的积分区域，默认查全部区域
+        ' 新读入的模型：积分查询时剖分所查而尚未剖分的积分区域，默认查全部区域
         IsGetaimface = True
         LabelJFZS.Text = "积分区域总数:" & JFQYZS
         TextBoxJF.Text = "1-" & JFQYZS

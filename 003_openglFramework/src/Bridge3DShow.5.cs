@@ -914,6 +914,7 @@ namespace openglFramework
         /// <param name="aimFace">被截面</param>
         public void GetsubdivisionCells(int kN, Rectangular aimFace)
         {
+            if (SubdivisionCells.ContainsKey(kN)) return;
             Dictionary<int, Cell> subCells = new Dictionary<int, Cell>();
             if (CellList.Count != 0)
             {
@@ -927,8 +928,6 @@ namespace openglFramework
                     }
                 }
             }
-            // Dictionary.Add throws if kN is already present, so each section number can be
-            // subdivided only once.
             SubdivisionCells.Add(kN, subCells);
         }
         #endregion

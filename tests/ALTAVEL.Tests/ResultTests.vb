@@ -142,6 +142,11 @@ Public Class ResultTests
             Assert.Equal(2, r.OpenGLDuanMian.entities.Values.OfType(Of openglFramework.TriangularFace)().Count())
             Assert.Equal({-0.5, -4.0}, {r.OpenGLDuanMian.StressMax, r.OpenGLDuanMian.StressMin})
             Assert.Equal({"截面内力计算有误！没有获得剖分三角形单元", "3截面内力积分计算错误!"}, drv.Messages)
+            ' a later query reaches a region that the first did not ask for, and one it did
+            r.TextBoxJF.Text = "1-2"
+            MainFormTest.Press(r.ButtonJF)
+            Assert.Equal({-2.25, -2.25}, {CDbl(r.DataGridViewJF.Rows(0).Cells(2).Value), CDbl(r.DataGridViewJF.Rows(1).Cells(2).Value)})
+            Assert.Equal(2, drv.Messages.Count)
         Finally
             r.Dispose()
             drv.Dispose()
