@@ -110,6 +110,22 @@ Public Class ModelElementsLoadsTests
         drv.Messages.Clear()
     End Sub
 
+    ' 定义设计荷载 (SJHezai): n points of the lateral distribution (Text3, Enter), cell (r, c)
+    ' typed as given; 确定 (Ok) takes them.
+    Private Function DesignLoad(n As Integer, cell As Func(Of Integer, Integer, String)) As ALTAVEL.SJHezai
+        Dim j = Open(Of ALTAVEL.SJHezai)("定义设计荷载")
+        j.ComboBoxCDHZ.SelectedIndex = 0
+        j.Text3.Text = CStr(n)
+        Key(j.Text3, Keys.Enter)
+        For r = 1 To n
+            For c = 1 To 6
+                j.HXFBXS.Rows(r - 1).Cells(c).Value = cell(r, c)
+            Next
+        Next
+        Press(j.Ok)
+        Return j
+    End Function
+
     ' The 汽-20 vehicle of the base; 保存 says the page is saved.
     Private Function DefineSavedVehicle() As ALTAVEL.SYhezaiDef
         Dim y = DefineVehicle()
@@ -267,15 +283,7 @@ Public Class ModelElementsLoadsTests
     Public Sub RefusedRecommendedCasesLeaveTheModel()
         NewProject()
         DefineCase()
-        Dim j = Open(Of ALTAVEL.SJHezai)("定义设计荷载")
-        j.ComboBoxCDHZ.SelectedIndex = 0
-        j.Text3.Text = "2"
-        Key(j.Text3, Keys.Enter)
-        For c = 1 To 6
-            j.HXFBXS.Rows(0).Cells(c).Value = If(c = 6, "0", "1")
-            j.HXFBXS.Rows(1).Cells(c).Value = If(c = 6, "30", "0.9")
-        Next
-        Press(j.Ok)
+        DesignLoad(2, Function(r, c) If(c = 6, CStr(30 * (r - 1)), If(r = 1, "1", "0.9")))
         Assert.Equal({"当前页面数据已经保存 !"}, Said())
         drv.Messages.Clear()
         ALTAVEL.READWRITE.WritePrivateFileString("Compatibility", "WINHR_DATA", dir & "\", dir & "\ElmeBex.bmp")
@@ -589,16 +597,7 @@ Public Class ModelElementsLoadsTests
     <Fact>
     Public Sub DesignLoadSlipLeavesTheDesignLoad()
         NewProject()
-        Dim j = Open(Of ALTAVEL.SJHezai)("定义设计荷载")
-        j.ComboBoxCDHZ.SelectedIndex = 0
-        j.Text3.Text = "3"
-        Key(j.Text3, Keys.Enter)
-        For r = 1 To 3
-            For c = 1 To 6
-                j.HXFBXS.Rows(r - 1).Cells(c).Value = CStr(If(c = 6, 10 * r, r))
-            Next
-        Next
-        Press(j.Ok)
+        Dim j = DesignLoad(3, Function(r, c) CStr(If(c = 6, 10 * r, r)))
         j.HXFBXS.Rows(1).Cells(2).Value = "abc"
         Press(j.Ok)
         Assert.Equal({"当前页面数据已经保存 !", "输入数据有误 !"}, Said())
