@@ -513,12 +513,13 @@ Public Class ModelElementsLoadsTests
         drv.Answer(Of ALTAVEL.JFPZ)(Sub(j) j.Command1.PerformClick())
         Press(q.Button1)
         drv.Messages.Clear()
-        Dim held = Enumerable.Range(0, 18).Select(Function(i) ALTAVEL.mainprog.JEOR(1 + i \ 6, 1 + i Mod 6)).ToArray()
-        GetType(Form).GetMethod("OnActivated", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(n, {EventArgs.Empty})
+        Dim jeor = Function() Enumerable.Range(0, 18).Select(Function(i) ALTAVEL.mainprog.JEOR(1 + i \ 6, 1 + i Mod 6)).ToArray()
+        Dim held = jeor()
+        ModelFileViewTests.Activate(n)
         Press(n.Command3)
         Assert.Equal({"当前界面数据已经保存 !"}, Said())
         Assert.Equal(2, n.FQMXDYXX.RowCount)
-        Assert.Equal(held, Enumerable.Range(0, 18).Select(Function(i) ALTAVEL.mainprog.JEOR(1 + i \ 6, 1 + i Mod 6)).ToArray())
+        Assert.Equal(held, jeor())
     End Sub
 
     ' 拉索单元 (Lasuo): on the deck cut into four 2.5 m elements one cable is added (确定 with

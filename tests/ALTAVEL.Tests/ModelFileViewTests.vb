@@ -165,7 +165,7 @@ Public Class ModelFileViewTests
                               Nothing, New Type() {e.GetType()}, Nothing).Invoke(c, New Object() {e})
     End Sub
 
-    Private Shared Sub Activate(frm As Form)
+    Friend Shared Sub Activate(frm As Form)
         GetType(Form).GetMethod("OnActivated", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(frm, New Object() {EventArgs.Empty})
     End Sub
 
