@@ -407,7 +407,7 @@ namespace BRD
                 float y = deckY - height;
                 for (int i = 0; i < spans.Count; i++)
                 {
-                    if (x > begins[i] && x < begins[i] + spans[i]) y = curves[i].GetYPos(x - begins[i]);
+                    if (x >= begins[i] && x <= begins[i] + spans[i]) y = curves[i].GetYPos(x - begins[i]);
                 }
                 edges.Add(new Edge(new Point3D(x, deckY, 0), new Point3D(x, y, 0)));
             }

@@ -259,15 +259,20 @@ namespace BRD.Tests
             Assert.InRange(drawn, arc - 0.004f, arc + 0.004f);
             // An offset of 6 on span 2 leaves a gap for the thrust pier and moves span 2, with the feet of
             // its columns, 6 m on. The preview's metre is the deck's height (11) above the springings; the
-            // tenth column stands in the gap, the eleventh is span 2's first.
+            // tenth column stands on span 1's far springing, the eleventh in the gap, hung 6 m from the deck.
+            FormHelper.Field<TextBox>(form, "txtColumnSet").Text = "4,8@4,4,4,7@4";
+            FormHelper.Field<DataGridView>(form, "dgvColumnSet").Rows[10].Cells[3].Value = "6";
             FormHelper.Field<DataGridView>(form, "dgvArchSet").Rows[1].Cells[2].Value = "6";
             lines = Drawn(FormHelper.Field<PictureBox>(form, "pboxBridge"), System.Drawing.Color.DarkGreen);
             int ground = lines.Max(p => p.Y), deck = lines.Min(p => p.Y);
             float metre = (ground - deck) / 11f;
             List<int> columns = lines.GroupBy(p => p.X).Where(g => g.Count() > metre).Select(g => g.Key).OrderBy(x => x).ToList();
-            List<int> springs = lines.Where(p => p.Y == ground && p.X > columns[8] && p.X < columns[10]).Select(p => p.X).ToList();
+            List<int> springs = lines.Where(p => p.Y == ground && p.X > columns[8] && p.X < columns[11]).Select(p => p.X).ToList();
             double gap = (springs.Max() - springs.Min()) / metre;
-            double[] columnLengths = { (bottom(columns[9]) - deck) / metre, (bottom(columns[10]) - deck) / metre };
+            // A column's drawn length is its unbroken run down from the deck (at a springing the arch meets its foot).
+            HashSet<System.Drawing.Point> drawnPoints = new HashSet<System.Drawing.Point>(lines);
+            System.Func<int, double> hang = x => Enumerable.Range(1, ground - deck).TakeWhile(y => drawnPoints.Contains(new System.Drawing.Point(x, deck + y))).Count() / metre;
+            double[] columnLengths = { hang(columns[9]), hang(columns[10]) };
 
             Confirm(form);
 
