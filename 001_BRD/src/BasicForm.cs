@@ -206,7 +206,7 @@ namespace BRD
         {
             dgvDeckHoriSet.Rows.Clear();
             // tmp counts the non-null entries. One gives a middle-beam row, and two give right
-            // then left rows. Any other count gives right, middle and left rows from the first
+            // then left rows. Any other nonzero count gives right, middle and left rows from the first
             // three entries.
             int tmp = 0;
             for (int i = 0; i < sections.Count; i++)
@@ -228,7 +228,7 @@ namespace BRD
                 dgvDeckHoriSet.Rows[0].Cells[1].Tag = sections[0];
                 dgvDeckHoriSet.Rows[1].Cells[1].Tag = sections[1];
             }
-            else
+            else if (tmp != 0)
             {
                 dgvDeckHoriSet.Rows.Add(new string[] { "右边梁截面", sections[0].GetID_Name() });
                 dgvDeckHoriSet.Rows.Add(new string[] { "中梁截面", sections[1].GetID_Name() });
