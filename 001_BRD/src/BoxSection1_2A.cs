@@ -147,7 +147,7 @@ namespace BRD
             ringPtList.Add(new List<Point3D>());
             // The inner cell corners use the web slope B1/(H-H2-H3) and B2/(H-H4-H5). These divide
             // by zero when H2+H3 or H4+H5 equals H. With the defaults both divisors are 3.5.
-            Point3D pt12 = new Point3D(-((-DL - CL + B1 + BW + B2 + CR + DR) / 2.0f - a - (W1 - B1 * ((H2 + H3 - DS - b)) / (H - H2 - H3))), -DS + H, 0);
+            Point3D pt12 = new Point3D(-((B1 + B1 + BW) / 2.0f - a - (W1 - B1 * ((H2 + H3 - DS - b)) / (H - H2 - H3))), -DS + H, 0);
             Point3D pt13 = pt12 + new Point3D(-a, -b, 0);
             Point3D pt14 = pt13 + new Point3D(B1 * (H - DS - DX - b - d) / (H - H2 - H3), -(H - DS - DX - b - d), 0);
             Point3D pt15 = pt14 + new Point3D(c, -d, 0);

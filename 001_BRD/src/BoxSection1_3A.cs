@@ -459,7 +459,7 @@ namespace BRD
             // x3/(_y1-_y3-_y4) is the left web's horizontal run per unit of height. The hole
             // corner is shifted by that slope so the hole follows the inclined web. The divisor
             // (web height) must not be zero or the float result becomes infinite or NaN.
-            Point3D p11 = p0 + new Point3D(-((-_x1 - _x2 + _x3 + _x4 + _x5 + _x6 + _x7) / 2 - (_x10 - _x3 * (_y3 + _y4 - _y5 - _y10) / (_y1 - _y3 - _y4)) - _x8), -_y5, 0);
+            Point3D p11 = p0 + new Point3D(-((_x3 + _x3 + _x4) / 2 - (_x10 - _x3 * (_y3 + _y4 - _y5 - _y10) / (_y1 - _y3 - _y4)) - _x8), -_y5, 0);
             Point3D p12 = p11 + new Point3D(-_x8, -_y10, 0);
             // This drops the hole's side edge down to the lower corner along the same web slope.
             // The vertical span is H minus the top offset, the top haunch, the bottom haunch and
@@ -508,7 +508,7 @@ namespace BRD
             ringPtList.Add(new List<Point3D>());
             // The right hole mirrors the left hole, but it uses the right web's slope
             // x5/(_y1-_y6-_y7) and the right-side widths.
-            Point3D p27 = p0 + new Point3D((_x1 + _x2 + _x3 + _x4 + _x5 - _x6 - _x7) / 2 - (_x10 - _x5 * (_y6 + _y7 - _y5 - _y10) / (_y1 - _y6 - _y7)) - _x8, -_y5, 0);
+            Point3D p27 = p0 + new Point3D((_x4 + _x5 + _x5) / 2 - (_x10 - _x5 * (_y6 + _y7 - _y5 - _y10) / (_y1 - _y6 - _y7)) - _x8, -_y5, 0);
             Point3D p28 = p27 + new Point3D(_x8, -_y10, 0);
             // The divisor uses the right web height, the same as on line 468, just written with
             // the terms in a different order.
