@@ -143,15 +143,19 @@ namespace BRD
             if (copingLength.Count == 0)
                 return;
 
-            // Uses whichever of the first two key lists is non-empty, but the cap count must equal
-            // the combined size of both.
+            // Uses the positions of both of the first two key lists in ascending order, so the cap
+            // count must equal the combined size of both.
             if (_keyLengthLists[0].Count <= 0 && _keyLengthLists[1].Count <= 0)
                 throw new Exception("未给出盖梁位置桩号!");
 
             if (!(copingLength.Count == (_keyLengthLists[0].Count + _keyLengthLists[1].Count)))
                 throw new Exception("盖梁数量存在问题！");
 
-            List<float> tmp = _keyLengthLists[0].Count == 0 ? _keyLengthLists[1] : _keyLengthLists[0];
+            // copingLength follows the key lists in turn, so each width is sorted with its position.
+            List<float> keys = _keyLengthLists[0].Concat(_keyLengthLists[1]).ToList();
+            List<int> order = Enumerable.Range(0, keys.Count).OrderBy(i => keys[i]).ToList();
+            List<float> tmp = order.Select(i => keys[i]).ToList();
+            copingLength = order.Select(i => copingLength[i]).ToList();
 
             List<float> lengthList = AntiConvertList(tmp);
             List<float> newList = new List<float>();
