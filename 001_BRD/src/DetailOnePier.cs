@@ -41,13 +41,12 @@ namespace BRD
 
             _h1 = h1 + extendL; _h2 = h2;
             List<float> list = new List<float>();
-            list.Add(h1);
-            list.Add(h2);
+            list.Add(_h1);
+            list.Add(_h1 + h2);
 
             Color = Color.FromArgb(113, 113, 113);
 
-            // The list holds h1 without extendL, so it sums to less than the total length when
-            // extendL is non-zero.
+            // The list is cumulative, so it ends at the total length h1 + h2 + extendL.
             _lengthList = list;
         }
 
