@@ -127,12 +127,12 @@ namespace BRD
             }
 
             ptTopCenter = temple6;
-            ptBottomCenter = Point3D.CenterPt(temple10, temple0);
+            ptBottomCenter = Point3D.CenterPt(temple0, temple1);
             // The top width is measured between the outer corners temple4 and temple8, not the
             // chamfered top edge.
             topMaxWidth = temple4.x - temple8.x;
-            // This is temple10.x − temple0.x, the width of the lowest edge before its chamfers.
-            bottomMaxWidth = temple10.x - temple0.x;
+            // This is temple1.x − temple0.x, the width of the lowest edge before its chamfers.
+            bottomMaxWidth = temple1.x - temple0.x;
         }
 
         #region 属性
