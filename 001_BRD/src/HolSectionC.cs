@@ -46,7 +46,7 @@ namespace BRD
             _x4 =   list[3].x - list[4].x;//c
             // R is half the vertical span between points 10 and 16 of the list.
             _x5 = (list[10].y - list[16].y) / 2;//R
-            _x6 =  list[8].x - list[1].x;//e
+            _x6 =  list[8].x - list[7].x;//e
             _x7 =  list[6].x - list[19].x;//W
 
             _y0 = 0;
@@ -105,7 +105,7 @@ namespace BRD
                     _y5 + _x5 + _x5 * (float)Math.Sin(angle), 0));
             }
 
-            ptTopCenter = temple0;
+            ptTopCenter = new Point3D(0, _y1, 0);
             ptBottomCenter = Point3D.CenterPt(temple5, temple4);
 
             // The top width runs from temple0 to the outer tip temple8, including the overhang e.
