@@ -95,14 +95,14 @@ namespace BRD
         {
             _x0 = 0.0f;
             // Indices match the order GetRingList writes ring 0 (pt7..pt11, pt1..pt6) with the
-            // void's points appended after index 10; list[10] is the void's top point and list[16]
+            // void's points appended after index 10; list[11] is the void's top point and list[17]
             // its bottom point, six vertices on.
             _x1 = list[6].x - list[5].x;
-            _x2 = list[0].x - list[1].x;
+            _x2 = list[10].x - list[1].x;
             _x3 = list[1].x - list[2].x;
             _x4 = list[3].x - list[4].x;
             // The radius is half the void's vertical diameter between its top and bottom vertices.
-            _x5 = (list[10].y - list[16].y) / 2;
+            _x5 = (list[11].y - list[17].y) / 2;
 
             _y0 = 0.0f;
             _y1 = list[1].y - list[5].y;
@@ -110,7 +110,7 @@ namespace BRD
             _y3 = list[1].y - list[2].y;
             _y4 = list[3].y - list[4].y;
             // The void's bottom point sits at height _y5 above the bottom edge (list[5] is pt1).
-            _y5 = list[16].y - list[5].y;
+            _y5 = list[17].y - list[5].y;
 
             type = "类型1";
             _hOfSection = _y1;
@@ -169,9 +169,9 @@ namespace BRD
             // stale until GetRingList is called again.
             ptTopCenter = pt7;
             ptBottomCenter = Point3D.CenterPt(pt2, pt1);
-            // pt5 and pt8 are the outermost top corners, so this is _x2 + 2*_x3 (1.4 with the
+            // pt5 and pt9 are the outermost top corners, so this is _x2 + 2*_x3 (1.4 with the
             // defaults).
-            topMaxWidth = pt5.x - pt8.x;
+            topMaxWidth = pt5.x - pt9.x;
             bottomMaxWidth = pt2.x - pt1.x;
 
         }
