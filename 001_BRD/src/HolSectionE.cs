@@ -261,10 +261,10 @@ namespace BRD
             }
 
             ptTopCenter = pt6;
-            ptBottomCenter = Point3D.CenterPt(pt10, pt0);
+            ptBottomCenter = Point3D.CenterPt(pt0, pt1);
             // Equals TW + 2a, the full width of the top flange.
             topMaxWidth = pt4.x - pt8.x;
-            bottomMaxWidth = pt10.x - pt0.x;
+            bottomMaxWidth = pt1.x - pt0.x;
         }
     }
 }
