@@ -710,7 +710,7 @@ namespace BRD
             this.ringPtList.Add(new List<Point3D>());
             // The inner ring starts at the top-right corner of the cell, at height _y1 - _y5. Its
             // x is offset along the left web slope so that the cell follows the inclined web.
-            Point3D pt12 = new Point3D(-((this._x1 + this._x2 + this._x3 + this._x4 + this._x5 + this._x6 + this._x7) / 2 - this._x1 - this._x2 - this._x10 -
+            Point3D pt12 = new Point3D(-((this._x1 + this._x2 + this._x3 + this._x4 / 2) - this._x1 - this._x2 - this._x10 -
                 (this._x9 + this._x3 * (this._y9 + this._y5 - this._y3 - this._y4) / (this._y1 - this._y3 - this._y4))),
                 -this._y5 + this._y1, 0);
             Point3D pt13 = pt12 + new Point3D(-this._x10, -this._y9, 0);
