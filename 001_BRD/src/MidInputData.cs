@@ -118,6 +118,10 @@ namespace BRD
             {
                 str += "拱圈矢高必须为正数!\n";
             }
+            if (!RegularJudge.IsValidString(archSpanStr, @"^(?:[1-9]\d*(?:\.\d+)?|0\.(?!0+$)\d+)$"))
+            {
+                str += "拱圈跨径必须为正数!\n";
+            }
             // The integer pattern rejects "0" and leading zeros; the trailing [0-9]* adds nothing
             // to [0-9]*.
             if (!RegularJudge.IsValidString(archPiecesStr, @"^[1-9][0-9]*[0-9]*$"))
