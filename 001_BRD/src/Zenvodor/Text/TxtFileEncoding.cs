@@ -48,7 +48,7 @@ namespace Zenvodor.Text
         {
             // The stream is closed only after a successful probe; an exception from GetEncoding
             // leaves it open.
-            FileStream fileStream = new FileStream(fileName, FileMode.Open);
+            FileStream fileStream = new FileStream(fileName, FileMode.Open, FileAccess.Read, FileShare.Read);
             Encoding e = GetEncoding(fileStream, defaultEncoding);
             fileStream.Close();
             return e;
