@@ -1341,7 +1341,8 @@ namespace BRD
                 beginCrossBeam += fCrossBeamSet[i];
                 crossBeam.fBegin = beginCrossBeam;
                 int arcIndex = GetArchIndex(beginCrossBeam, ArchBegins, startPosOfBrd);
-                crossBeam.GetColumnHeight(beginCrossBeam, archShiGao, (List<Edge>)EgdeArray[arcIndex]);
+                if (arcIndex != -1)
+                    crossBeam.GetColumnHeight(beginCrossBeam, archShiGao, (List<Edge>)EgdeArray[arcIndex]);
                 crossBeam.GetEdges(true);
                 Elements.Add(crossBeam);
             }
