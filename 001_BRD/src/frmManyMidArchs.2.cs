@@ -685,7 +685,7 @@ namespace BRD
                 {
                     temp.HorizontalDis = Convert.ToSingle(dgvColumnSet.Rows[i].Cells[2].Value);
                 }
-                if (dgvColumnSet.Rows[i].Cells[3].Tag != null)
+                if (dgvColumnSet.Rows[i].Cells[3].Value != null)
                 {
                     temp.DisToDeck = Convert.ToSingle(dgvColumnSet.Rows[i].Cells[3].Value);
                 }
