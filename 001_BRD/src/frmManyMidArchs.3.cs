@@ -169,9 +169,9 @@ namespace BRD
             }
             List<float> Lassos = lassoSet;
             float OffsetLasso = archStartPos;            
-            DetailLasso oneLasso = new DetailLasso();
             for (int i = 0; i < dgvLassoSet.Rows.Count - 1; i++)
             {
+                DetailLasso oneLasso = new DetailLasso();
                 // Hanger positions are cumulative from archStartPos, so spacings 5, 5, 5 put
                 // hangers at 5, 10 and 15 past it.
                 OffsetLasso += Lassos[i];
@@ -193,9 +193,9 @@ namespace BRD
 
             List<float> columns = columnSet;
             float ColumnOffset = archStartPos;
-            DetailOneColumn oneColumn = new DetailOneColumn();
             for (int i = 0; i < dgvColumnSet.Rows.Count - 1; i++)
             {
+                DetailOneColumn oneColumn = new DetailOneColumn();
                 ColumnOffset += columns[i];
                 oneColumn.fBegin = ColumnOffset;
                 int archIndex = GetArchIndex(ColumnOffset, ArchBegins, archStartPos);
@@ -223,8 +223,9 @@ namespace BRD
                 oneCrossBeam.fBegin = CrossBeamOffset;
                 int archIndex = GetArchIndex(CrossBeamOffset, ArchBegins, archStartPos);
                 
-                oneCrossBeam.GetColumnHeight(CrossBeamOffset, archShiGao,
-                    (List<Edge>)EgdeArray[archIndex]);
+                if (archIndex != -1)
+                    oneCrossBeam.GetColumnHeight(CrossBeamOffset, archShiGao,
+                        (List<Edge>)EgdeArray[archIndex]);
                 
                 oneCrossBeam.GetEdges(true);
                 Elements.Add(oneCrossBeam);
