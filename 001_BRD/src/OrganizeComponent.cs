@@ -208,7 +208,7 @@ namespace BRD
             // Null or empty input gives an empty list rather than an error.
             if (str == "" || str == null) return new List<float>();
             //按照显示格式逆向分离字符
-            if (!RegularJudge.IsValidString(str, "^([1-9][0-9]*[0-9]*@(\\d+)(\\.\\d+)?|(\\d+)(\\.\\d+)?)(,([1-9][0-9]*[0-9]*@(\\d+)(\\.\\d+)?|(\\d+)(\\.\\d+)?)*)*$"))
+            if (!RegularJudge.IsValidString(str, "^([1-9][0-9]*@\\d+(\\.\\d+)?|\\d+(\\.\\d+)?)(,([1-9][0-9]*@\\d+(\\.\\d+)?|\\d+(\\.\\d+)?)?)*$"))
             {
                 throw new Exception("请按格式输入，如:100,2@100,5@100,4@400,200,100");
             }

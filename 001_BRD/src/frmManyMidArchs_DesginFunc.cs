@@ -198,7 +198,7 @@ namespace BRD
                     // The accepted form is a comma-separated list where each item is either a
                     // plain number or count@spacing, with the count starting at a non-zero digit,
                     // e.g. "100,2@100,4@400". Text such as "abc" or "0@100" is rejected.
-                    if (RegularJudge.IsValidString(dgvColumnCrossBeam.CurrentCell.Value.ToString(), @"^([1-9][0-9]*[0-9]*@(\d+)(\.\d+)?|(\d+)(\.\d+)?)(,([1-9][0-9]*[0-9]*@(\d+)(\.\d+)?|(\d+)(\.\d+)?)*)*$"))
+                    if (RegularJudge.IsValidString(dgvColumnCrossBeam.CurrentCell.Value.ToString(), @"^([1-9][0-9]*@\d+(\.\d+)?|\d+(\.\d+)?)(,([1-9][0-9]*@\d+(\.\d+)?|\d+(\.\d+)?))*$"))
                     {
                         dgvColumnCrossBeam.CurrentCell.ErrorText = "";
                         // Only a valid layout triggers a redraw of the schematic. A rejected one
@@ -208,9 +208,10 @@ namespace BRD
                     else
                     {
                         dgvColumnCrossBeam.CurrentCell.ErrorText = "请按格式输入，如:100,2@100,5@100,4@400,200,100";
+                        return;
                     }
                 }
-                // The last row acts as a fill-all row. Whatever is entered there is copied to
+                // The last row acts as a fill-all row. Whatever passes the check is copied to
                 // every row above it, and the Tag carries the chosen Material or Section object
                 // along.
                 if (e.RowIndex == dgvColumnCrossBeam.Rows.Count - 1)//最后行，统一赋值
