@@ -172,6 +172,21 @@ namespace BRD
             }
             dgvColumnCrossBeam.Rows.Add("1～" + dgvInfos.Count.ToString());
         }
+        /// <summary>
+        /// The previews draw a row whose layout the cell check rejected (its error text stays on
+        /// the cell, and Confirm reports it) without cross beams.
+        /// </summary>
+        protected static List<float> PreviewSets(string arrangeStr)
+        {
+            try
+            {
+                return OrganizeComponent.GetValueFromStr(arrangeStr);
+            }
+            catch (Exception)
+            {
+                return new List<float>();
+            }
+        }
         protected void dgvRefresh(List<DgvLassoInfo> dgvInfos, ref DataGridView dgvLassoSet)
         {
             if (dgvInfos.Count == 0) return;

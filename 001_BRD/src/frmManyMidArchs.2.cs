@@ -150,7 +150,7 @@ namespace BRD
                 // columnSet is indexed by grid row order. It must have at least as many entries as
                 // GetDgvColumnCrossBeamInfo returns rows.
                 colLen += columnSet[index];
-                List<float> dis = OrganizeComponent.GetValueFromStr(desT.arrangeStr);
+                List<float> dis = PreviewSets(desT.arrangeStr);
                 float hi = 0.0f;
                 for (int j = 0; j < dis.Count; j++)
                 {
@@ -391,7 +391,7 @@ namespace BRD
             foreach (DgvColumnCrossBeamInfo desT in dccbInfo)
             {
                 colLen += columnSet[index];
-                List<float> dis = OrganizeComponent.GetValueFromStr(desT.arrangeStr);
+                List<float> dis = PreviewSets(desT.arrangeStr);
                 float hi = 0.0f;
                 for (int j = 0; j < dis.Count; j++)
                 {
@@ -599,7 +599,7 @@ namespace BRD
             foreach (DgvColumnCrossBeamInfo desT in dccbInfo)
             {
                 colLen += columnSet[index];
-                List<float> dis = OrganizeComponent.GetValueFromStr(desT.arrangeStr);
+                List<float> dis = PreviewSets(desT.arrangeStr);
                 float hi = 0.0f;
                 for (int j = 0; j < dis.Count; j++)
                 {
@@ -812,7 +812,7 @@ namespace BRD
             foreach (DgvColumnCrossBeamInfo desT in dccbInfo)
             {
                 colLen += columnSet[index];
-                List<float> dis = OrganizeComponent.GetValueFromStr(desT.arrangeStr);
+                List<float> dis = PreviewSets(desT.arrangeStr);
                 float hi = 0.0f;
                 for (int j = 0; j < dis.Count; j++)
                 {

@@ -659,7 +659,7 @@ namespace BRD
                 // columnSet must have at least as many entries as copingInfoList, or
                 // columnSet[count] fails.
                 maxheight = maxheight + columnSet[count];
-                var connectEleHeights = OrganizeComponent.GetValueFromStr(copingInfo.arrangeStr);
+                var connectEleHeights = PreviewSets(copingInfo.arrangeStr);
                 float height = 0;
                 for (int i = 0; i < connectEleHeights.Count; i++)
                 {
@@ -728,7 +728,7 @@ namespace BRD
                 {
                     // Same placement of crossbeam marks as in pboxBents_Paint.
                     maxheight = maxheight + columnSet[count];
-                    var connectEleHeights = OrganizeComponent.GetValueFromStr(copingInfo.arrangeStr);
+                    var connectEleHeights = PreviewSets(copingInfo.arrangeStr);
                     float height = 0;
                     for (int i = 0; i < connectEleHeights.Count; i++)
                     {
@@ -835,7 +835,7 @@ namespace BRD
             {
                 // Same placement of crossbeam marks as in pboxBents_Paint.
                 maxheight = maxheight + columnSet[count];
-                var connectEleHeights = OrganizeComponent.GetValueFromStr(copingInfo.arrangeStr);
+                var connectEleHeights = PreviewSets(copingInfo.arrangeStr);
                 float height = 0;
                 for (int i = 0; i < connectEleHeights.Count; i++)
                 {

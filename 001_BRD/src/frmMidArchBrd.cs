@@ -1231,7 +1231,7 @@ namespace BRD
 
                 foreach (DgvColumnCrossBeamInfo info in infos)
                 {
-                    List<float> sets = OrganizeComponent.GetValueFromStr(info.arrangeStr);
+                    List<float> sets = PreviewSets(info.arrangeStr);
                 }
 
                 // The cross beam preview reads this grid directly, so it is redrawn after each
@@ -1691,7 +1691,7 @@ namespace BRD
                     // columnSet[p] relies on the cross beam grid having no more data rows than
                     // columnSet has entries.
                     totalLength += columnSet[p];
-                    List<float> sets = OrganizeComponent.GetValueFromStr(info.arrangeStr);
+                    List<float> sets = PreviewSets(info.arrangeStr);
                     float heiLength = 0;
                     for (int j = 0; j < sets.Count; j++)
                     {
@@ -1771,7 +1771,7 @@ namespace BRD
                 foreach (DgvColumnCrossBeamInfo info in columnCrossBeamInfos)
                 {
                     totalLength += columnSet[p];
-                    List<float> sets = OrganizeComponent.GetValueFromStr(info.arrangeStr);
+                    List<float> sets = PreviewSets(info.arrangeStr);
 
                     float heiLength = 0;
                     for (int j = 0; j < sets.Count; j++)
@@ -1849,7 +1849,7 @@ namespace BRD
                 foreach (DgvColumnCrossBeamInfo info in columnCrossBeamInfos)
                 {
                     totalLength += columnSet[p];
-                    List<float> sets = OrganizeComponent.GetValueFromStr(info.arrangeStr);
+                    List<float> sets = PreviewSets(info.arrangeStr);
                     float heiLength = 0;
                     for (int j = 0; j < sets.Count; j++)
                     {
@@ -1924,7 +1924,7 @@ namespace BRD
                 foreach (DgvColumnCrossBeamInfo info in columnCrossBeamInfos)
                 {
                     totalLength += columnSet[p];
-                    List<float> sets = OrganizeComponent.GetValueFromStr(info.arrangeStr);
+                    List<float> sets = PreviewSets(info.arrangeStr);
                     float heiLength = 0;
                     for (int j = 0; j < sets.Count; j++)
                     {
@@ -2017,7 +2017,7 @@ namespace BRD
                 foreach (DgvColumnCrossBeamInfo info in columnCrossBeamInfos)
                 {
                     totalLength += columnSet[p];
-                    List<float> sets = OrganizeComponent.GetValueFromStr(info.arrangeStr);
+                    List<float> sets = PreviewSets(info.arrangeStr);
                     float heiLength = 0;
                     for (int j = 0; j < sets.Count; j++)
                     {
@@ -2091,7 +2091,7 @@ namespace BRD
                 foreach (DgvColumnCrossBeamInfo info in columnCrossBeamInfos)
                 {
                     totalLength += columnSet[p];
-                    List<float> sets = OrganizeComponent.GetValueFromStr(info.arrangeStr);
+                    List<float> sets = PreviewSets(info.arrangeStr);
 
                     float heiLength = 0;
                     for (int j = 0; j < sets.Count; j++)
