@@ -143,7 +143,7 @@ namespace BRD
                 lblErrorShow.Text = "未定义材料!"; return;
             }
             // This compares runtime types, so two sections of the same Section subclass pass.
-            if (this.section1.GetType() != this.section2.GetType())
+            if (this.section1.GetType() != this.section2.GetType() || this.section1.GetType() != this.section3.GetType())
             {
                 lblErrorShow.Text = "必须是同类型的截面!"; return;
             }
