@@ -483,9 +483,10 @@ namespace BRD
                 info.ID = Convert.ToInt32(this.dgvCopingSet.Rows[i].Cells[0].Value);
 
                 //宽度
-                if (this.dgvCopingSet.Rows[i].Cells[1].Value != null)
+                float width;
+                if (this.dgvCopingSet.Rows[i].Cells[1].Value != null && float.TryParse(this.dgvCopingSet.Rows[i].Cells[1].Value.ToString(), out width))
                 {
-                    info.length = Convert.ToSingle(this.dgvCopingSet.Rows[i].Cells[1].Value);
+                    info.length = width;
                 }
 
                 //材料
@@ -1563,6 +1564,7 @@ namespace BRD
             this.txtBrdLength.Size = new System.Drawing.Size(57, 21);
             this.txtBrdLength.TabIndex = 75;
             this.txtBrdLength.Text = "120";
+            this.txtBrdLength.TextChanged += new System.EventHandler(this.txtBrdLength_TextChanged);
             // 
             // label11
             // 
@@ -1600,6 +1602,7 @@ namespace BRD
             this.txtBrdStartPos.Size = new System.Drawing.Size(57, 21);
             this.txtBrdStartPos.TabIndex = 71;
             this.txtBrdStartPos.Text = "0";
+            this.txtBrdStartPos.TextChanged += new System.EventHandler(this.txtBrdStartPos_TextChanged);
             // 
             // label17
             // 
@@ -1706,6 +1709,7 @@ namespace BRD
             this.txtHeight.Size = new System.Drawing.Size(57, 21);
             this.txtHeight.TabIndex = 52;
             this.txtHeight.Text = "22";
+            this.txtHeight.TextChanged += new System.EventHandler(this.txtHeight_TextChanged);
             // 
             // label7
             // 
