@@ -555,8 +555,8 @@ namespace openglFramework
                 {
                     case BeamForceType.R_FORCE:
                        {
-                           // R_FORCE returns the S force minimum ID.
-                           result = currentBeamNodeIndexExtre.S_Force_Min_ID;
+                           // R_FORCE returns the R force minimum ID.
+                           result = currentBeamNodeIndexExtre.R_Force_Min_ID;
                            break;
                        }
                     case BeamForceType.T_FORCE:
@@ -626,10 +626,10 @@ namespace openglFramework
                          }
                      case BeamForceType.S_MOMENT:
                          {
-                             // S_MOMENT returns the R moment maximum ID, and any unlisted type
+                             // S_MOMENT returns the S moment maximum ID, and any unlisted type
                              // returns T_Moment_Max_ID. The minimum getter above falls back to
                              // R_Moment_Min_ID instead.
-                             result = currentBeamNodeIndexExtre.R_Moment_Max_ID;
+                             result = currentBeamNodeIndexExtre.S_Moment_Max_ID;
                              break;
                          }
                      default:
