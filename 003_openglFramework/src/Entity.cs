@@ -838,7 +838,7 @@ namespace openglFramework
 			fs.WriteLine("  62");
 			fs.WriteLine("   7");
 			fs.WriteLine(" 10");
-			for(int count = 1;count<this.PointList.Count;count++){
+			for(int count = 1;count + 1<this.PointList.Count;count++){
                 fs.WriteLine(vertices[count][0]);
 				fs.WriteLine(" 20");
 				fs.WriteLine(vertices[count][1]);
