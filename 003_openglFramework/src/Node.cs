@@ -1019,8 +1019,8 @@ namespace openglFramework
             }
         }
         /// <summary>
-        /// Variant without extreme-node tracking. It uses step 0 as the difference baseline, so
-        /// Stresses[0] must exist. Add throws ArgumentException if the step is already stored.
+        /// Variant without extreme-node tracking. It uses step 1 as the difference baseline, so
+        /// Stresses[1] must exist for later steps. Add throws ArgumentException if the step is already stored.
         /// </summary>
         public void GetNodeStressByManyNodes(ref StressVector strMax, ref StressVector strMin, int step)
         {
@@ -1037,7 +1037,7 @@ namespace openglFramework
                 strMin = GetMinStresses(strMin, strsum);
                 //这里存储的应力时施加每个约束步的应力值
                 this.Stresses.Add(step, strsum);
-                this.FStresses.Add(step, strsum - this.Stresses[0]);
+                this.FStresses.Add(step, step > 1 ? strsum - this.Stresses[1] : strsum);
             }
 
         }
@@ -1091,17 +1091,17 @@ namespace openglFramework
         public BeamVector GetMaxForces(BeamVector smax, BeamVector aims, ref BeamNodeIndexExtre nodeIndexEx)
         {
                 BeamVector returnResult = new BeamVector();
-                if (smax.R_Force > aims.R_Force)
+                if (aims.R_Force > smax.R_Force)
                     nodeIndexEx.R_Force_Max_ID = this.NodeID;
-                if (smax.S_Force > aims.S_Force)
+                if (aims.S_Force > smax.S_Force)
                     nodeIndexEx.S_Force_Max_ID = this.NodeID;
-                if (smax.T_Force > aims.T_Force)
+                if (aims.T_Force > smax.T_Force)
                     nodeIndexEx.T_Force_Max_ID = this.NodeID;
-                if (smax.R_Moment > aims.R_Moment)
+                if (aims.R_Moment > smax.R_Moment)
                     nodeIndexEx.R_Moment_Max_ID = this.NodeID;
-                if (smax.S_Moment > aims.S_Moment)
+                if (aims.S_Moment > smax.S_Moment)
                     nodeIndexEx.S_Moment_Max_ID = this.NodeID;
-                if (smax.T_Moment > aims.T_Moment)
+                if (aims.T_Moment > smax.T_Moment)
                     nodeIndexEx.T_Moment_Max_ID = this.NodeID;
                 returnResult.R_Force = Math.Max(smax.R_Force, aims.R_Force);
                 returnResult.R_Moment = Math.Max(smax.R_Moment, aims.R_Moment);
@@ -1119,17 +1119,17 @@ namespace openglFramework
         public BeamVector GetMinForces(BeamVector smin, BeamVector aims, ref BeamNodeIndexExtre nodeIndexEx)
         {
                 BeamVector returnResult = new BeamVector();
-                if (smin.R_Force < aims.R_Force)
+                if (aims.R_Force < smin.R_Force)
                     nodeIndexEx.R_Force_Min_ID = this.NodeID;
-                if (smin.S_Force < aims.S_Force)
+                if (aims.S_Force < smin.S_Force)
                     nodeIndexEx.S_Force_Min_ID = this.NodeID;
-                if (smin.T_Force < aims.T_Force)
+                if (aims.T_Force < smin.T_Force)
                     nodeIndexEx.T_Force_Min_ID = this.NodeID;
-                if (smin.R_Moment < aims.R_Moment)
+                if (aims.R_Moment < smin.R_Moment)
                     nodeIndexEx.R_Moment_Min_ID = this.NodeID;
-                if (smin.S_Moment < aims.S_Moment)
+                if (aims.S_Moment < smin.S_Moment)
                     nodeIndexEx.S_Moment_Min_ID = this.NodeID;
-                if (smin.T_Moment < aims.T_Moment)
+                if (aims.T_Moment < smin.T_Moment)
                     nodeIndexEx.T_Moment_Min_ID = this.NodeID;
 
                 returnResult.R_Force = Math.Min(smin.R_Force, aims.R_Force);
@@ -1147,11 +1147,11 @@ namespace openglFramework
         public TrussVector GetMaxTrussForces(TrussVector smax,TrussVector aims,ref TrussNodeIndexExtre nodeIndexEx)
         {
             TrussVector returnresult = new TrussVector();
-            if (smax.Force > aims.Force)
+            if (aims.Force > smax.Force)
                 nodeIndexEx.Force_Max_ID = this.NodeID;
-            if (smax.Strain > aims.Strain)
+            if (aims.Strain > smax.Strain)
                 nodeIndexEx.Strain_Max_ID = this.NodeID;
-            if (smax.Stress > aims.Stress)
+            if (aims.Stress > smax.Stress)
                 nodeIndexEx.Stress_Max_ID = this.NodeID;
             returnresult.Stress = Math.Max(smax.Stress, aims.Stress);
             returnresult.Strain = Math.Max(smax.Strain, aims.Strain);
@@ -1165,11 +1165,11 @@ namespace openglFramework
         public TrussVector GetMinTrussForces(TrussVector smin,TrussVector aims,ref TrussNodeIndexExtre nodeIndexEx)
         {
             TrussVector returnresult = new TrussVector();
-             if (smin.Force < aims.Force)
+             if (aims.Force < smin.Force)
                     nodeIndexEx.Force_Min_ID = this.NodeID;
-                if (smin.Strain < aims.Strain)
+                if (aims.Strain < smin.Strain)
                     nodeIndexEx.Strain_Min_ID = this.NodeID;
-                if (smin.Stress < aims.Stress)
+                if (aims.Stress < smin.Stress)
                     nodeIndexEx.Stress_Min_ID = this.NodeID;
 
                 returnresult.Stress = Math.Min(smin.Stress, aims.Stress);
@@ -1328,11 +1328,11 @@ namespace openglFramework
         public FilmForce GetMinFilmForce(FilmForce Fmin, FilmForce aims, ref ShellNodeIndexExtre nodeIndexEx)
         {
             FilmForce returnResult = new FilmForce();
-                if (Fmin._Nx < aims._Nx)
+                if (aims._Nx < Fmin._Nx)
                     nodeIndexEx._Nx_Min_ID = this.NodeID;
-                if (Fmin._Ny < aims._Ny)
+                if (aims._Ny < Fmin._Ny)
                     nodeIndexEx._Ny_Min_ID = this.NodeID;
-                if (Fmin._Nxy < aims._Nxy)
+                if (aims._Nxy < Fmin._Nxy)
                     nodeIndexEx._Nxy_Min_ID = this.NodeID;
 
                 returnResult._Nx=Math.Min(Fmin._Nx, aims._Nx);
@@ -1346,11 +1346,11 @@ namespace openglFramework
         public FilmForce GetMaxFilmForce(FilmForce Fmax, FilmForce aims, ref ShellNodeIndexExtre nodeIndexEx)
         {
             FilmForce returnResult = new FilmForce();
-                if (Fmax._Nx > aims._Nx)
+                if (aims._Nx > Fmax._Nx)
                     nodeIndexEx._Nx_Max_ID = this.NodeID;
-                if (Fmax._Ny > aims._Ny)
+                if (aims._Ny > Fmax._Ny)
                     nodeIndexEx._Ny_Max_ID = this.NodeID;
-                if (Fmax._Nxy > aims._Nxy)
+                if (aims._Nxy > Fmax._Nxy)
                     nodeIndexEx._Nxy_Max_ID = this.NodeID;
 
                 returnResult._Nx=Math.Max(Fmax._Nx, aims._Nx);
@@ -1506,15 +1506,18 @@ namespace openglFramework
         public static bool operator ==(Node a,Node b)
         {
             // Two nodes compare equal when their original positions match, whatever their IDs or
-            // results. Both operands are dereferenced, so a null operand throws
-            // NullReferenceException.
+            // results. A null operand equals only another null.
+            if (ReferenceEquals(a, b))
+                return true;
+            if (ReferenceEquals(a, null) || ReferenceEquals(b, null))
+                return false;
             bool ret = a.PosOrigin == b.PosOrigin;
             return ret;
         }
 
         public static bool operator !=(Node a, Node b)
         {
-            bool ret = !(a.PosOrigin == b.PosOrigin);
+            bool ret = !(a == b);
             return ret;
         }
         public override bool Equals(object obj)
