@@ -622,10 +622,10 @@ namespace openglFramework
             truth1 = AverageNodeForces(cell, profilenodes[0]);
             truth2 = AverageNodeForces(cell, profilenodes[1]);
             // The value is interpolated from the two edge nodes by the distance ratio l1/l2. For
-            // example, truth1 = 10, truth2 = 20, l1 = 1 and l2 = 4 give (30)·0.25 − 10 = −2.5.
-            fx = (truth2[0] + truth1[0]) * l1 / l2 - truth1[0];
-            fy = (truth2[1] + truth1[1]) * l1 / l2 - truth1[1];
-            fz = (truth2[2] + truth1[2]) * l1 / l2 - truth1[2];
+            // example, truth1 = 10, truth2 = 20, l1 = 1 and l2 = 4 give 10 + (10)·0.25 = 12.5.
+            fx = truth1[0] + (truth2[0] - truth1[0]) * l1 / l2;
+            fy = truth1[1] + (truth2[1] - truth1[1]) * l1 / l2;
+            fz = truth1[2] + (truth2[2] - truth1[2]) * l1 / l2;
             // Add throws if this point already has a force for this cell.
             basicpt.Fxlist.Add(cell.CellID, fx);
             basicpt.Fylist.Add(cell.CellID, fy);
