@@ -158,40 +158,40 @@ namespace openglFramework
 
 			float[] temp = new float[]{ 0, 0, 0 };
 
-            // Exactly six points are sent in stored order with per-vertex colors; every other
-            // count draws m_TriangeFace.
-            if (this.m_PointList.Count == 6 )
+            // Exactly six triangle corners are sent in stored order in the entity color; every
+            // other count draws m_TriangeFace.
+            if (this.m_TriangeFace.Count == 6 )
             {
-                gl.Color3ub(Color.Red.R, Color.Red.G, Color.Red.B);
+                gl.Color3ub(this.color.R, this.color.G, this.color.B);
  
-                temp[0] = m_PointList[0].x;
-                temp[1] = m_PointList[0].y;
-                temp[2] = m_PointList[0].z;
+                temp[0] = m_TriangeFace[0].x;
+                temp[1] = m_TriangeFace[0].y;
+                temp[2] = m_TriangeFace[0].z;
                 gl.Vertex3fv(temp);
-                gl.Color3ub(Color.Blue.R, Color.Blue.G, Color.Blue.B);
-                temp[0] = m_PointList[1].x;
-                temp[1] = m_PointList[1].y;
-                temp[2] = m_PointList[1].z;
+                gl.Color3ub(this.color.R, this.color.G, this.color.B);
+                temp[0] = m_TriangeFace[1].x;
+                temp[1] = m_TriangeFace[1].y;
+                temp[2] = m_TriangeFace[1].z;
                 gl.Vertex3fv(temp);
-                gl.Color3ub(Color.Yellow.R, Color.Yellow.G, Color.Yellow.B);
-                temp[0] = m_PointList[2].x;
-                temp[1] = m_PointList[2].y;
-                temp[2] = m_PointList[2].z;
+                gl.Color3ub(this.color.R, this.color.G, this.color.B);
+                temp[0] = m_TriangeFace[2].x;
+                temp[1] = m_TriangeFace[2].y;
+                temp[2] = m_TriangeFace[2].z;
                 gl.Vertex3fv(temp);
-                gl.Color3ub(Color.Yellow.R, Color.Yellow.G, Color.Yellow.B);
-                temp[0] = m_PointList[3].x;
-                temp[1] = m_PointList[3].y;
-                temp[2] = m_PointList[3].z;
+                gl.Color3ub(this.color.R, this.color.G, this.color.B);
+                temp[0] = m_TriangeFace[3].x;
+                temp[1] = m_TriangeFace[3].y;
+                temp[2] = m_TriangeFace[3].z;
                 gl.Vertex3fv(temp);
-                gl.Color3ub(Color.Salmon.R, Color.Salmon.G, Color.Salmon.B);
-                temp[0] = m_PointList[4].x;
-                temp[1] = m_PointList[4].y;
-                temp[2] = m_PointList[4].z;
+                gl.Color3ub(this.color.R, this.color.G, this.color.B);
+                temp[0] = m_TriangeFace[4].x;
+                temp[1] = m_TriangeFace[4].y;
+                temp[2] = m_TriangeFace[4].z;
                 gl.Vertex3fv(temp);
-                gl.Color3ub(Color.Red.R, Color.Red.G, Color.Red.B);
-                temp[0] = m_PointList[5].x;
-                temp[1] = m_PointList[5].y;
-                temp[2] = m_PointList[5].z;
+                gl.Color3ub(this.color.R, this.color.G, this.color.B);
+                temp[0] = m_TriangeFace[5].x;
+                temp[1] = m_TriangeFace[5].y;
+                temp[2] = m_TriangeFace[5].z;
                 gl.Vertex3fv(temp);
             }
             else
@@ -306,8 +306,8 @@ namespace openglFramework
 
 
 		/// <summary>
-		/// The copy is rebuilt from the vertex floats, so it carries any Move offsets and is
-		/// triangulated again from them.
+		/// The copy is rebuilt from the vertex floats, so it carries any Move offsets; an outline
+		/// is triangulated again from them.
 		/// </summary>
 		public override EntityStandard  Duplicate ()
 		{
@@ -327,6 +327,19 @@ namespace openglFramework
                 point.z = vertex[2];
                 pointList.Add(point);
 			}
+
+            if (eList != null)
+            {
+                Polygon copy = new Polygon(this.color);
+                copy.normal = this.normal;
+                copy.vertices = newVertices;
+                copy.vertices2D = new float[newVertices.Length][];
+                copy.m_TriangeFace = pointList;
+                copy.PointList = pointList;
+                copy.edgeList = this.edgeList;
+                copy.eList = new List<Edge>(this.eList);
+                return copy;
+            }
 			
             EntityStandard polygon = new Polygon(pointList, this.color, this.normal);
 			return polygon;
