@@ -146,7 +146,7 @@ public sealed class RegistryHelper
         RegistryKey openCommand = editorKey.CreateSubKey("Open");
         RegistryKey openCommendKey = openCommand.CreateSubKey("Command");
         // The shell replaces %1 with the path of the file being opened.
-        openCommendKey.SetValue("", Application.ExecutablePath + @" %1");
+        openCommendKey.SetValue("", "\"" + Application.ExecutablePath + "\" \"%1\"");
         fileTypeDescription.Close();
 
     }
