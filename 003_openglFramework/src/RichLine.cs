@@ -28,10 +28,12 @@ namespace openglFramework
             // A stipple repeat factor of 3 stretches each bit of the 16-bit pattern over three
             // pixels.
             gl.LineStipple(3, pattern);
+            gl.Enable(OpenGL.gl.LINE_STIPPLE);
             gl.Begin(OpenGL.gl.LINES);
             gl.Vertex3fv(vertices[0]);
             gl.Vertex3fv(vertices[1]);
             gl.End();
+            gl.Disable(OpenGL.gl.LINE_STIPPLE);
         }
 
         public override void DrawForSelection(Color indexMappedColor)

@@ -31,13 +31,14 @@ namespace openglFramework
 		{
 			base.Draw();
 			gl.LineWidth(weight);
-			// Factor 3 stretches each pattern bit over three pixels. Draw does not enable
-			// LINE_STIPPLE itself.
+			// Factor 3 stretches each pattern bit over three pixels.
 			gl.LineStipple(3,pattern);
+			gl.Enable( gl.LINE_STIPPLE );
 			gl.Begin(gl.LINES);	
 			gl.Vertex3fv(vertices[0]);
 			gl.Vertex3fv(vertices[1]);			
 			gl.End();
+			gl.Disable(gl.LINE_STIPPLE);
 		}
 
 		public override void DrawForSelection(System.Drawing.Color indexMappedColor)
