@@ -166,7 +166,9 @@ namespace openglFramework
             }
 
             // This looks for a node that attains the minimum x, y and z at the same time. If
-            // several do, the last match wins. If none does, the default Point3D is returned.
+            // several do, the last match wins. If none does, the corner of the minima is returned.
+            if (listx.Count > 0 && listy.Count > 0 && listz.Count > 0)
+                BottomPt = new Point3D(xMin, yMin, zMin);
             for (int i = 0; i < listx.Count; i++)
             {
                 for (int j = 0; j < listy.Count; j++)

@@ -169,8 +169,8 @@ namespace openglFramework
             }
             else if ((line1._endPoint.y == line1._startPoint.y) && (line2._endPoint.y == line2._startPoint.y))
             {
-                m = (line1._endPoint.x - line1._startPoint.x) * (line2._startPoint.z - line1._startPoint.z) - (line2._startPoint.z - line1._startPoint.z) * (line1._endPoint.z - line1._startPoint.z);
-                n = (line2._endPoint.x - line2._startPoint.x) * (line1._endPoint.z - line1._startPoint.z) - (line1._endPoint.z - line1._startPoint.z) * (line2._endPoint.z - line2._startPoint.z);
+                m = (line1._endPoint.x - line1._startPoint.x) * (line2._startPoint.z - line1._startPoint.z) - (line2._startPoint.x - line1._startPoint.x) * (line1._endPoint.z - line1._startPoint.z);
+                n = (line2._endPoint.x - line2._startPoint.x) * (line1._endPoint.z - line1._startPoint.z) - (line1._endPoint.x - line1._startPoint.x) * (line2._endPoint.z - line2._startPoint.z);
                 k = m / n;
                 if (line1._endPoint.x == line1._startPoint.x)
                 {
@@ -208,7 +208,7 @@ namespace openglFramework
                 p = line2._startPoint.z + (line2._endPoint.z - line2._startPoint.z) * k;
                 // In the x–y solve, both lines must also reach the same z at their parameters.
                 // Otherwise they are skew and do not meet.
-                if (vec1 == vec2 || z != p)
+                if (vec1 == vec2 || Math.Abs(z - p) > 0.000001f * (1 + Math.Abs(z) + Math.Abs(p)))
                 {
                     MessageBox.Show("两直线不相交!");
                     pt = null;
@@ -531,7 +531,10 @@ namespace openglFramework
             for (int i = 0; i < trianglelist.Count; i++)
             {
                 TriangleData data = new TriangleData();
-                trianglelistData.TryGetValue(i, out data);
+                if (trianglelistData.TryGetValue(i, out data) == false)
+                {
+                    continue;
+                }
 
                 float distance = PointLineDisp(data.Gcenter, pt, Xaxis);
                 Vector normal = new Vector(pt, data.Gcenter);
@@ -581,7 +584,10 @@ namespace openglFramework
             for (int i = 0; i < trianglelist.Count; i++)
             {
                 TriangleData data = new TriangleData();
-                trianglelistData.TryGetValue(i, out data);
+                if (trianglelistData.TryGetValue(i, out data) == false)
+                {
+                    continue;
+                }
 
                 float distance = PointLineDisp(data.Gcenter, pt, Xaxis);
                 float d1 = PointLineDisp(data.Gcenter, BottomPt, Xaxis);
@@ -736,6 +742,10 @@ namespace openglFramework
                 {
                     PtZ.Add(node.PosOrigin);
                 }
+            }
+            if (PtX.Count > 0 && PtY.Count > 0 && PtZ.Count > 0)
+            {
+                point = new Point3D(minX, minY, minZ);
             }
             for (int i = 0; i < PtX.Count; i++)
             {
