@@ -110,7 +110,7 @@ public sealed class RegistryHelper
             Registry.ClassesRoot.DeleteSubKey(extension);
             //HKEY_CLASSES_ROOT\[fileType]\Shell\Open\Command
             String strSunkey = extension.Substring(1, extension.Length - 1).ToUpper() + " FileType";
-            Registry.ClassesRoot.DeleteSubKeyTree(strSunkey);
+            Registry.ClassesRoot.DeleteSubKeyTree(strSunkey, false);
             Registry.ClassesRoot.Close();
         }
     }

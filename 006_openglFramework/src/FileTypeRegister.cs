@@ -128,7 +128,12 @@ public sealed class RegistryHelper
 		// The extension without its dot, uppercased, plus " FileType": ".abc" becomes "ABC
 		// FileType". The extension must include the dot.
 		string FileTypeKeyName=extension.Substring(1,extension.Length-1).ToUpper()+" FileType";
-		Registry.ClassesRoot.DeleteSubKeyTree(FileTypeKeyName);
+		RegistryKey FileTypeKey=Registry.ClassesRoot.OpenSubKey(FileTypeKeyName);
+		if(FileTypeKey!=null)
+		{
+			FileTypeKey.Close();
+			Registry.ClassesRoot.DeleteSubKeyTree(FileTypeKeyName);
+		}
 		Registry.ClassesRoot.Close();
 		#endregion
 	}
