@@ -71,7 +71,7 @@ namespace openglFramework
 				// With xDis=2 and yDis=1, vertex 3 is at (xc, yc+1).
 				vertices[i][0]=(float)(m_xCenter+xDis*Math.Cos(i*2*Math.PI/m_nParts));
 				vertices[i][1]=(float)(m_yCenter+yDis*Math.Sin(i*2*Math.PI/m_nParts));
-				vertices[i][2]=0;
+				vertices[i][2]=m_zCenter;
 
 				// Each vertex after the first links back to the one before it. The last vertex
 				// also links to vertex 0, so 12 vertices give a closed loop of 12 edges.
@@ -272,13 +272,24 @@ namespace openglFramework
 		/// </summary>
 		public override void Move(float dx,float dy,float dz)
 		{			
-			// Only the vertex arrays shift. The centre fields keep their old values.
+			// The vertex arrays, triangle list and centre fields all shift together.
 			foreach(float[] m in vertices)
 			{
 				m[0]+=dx;
 				m[1]+=dy;
 				m[2]+=dz;
 			}
+			for(int i=0;i<m_TriangeFace.Count;i++)
+			{
+				Point3D p=new Point3D();
+				p.x=m_TriangeFace[i].x+dx;
+				p.y=m_TriangeFace[i].y+dy;
+				p.z=m_TriangeFace[i].z+dz;
+				m_TriangeFace[i]=p;
+			}
+			m_xCenter+=dx;
+			m_yCenter+=dy;
+			m_zCenter+=dz;
 		}
 		#endregion
 
