@@ -35,7 +35,7 @@ namespace openglFramework
 
                 w = (float)Math.Cos(newAngle);
 
-                double sinAngle = Math.Sin(newAngle);
+                double sinAngle = Math.Sin(newAngle) / Math.Sqrt(v.x * v.x + v.y * v.y + v.z * v.z);
                 x = (float)(v.x * sinAngle);
                 y = (float)(v.y * sinAngle);
                 z = (float)(v.z * sinAngle);
