@@ -359,16 +359,27 @@ namespace openglFramework
 		}
 
 		/// <summary>
-		/// Only the float copies are shifted; PointList, m_TriangeFace and the edges keep their
+		/// The float copies, PointList and m_TriangeFace are shifted; the edges keep their
 		/// coordinates.
 		/// </summary>
 		public override void Move (float dx, float dy, float dz)
 		{
+			int i = 0;
             foreach (float[] vertex in vertices)
 			{
 				vertex[0] += dx;
 				vertex[1] += dy;
 				vertex[2] += dz;			
+				m_PointList[i] = new Point3D(vertex[0], vertex[1], vertex[2]);
+				i++;
+			}
+			if (!ReferenceEquals(m_TriangeFace, m_PointList))
+			{
+				for (int j = 0; j < m_TriangeFace.Count; j++)
+				{
+					Point3D p = m_TriangeFace[j];
+					m_TriangeFace[j] = new Point3D(p.x + dx, p.y + dy, p.z + dz);
+				}
 			}
 		}
 		

@@ -307,8 +307,8 @@ namespace openglFramework
         // Duplicate the polygon.
         public override EntityStandard Duplicate()
         {
-            // The copy is rebuilt from the stored coordinates through the outline constructor. It
-            // is therefore triangulated again and shares no points with this one.
+            // An outline polygon is copied through the outline constructor and triangulated again.
+            // A face polygon keeps its stored triangles. Neither copy shares point lists with this one.
             float[][] newVertices = new float[vertices.Length][];
             int count = 0;
             List<Point3D> pl = new List<Point3D>();
@@ -322,6 +322,18 @@ namespace openglFramework
                 p.y = vertex[1];
                 p.z = vertex[2];
                 pl.Add(p);
+            }
+            if (eList != null)
+            {
+                Polygon copy = new Polygon(color);
+                copy.vertices = newVertices;
+                copy.vertices2D = new float[newVertices.Length][];
+                copy.normal = normal;
+                copy.m_TriangeFace = pl;
+                copy.PointList = pl;
+                copy.edgeList = edgeList;
+                copy.eList = new List<Edge>(eList);
+                return copy;
             }
             EntityStandard item = new Polygon(pl, color, normal);
             return item;
@@ -340,14 +352,25 @@ namespace openglFramework
         // Move the polygon along the direction of Vector(dx, dy, dz)
         public override void Move(float dx, float dy, float dz)
         {
-            // Translates the stored coordinates in place. vertices2D stays stale until the next
-            // projection.
+            // Translates the stored coordinates in place and replaces the drawn points. vertices2D
+            // stays stale until the next projection.
+            int i = 0;
             foreach (float[] vertex in vertices)
             {
                 //set new point position
                 vertex[0] += dx;
                 vertex[1] += dy;
                 vertex[2] += dz;
+                m_PointList[i] = new Point3D(vertex[0], vertex[1], vertex[2]);
+                i++;
+            }
+            if (!ReferenceEquals(m_TriangeFace, m_PointList))
+            {
+                for (int j = 0; j < m_TriangeFace.Count; j++)
+                {
+                    Point3D p = m_TriangeFace[j];
+                    m_TriangeFace[j] = new Point3D(p.x + dx, p.y + dy, p.z + dz);
+                }
             }
         }
 
