@@ -19,9 +19,9 @@ namespace Geometry
             foreach ( System.Reflection.FieldInfo f in this.GetType( ).GetFields( ) )
             {
                 // A field whose declared type is ICloneable gets its value's own Clone result; a
-                // null value here throws, since Clone is called without a check.
+                // null value is copied as null.
                 Type b = f.FieldType.GetInterface( "ICloneable", true );
-                if ( b != null )
+                if ( b != null && f.GetValue( this ) != null )
                 {
                     ICloneable obj = ( ICloneable )f.GetValue( this );
                     cpNew [ i ].SetValue( o, obj.Clone( ) );
@@ -35,7 +35,7 @@ namespace Geometry
                 // Collections are reached a second time: the list or dictionary just cloned or
                 // shared above then has each cloneable element replaced by that element's clone.
                 Type IEnumerableInterface = f.FieldType.GetInterface( "IEnumerable", true );
-                if ( IEnumerableInterface != null )
+                if ( IEnumerableInterface != null && f.GetValue( this ) != null )
                 {
                     System.Collections.IEnumerable enumerable = ( System.Collections.IEnumerable )f.GetValue( this );
                     Type IListInterface = cpNew [ i ].FieldType.GetInterface( "IList", true );
@@ -44,6 +44,13 @@ namespace Geometry
                     if ( IListInterface != null )
                     {
                         System.Collections.IList list = ( System.Collections.IList )cpNew [ i ].GetValue( o );
+                        if ( object.ReferenceEquals( list, enumerable ) )
+                        {
+                            list = ( System.Collections.IList )Activator.CreateInstance( list.GetType( ) );
+                            foreach ( object item in enumerable )
+                                list.Add( item );
+                            cpNew [ i ].SetValue( o, list );
+                        }
                         foreach ( object item in enumerable )
                         {
                             // Index j runs over every element, cloneable or not, so list slots
@@ -60,8 +67,16 @@ namespace Geometry
                     else if ( IDictionaryInterface != null )
                     {
                         System.Collections.IDictionary dictionary = ( System.Collections.IDictionary )cpNew [ i ].GetValue( o );
+                        System.Collections.IDictionary source = ( System.Collections.IDictionary )enumerable;
+                        if ( object.ReferenceEquals( dictionary, source ) )
+                        {
+                            dictionary = ( System.Collections.IDictionary )Activator.CreateInstance( dictionary.GetType( ) );
+                            foreach ( System.Collections.DictionaryEntry entry in source )
+                                dictionary.Add( entry.Key, entry.Value );
+                            cpNew [ i ].SetValue( o, dictionary );
+                        }
                         j = 0;
-                        foreach ( System.Collections.DictionaryEntry item in enumerable )
+                        foreach ( System.Collections.DictionaryEntry item in source )
                         {
                             b = item.Value.GetType( ).GetInterface( "ICloneable", true );
                             if ( b != null )

@@ -23,10 +23,10 @@ namespace Geometry
             foreach (FieldInfo o1 in GetType().GetFields())
             {
                 // Decided by the declared field type and not by the runtime value. A null value in
-                // an ICloneable field throws when Clone is called on it.
+                // an ICloneable field is copied as null.
                 Type ICloneType = o1.FieldType.GetInterface("ICloneable", true);
 
-                if (ICloneType != null)
+                if (ICloneType != null && o1.GetValue(this) != null)
                 {
                     ICloneable IClone = (ICloneable)o1.GetValue(this);
                     // A field of type List<T> is not ICloneable, so it takes this branch only when
@@ -38,7 +38,7 @@ namespace Geometry
                 // Strings also implement IEnumerable, so string fields enter this block. They then
                 // match neither the IList nor the IDictionary branch and are left as copied.
                 Type IEnumerableType = o1.FieldType.GetInterface("IEnumerable", true);
-                if (IEnumerableType != null)
+                if (IEnumerableType != null && o1.GetValue(this) != null)
                 {
                     IEnumerable iEnum = (IEnumerable)o1.GetValue(this);
                     Type IListType = fs1[k].FieldType.GetInterface("IList", true);
@@ -47,9 +47,15 @@ namespace Geometry
                     if (IListType != null)
                     {//如果是实现IList接口
                         // This is the list now held by the copy. When the field was copied by
-                        // reference, that is the same list the source holds, so the writes below
-                        // replace elements in the source list too.
+                        // reference, the copy gets a list of its own first.
                         IList ilist1 = (IList)fs1[k].GetValue(o);
+                        if (ReferenceEquals(ilist1, iEnum))
+                        {
+                            ilist1 = (IList)Activator.CreateInstance(ilist1.GetType());
+                            foreach (object o2 in iEnum)
+                                ilist1.Add(o2);
+                            fs1[k].SetValue(o, ilist1);
+                        }
                         foreach (object o2 in iEnum)
                         {
                             ICloneType = o2.GetType().GetInterface("ICloneable", true);
@@ -67,11 +73,18 @@ namespace Geometry
                     {
                         //如果是IDictionary接口实现
                         IDictionary iDic = (IDictionary)fs1[k].GetValue(o);
+                        IDictionary iSource = (IDictionary)iEnum;
+                        // Assigning through the key replaces the value, so a dictionary shared
+                        // with the source is first replaced by a copy of its own.
+                        if (ReferenceEquals(iDic, iSource))
+                        {
+                            iDic = (IDictionary)Activator.CreateInstance(iDic.GetType());
+                            foreach (DictionaryEntry de in iSource)
+                                iDic.Add(de.Key, de.Value);
+                            fs1[k].SetValue(o, iDic);
+                        }
                         j = 0;
-                        // Assigning through the key replaces the value, so the dictionary may be
-                        // changed while the source is enumerated. When both names refer to one
-                        // dictionary, this throws.
-                        foreach (DictionaryEntry de in iEnum)
+                        foreach (DictionaryEntry de in iSource)
                         {
                             ICloneType = de.Value.GetType().GetInterface("ICloneable", true);
                             if (ICloneType != null)
