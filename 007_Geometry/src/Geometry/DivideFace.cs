@@ -393,7 +393,10 @@ namespace Geometry
             else
             {
                 if (!GetIndex(F1, ref IndexOPi, ref IndexOPj, ref IndexOPk))
+                {
                     Console.WriteLine("this face isn't exist");//寻找多边形此时的下标
+                    return;
+                }
 
                 //获取桥接边
                 Edge BridgeE = new Edge(F1.HoleList[0].EdgeList[IndexOPk].beginPoint, F1.HoleList[IndexOPi].EdgeList[IndexOPj].endPoint);
