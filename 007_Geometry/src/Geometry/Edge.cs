@@ -577,7 +577,9 @@ namespace Geometry
                 // first row by -2 along vector.
                 float length = dis * (count - 1);
                 //原位置
-                Vector v = -length / 2 * Vector.Copy(vector);
+                Vector v = Vector.Copy(vector);
+                v.Normalize();
+                v = -length / 2 * v;
                 Point3D p1, p2;
                 for(int i = 0; i < edges.Count; i++)
                 {

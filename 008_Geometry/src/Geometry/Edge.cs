@@ -456,8 +456,9 @@ namespace Geometry
             List<Edge> ans = new List<Edge>();
             List<Edge> list = new List<Edge>();
             float totalLength = dis * (count - 1); //求出总长
-            // This assumes vector has unit length. Otherwise the span is scaled by its length.
-            Vector tempVector = -totalLength / 2 * Vector.Copy(vector);
+            Vector tempVector = Vector.Copy(vector);
+            tempVector.Normalize();
+            tempVector = -totalLength / 2 * tempVector;
             
             //第一步 将原集合向对象的初始位置扩展
             for (int j = 0; j < edges.Count; j++)
