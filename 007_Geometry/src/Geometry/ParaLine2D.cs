@@ -64,12 +64,12 @@ namespace Geometry
             float sd = temp * temp;
             float lr1 = l1.d.Length;
             float lr2 = l2.d.Length;
-            if (sd > miniError * lr1 * lr2)
+            if (sd > miniError * lr1 * lr1 * lr2 * lr2)
                 return 1;
             temp = Vector2D.Kross(v1, l1.d);
             sd = temp * temp;
             float lrv1 = v1.Length;
-            if (sd > miniError * lr1 * lrv1)
+            if (sd > miniError * lr1 * lr1 * lrv1 * lrv1)
                 return 0;
             return 2;
         }

@@ -82,12 +82,12 @@ namespace Geometry {
 			float temp2 = temp * temp;
 			float temp3 = l1.d.Length;
 			float temp4 = l2.d.Length;
-			if (temp2 > miniError * temp3 * temp4)					//相交
+			if (temp2 > miniError * temp3 * temp3 * temp4 * temp4)					//相交
 				return 1;
 			float temp5 = vp.Length;
 			temp = Vector2D.Kross(vp, l1.d);
 			temp2 = temp * temp;
-			if (temp2 > miniError * temp3 * temp5)					//平行
+			if (temp2 > miniError * temp3 * temp3 * temp5 * temp5)					//平行
 				return 0;
 			else														//共线
 				return 2;
