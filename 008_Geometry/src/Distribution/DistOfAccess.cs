@@ -191,14 +191,18 @@ namespace Distribution
             public int GenerateOneItem()
             {
                 int nResultIndex = 0;
-                // The draw is uniform on [0, floor(total)). Example: Uniform with 3 items has
+                // The draw is uniform on [0, total). Example: Uniform with 3 items has
                 // levels 0, 10, 20, 30, and a draw of 15 picks item 2.
-                int nRandomNumber = rClip.Next((int)(System.Convert.ToDouble(DistLevels[numberOfItems])));
+                double dRandomNumber = rClip.NextDouble() * System.Convert.ToDouble(DistLevels[numberOfItems]);
+                int nRandomNumber = (int)dRandomNumber;
                
                 if (!bBinarySearch)
                     nResultIndex = LinearSearch(nRandomNumber);
                 else
                     nResultIndex = BinarySearch(nRandomNumber, 0, numberOfItems);
+
+                while (nResultIndex < numberOfItems && System.Convert.ToDouble(DistLevels[nResultIndex]) <= dRandomNumber)
+                    ++nResultIndex;
 
                 if (MakeRecording)
                 {
