@@ -98,6 +98,7 @@ namespace Geometry {
 																					_edlist.Add(new Edge(_ptlist[ i - 1 ], _ptlist[ i ]));
 																	}
 																	_centerPt = new Point3D(0.0f, 0.0f, 0.0f);
+																	_length = spanLength;
 													} else {
 																	// The arc passes through three points in the y-z
 																	// plane: p2 at the start, p1 raised by the height at
@@ -226,6 +227,10 @@ namespace Geometry {
 													// point to the span end.
 													plist.Add(new Point3D(_startPoint.x, _startPoint.y, _span + _startPoint.z));
 													for (int i = 1; i < dividePart; i++) {
+																	if (_height == 0) {
+																					plist.Add(new Point3D(_startPoint.x, _startPoint.y, _startPoint.z + _span - i * _span / dividePart));
+																					continue;
+																	}
 																	double angle = _startAngle + (_endAngle - _startAngle) * i / dividePart;
 																	angle = angle * Math.PI / 180;
 																	float _z = System.Convert.ToSingle(_centerPt.z + _radius * Math.Cos(angle));
