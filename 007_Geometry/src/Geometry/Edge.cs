@@ -56,8 +56,7 @@ namespace Geometry
         /// <param name="v2">终点坐标数组</param>
         public Edge(float[] v1, float[] v2)
         {
-            // Each array must hold at least three values. This constructor leaves length at 0 and
-            // normal null, so Length and Classify need one of the other constructors.
+            // Each array must hold at least three values.
             x1 = v1[0];
             y1 = v1[1];
             z1 = v1[2];
@@ -66,6 +65,8 @@ namespace Geometry
             z2 = v2[2];
             beginPoint = new Point3D(v1[0], v1[1], v1[2]);
             endPoint = new Point3D(v2[0], v2[1], v2[2]);
+            this.length = Convert.ToSingle(Math.Sqrt((x1 - x2) * (x1 - x2) + (y1 - y2) * (y1 - y2) + (z1 - z2) * (z1 - z2)));
+            normal = new Vector(beginPoint, endPoint);
         }
         #endregion 
 
@@ -448,6 +449,8 @@ namespace Geometry
             {
                 temp1 = Vector.Cross(new Vector(p4, p2), new Vector(p1, p2));
                 temp2 = Vector.Cross(temp1, new Vector(p1, p2));
+                if (temp2.Length()==0)
+                    return Vector.Dot(new Vector(p3, p1), new Vector(p3, p2)) <= 0 || Vector.Dot(new Vector(p4, p1), new Vector(p4, p2)) <= 0 || Vector.Dot(new Vector(p1, p3), new Vector(p1, p4)) <= 0;
             }
             Vector temp3 = new Vector(p1, p3);
             Vector temp4 = new Vector(p1, p4);

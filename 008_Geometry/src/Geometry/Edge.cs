@@ -43,6 +43,8 @@ namespace Geometry
             x2 = v2[0]; y2 = v2[1]; z2 = v2[2];
             beginPoint = new Point3D(v1[0], v1[1], v1[2]);
             endPoint = new Point3D(v2[0], v2[1], v2[2]);
+            length = Convert.ToSingle(Math.Sqrt((x1 - x2) * (x1 - x2) + (y1 - y2) * (y1 - y2) + (z1 - z2) * (z1 - z2)));
+            normal = new Vector(beginPoint, endPoint);
         }
         public Edge(Point3D p1, Point3D p2)
         {
@@ -329,6 +331,8 @@ namespace Geometry
             {
                 v1 = Vector.Cross(new Vector(p4, p2), new Vector(p1, p2));
                 v2 = Vector.Cross(v1, new Vector(p1, p2));
+                if (v2.Length() == 0)
+                    return Vector.Dot(new Vector(p3, p1), new Vector(p3, p2)) <= 0 || Vector.Dot(new Vector(p4, p1), new Vector(p4, p2)) <= 0 || Vector.Dot(new Vector(p1, p3), new Vector(p1, p4)) <= 0;
             }
             Vector t1 = new Vector(p1, p3);
             Vector t2 = new Vector(p1, p4);
@@ -420,8 +424,7 @@ namespace Geometry
                 if (tempLength <= 0) return null;
                 totalLength += tempLength;
             }
-            // The edge's stored length is used, and the Edge(float[], float[]) constructor leaves
-            // it at 0.
+            // The edge's stored length is used.
             if (totalLength > edge.length) return null;
             List<Edge> edges = new List<Edge>();
             float l = edge.length;
