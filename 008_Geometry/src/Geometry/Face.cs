@@ -336,8 +336,9 @@ namespace Geometry
         {
             //被确定的那个点所在的面的法向量必须已知，首先求得已知法向量所在直线的点和要求距离的点的向量
             Point3D p = Point3D.Copy(face1.Point3DList[0]);
-            // Recomputes and stores face1's normal. This changes the caller's face.
-            face1.GetNormalOfFace(ref face1);
+            // When the face has edges, recomputes and stores face1's normal. This changes the caller's face.
+            if (face1.EdgeList != null)
+                face1.GetNormalOfFace(ref face1);
             Vector pt_v = new Vector(pt, p);
             //然后求得刚才的线段与已知法向量的夹角
             float dist = Vector.Dot(pt_v, face1.Normal);
@@ -460,13 +461,14 @@ namespace Geometry
             // The area-weighted average of triangle centroids. For example, triangles of area 2
             // and 1 with centroids at x=1 and x=4 give cx = (2·1 + 1·4)/3 = 2. A face with zero
             // total area divides by zero.
-            float totalArea = new Face().PolygonArea3D(face);
+            float totalArea = 0f;
             float cx, cy, cz;
             for (int i = 0; i < triangles.Count; i += 3)
             {
                 Vector v1 = new Vector(triangles[i], triangles[i + 1]);
                 Vector v2 = new Vector(triangles[i], triangles[i + 2]);
                 float triArea = Vector.Cross(v1, v2).Length() / 2f;
+                totalArea += triArea;
                 cx = (triangles[i].x + triangles[i + 1].x + triangles[i + 2].x) / 3f;
                 cy = (triangles[i].y + triangles[i + 1].y + triangles[i + 2].y) / 3f;
                 cz = (triangles[i].z + triangles[i + 1].z + triangles[i + 2].z) / 3f;
@@ -1063,9 +1065,12 @@ namespace Geometry
             Vector a = Vector.Cross(vector_begin, vector_end);
             if (Math.Abs(a.y) < 0.0001 && Math.Abs(a.z) < 0.0001 && Math.Abs(a.x) < 0.0001)//当两向量共线时，叉积为0
             {
-                // When the directions are collinear, an arbitrary axis is chosen. For opposite
+                // When the directions are collinear, an axis perpendicular to them is chosen. For opposite
                 // vectors the rotation is 180° about that axis, before it is normalized.
-                a.z = 0.5f;
+                if (Math.Abs(vector_begin.z) < 0.0001)
+                    a.z = 0.5f;
+                else
+                    a = Vector.Cross(vector_begin, new Vector(1f, 0f, 0f));
             }
             a.Normalize();
             float thea = Vector.AngleOfTwoVectors(vector_begin, vector_end);
@@ -1100,8 +1105,8 @@ namespace Geometry
             float b = Vector.Dot(vec, face.Normal);
             if (Math.Abs(b) < 0.0001)//平面与线平行或位于平面内
             {
-                // A line lying in the plane is accepted with a = 0, but the division below is
-                // still by b, which is near zero.
+                // A line lying in the plane is accepted with a = 0, and no division by b is
+                // done.
                 if (Math.Abs(Vector.Dot(line.beginPoint,face.Normal)+c)<0.0001)
                 {
                     a=0;
@@ -1111,16 +1116,19 @@ namespace Geometry
                     return false;
                 }
             }
-            a = -(Vector.Dot(line.beginPoint, face.Normal) + c);
-            a /= b;
+            else
+            {
+                a = -(Vector.Dot(line.beginPoint, face.Normal) + c);
+                a /= b;
+            }
             // a is the parameter along the segment. Only values in [0, 1] hit the segment between
             // its endpoints.
             if (a > 1 || a < 0)
             {
                 return false;
             }
-            // The point is offset along line.normal, not along the segment direction vec.
-            intersection = line.beginPoint + a * line.normal;
+            // The point is offset along the segment direction.
+            intersection = line.beginPoint + a * new Vector(line.beginPoint, line.endPoint);
             return true;
         }
 

@@ -124,7 +124,8 @@ namespace Geometry
         //pt：空间点；face1：空间面
         public static Point3D DtoPaceDY(Point3D pt, Face face1)
         {
-            face1.GetNormalOfFace(ref face1);
+            if (face1.EdgeList != null)
+                face1.GetNormalOfFace(ref face1);
             Vector normal = Vector.Copy(face1.Normal);//获取面的法向量
             normal.Normalize();
             Point3D P = face1.Point3DList[0];//获取面上的任意一点
