@@ -10,9 +10,8 @@ namespace Geometry
         /// <param name="f"></param>
         public static void ErrorAdjust(ref float f)
         {
-            // Every value below the threshold becomes 0, including every negative number, not only
-            // values close to zero.
-            if (f < _mini)
+            // Every value within the threshold of zero becomes 0, on either side of zero.
+            if (System.Math.Abs(f) < _mini)
                 f = 0;
         }
     }
