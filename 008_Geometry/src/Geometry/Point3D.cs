@@ -267,6 +267,8 @@ namespace Geometry
         public static Point3D GetRotatedPt(float angle, Vector vector, Point3D pt)
         {
             float[,] MatrixOfTransbyAxis = new float[3, 3];
+            vector = new Vector(new Point3D(0, 0, 0), new Point3D(vector.x, vector.y, vector.z));
+            vector.Normalize();
             float cosA = (float)Math.Cos(angle);
             float sinA = (float)Math.Sin(angle);
 
