@@ -42,8 +42,9 @@ namespace Geometry
             double temp = vector1.x * vector2.x + vector1.y * vector2.y;
             double temp1 = vector1.x * vector1.x + vector1.y * vector1.y;
             double temp2 = vector2.x * vector2.x + vector2.y * vector2.y;
-            // Throws no error but gives NaN for a zero vector, since it divides by zero.
-            double mo = Math.Acos(temp / Math.Sqrt(temp1) / Math.Sqrt(temp2));
+            if (temp1 == 0 || temp2 == 0)
+                return 0;
+            double mo = Math.Acos(Math.Max(-1.0, Math.Min(1.0, temp / Math.Sqrt(temp1) / Math.Sqrt(temp2))));
             return (float)Math.Abs(mo);
         }
 
@@ -51,6 +52,7 @@ namespace Geometry
         public void MirrorRotate(Vector2D vector)//参数vector是要依照它旋转的向量
         {
             // Changes the argument in place to unit length.
+            vector.GetLength();
             vector.Unitization();
             float f = Dot(this, vector);
             // Reflection about the axis, 2(v·u)u - v, e.g. (1,1) about x gives (1,-1).

@@ -69,7 +69,10 @@ namespace Geometry
             double product = vector1.x * vector2.x + vector1.y * vector2.y;
             double denominator1 = vector1.x * vector1.x + vector1.y * vector1.y;
             double denominator2 = vector2.x * vector2.x + vector2.y * vector2.y;
-            double result = Math.Acos(product / Math.Sqrt(denominator1) / Math.Sqrt(denominator2));
+            if (denominator1 == 0 || denominator2 == 0)
+                return 0;
+            double ratio = product / Math.Sqrt(denominator1) / Math.Sqrt(denominator2);
+            double result = Math.Acos(Math.Max(-1.0, Math.Min(1.0, ratio)));
 
             return (float)Math.Abs(result);
         }
@@ -78,6 +81,7 @@ namespace Geometry
         /// </summary>
         public void MirrorRotate(Vector2D vector)
         {
+            vector.GetLength();
             vector.Unitization();//将vector单位化
             float cos = Vector2D.Dot(this, vector);
 
