@@ -593,7 +593,7 @@ namespace Geometry
             F11.Normal = new Vector(V1[0].Normal.x, V1[0].Normal.y, V1[0].Normal.z);
             F11.HaveNormal = true;
             F21.Normal = new Vector(V2[0].Normal.x, V2[0].Normal.y, V2[0].Normal.z);
-            F11.HaveNormal = true;
+            F21.HaveNormal = true;
             //将环并到同一个面中
             for (int i = 0; i < V1.Count; i++)
             {
@@ -776,7 +776,11 @@ namespace Geometry
 
                 //判断法矢方向一致 
                 if (Vector.Dot(V1[i].Normal, V2[i].Normal) < 0)
-                    new Face().Negation(V2[i]);
+                {
+                    Vector TempVector = new Vector(-V2[i].Normal.x, -V2[i].Normal.y, -V2[i].Normal.z);
+                    V2[i] = Face.Copy(new Face().Negation(V2[i]));
+                    V2[i].Normal = TempVector;
+                }
             }
 
             //判断面的边线是否一一平行且同向
