@@ -1,6 +1,7 @@
 using System;
 using System.Collections.Generic;
 using System.IO;
+using System.Linq;
 using System.Windows.Forms;
 using Geometry;
 using Xunit;
@@ -30,6 +31,73 @@ namespace BRD.Tests
             BoxSection1_2A box = new BoxSection1_2A();
             box.H = 7;
             Assert.Equal(7f, box.GetHeight());
+        }
+
+        [Fact]
+        public void HollowSections_CentreOnTheirAxisAndReadBackFromTheirOutline()
+        {
+            foreach (Section section in new Section[] { new HolSectionB(), new HolSectionC(), new HolSectionD(), new HolSectionE() })
+            {
+                section.GetRingList();
+                List<Point3D> points = section.ringPtList.SelectMany(r => r).ToList();
+                // Rebuilt from its own points, the section gives the same outline and hole.
+                Section copy = (Section)Activator.CreateInstance(section.GetType(), points);
+                copy.GetRingList();
+                List<Point3D> again = copy.ringPtList.SelectMany(r => r).ToList();
+                for (int i = 0; i < points.Count; i++)
+                {
+                    Assert.Equal(points[i].x, again[i].x, 4);
+                    Assert.Equal(points[i].y, again[i].y, 4);
+                }
+
+                // A centred member puts the axis midway up the section, on the middle of its bottom
+                // edge (which runs from -BW/2 to BW/2).
+                float height = section.GetHeight();
+                section.OriginChange(Eccentricity.Center);
+                List<Point3D> bottom = section.ringPtList[0].Where(p => p.y < 0.001f - height / 2).ToList();
+                Assert.Equal(2, bottom.Count);
+                Assert.Equal(0f, bottom[0].x + bottom[1].x, 4);
+            }
+        }
+
+        [Fact]
+        public void BoxSections_WithWiderLeftCantilever_KeepTheirWebsAsThick()
+        {
+            // Each outer cell's corner under the top slab stands as far in from its web on the left
+            // as on the right: the left cell's corner mirrors the right cell's.
+            BoxSection1_3A threeCells = new BoxSection1_3A();
+            threeCells.DL = 3;
+            threeCells.CL = 0.5f;
+            threeCells.GetRingList();
+            Assert.Equal(-threeCells.ringPtList[3][6].x, threeCells.ringPtList[1][1].x, 4);
+
+            BoxSection1_2A twoCells = new BoxSection1_2A();
+            twoCells.DL = 3;
+            twoCells.CL = 0.5f;
+            twoCells.GetRingList();
+            Assert.Equal(-twoCells.ringPtList[2][6].x, twoCells.ringPtList[1][1].x, 4);
+
+            BoxSection1_1A oneCell = new BoxSection1_1A();
+            oneCell.DL = 3;
+            oneCell.CL = 0.5f;
+            oneCell.GetRingList();
+            Assert.Equal(-oneCell.ringPtList[1][6].x, oneCell.ringPtList[1][1].x, 4);
+        }
+
+        [Fact]
+        public void ThrustPier_ReachesDownItsWholeLength()
+        {
+            // A pier 1 m above its springings, with h1 = 5 and h2 = 3, runs from 11 down to 2.
+            DetailOnePier pier = new DetailOnePier(new OthSectionRectAngle(), null, new PointInfo(new Point3D(0, 10, 0), 5),
+                new PointInfo(new Point3D(0, 10, 4), 9), 5, 3, 1, 1, 0, Eccentricity.Center);
+            pier.GetBasicEdge();
+            pier.GetSectionList(new OthSectionRectAngle(), new OthSectionRectAngle());
+            pier.GetVolumeList();
+            pier.GetUnitGroup(0);
+            Assert.Equal(2, pier.UnitGroup.UnitCount);
+            Assert.Equal(11f, pier.UnitGroup[0].iPt.y, 4);
+            Assert.Equal(5f, pier.UnitGroup[0].jPt.y, 4);
+            Assert.Equal(2f, pier.UnitGroup[1].jPt.y, 4);
         }
 
         private const string RectangleDxf =
