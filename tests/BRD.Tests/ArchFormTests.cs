@@ -159,6 +159,34 @@ namespace BRD.Tests
         }
 
         [Fact]
+        public void PierDesign_RefusesMixedSectionTypes()
+        {
+            FormHelper.Main();
+            List<Section> library = BrModel.brm.frmMS.SelectedSections;
+            if (!library.Any(s => s is OthSectionRing))
+            {
+                Section ring = new OthSectionRing();
+                ring.Name = "圆环";
+                BrModel.brm.frmMS.AddSection(ring);
+            }
+            DataGridView piers = FormHelper.Field<DataGridView>(new frmManyDownArchs(), "dgvPierSet");
+            object h2 = piers.Rows[0].Cells[2].Value;
+            frmPierDesign pier = new frmPierDesign(piers.Rows[0]);
+            foreach (string name in new[] { "cboxPierMaterial", "cboxPierSection1", "cboxPierSection2" })
+            {
+                FormHelper.Field<ComboBox>(pier, name).SelectedIndex = 0;
+            }
+            // The third section is a ring, the first two rectangles.
+            FormHelper.Field<ComboBox>(pier, "cboxPierSection3").SelectedIndex = library.FindIndex(s => s is OthSectionRing);
+            FormHelper.Field<TextBox>(pier, "txth2").Text = "18";
+            pier.Show();
+            FormHelper.Field<Button>(pier, "btnConfirm").PerformClick();
+            Assert.Equal("必须是同类型的截面!", FormHelper.Field<Control>(pier, "lblErrorShow").Text);
+            Assert.Equal(h2, piers.Rows[0].Cells[2].Value);
+            pier.Close();
+        }
+
+        [Fact]
         public void ManyThroughArches_BuildsEachSpanAndThePiers()
         {
             BrModel main = FormHelper.Main();
@@ -201,6 +229,10 @@ namespace BRD.Tests
             FormHelper.FillGrid(FormHelper.Field<DataGridView>(form, "dgvColumnCoping"), 2, 3);
             FormHelper.FillGrid(FormHelper.Field<DataGridView>(form, "dgvPierSet"), 3, 4);
             FillDeck(form);
+            // The arches start at 5, so the first column (at 3) stands outside them and hangs its
+            // row's 拱外立柱高 from the deck.
+            FormHelper.Field<TextBox>(form, "txtArchStartPos").Text = "5";
+            FormHelper.Field<DataGridView>(form, "dgvColumnSet").Rows[0].Cells[3].Value = "6";
 
             Confirm(form);
 
@@ -210,6 +242,8 @@ namespace BRD.Tests
             Assert.Contains(built, e => e is DetailLasso);
             Assert.Contains(built, e => e is DetailOneColumn);
             AssertAxes(built, "圆弧线", "二次抛物线");
+            UnitGroup outside = built.OfType<DetailOneColumn>().First().UnitGroup;
+            Assert.Equal(6f, outside[0].iPt.y - outside[outside.UnitCount - 1].jPt.y, 3);
             // The view stands the bridge upright: its gray members spread wider than high.
             System.Drawing.Bitmap shot = ((OpenGLControl)main.currentControl).GetPictrue();
             List<System.Drawing.Point> gray = new List<System.Drawing.Point>();
@@ -301,14 +335,47 @@ namespace BRD.Tests
             form.cBoxItemsReLoad();
             FormHelper.Field<TextBox>(form, "txtShiGao").Text = "0";
             FormHelper.Field<TextBox>(form, "txtArchMaxUL").Text = "x";
+            FormHelper.Field<TextBox>(form, "txtArchSpan").Text = "0";
 
             System.Exception e = Assert.ThrowsAny<System.Exception>(() => FormHelper.Build(form));
             Assert.Contains("拱圈矢高必须为正数!", e.Message);
             Assert.Contains("拱圈最大单元长度必须为正数!", e.Message);
+            Assert.Contains("拱圈跨径必须为正数!", e.Message);
             // No material was chosen for the hangers.
             Assert.Contains("吊杆设置表格:", e.Message);
             Assert.Contains("材料未输入!", e.Message);
             Assert.Empty(form.basicElements);
+        }
+
+        /// <summary>
+        /// The previews follow the entries and draw edge cases: a cross beam right at the springing
+        /// of a bridge that starts off station 0, and a cap-beam width that is not a number.
+        /// </summary>
+        [Fact]
+        public void Previews_FollowEntriesAndDrawEdgeCases()
+        {
+            FormHelper.Main();
+            System.Action<Form, string> draw = (form, box) =>
+            {
+                PictureBox pbox = FormHelper.Field<PictureBox>(form, box);
+                pbox.DrawToBitmap(new System.Drawing.Bitmap(pbox.Width, pbox.Height), pbox.ClientRectangle);
+            };
+            frmManyDownArchs down = new frmManyDownArchs();
+            FormHelper.Field<TextBox>(down, "txtBrdStartPos").Text = "5";
+            FormHelper.Field<TextBox>(down, "txtArchCrossBeamSet").Text = "0,10";
+            draw(down, "pboxArchs");
+            frmManyMidArchs mid = new frmManyMidArchs();
+            FormHelper.Field<TextBox>(mid, "txtArchStartPos").Text = "5";
+            FormHelper.Field<TextBox>(mid, "txtArchCrossBeamSet").Text = "0,10";
+            draw(mid, "pictureBox3");
+
+            frmThroughTypeBrd through = new frmThroughTypeBrd();
+            FormHelper.Field<DataGridView>(through, "dgvCopingSet").Rows[0].Cells[1].Value = "x";
+            draw(through, "pictureBox1");
+            FormHelper.Field<TextBox>(through, "txtBrdLength").Text = "60";
+            FormHelper.Field<TextBox>(through, "txtBrdStartPos").Text = "5";
+            FormHelper.Field<TextBox>(through, "txtHeight").Text = "12";
+            Assert.Equal(new[] { 60f, 5f, 12f }, new[] { "brdLength", "brdStartPos", "spanHeight" }.Select(f => FormHelper.Field<float>(through, f)));
         }
     }
 }
