@@ -369,6 +369,23 @@ namespace BRD.Tests
             FormHelper.Field<TextBox>(mid, "txtArchCrossBeamSet").Text = "0,10";
             draw(mid, "pictureBox3");
 
+            // A cross-beam layout the cell refuses keeps its text; editing another row still draws.
+            frmMidArchBrd half = new frmMidArchBrd();
+            FormHelper.Field<TextBox>(half, "txtColumnSet").Text = "5,5,5";
+            foreach (Form form in new Form[] { half, mid })
+            {
+                form.Show();
+                DataGridView beams = FormHelper.Field<DataGridView>(form, "dgvColumnCrossBeam");
+                beams.CurrentCell = beams.Rows[0].Cells[1];
+                beams.CurrentCell.Value = "2@";
+                Assert.NotEqual("", beams.CurrentCell.ErrorText);
+                beams.CurrentCell = beams.Rows[1].Cells[1];
+                beams.CurrentCell.Value = "3";
+                draw(form, "pictureBox3");
+                draw(form, "pictureBox4");
+                form.Close();
+            }
+
             frmThroughTypeBrd through = new frmThroughTypeBrd();
             FormHelper.Field<DataGridView>(through, "dgvCopingSet").Rows[0].Cells[1].Value = "x";
             draw(through, "pictureBox1");
