@@ -140,6 +140,62 @@ namespace openglFramework.Tests
         }
 
         [Fact]
+        public void CopyOfAFacePolygonKeepsItsTriangles()
+        {
+            Polygon face = new Polygon(new Face(new List<Point3D> { new Point3D(0, 0, 0), new Point3D(2, 0, 0), new Point3D(2, 1, 0), new Point3D(0, 1, 0) }), Color.Red);
+            Polygon copy = (Polygon)face.Duplicate();
+            Assert.Equal(face.m_TriangeFace.Select(p => new[] { p.x, p.y, p.z }), copy.m_TriangeFace.Select(p => new[] { p.x, p.y, p.z }));
+        }
+
+        [Fact]
+        public void LinesInAPlaneOfConstantYCrossWhereTheyMeet()
+        {
+            Point3D p = new StressIntegral().GetInsectedPoint(new Line(new Point3D(0, 3, 0), new Point3D(2, 3, 2)), new Line(new Point3D(0, 3, 2), new Point3D(2, 3, 0)));
+            Assert.Equal(new[] { 1f, 3f, 1f }, new[] { p.x, p.y, p.z });
+        }
+
+        [Fact]
+        public void RotationAboutALongAxisKeepsItsAngle()
+        {
+            Quaternion q = new Quaternion(0, 0, 0, 1);
+            q.AxisToQuat(new Vector(0, 0, 2), 1f);
+            Vector axis = new Vector();
+            float angle = 0;
+            q.GetAxisAngle(ref axis, ref angle);
+            Assert.Equal(1f, angle, 4);
+            Assert.Equal(1f, axis.z, 4);
+        }
+
+        [Fact]
+        public void CircleLiesAtItsCentresHeightAndMovesWithIt()
+        {
+            Circle c = new Circle(1, 1, 5, 2, new Vector(0, 0, 1), Color.Red, true);
+            float x0 = 1e9f, y0 = 1e9f, z0 = 1e9f, x1 = -1e9f, y1 = -1e9f, z1 = -1e9f;
+            c.BoundingBox(ref x0, ref y0, ref z0, ref x1, ref y1, ref z1);
+            Assert.Equal(5f, z0);
+            Assert.Equal(5f, z1);
+            c.Move(3, 0, 0);
+            StringWriter w = new StringWriter();
+            c.WriteDXF(w);
+            Assert.Contains("\n 10\n4\n 20\n1\n 30\n5\n", w.ToString().Replace("\r", ""));
+        }
+
+        [Fact]
+        public void FileTypeRegistersOverAnExtensionLeftWithoutItsType()
+        {
+            Registry.ClassesRoot.CreateSubKey(".ogltst2").Close();
+            try
+            {
+                RegistryHelper.RegistFileType(".ogltst2");
+                Assert.NotNull(Registry.ClassesRoot.OpenSubKey(@"OGLTST2 FileType\Shell\Open\Command"));
+            }
+            finally
+            {
+                RegistryHelper.UnRegistFileType(".ogltst2");
+            }
+        }
+
+        [Fact]
         public void StlFacetIsFiftyBytesWithItsNormal()
         {
             Polygon p = new Polygon(new List<Point3D> { new Point3D(0, 0, 0), new Point3D(1, 0, 0), new Point3D(0, 1, 0) }, Color.Red, new Vector(0, 0, 1));

@@ -2,6 +2,7 @@ using System;
 using System.Collections.Generic;
 using System.Drawing;
 using System.IO;
+using System.Linq;
 using System.Reflection;
 using System.Windows.Forms;
 using Geometry;
@@ -144,6 +145,25 @@ namespace openglFramework.Tests
                 s.View.SideLightDiffuse = new float[] { 0, 0, 0, 1 };
                 Assert.True(s.Count(Scene.Red) > 300);
                 Assert.True(s.Count(Scene.Blue) > 300);
+            }
+        }
+
+        [Fact]
+        public void BeamResultsMarkTheNodesOfTheLeastAndGreatestForce()
+        {
+            using (Scene s = new Scene())
+            {
+                s.Model.ShowModelWithResult(s.View, new[] { 1, 1, 0 });
+                // Beam 1 runs from node 9 to node 10.
+                s.Model.NodeList[9].Forces[1] = new BeamVector(5, -1, 0, 7, 2, 0);
+                s.Model.NodeList[10].Forces[1] = new BeamVector(-3, 4, 0, 1, 8, 0);
+                foreach (BeamForceType type in new[] { BeamForceType.R_FORCE, BeamForceType.S_MOMENT })
+                {
+                    s.Model.UpdateQLJCModelWithStress(s.View, 1, 0, StressType.X_STRESS, type, TrussForceType.None, new[] { 0, 0 }, new ProgressBar(), true);
+                    Func<string, string> nodeOf = mark => s.View.labels[s.View.labels.First(l => l.Value.text == mark).Key - 1].text;
+                    Assert.Equal(type == BeamForceType.R_FORCE ? "10" : "9", nodeOf("MN"));
+                    Assert.Equal(type == BeamForceType.R_FORCE ? "9" : "10", nodeOf("MX"));
+                }
             }
         }
 
