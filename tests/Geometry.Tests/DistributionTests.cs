@@ -52,5 +52,15 @@ namespace Geometry.Tests
                 Assert.Equal(item, bin.GenerateOneItem());
             }
         }
+
+        [Fact]
+        public void ZipfianDrawsTheLastItem()
+        {
+            DistOfAccess d = new DistOfAccess(100, "Zipfian", 0.27, false, false);
+            bool last = false;
+            for (int i = 0; i < 5000 && !last; i++)
+                last = d.GenerateOneItem() == 100;
+            Assert.True(last);
+        }
     }
 }

@@ -30,6 +30,16 @@ namespace Geometry.Tests
         }
 
         [Fact]
+        public void CollinearSegmentsAndEdgeFromArrays()
+        {
+            Edge e = new Edge();
+            Assert.False(e.SegmentIntersect(P(0, 0), P(1, 0), P(2, 0), P(3, 0)));
+            Assert.True(e.SegmentIntersect(P(0, 0), P(2, 0), P(1, 0), P(3, 0)));
+            Edge a = new Edge(new float[] { 0, 0, 0 }, new float[] { 10, 0, 0 });
+            Assert.Equal(new[] { 3f, 7f }, Edge.EdgeDivide(a, new List<float> { 3, 4 }).Select(p => p.Length).ToArray());
+        }
+
+        [Fact]
         public void EdgeFromDirectionLeavesCallerVector()
         {
             Vector dir = new Vector(0, 3, 4);
@@ -47,6 +57,14 @@ namespace Geometry.Tests
             List<Point3D> moved = Point3D.Move(new List<Point3D> { P(0, 0), P(1, 0), P(1, 1) }, new Vector(3, 0, 0));
             Assert.Equal(new[] { 3f, 4f, 4f }, moved.Select(p => p.x).ToArray());
             Point3D r = Point3D.GetRotatedPt((float)(Math.PI / 2), new Vector(0, 0, 1), P(1, 0));
+            Assert.Equal(0f, r.x, 4);
+            Assert.Equal(1f, r.y, 4);
+        }
+
+        [Fact]
+        public void RotationAboutAxisOfLengthTwo()
+        {
+            Point3D r = Point3D.GetRotatedPt((float)(Math.PI / 2), new Vector(0, 0, 2), P(1, 0));
             Assert.Equal(0f, r.x, 4);
             Assert.Equal(1f, r.y, 4);
         }
@@ -83,6 +101,15 @@ namespace Geometry.Tests
             ArcCurve half = new ArcCurve(P(0, 0, 0), 10, 5, 8);
             Assert.Equal((float)(5 * Math.PI), half.Length, 2);
             Assert.Equal(8, half.EdList.Count);
+        }
+
+        [Fact]
+        public void FlatArcLiesAlongSpan()
+        {
+            List<Edge> edges = new ArcCurve(P(0, 1, 100), 10, 0).GetEdgeList(4);
+            Assert.Equal(new[] { 100f, 102.5f, 105f, 107.5f }, edges.Select(e => e.z1).ToArray());
+            Assert.All(edges, e => Assert.Equal(1f, e.y2));
+            Assert.Equal(10f, new ArcCurve(P(0, 0, 0), 10, 0, 4).Length);
         }
 
         [Fact]

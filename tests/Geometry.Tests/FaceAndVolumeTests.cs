@@ -25,6 +25,25 @@ namespace Geometry.Tests
         }
 
         [Fact]
+        public void DistanceToPlaneSeedAndCentreOfClockwiseFace()
+        {
+            Assert.Equal(5f, Face.Distance(P(1, 1, 5), new Face(P(0, 0, 0), new Vector(0, 0, 2))), 3);
+            Point3D c = Face.CenterPt(Polygon(0, 0, 0, 0, 2, 2, 2, 2, 0));
+            Assert.Equal(1f, c.x, 3);
+            Assert.Equal(1f, c.y, 3);
+        }
+
+        [Fact]
+        public void CloneCopiesEdgesDeeply()
+        {
+            Face f = Square(0, 0, 2);
+            Face c = (Face)f.Clone();
+            Assert.NotSame(f.EdgeList, c.EdgeList);
+            c.EdgeList[0].beginPoint.x = 9;
+            Assert.Equal(0f, f.EdgeList[0].beginPoint.x);
+        }
+
+        [Fact]
         public void ConcaveFaceAreaIsPositive()
         {
             Face l = Polygon(0, 0, 0, 4, 0, 4, 1, 1, 1, 1, 3, 0, 3);
@@ -47,6 +66,14 @@ namespace Geometry.Tests
         }
 
         [Fact]
+        public void RotationOntoOppositeZFlipsFace()
+        {
+            Face f = Face.GetRotatedFace(new Vector(0, 0, 1), new Vector(0, 0, -1), Polygon(0, 0, 0, 2, 0, 2, 1, 0, 1));
+            f.GetNormalOfFace(ref f);
+            Assert.True(f.Normal.z < 0);
+        }
+
+        [Fact]
         public void StrenchExtrudesFaceIntoPrism()
         {
             Volume v = new Volume().Strench(Square(0, 0, 2), new Vector(0, 0, 3));
@@ -66,6 +93,14 @@ namespace Geometry.Tests
             Assert.Equal(5, v.FaceList.Count);
             Point3D inside = P(1, 1, 1);
             Assert.All(v.FaceList, f => Assert.True(Vector.Dot(new Vector(inside, f.EdgeList[0].beginPoint), f.Normal) > 0));
+        }
+
+        [Fact]
+        public void SectionsBetweenOppositelyWoundFaces()
+        {
+            List<Face> r = new Volume().Strench(Square(0, 0, 2), Polygon(4, 0, 0, 0, 2, 2, 2, 2, 0), 1);
+            Assert.Equal(3, r.Count);
+            Assert.Equal(4f, Math.Abs(new Face().PolygonArea3D(r[1])), 3);
         }
 
         [Fact]

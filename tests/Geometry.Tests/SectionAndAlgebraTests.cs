@@ -56,6 +56,14 @@ namespace Geometry.Tests
             Assert.Equal(0f, foot.y, 4);
         }
 
+        [Fact]
+        public void ParallelAndCoincidentLongLines()
+        {
+            ParaLine2D l1 = new ParaLine2D(new Point2D(0, 0), new Vector2D(50f, 11.3f));
+            Assert.Equal(0, ParaLine2D.FindLineIntersection(l1, new ParaLine2D(new Point2D(0, 50), new Vector2D(150f, 33.9f))));
+            Assert.Equal(2, ParaLine2D.FindLineIntersection(l1, new ParaLine2D(new Point2D(150f, 33.9f), new Vector2D(150f, 33.9f))));
+        }
+
         static Section Rectangle()
         {
             GeometryData g = new GeometryData();
