@@ -1642,9 +1642,8 @@ namespace BRD
                 List<DgvCopingInfo> copesLasso = GetDgvLassoCopingInfo();
                 float totalLength = 0;
                 int p = 0;
-                foreach (DgvCopingInfo c in copesLasso)
+                foreach (DgvCopingInfo cop in copesLasso)
                 {
-                    DgvCopingInfo cop = c as DgvCopingInfo;
                     // lassoSet[p] relies on the coping grid having exactly one data row per
                     // lassoSet entry. dgvRefresh keeps the two in step whenever the hanger layout
                     // text is accepted. Markers sit at the running sum plus the deck start: with
@@ -1663,9 +1662,8 @@ namespace BRD
                  List<DgvCopingInfo> copesColumn = GetDgvColumnCopingInfo();
                 totalLength = 0;
                 p = 0;
-                foreach (DgvCopingInfo c in copesColumn)
+                foreach (DgvCopingInfo cop in copesColumn)
                 {
-                    DgvCopingInfo cop = c as DgvCopingInfo;
                     totalLength += columnSet[p];
                     if (!cop.length.Equals(0))
                     {
@@ -1733,9 +1731,8 @@ namespace BRD
                 List<DgvCopingInfo> copesLasso = GetDgvLassoCopingInfo();
                 float totalLength = 0;
                 int p = 0;
-                foreach (DgvCopingInfo c in copesLasso)
+                foreach (DgvCopingInfo cop in copesLasso)
                 {
-                    DgvCopingInfo cop = c as DgvCopingInfo;
                     totalLength += lassoSet[p];
                     if (!cop.length.Equals(0))
                     {
@@ -1748,9 +1745,8 @@ namespace BRD
                 List<DgvCopingInfo> copesColumn = GetDgvColumnCopingInfo();
                 totalLength = 0;
                 p = 0;
-                foreach (DgvCopingInfo c in copesColumn)
+                foreach (DgvCopingInfo cop in copesColumn)
                 {
-                    DgvCopingInfo cop = c as DgvCopingInfo;
                     totalLength += columnSet[p];
                     if (!cop.length.Equals(0))
                     {
@@ -1811,9 +1807,8 @@ namespace BRD
                 List<DgvCopingInfo> copesLasso = GetDgvLassoCopingInfo();
                 float totalLength = 0;
                 int p = 0;
-                foreach (DgvCopingInfo c in copesLasso)
+                foreach (DgvCopingInfo cop in copesLasso)
                 {
-                    DgvCopingInfo cop = c as DgvCopingInfo;
                     totalLength += lassoSet[p];
                     if (!cop.length.Equals(0))
                     {
@@ -1826,9 +1821,8 @@ namespace BRD
                 List<DgvCopingInfo> copesColumn = GetDgvColumnCopingInfo();
                 totalLength = 0;
                 p = 0;
-                foreach (DgvCopingInfo c in copesColumn)
+                foreach (DgvCopingInfo cop in copesColumn)
                 {
-                    DgvCopingInfo cop = c as DgvCopingInfo;
                     totalLength += columnSet[p];
                     if (!cop.length.Equals(0))
                     {
@@ -1884,9 +1878,8 @@ namespace BRD
                 List<DgvCopingInfo> copesLasso = GetDgvLassoCopingInfo();
                 float totalLength = 0;
                 int p = 0;
-                foreach (DgvCopingInfo c in copesLasso)
+                foreach (DgvCopingInfo cop in copesLasso)
                 {
-                    DgvCopingInfo cop = c as DgvCopingInfo;
                     totalLength += lassoSet[p];
                     if (!cop.length.Equals(0))
                     {
@@ -1901,9 +1894,8 @@ namespace BRD
                 List<DgvCopingInfo> copesColumn = GetDgvColumnCopingInfo();
                 totalLength = 0;
                 p = 0;
-                foreach (DgvCopingInfo c in copesColumn)
+                foreach (DgvCopingInfo cop in copesColumn)
                 {
-                    DgvCopingInfo cop = c as DgvCopingInfo;
                     totalLength += columnSet[p];
                     if (!cop.length.Equals(0))
                     {
@@ -1979,9 +1971,8 @@ namespace BRD
                 List<DgvCopingInfo> copesLasso = GetDgvLassoCopingInfo();
                 totalLength = 0;
                 int p = 0;
-                foreach (DgvCopingInfo c in copesLasso)
+                foreach (DgvCopingInfo cop in copesLasso)
                 {
-                    DgvCopingInfo cop = c as DgvCopingInfo;
                     totalLength += lassoSet[p];
                     if (!cop.length.Equals(0))
                     {
@@ -1994,9 +1985,8 @@ namespace BRD
                 List<DgvCopingInfo> copesColumn = GetDgvColumnCopingInfo();
                 totalLength = 0;
                 p = 0;
-                foreach (DgvCopingInfo c in copesColumn)
+                foreach (DgvCopingInfo cop in copesColumn)
                 {
-                    DgvCopingInfo cop = c as DgvCopingInfo;
                     totalLength += columnSet[p];
                     if (!cop.length.Equals(0))
                     {
@@ -2049,9 +2039,8 @@ namespace BRD
                 List<DgvCopingInfo> copesLasso = GetDgvLassoCopingInfo();
                 float totalLength = 0;
                 int p = 0;
-                foreach (DgvCopingInfo c in copesLasso)
+                foreach (DgvCopingInfo cop in copesLasso)
                 {
-                    DgvCopingInfo cop = c as DgvCopingInfo;
                     totalLength += lassoSet[p];
                     if (!cop.length.Equals(0))
                     {
@@ -2064,9 +2053,8 @@ namespace BRD
                 List<DgvCopingInfo> copesColumn = GetDgvColumnCopingInfo();
                 totalLength = 0;
                 p = 0;
-                foreach (DgvCopingInfo c in copesColumn)
+                foreach (DgvCopingInfo cop in copesColumn)
                 {
-                    DgvCopingInfo cop = c as DgvCopingInfo;
                     totalLength += columnSet[p];
                     if (!cop.length.Equals(0))
                     {

@@ -47,11 +47,10 @@ namespace Distribution
         public int getNextArrivalTime()
         {
             double r = rand.NextDouble();
-            double arrivalRate = (double)arrRate;
             // Inverse-transform sampling of an exponential gap with rate arrRate. r lies in [0,1),
             // so 1 - r > 0 and the result is never negative. Example: rate 0.1, r = 0.5 gives
             // about 6.93, which the cast truncates to 6.
-            double timeTillNextArrival = -1 * (1 / arrivalRate) * ln(1 - r);
+            double timeTillNextArrival = -1 * (1 / arrRate) * ln(1 - r);
             return (int)timeTillNextArrival;
         }
     }
