@@ -68,7 +68,7 @@ namespace BRD
             ringIndexs = new List<int>();
             for (int i = 0; i < lLlist.Count; i++)
             {
-                ringPtList.Add(((Entity)lLlist[i]).PointList);
+                ringPtList.Add(lLlist[i].PointList);
                 ringIndexs.Add(ringPtList[i].Count);
             }
             // Adjust rotates the outer ring before GetTopAndBottomPt, so that the first point is

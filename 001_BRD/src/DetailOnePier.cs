@@ -57,8 +57,8 @@ namespace BRD
         public void GetSectionList(Section bSection, Section cSection)
         {
             _sectionList.Add(_section);
-            _sectionList.Add(bSection.Clone() as Section);
-            _sectionList.Add(cSection.Clone() as Section);
+            _sectionList.Add(bSection.Clone());
+            _sectionList.Add(cSection.Clone());
             for (int i = 0; i < _sectionList.Count; i++)
             {
                 _qljcSectionList.Add( _sectionList[i].GetQLJCSection());

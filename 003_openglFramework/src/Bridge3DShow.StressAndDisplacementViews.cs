@@ -520,7 +520,7 @@ namespace openglFramework
                     // slot.
                     if (shell.shelltype == SHELLTPE.FOUR)
                     {
-                        Quads entity = new Quads((Cell)shell, true, System.Drawing.Color.Gray, true, ElementType.SHELL_ELEMENTS);
+                        Quads entity = new Quads(shell, true, System.Drawing.Color.Gray, true, ElementType.SHELL_ELEMENTS);
                         // Normals are carried over from the existing Quads, which must be that
                         // type for the cast to succeed.
                         entity.normals = ((Quads)currentControl.entities[shell.CellInEntitiesID]).normals;//for normals
@@ -871,7 +871,7 @@ namespace openglFramework
                     shell.GetCenterUpdatept();
                     if (shell.shelltype == SHELLTPE.FOUR)
                     {
-                        Quads entity = new Quads((Cell)shell, true, System.Drawing.Color.Gray, true, ElementType.SHELL_ELEMENTS);
+                        Quads entity = new Quads(shell, true, System.Drawing.Color.Gray, true, ElementType.SHELL_ELEMENTS);
                         entity.normals = ((Quads)currentControl.entities[shell.CellInEntitiesID]).normals;
                         entity.EntityID = currentControl.entities[shell.CellInEntitiesID].EntityID;
                         currentControl.entities[shell.CellInEntitiesID] = entity;

@@ -123,7 +123,7 @@ namespace openglFramework
             // The selection highlight uses one static colour shared by every entity.
             if (selected)
             {
-                OpenGL.gl.Color4ub(selectedColor.R, selectedColor.G, selectedColor.B, (byte)127);
+                OpenGL.gl.Color4ub(selectedColor.R, selectedColor.G, selectedColor.B, 127);
             }
             else
             {
@@ -515,7 +515,7 @@ namespace openglFramework
         //由线的边构造线环
         private static LineLoop Insert(LineLoop lineLoop, Geometry.Edge edge)
         {
-            List<Geometry.Edge> eList = lineLoop.edgeList as List<Geometry.Edge>;
+            List<Geometry.Edge> eList = lineLoop.edgeList;
             eList.Insert(0, edge);
             lineLoop = new LineLoop(eList);
             return lineLoop;
@@ -523,7 +523,7 @@ namespace openglFramework
 
         private static LineLoop Add(LineLoop lineLoop, Geometry.Edge edge)
         {
-            List<Geometry.Edge> eList = lineLoop.edgeList as List<Geometry.Edge>;
+            List<Geometry.Edge> eList = lineLoop.edgeList;
             eList.Add(edge);
             lineLoop = new LineLoop(eList);
             return lineLoop;
@@ -673,14 +673,14 @@ namespace openglFramework
             if (this.PointList == null)
 				return false;
 			int count = this.PointList.Count;
-			this.vertices = (Single[][])new float[count][];
+			this.vertices = new float[count][];
 			IEnumerator<Point3D> pointIterator  = PointList.GetEnumerator();
 			for(int i = 0;pointIterator.MoveNext();i++)
 			{
 				vertices[i] = new Single[3];
-				vertices[i][0] = (float)pointIterator.Current.x;
-				vertices[i][1] = (float)pointIterator.Current.y;
-				vertices[i][2] = (float)pointIterator.Current.z;
+				vertices[i][0] = pointIterator.Current.x;
+				vertices[i][1] = pointIterator.Current.y;
+				vertices[i][2] = pointIterator.Current.z;
 			}
 			return true;
 		}
@@ -695,15 +695,15 @@ namespace openglFramework
             if (edgeList == null)
                 return false;
             int count = edgeList.Count;
-            this.vertices = (Single[][])new float[count][];
+            this.vertices = new float[count][];
             int i = 0;
             foreach (Edge e in edgeList)
             {
                 PointList.Add(e.beginPoint);//获取点集，用于重建线环
                 vertices[i] = new Single[3];
-                vertices[i][0] = (float)e.beginPoint.x;
-                vertices[i][1] = (float)e.beginPoint.y;
-                vertices[i][2] = (float)e.beginPoint.z;
+                vertices[i][0] = e.beginPoint.x;
+                vertices[i][1] = e.beginPoint.y;
+                vertices[i][2] = e.beginPoint.z;
                 i++;
             }
             return true;

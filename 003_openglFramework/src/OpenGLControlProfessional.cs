@@ -195,7 +195,7 @@ namespace openglFramework
 			finally
 			{
 				if (bitmap != null)
-					((IDisposable)bitmap).Dispose();
+					bitmap.Dispose();
 			}
 			gl.Disable(GL.TEXTURE_2D);
 		}

@@ -409,7 +409,7 @@ namespace openglFramework
                     {
                         // This decodes the colour written by DrawSelectableEntities: ID = R + (G
                         // << 8) + (B << 16).
-                        int ID = (int)pixels[i] + (int)(pixels[i + 1] << 8) + (int)(pixels[i + 2] << 16);
+                        int ID = pixels[i] + (pixels[i + 1] << 8) + (pixels[i + 2] << 16);
                         // IDs at or above entities.Count are discarded, which drops background and
                         // out-of-range pixels. prevID skips runs of identical neighbouring pixels
                         // before the slower Contains check.
@@ -426,7 +426,7 @@ namespace openglFramework
                 {
                     for (int i = 0; i < pixelN; i += 3)
                     {
-                        int ID = (int)pixels[i] + (int)(pixels[i + 1] << 8) + (int)(pixels[i + 2] << 16);
+                        int ID = pixels[i] + (pixels[i + 1] << 8) + (pixels[i + 2] << 16);
                         if (ID < entities.Count && ID != prevID)
                         {
                             prevID = ID;

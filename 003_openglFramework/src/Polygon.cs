@@ -92,9 +92,9 @@ namespace openglFramework
             while (points.MoveNext())
             {
                 vertices[i] = new float[3];
-                vertices[i][0] = (float)points.Current.x;
-                vertices[i][1] = (float)points.Current.y;
-                vertices[i][2] = (float)points.Current.z;
+                vertices[i][0] = points.Current.x;
+                vertices[i][1] = points.Current.y;
+                vertices[i][2] = points.Current.z;
                 i++;
             }
 		}

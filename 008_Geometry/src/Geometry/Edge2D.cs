@@ -72,7 +72,7 @@ namespace Geometry
         }
         private void GetLength()
         {
-            _length = (float)Math.Abs(Point2D.Distance(_pt1, _pt2));
+            _length = Math.Abs(Point2D.Distance(_pt1, _pt2));
         }
         public void GetVector()
         {

@@ -108,7 +108,7 @@ namespace Geometry
         {
 
 
-            Face F1 = (Face)Copy(F);
+            Face F1 = Copy(F);
             if (!F1.HaveNormal)
                 GetNormalOfFace(ref F1);
             // The splitter's normal is the edge direction crossed with the face normal.
@@ -494,7 +494,7 @@ namespace Geometry
             else
             {
                 Face F1 = new Face();
-                F1 = (Face)Copy(F);
+                F1 = Copy(F);
                 DealFacewithHole dfh = new DealFacewithHole();
                 dfh.GetHole(F1);
                 // GetHole splits the edge loop into rings. One ring means no holes.
@@ -534,7 +534,7 @@ namespace Geometry
                 else//有孔洞
                 {
                     Face tempface = new Face();
-                    tempface = (Face)Copy(dfh.HoleList[0]);
+                    tempface = Copy(dfh.HoleList[0]);
                     // With holes, the ring with the largest absolute area is taken as the outer
                     // ring, and the normal comes from it.
                     float area = Math.Abs(PolygonArea3D(tempface));
