@@ -432,11 +432,11 @@ namespace openglFramework
                 {
                     return false;
                 }
-                // vc1 is normalized here, so abc2 should be 1. The zero check catches a direction
+                // vc1 is normalized here, so lengthSquared should be 1. The zero check catches a direction
                 // vector of zero length.
                 vc1.Normalize();
-                double abc2 = Vector.Dot(vc1, vc1);
-                if (abc2 == 0)
+                double lengthSquared = Vector.Dot(vc1, vc1);
+                if (lengthSquared == 0)
                 {
                     return false;
                 }
@@ -486,11 +486,11 @@ namespace openglFramework
                         {
                             if (_Isaddzz)
                             {
-                                Result = Result + (node.Dises[step].x * vc1.x / abc2 + node.Dises[step].y * vc1.y / abc2 + node.Dises[step].z * vc1.z / abc2);
+                                Result = Result + (node.Dises[step].x * vc1.x / lengthSquared + node.Dises[step].y * vc1.y / lengthSquared + node.Dises[step].z * vc1.z / lengthSquared);
                             }
                             else
                             {
-                                Result = Result + (node.FDises[step].x * vc1.x / abc2 + node.FDises[step].y * vc1.y / abc2 + node.FDises[step].z * vc1.z / abc2);
+                                Result = Result + (node.FDises[step].x * vc1.x / lengthSquared + node.FDises[step].y * vc1.y / lengthSquared + node.FDises[step].z * vc1.z / lengthSquared);
                             }
                         }
                         // NodeInResultSection is not empty here, because isSucess was checked at
@@ -566,8 +566,8 @@ namespace openglFramework
                 Beam beam = new Beam();
                 bool isNearBeam = false;
                 vc1.Normalize();
-                double abc2 = Vector.Dot(vc1, vc1);
-                if (abc2 == 0)
+                double lengthSquared = Vector.Dot(vc1, vc1);
+                if (lengthSquared == 0)
                 {
                     return false;
                 }
@@ -628,13 +628,13 @@ namespace openglFramework
                                 // for more than one tied node the result differs from the plain
                                 // mean taken in SectionGetPoint.
                                 Result =
-                                (Result + (node.Dises[step].x * vc1.x / abc2 + node.Dises[step].y * vc1.y / abc2 + node.Dises[step].z * vc1.z / abc2)) /
+                                (Result + (node.Dises[step].x * vc1.x / lengthSquared + node.Dises[step].y * vc1.y / lengthSquared + node.Dises[step].z * vc1.z / lengthSquared)) /
                                 (NodeInResultSection.Count);
                             }
                             else
                             {
                                 Result =
-                                (Result + (node.FDises[step].x * vc1.x / abc2 + node.FDises[step].y * vc1.y / abc2 + node.FDises[step].z * vc1.z / abc2)) /
+                                (Result + (node.FDises[step].x * vc1.x / lengthSquared + node.FDises[step].y * vc1.y / lengthSquared + node.FDises[step].z * vc1.z / lengthSquared)) /
                                   (NodeInResultSection.Count);
                             }
                         }

@@ -65,10 +65,10 @@ namespace openglFramework
                     }
                 }
 
-                int num111 = DateTime.Now.Minute * 60 + DateTime.Now.Second;
-                // num222 holds elapsed seconds built from minute*60+second. This goes negative
+                int nowSeconds = DateTime.Now.Minute * 60 + DateTime.Now.Second;
+                // elapsedSeconds is built from minute*60+second. This goes negative
                 // across an hour boundary, and the result is only assigned, never read.
-                int num222 = num111 - t1;
+                int elapsedSeconds = nowSeconds - t1;
 
                 t1 = DateTime.Now.Minute * 60 + DateTime.Now.Second;
                 foreach (int celliid in this.CellList.Keys)
@@ -114,8 +114,8 @@ namespace openglFramework
                 // progress maximum no longer includes them.
                 CellList.Clear();
 
-                num111 = DateTime.Now.Minute * 60 + DateTime.Now.Second;
-                num222 = num111 - t1;
+                nowSeconds = DateTime.Now.Minute * 60 + DateTime.Now.Second;
+                elapsedSeconds = nowSeconds - t1;
 
 
                 foreach (Int32 shellid in this.Shelllist.Keys)
@@ -226,8 +226,8 @@ namespace openglFramework
 
                 }
 
-                num111 = DateTime.Now.Minute * 60 + DateTime.Now.Second;
-                num222 = num111 - t1;
+                nowSeconds = DateTime.Now.Minute * 60 + DateTime.Now.Second;
+                elapsedSeconds = nowSeconds - t1;
                 ///梁
                 foreach (Int32 BeamId in this.BeamList.Keys)
                 {

@@ -46,8 +46,8 @@ namespace openglFramework
                     if (nodes.Count == 3)
                     {
                         #region 3个顶点的平面三角形求解积分截面内力
-                        TriangularFace twithscollectin = new TriangularFace(nodes, Color.Red);
-                        Tris.Add(twithscollectin);
+                        TriangularFace ins1 = new TriangularFace(nodes, Color.Red);
+                        Tris.Add(ins1);
                         #endregion
 
                     }
@@ -55,10 +55,10 @@ namespace openglFramework
                     {
                         #region 4个顶点的平面四边形求截面内力
                         // Quad split along the 0-2 diagonal into (0,1,2) and (2,3,0).
-                        TriangularFace tri1036 = new TriangularFace(nodes[0], nodes[1], nodes[2], Color.Red);
-                        Tris.Add(tri1036);
-                        TriangularFace tri3610 = new TriangularFace(nodes[2], nodes[3], nodes[0], Color.Red);
-                        Tris.Add(tri3610);
+                        TriangularFace ins1 = new TriangularFace(nodes[0], nodes[1], nodes[2], Color.Red);
+                        Tris.Add(ins1);
+                        TriangularFace ins2 = new TriangularFace(nodes[2], nodes[3], nodes[0], Color.Red);
+                        Tris.Add(ins2);
                         #endregion
                     }
                     else if (nodes.Count == 5)
@@ -365,16 +365,16 @@ namespace openglFramework
                                 }
                                 if (nodes.Count == 3)
                                 {
-                                    TriangularFace twithscollectin = new TriangularFace(nodes, Color.Red);
-                                    tris.Add(twithscollectin);
+                                    TriangularFace t1 = new TriangularFace(nodes, Color.Red);
+                                    tris.Add(t1);
                                 }
                                 else if (nodes.Count == 4)
                                 {
                                     #region 体内面积节点为四面的情况
-                                    TriangularFace tri1036 = new TriangularFace(nodes[0], nodes[1], nodes[2], Color.Red);
-                                    tris.Add(tri1036);
-                                    TriangularFace tri3610 = new TriangularFace(nodes[2], nodes[3], nodes[0], Color.Red);
-                                    tris.Add(tri3610);
+                                    TriangularFace t1 = new TriangularFace(nodes[0], nodes[1], nodes[2], Color.Red);
+                                    tris.Add(t1);
+                                    TriangularFace t2 = new TriangularFace(nodes[2], nodes[3], nodes[0], Color.Red);
+                                    tris.Add(t2);
                                     #endregion
                                 }
                                 else if (nodes.Count == 5)

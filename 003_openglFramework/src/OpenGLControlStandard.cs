@@ -675,10 +675,10 @@ namespace openglFramework
                 EntityStandard es = (EntityStandard)entity;
                 if (es.Selected)
                 {
-                    Type typit = es.GetType();
+                    Type entityType = es.GetType();
                     // Types are matched by exact full name, so only these three classes are
                     // listed. Any other selected type is skipped.
-                    if (typit.FullName == "openglFramework.Quads")
+                    if (entityType.FullName == "openglFramework.Quads")
                     {
                         Quads q = (Quads)es;
                         SelectedEntityIDs.Add(q.Cell.CellID);
@@ -688,7 +688,7 @@ namespace openglFramework
                             SelectedEntityNodeIDs.Add(n.NodeID);
                         }
                     }
-                    else if (typit.FullName == "openglFramework.Line")
+                    else if (entityType.FullName == "openglFramework.Line")
                     {
                         Line g = (Line)es;
                         SelectedEntityIDs.Add(g.LineID);
@@ -702,7 +702,7 @@ namespace openglFramework
                             SelectedEntityNodeIDs.Add(g.Refernode.NodeID);
                         }
                     }
-                    else if (typit.FullName == "openglFramework.Group")
+                    else if (entityType.FullName == "openglFramework.Group")
                     {
                         Group gr = (Group)es;
                         SelectedEntityIDs.Add(gr.EntityID);

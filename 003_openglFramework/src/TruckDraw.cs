@@ -31,8 +31,8 @@ namespace openglFramework
             foreach (Volume vol in _trucks)
             {
                 // Each vehicle volume becomes a solid-element group with no node IDs.
-                Group trcuk=new Group(vol,color,visible,ElementType.THREE_DIM_ELEMENTS);
-                Trucks.Add(trcuk);
+                Group truck=new Group(vol,color,visible,ElementType.THREE_DIM_ELEMENTS);
+                Trucks.Add(truck);
             }
             this.visible = visible;
         }

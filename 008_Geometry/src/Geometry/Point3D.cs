@@ -111,12 +111,12 @@ namespace Geometry
             Point3D PtStart = Startpt;
             Vector Direction = new Vector(Startpt, Endpt);// 线段的方向向量
             Vector SourceToStart = new Vector(source, PtStart);// 定义source到start向量
-            Vector RectcticalVec1 = Vector.Cross(SourceToStart, Direction);// 获取垂直于Source和start所在平面的向量
-            Vector RectcticalVec2 = Vector.Cross(RectcticalVec1, Direction);// 获取在source和start所在平面内垂直于线段的向量
+            Vector PerpendicularVec1 = Vector.Cross(SourceToStart, Direction);// 获取垂直于Source和start所在平面的向量
+            Vector PerpendicularVec2 = Vector.Cross(PerpendicularVec1, Direction);// 获取在source和start所在平面内垂直于线段的向量
 
-            RectcticalVec2.Normalize();
+            PerpendicularVec2.Normalize();
 
-            float distance = Math.Abs(Vector.Dot(RectcticalVec2, SourceToStart));
+            float distance = Math.Abs(Vector.Dot(PerpendicularVec2, SourceToStart));
             return distance;
         }
 
