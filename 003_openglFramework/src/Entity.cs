@@ -133,8 +133,7 @@ namespace openglFramework
 
         public virtual EntityStandard Duplicate()
         {
-            EntityStandard rst = null;
-            return rst;
+            return null;
         }
 
         public virtual void Move(float dx, float dy, float dz) { }
@@ -162,8 +161,7 @@ namespace openglFramework
         #region 交换文件操作
         public virtual igesEntity GetIgesEntity()
         {
-            igesEntity rst = null;
-            return rst;
+            return null;
         }
 
         public virtual void WriteDXF(TextWriter fs) { }

@@ -186,13 +186,11 @@ namespace openglFramework
         }
         public override EntityStandard Duplicate()
         {
-            EntityStandard ent = null;
-            return ent;
+            return null;
         }
         public override igesEntity GetIgesEntity()
         {
-            igesEntity ent = null;
-            return ent;
+            return null;
         }
         public override void Move(float dx, float dy, float dz)
         {

@@ -44,8 +44,7 @@ namespace openglFramework
         {
             float SideA = Point3D.Distance(tri._n1.PosOrigin, tri._n2.PosOrigin, tri._n3.PosOrigin);
             float SideB = Point3D.Distance(tri._n2.PosOrigin, tri._n3.PosOrigin);
-            float width = 0.5F * SideA * SideB;
-            float S = width;
+            float S = 0.5F * SideA * SideB;
             return S;
         }
         //求任意一个三角形重心

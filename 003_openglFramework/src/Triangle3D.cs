@@ -85,8 +85,7 @@ namespace openglFramework
             float P12 = Point3D.Distance(P1.PosOrigin, P2.PosOrigin, P3.PosOrigin);
             float P23 = Point3D.Distance(P2.PosOrigin, P3.PosOrigin);
             float S = 0.5f * P12 * P23;
-            float Area = S;
-            return Area;
+            return S;
         }
         /// <summary>
         /// 得到三角形的内心
