@@ -51,17 +51,14 @@ namespace BRD
             lCopingLengths = new List<float>();
             cCopingLengths = new List<float>();
 
-            DgvCopingInfo temp;
             foreach (DgvCopingInfo itemC in dgvColumnCopingInfos)
             {
-                temp = itemC;
-                cCopingLengths.Add(temp.length);
+                cCopingLengths.Add(itemC.length);
             }
 
             foreach (DgvCopingInfo itemL in dgvLassoCopingInfos)
             {
-                temp = itemL;
-                lCopingLengths.Add(temp.length);
+                lCopingLengths.Add(itemL.length);
             }
 
             detailColumnsEcc = Eccentricity.Center;
