@@ -960,15 +960,15 @@ Partial Module CreateSBAStructure
             ' Math.Sqrt(pi) * r is the side of a square with the same area as a circle of radius
             ' r. Each face point sits half that side off the axis along the unit normal (−sin,
             ' cos). Example: r = 0.4 gives a side of about 0.709 and an offset of about 0.354.
-            SXZ(AJED + AFJED + kk + 1 + JSCB, 1) = LinshiX(kk) - Math.Sqrt(3.14159265359) * ZhuLanDiaoGan.leftLan.zhulanbanjing / 2.0 * huanelj
-            SXZ(AJED + AFJED + kk + 1 + JSCB, 2) = LinshiX(kk) + Math.Sqrt(3.14159265359) * ZhuLanDiaoGan.leftLan.zhulanbanjing / 2.0 * huanelj
-            SXZ(AJED + AFJED + (kk + 1) + JSCB, 3) = linshiy(kk) + Math.Sqrt(3.14159265359) * ZhuLanDiaoGan.leftLan.zhulanbanjing / 2.0 * fuxieliu
-            SXZ(AJED + AFJED + (kk + 1) + JSCB, 4) = linshiy(kk) - Math.Sqrt(3.14159265359) * ZhuLanDiaoGan.leftLan.zhulanbanjing / 2.0 * fuxieliu
-            SXZ(AJED + AFJED + kk + 1 + JSCB, 5) = LinshiX(kk + 1) - Math.Sqrt(3.14159265359) * ZhuLanDiaoGan.leftLan.zhulanbanjing / 2.0 * huanelj
-            SXZ(AJED + AFJED + kk + 1 + JSCB, 6) = LinshiX(kk + 1) + Math.Sqrt(3.14159265359) * ZhuLanDiaoGan.leftLan.zhulanbanjing / 2.0 * huanelj
+            SXZ(AJED + AFJED + kk + 1 + JSCB, 1) = LinshiX(kk) - Math.Sqrt(pi) * ZhuLanDiaoGan.leftLan.zhulanbanjing / 2.0 * huanelj
+            SXZ(AJED + AFJED + kk + 1 + JSCB, 2) = LinshiX(kk) + Math.Sqrt(pi) * ZhuLanDiaoGan.leftLan.zhulanbanjing / 2.0 * huanelj
+            SXZ(AJED + AFJED + (kk + 1) + JSCB, 3) = linshiy(kk) + Math.Sqrt(pi) * ZhuLanDiaoGan.leftLan.zhulanbanjing / 2.0 * fuxieliu
+            SXZ(AJED + AFJED + (kk + 1) + JSCB, 4) = linshiy(kk) - Math.Sqrt(pi) * ZhuLanDiaoGan.leftLan.zhulanbanjing / 2.0 * fuxieliu
+            SXZ(AJED + AFJED + kk + 1 + JSCB, 5) = LinshiX(kk + 1) - Math.Sqrt(pi) * ZhuLanDiaoGan.leftLan.zhulanbanjing / 2.0 * huanelj
+            SXZ(AJED + AFJED + kk + 1 + JSCB, 6) = LinshiX(kk + 1) + Math.Sqrt(pi) * ZhuLanDiaoGan.leftLan.zhulanbanjing / 2.0 * huanelj
 
-            SXZ(AJED + AFJED + kk + 1 + JSCB, 7) = linshiy(kk + 1) + Math.Sqrt(3.14159265359) * ZhuLanDiaoGan.leftLan.zhulanbanjing / 2.0 * fuxieliu
-            SXZ(AJED + AFJED + kk + 1 + JSCB, 8) = linshiy(kk + 1) - Math.Sqrt(3.14159265359) * ZhuLanDiaoGan.leftLan.zhulanbanjing / 2.0 * fuxieliu
+            SXZ(AJED + AFJED + kk + 1 + JSCB, 7) = linshiy(kk + 1) + Math.Sqrt(pi) * ZhuLanDiaoGan.leftLan.zhulanbanjing / 2.0 * fuxieliu
+            SXZ(AJED + AFJED + kk + 1 + JSCB, 8) = linshiy(kk + 1) - Math.Sqrt(pi) * ZhuLanDiaoGan.leftLan.zhulanbanjing / 2.0 * fuxieliu
 
             LSDYXXI(kk + 1 + JSCB, 1) = 2
             LSDYXXI(kk + 1 + JSCB, 2) = 0
@@ -1155,27 +1155,27 @@ Partial Module CreateSBAStructure
                     ' match the absolute slope above.
                     If LinshiX(kk) <= ParaX2 Then
 
-                        SXZ(AJED + AFJED + kk + 1 + JSCB, 1) = LinshiX(kk) + Math.Sqrt(3.14159265359) * ZhuLanDiaoGan.arrMidLan(k).zhulanbanjing / 2.0 * huanelj
-                        SXZ(AJED + AFJED + kk + 1 + JSCB, 2) = LinshiX(kk) - Math.Sqrt(3.14159265359) * ZhuLanDiaoGan.arrMidLan(k).zhulanbanjing / 2.0 * huanelj
-                        SXZ(AJED + AFJED + (kk + 1) + JSCB, 3) = linshiy(kk) + Math.Sqrt(3.14159265359) * ZhuLanDiaoGan.arrMidLan(k).zhulanbanjing / 2.0 * fuxieliu
-                        SXZ(AJED + AFJED + (kk + 1) + JSCB, 4) = linshiy(kk) - Math.Sqrt(3.14159265359) * ZhuLanDiaoGan.arrMidLan(k).zhulanbanjing / 2.0 * fuxieliu
-                        SXZ(AJED + AFJED + kk + 1 + JSCB, 5) = LinshiX(kk + 1) + Math.Sqrt(3.14159265359) * ZhuLanDiaoGan.arrMidLan(k).zhulanbanjing / 2.0 * huanelj
-                        SXZ(AJED + AFJED + kk + 1 + JSCB, 6) = LinshiX(kk + 1) - Math.Sqrt(3.14159265359) * ZhuLanDiaoGan.arrMidLan(k).zhulanbanjing / 2.0 * huanelj
+                        SXZ(AJED + AFJED + kk + 1 + JSCB, 1) = LinshiX(kk) + Math.Sqrt(pi) * ZhuLanDiaoGan.arrMidLan(k).zhulanbanjing / 2.0 * huanelj
+                        SXZ(AJED + AFJED + kk + 1 + JSCB, 2) = LinshiX(kk) - Math.Sqrt(pi) * ZhuLanDiaoGan.arrMidLan(k).zhulanbanjing / 2.0 * huanelj
+                        SXZ(AJED + AFJED + (kk + 1) + JSCB, 3) = linshiy(kk) + Math.Sqrt(pi) * ZhuLanDiaoGan.arrMidLan(k).zhulanbanjing / 2.0 * fuxieliu
+                        SXZ(AJED + AFJED + (kk + 1) + JSCB, 4) = linshiy(kk) - Math.Sqrt(pi) * ZhuLanDiaoGan.arrMidLan(k).zhulanbanjing / 2.0 * fuxieliu
+                        SXZ(AJED + AFJED + kk + 1 + JSCB, 5) = LinshiX(kk + 1) + Math.Sqrt(pi) * ZhuLanDiaoGan.arrMidLan(k).zhulanbanjing / 2.0 * huanelj
+                        SXZ(AJED + AFJED + kk + 1 + JSCB, 6) = LinshiX(kk + 1) - Math.Sqrt(pi) * ZhuLanDiaoGan.arrMidLan(k).zhulanbanjing / 2.0 * huanelj
 
-                        SXZ(AJED + AFJED + kk + 1 + JSCB, 7) = linshiy(kk + 1) + Math.Sqrt(3.14159265359) * ZhuLanDiaoGan.arrMidLan(k).zhulanbanjing / 2.0 * fuxieliu
-                        SXZ(AJED + AFJED + kk + 1 + JSCB, 8) = linshiy(kk + 1) - Math.Sqrt(3.14159265359) * ZhuLanDiaoGan.arrMidLan(k).zhulanbanjing / 2.0 * fuxieliu
+                        SXZ(AJED + AFJED + kk + 1 + JSCB, 7) = linshiy(kk + 1) + Math.Sqrt(pi) * ZhuLanDiaoGan.arrMidLan(k).zhulanbanjing / 2.0 * fuxieliu
+                        SXZ(AJED + AFJED + kk + 1 + JSCB, 8) = linshiy(kk + 1) - Math.Sqrt(pi) * ZhuLanDiaoGan.arrMidLan(k).zhulanbanjing / 2.0 * fuxieliu
 
                     Else
 
-                        SXZ(AJED + AFJED + kk + 1 + JSCB, 1) = LinshiX(kk) - Math.Sqrt(3.14159265359) * ZhuLanDiaoGan.arrMidLan(k).zhulanbanjing / 2.0 * huanelj
-                        SXZ(AJED + AFJED + kk + 1 + JSCB, 2) = LinshiX(kk) + Math.Sqrt(3.14159265359) * ZhuLanDiaoGan.arrMidLan(k).zhulanbanjing / 2.0 * huanelj
-                        SXZ(AJED + AFJED + (kk + 1) + JSCB, 3) = linshiy(kk) + Math.Sqrt(3.14159265359) * ZhuLanDiaoGan.arrMidLan(k).zhulanbanjing / 2.0 * fuxieliu
-                        SXZ(AJED + AFJED + (kk + 1) + JSCB, 4) = linshiy(kk) - Math.Sqrt(3.14159265359) * ZhuLanDiaoGan.arrMidLan(k).zhulanbanjing / 2.0 * fuxieliu
-                        SXZ(AJED + AFJED + kk + 1 + JSCB, 5) = LinshiX(kk + 1) - Math.Sqrt(3.14159265359) * ZhuLanDiaoGan.arrMidLan(k).zhulanbanjing / 2.0 * huanelj
-                        SXZ(AJED + AFJED + kk + 1 + JSCB, 6) = LinshiX(kk + 1) + Math.Sqrt(3.14159265359) * ZhuLanDiaoGan.arrMidLan(k).zhulanbanjing / 2.0 * huanelj
+                        SXZ(AJED + AFJED + kk + 1 + JSCB, 1) = LinshiX(kk) - Math.Sqrt(pi) * ZhuLanDiaoGan.arrMidLan(k).zhulanbanjing / 2.0 * huanelj
+                        SXZ(AJED + AFJED + kk + 1 + JSCB, 2) = LinshiX(kk) + Math.Sqrt(pi) * ZhuLanDiaoGan.arrMidLan(k).zhulanbanjing / 2.0 * huanelj
+                        SXZ(AJED + AFJED + (kk + 1) + JSCB, 3) = linshiy(kk) + Math.Sqrt(pi) * ZhuLanDiaoGan.arrMidLan(k).zhulanbanjing / 2.0 * fuxieliu
+                        SXZ(AJED + AFJED + (kk + 1) + JSCB, 4) = linshiy(kk) - Math.Sqrt(pi) * ZhuLanDiaoGan.arrMidLan(k).zhulanbanjing / 2.0 * fuxieliu
+                        SXZ(AJED + AFJED + kk + 1 + JSCB, 5) = LinshiX(kk + 1) - Math.Sqrt(pi) * ZhuLanDiaoGan.arrMidLan(k).zhulanbanjing / 2.0 * huanelj
+                        SXZ(AJED + AFJED + kk + 1 + JSCB, 6) = LinshiX(kk + 1) + Math.Sqrt(pi) * ZhuLanDiaoGan.arrMidLan(k).zhulanbanjing / 2.0 * huanelj
 
-                        SXZ(AJED + AFJED + kk + 1 + JSCB, 7) = linshiy(kk + 1) + Math.Sqrt(3.14159265359) * ZhuLanDiaoGan.arrMidLan(k).zhulanbanjing / 2.0 * fuxieliu
-                        SXZ(AJED + AFJED + kk + 1 + JSCB, 8) = linshiy(kk + 1) - Math.Sqrt(3.14159265359) * ZhuLanDiaoGan.arrMidLan(k).zhulanbanjing / 2.0 * fuxieliu
+                        SXZ(AJED + AFJED + kk + 1 + JSCB, 7) = linshiy(kk + 1) + Math.Sqrt(pi) * ZhuLanDiaoGan.arrMidLan(k).zhulanbanjing / 2.0 * fuxieliu
+                        SXZ(AJED + AFJED + kk + 1 + JSCB, 8) = linshiy(kk + 1) - Math.Sqrt(pi) * ZhuLanDiaoGan.arrMidLan(k).zhulanbanjing / 2.0 * fuxieliu
 
                     End If
 
@@ -1346,14 +1346,14 @@ Partial Module CreateSBAStructure
             JEOR(AJED + AFJED + kk + 1 + JSCB, 5) = cailiao.AddCailiao(ZhuLanDiaoGan.rightLan.zhulancailiao)
             JEOR(AJED + AFJED + kk + 1 + JSCB, 6) = 1
 
-            SXZ(AJED + AFJED + kk + 1 + JSCB, 1) = LinshiX(kk) + Math.Sqrt(3.14159265359) * ZhuLanDiaoGan.rightLan.zhulanbanjing / 2.0 * huanelj
-            SXZ(AJED + AFJED + kk + 1 + JSCB, 2) = LinshiX(kk) - Math.Sqrt(3.14159265359) * ZhuLanDiaoGan.rightLan.zhulanbanjing / 2.0 * huanelj
-            SXZ(AJED + AFJED + kk + 1 + JSCB, 3) = linshiy(kk) + Math.Sqrt(3.14159265359) * ZhuLanDiaoGan.rightLan.zhulanbanjing / 2.0 * fuxieliu
-            SXZ(AJED + AFJED + kk + 1 + JSCB, 4) = linshiy(kk) - Math.Sqrt(3.14159265359) * ZhuLanDiaoGan.rightLan.zhulanbanjing / 2.0 * fuxieliu
-            SXZ(AJED + AFJED + kk + 1 + JSCB, 5) = LinshiX(kk + 1) + Math.Sqrt(3.14159265359) * ZhuLanDiaoGan.rightLan.zhulanbanjing / 2.0 * huanelj
-            SXZ(AJED + AFJED + kk + 1 + JSCB, 6) = LinshiX(kk + 1) - Math.Sqrt(3.14159265359) * ZhuLanDiaoGan.rightLan.zhulanbanjing / 2.0 * huanelj
-            SXZ(AJED + AFJED + kk + 1 + JSCB, 7) = linshiy(kk + 1) + Math.Sqrt(3.14159265359) * ZhuLanDiaoGan.rightLan.zhulanbanjing / 2.0 * fuxieliu
-            SXZ(AJED + AFJED + kk + 1 + JSCB, 8) = linshiy(kk + 1) - Math.Sqrt(3.14159265359) * ZhuLanDiaoGan.rightLan.zhulanbanjing / 2.0 * fuxieliu
+            SXZ(AJED + AFJED + kk + 1 + JSCB, 1) = LinshiX(kk) + Math.Sqrt(pi) * ZhuLanDiaoGan.rightLan.zhulanbanjing / 2.0 * huanelj
+            SXZ(AJED + AFJED + kk + 1 + JSCB, 2) = LinshiX(kk) - Math.Sqrt(pi) * ZhuLanDiaoGan.rightLan.zhulanbanjing / 2.0 * huanelj
+            SXZ(AJED + AFJED + kk + 1 + JSCB, 3) = linshiy(kk) + Math.Sqrt(pi) * ZhuLanDiaoGan.rightLan.zhulanbanjing / 2.0 * fuxieliu
+            SXZ(AJED + AFJED + kk + 1 + JSCB, 4) = linshiy(kk) - Math.Sqrt(pi) * ZhuLanDiaoGan.rightLan.zhulanbanjing / 2.0 * fuxieliu
+            SXZ(AJED + AFJED + kk + 1 + JSCB, 5) = LinshiX(kk + 1) + Math.Sqrt(pi) * ZhuLanDiaoGan.rightLan.zhulanbanjing / 2.0 * huanelj
+            SXZ(AJED + AFJED + kk + 1 + JSCB, 6) = LinshiX(kk + 1) - Math.Sqrt(pi) * ZhuLanDiaoGan.rightLan.zhulanbanjing / 2.0 * huanelj
+            SXZ(AJED + AFJED + kk + 1 + JSCB, 7) = linshiy(kk + 1) + Math.Sqrt(pi) * ZhuLanDiaoGan.rightLan.zhulanbanjing / 2.0 * fuxieliu
+            SXZ(AJED + AFJED + kk + 1 + JSCB, 8) = linshiy(kk + 1) - Math.Sqrt(pi) * ZhuLanDiaoGan.rightLan.zhulanbanjing / 2.0 * fuxieliu
 
             LSDYXXI(kk + 1 + JSCB, 1) = 2
             LSDYXXI(kk + 1 + JSCB, 2) = 0
@@ -1456,12 +1456,12 @@ Partial Module CreateSBAStructure
 
                 ' Hangers are vertical: x faces are ±sqrt(pi) · r / 2 about the point, the top z
                 ' is the cable height and the bottom z is the profile elevation.
-                SXZ(AJED + AFJED + kk + 1 + JSCB, 1) = LinshiX(kk + 1) + Math.Sqrt(3.14159265359) * ZhuLanDiaoGan.leftLan.diaoganbanjing / 2.0
-                SXZ(AJED + AFJED + kk + 1 + JSCB, 2) = LinshiX(kk + 1) - Math.Sqrt(3.14159265359) * ZhuLanDiaoGan.leftLan.diaoganbanjing / 2.0
+                SXZ(AJED + AFJED + kk + 1 + JSCB, 1) = LinshiX(kk + 1) + Math.Sqrt(pi) * ZhuLanDiaoGan.leftLan.diaoganbanjing / 2.0
+                SXZ(AJED + AFJED + kk + 1 + JSCB, 2) = LinshiX(kk + 1) - Math.Sqrt(pi) * ZhuLanDiaoGan.leftLan.diaoganbanjing / 2.0
                 SXZ(AJED + AFJED + kk + 1 + JSCB, 3) = linshiy(kk + 1)
                 SXZ(AJED + AFJED + kk + 1 + JSCB, 4) = linshiy(kk + 1)
-                SXZ(AJED + AFJED + kk + 1 + JSCB, 5) = LinshiX(kk + 1) + Math.Sqrt(3.14159265359) * ZhuLanDiaoGan.leftLan.diaoganbanjing / 2.0
-                SXZ(AJED + AFJED + kk + 1 + JSCB, 6) = LinshiX(kk + 1) - Math.Sqrt(3.14159265359) * ZhuLanDiaoGan.leftLan.diaoganbanjing / 2.0
+                SXZ(AJED + AFJED + kk + 1 + JSCB, 5) = LinshiX(kk + 1) + Math.Sqrt(pi) * ZhuLanDiaoGan.leftLan.diaoganbanjing / 2.0
+                SXZ(AJED + AFJED + kk + 1 + JSCB, 6) = LinshiX(kk + 1) - Math.Sqrt(pi) * ZhuLanDiaoGan.leftLan.diaoganbanjing / 2.0
                 SXZ(AJED + AFJED + kk + 1 + JSCB, 7) = Drawpicture.LiMianZuoBiao_Z(LXJH, LinshiX(kk + 1))
                 SXZ(AJED + AFJED + kk + 1 + JSCB, 8) = Drawpicture.LiMianZuoBiao_Z(LXJH, LinshiX(kk + 1))
 
@@ -1532,12 +1532,12 @@ Partial Module CreateSBAStructure
                 JEOR(AJED + AFJED + kk + 1 + JSCB, 5) = cailiao.AddCailiao(ZhuLanDiaoGan.rightLan.diaogancailiao)
                 JEOR(AJED + AFJED + kk + 1 + JSCB, 6) = 1
 
-                SXZ(AJED + AFJED + kk + 1 + JSCB, 1) = LinshiX(kk + 1) + Math.Sqrt(3.14159265359) * ZhuLanDiaoGan.rightLan.diaoganbanjing / 2.0
-                SXZ(AJED + AFJED + kk + 1 + JSCB, 2) = LinshiX(kk + 1) - Math.Sqrt(3.14159265359) * ZhuLanDiaoGan.rightLan.diaoganbanjing / 2.0
+                SXZ(AJED + AFJED + kk + 1 + JSCB, 1) = LinshiX(kk + 1) + Math.Sqrt(pi) * ZhuLanDiaoGan.rightLan.diaoganbanjing / 2.0
+                SXZ(AJED + AFJED + kk + 1 + JSCB, 2) = LinshiX(kk + 1) - Math.Sqrt(pi) * ZhuLanDiaoGan.rightLan.diaoganbanjing / 2.0
                 SXZ(AJED + AFJED + kk + 1 + JSCB, 3) = linshiy(kk + 1)
                 SXZ(AJED + AFJED + kk + 1 + JSCB, 4) = linshiy(kk + 1)
-                SXZ(AJED + AFJED + kk + 1 + JSCB, 5) = LinshiX(kk + 1) + Math.Sqrt(3.14159265359) * ZhuLanDiaoGan.rightLan.diaoganbanjing / 2.0
-                SXZ(AJED + AFJED + kk + 1 + JSCB, 6) = LinshiX(kk + 1) - Math.Sqrt(3.14159265359) * ZhuLanDiaoGan.rightLan.diaoganbanjing / 2.0
+                SXZ(AJED + AFJED + kk + 1 + JSCB, 5) = LinshiX(kk + 1) + Math.Sqrt(pi) * ZhuLanDiaoGan.rightLan.diaoganbanjing / 2.0
+                SXZ(AJED + AFJED + kk + 1 + JSCB, 6) = LinshiX(kk + 1) - Math.Sqrt(pi) * ZhuLanDiaoGan.rightLan.diaoganbanjing / 2.0
                 SXZ(AJED + AFJED + kk + 1 + JSCB, 7) = Drawpicture.LiMianZuoBiao_Z(LXJH, LinshiX(kk + 1))
                 SXZ(AJED + AFJED + kk + 1 + JSCB, 8) = Drawpicture.LiMianZuoBiao_Z(LXJH, LinshiX(kk + 1))
 
@@ -1625,12 +1625,12 @@ Partial Module CreateSBAStructure
                     JEOR(AJED + AFJED + ii + 1 + JSCB, 5) = cailiao.AddCailiao(ZhuLanDiaoGan.arrMidLan(kk).diaogancailiao)
                     JEOR(AJED + AFJED + ii + 1 + JSCB, 6) = 1
 
-                    SXZ(AJED + AFJED + ii + 1 + JSCB, 1) = LinshiX(ii + 1) + Math.Sqrt(3.14159265359) * ZhuLanDiaoGan.arrMidLan(kk).diaoganbanjing / 2.0
-                    SXZ(AJED + AFJED + ii + 1 + JSCB, 2) = LinshiX(ii + 1) - Math.Sqrt(3.14159265359) * ZhuLanDiaoGan.arrMidLan(kk).diaoganbanjing / 2.0
+                    SXZ(AJED + AFJED + ii + 1 + JSCB, 1) = LinshiX(ii + 1) + Math.Sqrt(pi) * ZhuLanDiaoGan.arrMidLan(kk).diaoganbanjing / 2.0
+                    SXZ(AJED + AFJED + ii + 1 + JSCB, 2) = LinshiX(ii + 1) - Math.Sqrt(pi) * ZhuLanDiaoGan.arrMidLan(kk).diaoganbanjing / 2.0
                     SXZ(AJED + AFJED + ii + 1 + JSCB, 3) = linshiy(ii + 1)
                     SXZ(AJED + AFJED + ii + 1 + JSCB, 4) = linshiy(ii + 1)
-                    SXZ(AJED + AFJED + ii + 1 + JSCB, 5) = LinshiX(ii + 1) + Math.Sqrt(3.14159265359) * ZhuLanDiaoGan.arrMidLan(kk).diaoganbanjing / 2.0
-                    SXZ(AJED + AFJED + ii + 1 + JSCB, 6) = LinshiX(ii + 1) - Math.Sqrt(3.14159265359) * ZhuLanDiaoGan.arrMidLan(kk).diaoganbanjing / 2.0
+                    SXZ(AJED + AFJED + ii + 1 + JSCB, 5) = LinshiX(ii + 1) + Math.Sqrt(pi) * ZhuLanDiaoGan.arrMidLan(kk).diaoganbanjing / 2.0
+                    SXZ(AJED + AFJED + ii + 1 + JSCB, 6) = LinshiX(ii + 1) - Math.Sqrt(pi) * ZhuLanDiaoGan.arrMidLan(kk).diaoganbanjing / 2.0
                     SXZ(AJED + AFJED + ii + 1 + JSCB, 7) = Drawpicture.LiMianZuoBiao_Z(LXJH, LinshiX(ii + 1))
                     SXZ(AJED + AFJED + ii + 1 + JSCB, 8) = Drawpicture.LiMianZuoBiao_Z(LXJH, LinshiX(ii + 1))
 
@@ -1669,14 +1669,14 @@ Partial Module CreateSBAStructure
                     JEOR(AJED + AFJED + 1 + JSCB, 6) = 1
 
 
-                    SXZ(AJED + AFJED + 1 + JSCB, 1) = ParaX2 + Math.Sqrt(3.14159265359) * ZhuLanDiaoGan.arrMidLan(kk).koubanjing / 2.0 * huanelj
-                    SXZ(AJED + AFJED + 1 + JSCB, 2) = ParaX2 - Math.Sqrt(3.14159265359) * ZhuLanDiaoGan.arrMidLan(kk).koubanjing / 2.0 * huanelj
-                    SXZ(AJED + AFJED + 1 + JSCB, 3) = ParaY2 - Math.Sqrt(3.14159265359) * ZhuLanDiaoGan.arrMidLan(kk).koubanjing / 2.0 * fuxieliu
-                    SXZ(AJED + AFJED + 1 + JSCB, 4) = ParaY2 + Math.Sqrt(3.14159265359) * ZhuLanDiaoGan.arrMidLan(kk).koubanjing / 2.0 * fuxieliu
-                    SXZ(AJED + AFJED + 1 + JSCB, 5) = ParaX2 - ZhuLanDiaoGan.arrMidLan(kk).s1 + Math.Sqrt(3.14159265359) * ZhuLanDiaoGan.arrMidLan(kk).koubanjing / 2.0 * huanelj
-                    SXZ(AJED + AFJED + 1 + JSCB, 6) = ParaX2 - ZhuLanDiaoGan.arrMidLan(kk).s1 - Math.Sqrt(3.14159265359) * ZhuLanDiaoGan.arrMidLan(kk).koubanjing / 2.0 * huanelj
-                    SXZ(AJED + AFJED + 1 + JSCB, 7) = Drawpicture.LiMianZuoBiao_Z(LXJH, ParaX2) - Math.Sqrt(3.14159265359) * ZhuLanDiaoGan.arrMidLan(kk).koubanjing / 2.0 * fuxieliu
-                    SXZ(AJED + AFJED + 1 + JSCB, 8) = Drawpicture.LiMianZuoBiao_Z(LXJH, ParaX2) + Math.Sqrt(3.14159265359) * ZhuLanDiaoGan.arrMidLan(kk).koubanjing / 2.0 * fuxieliu
+                    SXZ(AJED + AFJED + 1 + JSCB, 1) = ParaX2 + Math.Sqrt(pi) * ZhuLanDiaoGan.arrMidLan(kk).koubanjing / 2.0 * huanelj
+                    SXZ(AJED + AFJED + 1 + JSCB, 2) = ParaX2 - Math.Sqrt(pi) * ZhuLanDiaoGan.arrMidLan(kk).koubanjing / 2.0 * huanelj
+                    SXZ(AJED + AFJED + 1 + JSCB, 3) = ParaY2 - Math.Sqrt(pi) * ZhuLanDiaoGan.arrMidLan(kk).koubanjing / 2.0 * fuxieliu
+                    SXZ(AJED + AFJED + 1 + JSCB, 4) = ParaY2 + Math.Sqrt(pi) * ZhuLanDiaoGan.arrMidLan(kk).koubanjing / 2.0 * fuxieliu
+                    SXZ(AJED + AFJED + 1 + JSCB, 5) = ParaX2 - ZhuLanDiaoGan.arrMidLan(kk).s1 + Math.Sqrt(pi) * ZhuLanDiaoGan.arrMidLan(kk).koubanjing / 2.0 * huanelj
+                    SXZ(AJED + AFJED + 1 + JSCB, 6) = ParaX2 - ZhuLanDiaoGan.arrMidLan(kk).s1 - Math.Sqrt(pi) * ZhuLanDiaoGan.arrMidLan(kk).koubanjing / 2.0 * huanelj
+                    SXZ(AJED + AFJED + 1 + JSCB, 7) = Drawpicture.LiMianZuoBiao_Z(LXJH, ParaX2) - Math.Sqrt(pi) * ZhuLanDiaoGan.arrMidLan(kk).koubanjing / 2.0 * fuxieliu
+                    SXZ(AJED + AFJED + 1 + JSCB, 8) = Drawpicture.LiMianZuoBiao_Z(LXJH, ParaX2) + Math.Sqrt(pi) * ZhuLanDiaoGan.arrMidLan(kk).koubanjing / 2.0 * fuxieliu
 
 
                     LSDYXXI((1 + JSCB), 1) = 2
@@ -1699,14 +1699,14 @@ Partial Module CreateSBAStructure
                     JEOR(AJED + AFJED + 1 + JSCB, 6) = 1
 
 
-                    SXZ(AJED + AFJED + 1 + JSCB, 1) = ParaX2 + Math.Sqrt(3.14159265359) * ZhuLanDiaoGan.arrMidLan(kk).koubanjing / 2.0 * huanelj
-                    SXZ(AJED + AFJED + 1 + JSCB, 2) = ParaX2 - Math.Sqrt(3.14159265359) * ZhuLanDiaoGan.arrMidLan(kk).koubanjing / 2.0 * huanelj
-                    SXZ(AJED + AFJED + 1 + JSCB, 3) = ParaY2 + Math.Sqrt(3.14159265359) * ZhuLanDiaoGan.arrMidLan(kk).koubanjing / 2.0 * fuxieliu
-                    SXZ(AJED + AFJED + 1 + JSCB, 4) = ParaY2 - Math.Sqrt(3.14159265359) * ZhuLanDiaoGan.arrMidLan(kk).koubanjing / 2.0 * fuxieliu
-                    SXZ(AJED + AFJED + 1 + JSCB, 5) = ParaX2 + ZhuLanDiaoGan.arrMidLan(kk).s1 + Math.Sqrt(3.14159265359) * ZhuLanDiaoGan.arrMidLan(kk).koubanjing / 2.0 * huanelj
-                    SXZ(AJED + AFJED + 1 + JSCB, 6) = ParaX2 + ZhuLanDiaoGan.arrMidLan(kk).s1 - Math.Sqrt(3.14159265359) * ZhuLanDiaoGan.arrMidLan(kk).koubanjing / 2.0 * huanelj
-                    SXZ(AJED + AFJED + 1 + JSCB, 7) = Drawpicture.LiMianZuoBiao_Z(LXJH, ParaX2) + Math.Sqrt(3.14159265359) * ZhuLanDiaoGan.arrMidLan(kk).koubanjing / 2.0 * fuxieliu
-                    SXZ(AJED + AFJED + 1 + JSCB, 8) = Drawpicture.LiMianZuoBiao_Z(LXJH, ParaX2) - Math.Sqrt(3.14159265359) * ZhuLanDiaoGan.arrMidLan(kk).koubanjing / 2.0 * fuxieliu
+                    SXZ(AJED + AFJED + 1 + JSCB, 1) = ParaX2 + Math.Sqrt(pi) * ZhuLanDiaoGan.arrMidLan(kk).koubanjing / 2.0 * huanelj
+                    SXZ(AJED + AFJED + 1 + JSCB, 2) = ParaX2 - Math.Sqrt(pi) * ZhuLanDiaoGan.arrMidLan(kk).koubanjing / 2.0 * huanelj
+                    SXZ(AJED + AFJED + 1 + JSCB, 3) = ParaY2 + Math.Sqrt(pi) * ZhuLanDiaoGan.arrMidLan(kk).koubanjing / 2.0 * fuxieliu
+                    SXZ(AJED + AFJED + 1 + JSCB, 4) = ParaY2 - Math.Sqrt(pi) * ZhuLanDiaoGan.arrMidLan(kk).koubanjing / 2.0 * fuxieliu
+                    SXZ(AJED + AFJED + 1 + JSCB, 5) = ParaX2 + ZhuLanDiaoGan.arrMidLan(kk).s1 + Math.Sqrt(pi) * ZhuLanDiaoGan.arrMidLan(kk).koubanjing / 2.0 * huanelj
+                    SXZ(AJED + AFJED + 1 + JSCB, 6) = ParaX2 + ZhuLanDiaoGan.arrMidLan(kk).s1 - Math.Sqrt(pi) * ZhuLanDiaoGan.arrMidLan(kk).koubanjing / 2.0 * huanelj
+                    SXZ(AJED + AFJED + 1 + JSCB, 7) = Drawpicture.LiMianZuoBiao_Z(LXJH, ParaX2) + Math.Sqrt(pi) * ZhuLanDiaoGan.arrMidLan(kk).koubanjing / 2.0 * fuxieliu
+                    SXZ(AJED + AFJED + 1 + JSCB, 8) = Drawpicture.LiMianZuoBiao_Z(LXJH, ParaX2) - Math.Sqrt(pi) * ZhuLanDiaoGan.arrMidLan(kk).koubanjing / 2.0 * fuxieliu
 
 
                     LSDYXXI((1 + JSCB), 1) = 2
@@ -1759,14 +1759,14 @@ Partial Module CreateSBAStructure
         JEOR(AJED + AFJED + 1 + JSCB, 5) = cailiao.AddCailiao(ZhuLanDiaoGan.leftLan.zhulancailiao)
         JEOR(AJED + AFJED + 1 + JSCB, 6) = 1
 
-        SXZ(AJED + AFJED + 1 + JSCB, 1) = ZongTi.arrMaoGuDian(0, 0) - Math.Sqrt(3.14159265359) * ZhuLanDiaoGan.leftLan.zhulanbanjing / 2.0 * xieliu2
-        SXZ(AJED + AFJED + 1 + JSCB, 2) = ZongTi.arrMaoGuDian(0, 0) + Math.Sqrt(3.14159265359) * ZhuLanDiaoGan.leftLan.zhulanbanjing / 2.0 * xieliu2
-        SXZ(AJED + AFJED + 1 + JSCB, 3) = ZongTi.arrMaoGuDian(0, 1) + Math.Sqrt(3.14159265359) * ZhuLanDiaoGan.leftLan.zhulanbanjing / 2.0 * fuxieliu2
-        SXZ(AJED + AFJED + 1 + JSCB, 4) = ZongTi.arrMaoGuDian(0, 1) - Math.Sqrt(3.14159265359) * ZhuLanDiaoGan.leftLan.zhulanbanjing / 2.0 * fuxieliu2
-        SXZ(AJED + AFJED + 1 + JSCB, 5) = ZongTi.arrMaoGuDian(0, 0) + ZongTi.takuachangdu(0) - Math.Sqrt(3.14159265359) * ZhuLanDiaoGan.leftLan.zhulanbanjing / 2.0 * xieliu2
-        SXZ(AJED + AFJED + 1 + JSCB, 6) = ZongTi.arrMaoGuDian(0, 0) + ZongTi.takuachangdu(0) + Math.Sqrt(3.14159265359) * ZhuLanDiaoGan.leftLan.zhulanbanjing / 2.0 * xieliu2
-        SXZ(AJED + AFJED + 1 + JSCB, 7) = ZhuLanDiaoGan.leftLan.h1 + Math.Sqrt(3.14159265359) * ZhuLanDiaoGan.leftLan.zhulanbanjing / 2.0 * fuxieliu2 + Drawpicture.LiMianZuoBiao_Z(LXJH, SXZ(AJED + AFJED + 1 + JSCB, 5))
-        SXZ(AJED + AFJED + 1 + JSCB, 8) = ZhuLanDiaoGan.leftLan.h1 - Math.Sqrt(3.14159265359) * ZhuLanDiaoGan.leftLan.zhulanbanjing / 2.0 * fuxieliu2 + Drawpicture.LiMianZuoBiao_Z(LXJH, SXZ(AJED + AFJED + 1 + JSCB, 5))
+        SXZ(AJED + AFJED + 1 + JSCB, 1) = ZongTi.arrMaoGuDian(0, 0) - Math.Sqrt(pi) * ZhuLanDiaoGan.leftLan.zhulanbanjing / 2.0 * xieliu2
+        SXZ(AJED + AFJED + 1 + JSCB, 2) = ZongTi.arrMaoGuDian(0, 0) + Math.Sqrt(pi) * ZhuLanDiaoGan.leftLan.zhulanbanjing / 2.0 * xieliu2
+        SXZ(AJED + AFJED + 1 + JSCB, 3) = ZongTi.arrMaoGuDian(0, 1) + Math.Sqrt(pi) * ZhuLanDiaoGan.leftLan.zhulanbanjing / 2.0 * fuxieliu2
+        SXZ(AJED + AFJED + 1 + JSCB, 4) = ZongTi.arrMaoGuDian(0, 1) - Math.Sqrt(pi) * ZhuLanDiaoGan.leftLan.zhulanbanjing / 2.0 * fuxieliu2
+        SXZ(AJED + AFJED + 1 + JSCB, 5) = ZongTi.arrMaoGuDian(0, 0) + ZongTi.takuachangdu(0) - Math.Sqrt(pi) * ZhuLanDiaoGan.leftLan.zhulanbanjing / 2.0 * xieliu2
+        SXZ(AJED + AFJED + 1 + JSCB, 6) = ZongTi.arrMaoGuDian(0, 0) + ZongTi.takuachangdu(0) + Math.Sqrt(pi) * ZhuLanDiaoGan.leftLan.zhulanbanjing / 2.0 * xieliu2
+        SXZ(AJED + AFJED + 1 + JSCB, 7) = ZhuLanDiaoGan.leftLan.h1 + Math.Sqrt(pi) * ZhuLanDiaoGan.leftLan.zhulanbanjing / 2.0 * fuxieliu2 + Drawpicture.LiMianZuoBiao_Z(LXJH, SXZ(AJED + AFJED + 1 + JSCB, 5))
+        SXZ(AJED + AFJED + 1 + JSCB, 8) = ZhuLanDiaoGan.leftLan.h1 - Math.Sqrt(pi) * ZhuLanDiaoGan.leftLan.zhulanbanjing / 2.0 * fuxieliu2 + Drawpicture.LiMianZuoBiao_Z(LXJH, SXZ(AJED + AFJED + 1 + JSCB, 5))
 
         LSDYXXI(1 + JSCB, 1) = 2
         LSDYXXI(1 + JSCB, 2) = 0
@@ -1974,14 +1974,14 @@ Partial Module CreateSBAStructure
         JEOR(AJED + AFJED + 1 + JSCB, 5) = cailiao.AddCailiao(ZhuLanDiaoGan.rightLan.zhulancailiao)
         JEOR(AJED + AFJED + 1 + JSCB, 6) = 1
 
-        SXZ(AJED + AFJED + 1 + JSCB, 1) = ZongTi.arrMaoGuDian(0, 0) + hulanlen - ZongTi.takuachangdu(ZongTi.takuachangdu.Length - 2) + Math.Sqrt(3.14159265359) * ZhuLanDiaoGan.rightLan.zhulanbanjing / 2.0 * xieliu2
-        SXZ(AJED + AFJED + 1 + JSCB, 2) = ZongTi.arrMaoGuDian(0, 0) + hulanlen - ZongTi.takuachangdu(ZongTi.takuachangdu.Length - 2) - Math.Sqrt(3.14159265359) * ZhuLanDiaoGan.rightLan.zhulanbanjing / 2.0 * xieliu2
-        SXZ(AJED + AFJED + 1 + JSCB, 3) = Drawpicture.LiMianZuoBiao_Z(LXJH, ZongTi.arrMaoGuDian(0, 0) + hulanlen - ZongTi.takuachangdu(ZongTi.takuachangdu.Length - 2)) + ZhuLanDiaoGan.rightLan.h1 + Math.Sqrt(3.14159265359) * ZhuLanDiaoGan.rightLan.zhulanbanjing / 2.0 * fuxieliu2
-        SXZ(AJED + AFJED + 1 + JSCB, 4) = Drawpicture.LiMianZuoBiao_Z(LXJH, ZongTi.arrMaoGuDian(0, 0) + hulanlen - ZongTi.takuachangdu(ZongTi.takuachangdu.Length - 2)) + ZhuLanDiaoGan.rightLan.h1 - Math.Sqrt(3.14159265359) * ZhuLanDiaoGan.rightLan.zhulanbanjing / 2.0 * fuxieliu2
-        SXZ(AJED + AFJED + 1 + JSCB, 5) = ZongTi.arrMaoGuDian(1, 0) + Math.Sqrt(3.14159265359) * ZhuLanDiaoGan.rightLan.zhulanbanjing / 2.0 * xieliu2
-        SXZ(AJED + AFJED + 1 + JSCB, 6) = ZongTi.arrMaoGuDian(1, 0) - Math.Sqrt(3.14159265359) * ZhuLanDiaoGan.rightLan.zhulanbanjing / 2.0 * xieliu2
-        SXZ(AJED + AFJED + 1 + JSCB, 7) = ZongTi.arrMaoGuDian(1, 1) + Math.Sqrt(3.14159265359) * ZhuLanDiaoGan.rightLan.zhulanbanjing / 2.0 * fuxieliu2
-        SXZ(AJED + AFJED + 1 + JSCB, 8) = ZongTi.arrMaoGuDian(1, 1) - Math.Sqrt(3.14159265359) * ZhuLanDiaoGan.rightLan.zhulanbanjing / 2.0 * fuxieliu2
+        SXZ(AJED + AFJED + 1 + JSCB, 1) = ZongTi.arrMaoGuDian(0, 0) + hulanlen - ZongTi.takuachangdu(ZongTi.takuachangdu.Length - 2) + Math.Sqrt(pi) * ZhuLanDiaoGan.rightLan.zhulanbanjing / 2.0 * xieliu2
+        SXZ(AJED + AFJED + 1 + JSCB, 2) = ZongTi.arrMaoGuDian(0, 0) + hulanlen - ZongTi.takuachangdu(ZongTi.takuachangdu.Length - 2) - Math.Sqrt(pi) * ZhuLanDiaoGan.rightLan.zhulanbanjing / 2.0 * xieliu2
+        SXZ(AJED + AFJED + 1 + JSCB, 3) = Drawpicture.LiMianZuoBiao_Z(LXJH, ZongTi.arrMaoGuDian(0, 0) + hulanlen - ZongTi.takuachangdu(ZongTi.takuachangdu.Length - 2)) + ZhuLanDiaoGan.rightLan.h1 + Math.Sqrt(pi) * ZhuLanDiaoGan.rightLan.zhulanbanjing / 2.0 * fuxieliu2
+        SXZ(AJED + AFJED + 1 + JSCB, 4) = Drawpicture.LiMianZuoBiao_Z(LXJH, ZongTi.arrMaoGuDian(0, 0) + hulanlen - ZongTi.takuachangdu(ZongTi.takuachangdu.Length - 2)) + ZhuLanDiaoGan.rightLan.h1 - Math.Sqrt(pi) * ZhuLanDiaoGan.rightLan.zhulanbanjing / 2.0 * fuxieliu2
+        SXZ(AJED + AFJED + 1 + JSCB, 5) = ZongTi.arrMaoGuDian(1, 0) + Math.Sqrt(pi) * ZhuLanDiaoGan.rightLan.zhulanbanjing / 2.0 * xieliu2
+        SXZ(AJED + AFJED + 1 + JSCB, 6) = ZongTi.arrMaoGuDian(1, 0) - Math.Sqrt(pi) * ZhuLanDiaoGan.rightLan.zhulanbanjing / 2.0 * xieliu2
+        SXZ(AJED + AFJED + 1 + JSCB, 7) = ZongTi.arrMaoGuDian(1, 1) + Math.Sqrt(pi) * ZhuLanDiaoGan.rightLan.zhulanbanjing / 2.0 * fuxieliu2
+        SXZ(AJED + AFJED + 1 + JSCB, 8) = ZongTi.arrMaoGuDian(1, 1) - Math.Sqrt(pi) * ZhuLanDiaoGan.rightLan.zhulanbanjing / 2.0 * fuxieliu2
 
         LSDYXXI(1 + JSCB, 1) = 2
         LSDYXXI(1 + JSCB, 2) = 0

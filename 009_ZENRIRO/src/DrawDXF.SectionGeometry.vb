@@ -640,7 +640,7 @@ Partial Module DrawDXF
         ' gives -π/4 + 2π = 7π/4. It is 0 whenever p shares an x or y with center.
         If p(0) <> center(0) And p(1) <> center(1) Then
             Atn_angle = Atan((p(1) - center(1)) / (p(0) - center(0)))
-            If p(0) - center(0) < 0 Then Atn_angle = Atn_angle + 3.14159265359
+            If p(0) - center(0) < 0 Then Atn_angle = Atn_angle + pi
             If p(1) - center(1) < 0 And p(0) - center(0) > 0 Then Atn_angle = Atn_angle + 6.28318530718
         Else
             Atn_angle = 0

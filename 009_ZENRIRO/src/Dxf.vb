@@ -538,8 +538,8 @@ L1:     MsgBox("输入数据有误 !", 0, TileName)
                     ' start down 360 keeps the sweep positive. For example, 350 to 10 becomes -10
                     ' to 10, giving six chords of about 3.33°.
                     If a2 < a1 Then a1 = a1 - 360
-                    ' 0.0174532925199433 is π/180, converting degrees to radians.
-                    a0 = (a2 - a1) / 6 * 0.0174532925199433 : a1 = 0.0174532925199433 * a1 : a2 = 0.0174532925199433 * a2
+                    ' JIAODU_HUDU is π/180, converting degrees to radians.
+                    a0 = (a2 - a1) / 6 * JIAODU_HUDU : a1 = JIAODU_HUDU * a1 : a2 = JIAODU_HUDU * a2
                     For i = 1 To 6
                         XIANSHU = XIANSHU + 1
                         JiemianTX3(XIANSHU, 1) = x11 + r * Cos(a1)

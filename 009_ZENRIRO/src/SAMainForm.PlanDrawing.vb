@@ -166,7 +166,7 @@ Partial Public Class SAMainForm
                     rtz = -CInt(Sign(JZZLXXD(i, 3, HZGK))) * dt
                     If JZZLXXI(i, HZGK) = 2 Then   '平行路面
                         ' Type 2 turns the arrow by −90°.
-                        ang1 = ang1 - 1.570796326795
+                        ang1 = ang1 - pi_2
                     End If
                     x1 = xp + 3 * rtz * Cos(ang1)
                     Y1 = yp + 3 * rtz * Sin(ang1)
@@ -259,7 +259,7 @@ Partial Public Class SAMainForm
         If (DanYuanShow > 0) And (DanYuanShow <= JED) Then
             PingMianZuoBiao_X_Y(xs, ys, ang1, SXZ(DanYuanShow, 1))
             changeXY(xs, ys, x0, Y0, ang0)
-            drawZBZ(3, p, e, xs, ys, disk, ang1 - ang0 - 1.570796326795, "X0", "Y0", c)   '横坐标
+            drawZBZ(3, p, e, xs, ys, disk, ang1 - ang0 - pi_2, "X0", "Y0", c)   '横坐标
         End If
 
         '---------绘制坐标---
@@ -284,7 +284,7 @@ Partial Public Class SAMainForm
 
             pFillCircle(3, p, e, xs, ys, disk, disk, Color.Green)  '绘制点
             ' Degrees to radians.
-            ang1 = ang1 + BZYDS_xy(2, 0) * 0.0174532925199433
+            ang1 = ang1 + BZYDS_xy(2, 0) * JIAODU_HUDU
             x1 = x1 + 2.0 * disk * Cos(ang1)
             y1 = y1 + 2.0 * disk * Sin(ang1)
 
