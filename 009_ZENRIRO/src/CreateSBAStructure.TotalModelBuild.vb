@@ -29,30 +29,30 @@ Partial Module CreateSBAStructure
 
         Dim ParaX0, ParaY0, ParaX1, ParaY1, ParaX2, ParaY2 As Double
 
-        Dim asd As Double() = New Double(ZongTi.taCount + 1) {}
+        Dim spanStartX As Double() = New Double(ZongTi.taCount + 1) {}
         Dim ii, jj As Integer
 
         For ii = 0 To ZongTi.taCount + 1
-            asd(ii) = 0.0
+            spanStartX(ii) = 0.0
         Next
 
         Dim wulabshu As Integer
 
-        ' asd(ii) is the x where span ii starts: the sum of takuachangdu(0 .. ii − 1) plus the
+        ' spanStartX(ii) is the x where span ii starts: the sum of takuachangdu(0 .. ii − 1) plus the
         ' first anchor x plus that span's pianyijuli. Example: spans 100, 300, 100, anchor x 5 and
-        ' offset 0 give asd(1) = 105, asd(2) = 405 and asd(3) = 505.
+        ' offset 0 give spanStartX(1) = 105, spanStartX(2) = 405 and spanStartX(3) = 505.
         For ii = 1 To ZongTi.taCount + 1
 
-            asd(ii) = 0.0
+            spanStartX(ii) = 0.0
 
             For jj = 0 To ii - 1
-                asd(ii) = ZongTi.takuachangdu(jj) + asd(ii)
+                spanStartX(ii) = ZongTi.takuachangdu(jj) + spanStartX(ii)
             Next
 
         Next
 
         For ii = 1 To ZongTi.taCount + 1
-            asd(ii) = asd(ii) + ZongTi.arrMaoGuDian(0, 0) + JiaJingLiang.arrKua(ii).pianyijuli
+            spanStartX(ii) = spanStartX(ii) + ZongTi.arrMaoGuDian(0, 0) + JiaJingLiang.arrKua(ii).pianyijuli
         Next
 
         ' Element ii of a span goes in row AJED + ii with nodes AJED + ii and AJED + ii + 1, so
@@ -108,11 +108,11 @@ Partial Module CreateSBAStructure
                             tmqn = ComputStrZongHe(JiaJingLiang.arrKua(k).arrHunningtu(kt, 4))
 
                             ' An element belongs to segment kt while its start x is no more than
-                            ' asd(k) plus the lengths of the earlier segments plus this one.
-                            ' Example: asd(k) = 105 with segments 20 and 30 puts elements starting
+                            ' spanStartX(k) plus the lengths of the earlier segments plus this one.
+                            ' Example: spanStartX(k) = 105 with segments 20 and 30 puts elements starting
                             ' up to 125 in segment 0. The next one moves to segment 1 with limit
                             ' 155.
-                            If (Zongzuobiaoshuzhu(ii) <= asd(k) + tmqn + tmpparaLength) Then
+                            If (Zongzuobiaoshuzhu(ii) <= spanStartX(k) + tmqn + tmpparaLength) Then
 
                                 DrawDXF.SectionCoordinate(Convert.ToInt32(JiaJingLiang.arrKua(k).arrHunningtu(kt, 2)), 1)
                                 ParaX0 = Drawpicture.TKZ(0)
@@ -235,7 +235,7 @@ Partial Module CreateSBAStructure
                             ' ParaY0.
                             tmqn = ComputStrZongHe(GangXiangLiangData.arrGangxiangID(caifengangliang(kt).type).arrInfo(1)) * caifengangliang(kt).num
 
-                            If (Zongzuobiaoshuzhu(ii) <= asd(k) + tmqn + tmpparaLength) Then
+                            If (Zongzuobiaoshuzhu(ii) <= spanStartX(k) + tmqn + tmpparaLength) Then
 
                                 DrawDXF.SectionCoordinate(Convert.ToInt32(GangXiangLiangData.arrGangxiangID(caifengangliang(kt).type).arrInfo(0)), 1)
                                 ParaX0 = Drawpicture.TKZ(0)
@@ -769,13 +769,13 @@ Partial Module CreateSBAStructure
         If ZongTi.typeMaoGu = 1 Then
 
             Dim tmpbk As Double
-            ' tmpbk is the slope from the anchor to the first tower. tmpking and tmpname are its
+            ' tmpbk is the slope from the anchor to the first tower. sinSlope and cosSlope are its
             ' sine and cosine, so the ±0.5 offsets give a 1.0 depth across the member. Example:
             ' slope 0.75 gives 0.6 and 0.8.
             tmpbk = (Drawpicture.LiMianZuoBiao_Z(LXJH, ZongTi.arrMaoGuDian(0, 0) + ZongTi.takuachangdu(0)) / ZongTi.takuachangdu(0))
-            Dim tmpking, tmpname As Double
-            tmpking = tmpbk / (Math.Sqrt(1 + tmpbk ^ 2.0))
-            tmpname = 1.0 / (Math.Sqrt(1 + tmpbk ^ 2.0))
+            Dim sinSlope, cosSlope As Double
+            sinSlope = tmpbk / (Math.Sqrt(1 + tmpbk ^ 2.0))
+            cosSlope = 1.0 / (Math.Sqrt(1 + tmpbk ^ 2.0))
 
             JEOR(AJED + 1 + AFJED, 1) = FilterHengLan
             JEOR(AJED + 1 + AFJED, 2) = 1
@@ -784,14 +784,14 @@ Partial Module CreateSBAStructure
             JEOR(AJED + 1 + AFJED, 5) = Platecount
             JEOR(AJED + 1 + AFJED, 6) = 1
 
-            SXZ(AJED + 1 + AFJED, 1) = ZongTi.arrMaoGuDian(0, 0) - 0.5 * tmpking
-            SXZ(AJED + 1 + AFJED, 2) = ZongTi.arrMaoGuDian(0, 0) + 0.5 * tmpking
-            SXZ(AJED + 1 + AFJED, 3) = ZongTi.arrMaoGuDian(0, 1) + 0.5 * tmpname
-            SXZ(AJED + 1 + AFJED, 4) = ZongTi.arrMaoGuDian(0, 1) - 0.5 * tmpname
-            SXZ(AJED + 1 + AFJED, 5) = ZongTi.arrMaoGuDian(0, 0) + ZongTi.takuachangdu(0) - 0.5 * tmpking
-            SXZ(AJED + 1 + AFJED, 6) = ZongTi.arrMaoGuDian(0, 0) + ZongTi.takuachangdu(0) + 0.5 * tmpking
-            SXZ(AJED + 1 + AFJED, 7) = Drawpicture.LiMianZuoBiao_Z(LXJH, ZongTi.arrMaoGuDian(0, 0) + ZongTi.takuachangdu(0)) + 0.5 * tmpname
-            SXZ(AJED + 1 + AFJED, 8) = Drawpicture.LiMianZuoBiao_Z(LXJH, ZongTi.arrMaoGuDian(0, 0) + ZongTi.takuachangdu(0)) - 0.5 * tmpname
+            SXZ(AJED + 1 + AFJED, 1) = ZongTi.arrMaoGuDian(0, 0) - 0.5 * sinSlope
+            SXZ(AJED + 1 + AFJED, 2) = ZongTi.arrMaoGuDian(0, 0) + 0.5 * sinSlope
+            SXZ(AJED + 1 + AFJED, 3) = ZongTi.arrMaoGuDian(0, 1) + 0.5 * cosSlope
+            SXZ(AJED + 1 + AFJED, 4) = ZongTi.arrMaoGuDian(0, 1) - 0.5 * cosSlope
+            SXZ(AJED + 1 + AFJED, 5) = ZongTi.arrMaoGuDian(0, 0) + ZongTi.takuachangdu(0) - 0.5 * sinSlope
+            SXZ(AJED + 1 + AFJED, 6) = ZongTi.arrMaoGuDian(0, 0) + ZongTi.takuachangdu(0) + 0.5 * sinSlope
+            SXZ(AJED + 1 + AFJED, 7) = Drawpicture.LiMianZuoBiao_Z(LXJH, ZongTi.arrMaoGuDian(0, 0) + ZongTi.takuachangdu(0)) + 0.5 * cosSlope
+            SXZ(AJED + 1 + AFJED, 8) = Drawpicture.LiMianZuoBiao_Z(LXJH, ZongTi.arrMaoGuDian(0, 0) + ZongTi.takuachangdu(0)) - 0.5 * cosSlope
 
             FQMXDYXXI(1 + AFJED, 1) = 2
             FQMXDYXXI(1 + AFJED, 2) = 0
@@ -813,8 +813,8 @@ Partial Module CreateSBAStructure
             ' The run is measured from x = anchor + total length − takuachangdu(Length − 2) to the
             ' right anchor x arrMaoGuDian(1, 0).
             tmpbk = (Drawpicture.LiMianZuoBiao_Z(LXJH, ZongTi.arrMaoGuDian(0, 0) + tjsumlen)) / (ZongTi.arrMaoGuDian(1, 0) - (tjsumlen - ZongTi.takuachangdu(ZongTi.takuachangdu.Length - 2)) - ZongTi.arrMaoGuDian(0, 0))
-            tmpking = tmpbk / (Math.Sqrt(1 + tmpbk ^ 2.0))
-            tmpname = 1.0 / (Math.Sqrt(1 + tmpbk ^ 2.0))
+            sinSlope = tmpbk / (Math.Sqrt(1 + tmpbk ^ 2.0))
+            cosSlope = 1.0 / (Math.Sqrt(1 + tmpbk ^ 2.0))
 
             JEOR(AJED + 1 + AFJED, 1) = JED + 1
             mark2 = FilterHengLan
@@ -824,16 +824,16 @@ Partial Module CreateSBAStructure
             JEOR(AJED + 1 + AFJED, 5) = Platecount
             JEOR(AJED + 1 + AFJED, 6) = 1
 
-            SXZ(AJED + 1 + AFJED, 1) = tta - 0.5 * tmpking
-            SXZ(AJED + 1 + AFJED, 2) = tta + 0.5 * tmpking
-            SXZ(AJED + 1 + AFJED, 3) = Drawpicture.LiMianZuoBiao_Z(LXJH, SXZ(AJED + 1 + AFJED, 1)) - 0.5 * tmpname
-            SXZ(AJED + 1 + AFJED, 4) = Drawpicture.LiMianZuoBiao_Z(LXJH, SXZ(AJED + 1 + AFJED, 2)) + 0.5 * tmpname
+            SXZ(AJED + 1 + AFJED, 1) = tta - 0.5 * sinSlope
+            SXZ(AJED + 1 + AFJED, 2) = tta + 0.5 * sinSlope
+            SXZ(AJED + 1 + AFJED, 3) = Drawpicture.LiMianZuoBiao_Z(LXJH, SXZ(AJED + 1 + AFJED, 1)) - 0.5 * cosSlope
+            SXZ(AJED + 1 + AFJED, 4) = Drawpicture.LiMianZuoBiao_Z(LXJH, SXZ(AJED + 1 + AFJED, 2)) + 0.5 * cosSlope
 
 
-            SXZ(AJED + 1 + AFJED, 5) = ZongTi.arrMaoGuDian(1, 0) - 0.5 * tmpking
-            SXZ(AJED + 1 + AFJED, 6) = ZongTi.arrMaoGuDian(1, 0) + 0.5 * tmpking
-            SXZ(AJED + 1 + AFJED, 7) = ZongTi.arrMaoGuDian(1, 1) - 0.5 * tmpname
-            SXZ(AJED + 1 + AFJED, 8) = ZongTi.arrMaoGuDian(1, 1) + 0.5 * tmpname
+            SXZ(AJED + 1 + AFJED, 5) = ZongTi.arrMaoGuDian(1, 0) - 0.5 * sinSlope
+            SXZ(AJED + 1 + AFJED, 6) = ZongTi.arrMaoGuDian(1, 0) + 0.5 * sinSlope
+            SXZ(AJED + 1 + AFJED, 7) = ZongTi.arrMaoGuDian(1, 1) - 0.5 * cosSlope
+            SXZ(AJED + 1 + AFJED, 8) = ZongTi.arrMaoGuDian(1, 1) + 0.5 * cosSlope
 
             FQMXDYXXI(1 + AFJED, 1) = 2
             FQMXDYXXI(1 + AFJED, 2) = 0
@@ -1056,7 +1056,7 @@ Partial Module CreateSBAStructure
 
         End If
 
-        Dim jjjjjj As Double
+        Dim spanLengthSum As Double
 
         If ZongTi.taCount > 1 Then
             For k = 1 To ZongTi.taCount - 1
@@ -1065,21 +1065,21 @@ Partial Module CreateSBAStructure
 
                 ReDim LinshiX(strNoLength.Length - 1)
                 ReDim linshiy(strNoLength.Length - 1)
-                jjjjjj = 0.0
+                spanLengthSum = 0.0
 
                 For kd = 0 To k
-                    jjjjjj = jjjjjj + ZongTi.takuachangdu(kd)
+                    spanLengthSum = spanLengthSum + ZongTi.takuachangdu(kd)
                 Next
 
 
                 ' A middle span's parabola passes through three points: the start offset by b1 at
                 ' height h2, the end less b2 at height h3, and the mid-span point ParaX2 at height
                 ' h1.
-                ParaX0 = jjjjjj + ZhuLanDiaoGan.arrMidLan(k).b1 + ZongTi.arrMaoGuDian(0, 0)
+                ParaX0 = spanLengthSum + ZhuLanDiaoGan.arrMidLan(k).b1 + ZongTi.arrMaoGuDian(0, 0)
                 ParaY0 = Drawpicture.LiMianZuoBiao_Z(LXJH, ParaX0) + ZhuLanDiaoGan.arrMidLan(k).h2
-                ParaX1 = jjjjjj + ZongTi.takuachangdu(k + 1) - ZhuLanDiaoGan.arrMidLan(k).b2 + ZongTi.arrMaoGuDian(0, 0)
+                ParaX1 = spanLengthSum + ZongTi.takuachangdu(k + 1) - ZhuLanDiaoGan.arrMidLan(k).b2 + ZongTi.arrMaoGuDian(0, 0)
                 ParaY1 = Drawpicture.LiMianZuoBiao_Z(LXJH, ParaX1) + ZhuLanDiaoGan.arrMidLan(k).h3
-                ParaX2 = jjjjjj + ZongTi.takuachangdu(k + 1) / 2.0 + ZongTi.arrMaoGuDian(0, 0)
+                ParaX2 = spanLengthSum + ZongTi.takuachangdu(k + 1) / 2.0 + ZongTi.arrMaoGuDian(0, 0)
                 ParaY2 = Drawpicture.LiMianZuoBiao_Z(LXJH, ParaX2) + ZhuLanDiaoGan.arrMidLan(k).h1
 
                 ParabolicEquation(ParaX0, ParaY0, ParaX1, ParaY1, ParaX2, ParaY2)
@@ -1090,15 +1090,15 @@ Partial Module CreateSBAStructure
 
                     If ii = strNoLength.Length - 1 Then
 
-                        LinshiX(ii) = LinshiX(ii) + jjjjjj + ZongTi.arrMaoGuDian(0, 0) - ZhuLanDiaoGan.arrMidLan(k).b2
+                        LinshiX(ii) = LinshiX(ii) + spanLengthSum + ZongTi.arrMaoGuDian(0, 0) - ZhuLanDiaoGan.arrMidLan(k).b2
 
                     ElseIf ii = 0 Then
 
-                        LinshiX(ii) = LinshiX(ii) + jjjjjj + ZongTi.arrMaoGuDian(0, 0) + ZhuLanDiaoGan.arrMidLan(k).b1
+                        LinshiX(ii) = LinshiX(ii) + spanLengthSum + ZongTi.arrMaoGuDian(0, 0) + ZhuLanDiaoGan.arrMidLan(k).b1
 
                     Else
 
-                        LinshiX(ii) = LinshiX(ii) + jjjjjj + ZongTi.arrMaoGuDian(0, 0)
+                        LinshiX(ii) = LinshiX(ii) + spanLengthSum + ZongTi.arrMaoGuDian(0, 0)
 
                     End If
 
@@ -1252,15 +1252,15 @@ Partial Module CreateSBAStructure
 
         End If
 
-        jjjjjj = 0.0
+        spanLengthSum = 0.0
 
         For kk = 0 To ZongTi.takuachangdu.Length - 1
-            jjjjjj += ZongTi.takuachangdu(kk)
+            spanLengthSum += ZongTi.takuachangdu(kk)
         Next
 
-        ParaX0 = ZongTi.arrMaoGuDian(0, 0) + jjjjjj - ZongTi.takuachangdu(ZongTi.takuachangdu.Length - 2) - ZongTi.takuachangdu(ZongTi.takuachangdu.Length - 3) + ZhuLanDiaoGan.rightLan.b
+        ParaX0 = ZongTi.arrMaoGuDian(0, 0) + spanLengthSum - ZongTi.takuachangdu(ZongTi.takuachangdu.Length - 2) - ZongTi.takuachangdu(ZongTi.takuachangdu.Length - 3) + ZhuLanDiaoGan.rightLan.b
         ParaY0 = Drawpicture.LiMianZuoBiao_Z(LXJH, ParaX0) + ZhuLanDiaoGan.rightLan.h2
-        ParaX1 = ZongTi.arrMaoGuDian(0, 0) + jjjjjj - ZongTi.takuachangdu(ZongTi.takuachangdu.Length - 2)
+        ParaX1 = ZongTi.arrMaoGuDian(0, 0) + spanLengthSum - ZongTi.takuachangdu(ZongTi.takuachangdu.Length - 2)
         ParaY1 = Drawpicture.LiMianZuoBiao_Z(LXJH, ParaX1) + ZhuLanDiaoGan.rightLan.h1
         ' ParaX2 has the same elevation as ParaX1, so the axis lies at their midpoint, ParaX1 +
         ' takuachangdu(Length − 3) / 2 − b. Example: ParaX1 = 505, span 100, b = 5 puts the axis
@@ -1296,9 +1296,9 @@ Partial Module CreateSBAStructure
             Next
 
             If ii = 0 Then
-                LinshiX(ii) = LinshiX(ii) + ZongTi.arrMaoGuDian(0, 0) + jjjjjj - ZongTi.takuachangdu(ZongTi.takuachangdu.Length - 2) - ZongTi.takuachangdu(ZongTi.takuachangdu.Length - 3) + ZhuLanDiaoGan.rightLan.b
+                LinshiX(ii) = LinshiX(ii) + ZongTi.arrMaoGuDian(0, 0) + spanLengthSum - ZongTi.takuachangdu(ZongTi.takuachangdu.Length - 2) - ZongTi.takuachangdu(ZongTi.takuachangdu.Length - 3) + ZhuLanDiaoGan.rightLan.b
             Else
-                LinshiX(ii) = LinshiX(ii) + ZongTi.arrMaoGuDian(0, 0) + jjjjjj - ZongTi.takuachangdu(ZongTi.takuachangdu.Length - 2) - ZongTi.takuachangdu(ZongTi.takuachangdu.Length - 3)
+                LinshiX(ii) = LinshiX(ii) + ZongTi.arrMaoGuDian(0, 0) + spanLengthSum - ZongTi.takuachangdu(ZongTi.takuachangdu.Length - 2) - ZongTi.takuachangdu(ZongTi.takuachangdu.Length - 3)
             End If
 
             linshiy(ii) = ParabolicEquationY(LinshiX(ii))
@@ -1481,15 +1481,15 @@ Partial Module CreateSBAStructure
 
         End If
 
-        jjjjjj = 0.0
+        spanLengthSum = 0.0
 
         For kk = 0 To ZongTi.takuachangdu.Length - 1
-            jjjjjj += ZongTi.takuachangdu(kk)
+            spanLengthSum += ZongTi.takuachangdu(kk)
         Next
 
-        ParaX0 = ZongTi.arrMaoGuDian(0, 0) + jjjjjj - ZongTi.takuachangdu(ZongTi.takuachangdu.Length - 2) - ZongTi.takuachangdu(ZongTi.takuachangdu.Length - 3) + ZhuLanDiaoGan.rightLan.b
+        ParaX0 = ZongTi.arrMaoGuDian(0, 0) + spanLengthSum - ZongTi.takuachangdu(ZongTi.takuachangdu.Length - 2) - ZongTi.takuachangdu(ZongTi.takuachangdu.Length - 3) + ZhuLanDiaoGan.rightLan.b
         ParaY0 = Drawpicture.LiMianZuoBiao_Z(LXJH, ParaX0) + ZhuLanDiaoGan.rightLan.h2
-        ParaX1 = ZongTi.arrMaoGuDian(0, 0) + jjjjjj - ZongTi.takuachangdu(ZongTi.takuachangdu.Length - 2)
+        ParaX1 = ZongTi.arrMaoGuDian(0, 0) + spanLengthSum - ZongTi.takuachangdu(ZongTi.takuachangdu.Length - 2)
         ParaY1 = Drawpicture.LiMianZuoBiao_Z(LXJH, ParaX1) + ZhuLanDiaoGan.rightLan.h1
         ParaX2 = ParaX1 + ZongTi.takuachangdu(ZongTi.takuachangdu.Length - 3) - 2.0 * ZhuLanDiaoGan.rightLan.b
         ParaY2 = ParaY1
@@ -1509,7 +1509,7 @@ Partial Module CreateSBAStructure
                     LinshiX(ii) = LinshiX(ii) + strNoLength(jj)
                 Next
 
-                LinshiX(ii) = LinshiX(ii) + ZongTi.arrMaoGuDian(0, 0) + jjjjjj - ZongTi.takuachangdu(ZongTi.takuachangdu.Length - 2) - ZongTi.takuachangdu(ZongTi.takuachangdu.Length - 3)
+                LinshiX(ii) = LinshiX(ii) + ZongTi.arrMaoGuDian(0, 0) + spanLengthSum - ZongTi.takuachangdu(ZongTi.takuachangdu.Length - 2) - ZongTi.takuachangdu(ZongTi.takuachangdu.Length - 3)
 
                 linshiy(ii) = ParabolicEquationY(LinshiX(ii))
 
@@ -1565,17 +1565,17 @@ Partial Module CreateSBAStructure
 
                 ReDim LinshiX(strNoLength.Length - 1)
                 ReDim linshiy(strNoLength.Length - 1)
-                jjjjjj = 0.0
+                spanLengthSum = 0.0
                 For kd = 0 To kk
-                    jjjjjj = jjjjjj + ZongTi.takuachangdu(kd)
+                    spanLengthSum = spanLengthSum + ZongTi.takuachangdu(kd)
                 Next
 
 
-                ParaX0 = jjjjjj + ZhuLanDiaoGan.arrMidLan(kk).b1 + ZongTi.arrMaoGuDian(0, 0)
+                ParaX0 = spanLengthSum + ZhuLanDiaoGan.arrMidLan(kk).b1 + ZongTi.arrMaoGuDian(0, 0)
                 ParaY0 = Drawpicture.LiMianZuoBiao_Z(LXJH, ParaX0) + ZhuLanDiaoGan.arrMidLan(kk).h2
-                ParaX1 = jjjjjj + ZongTi.takuachangdu(kk + 1) - ZhuLanDiaoGan.arrMidLan(kk).b2 + ZongTi.arrMaoGuDian(0, 0)
+                ParaX1 = spanLengthSum + ZongTi.takuachangdu(kk + 1) - ZhuLanDiaoGan.arrMidLan(kk).b2 + ZongTi.arrMaoGuDian(0, 0)
                 ParaY1 = Drawpicture.LiMianZuoBiao_Z(LXJH, ParaX1) + ZhuLanDiaoGan.arrMidLan(kk).h3
-                ParaX2 = jjjjjj + ZongTi.takuachangdu(kk + 1) / 2.0 + ZongTi.arrMaoGuDian(0, 0)
+                ParaX2 = spanLengthSum + ZongTi.takuachangdu(kk + 1) / 2.0 + ZongTi.arrMaoGuDian(0, 0)
                 ParaY2 = Drawpicture.LiMianZuoBiao_Z(LXJH, ParaX2) + ZhuLanDiaoGan.arrMidLan(kk).h1
 
                 ParabolicEquation(ParaX0, ParaY0, ParaX1, ParaY1, ParaX2, ParaY2)
@@ -1587,11 +1587,11 @@ Partial Module CreateSBAStructure
 
                     If ii = strNoLength.Length - 1 Then
 
-                        LinshiX(ii) = LinshiX(ii) + jjjjjj + ZongTi.arrMaoGuDian(0, 0)
+                        LinshiX(ii) = LinshiX(ii) + spanLengthSum + ZongTi.arrMaoGuDian(0, 0)
 
                     Else
 
-                        LinshiX(ii) = LinshiX(ii) + jjjjjj + ZongTi.arrMaoGuDian(0, 0)
+                        LinshiX(ii) = LinshiX(ii) + spanLengthSum + ZongTi.arrMaoGuDian(0, 0)
 
                     End If
 

@@ -161,7 +161,7 @@ Partial Module CreateSBAStructure
         If (rightLanStrNoLen > shuzucount1) Then
             shuzucount1 = rightLanStrNoLen
         End If
-        Dim AJsdhui As Integer
+        Dim pointCount As Integer
 
         ' Each row is sized for the largest hanger count of any span; shorter rows stay
         ' zero-padded.
@@ -171,24 +171,24 @@ Partial Module CreateSBAStructure
             If JiaJingLiang.arrKua(i).youLiang = True Then
                 Select Case JiaJingLiang.arrKua(i).liangType
                     Case 0
-                        AJsdhui = 0
+                        pointCount = 0
                         Dim j As Integer
 
                         For j = 0 To JiaJingLiang.arrKua(i).duanCount - 1
                             BeamElementDivision(JiaJingLiang.arrKua(i).arrHunningtu(j, 4)) ' BeamElementTypeStatic ".." 分数组
-                            AJsdhui = AJsdhui + JiaJingLiang.strNoLength.Length
+                            pointCount = pointCount + JiaJingLiang.strNoLength.Length
                         Next
                     Case 1
                         chaifengangliangbuzhi(JiaJingLiang.arrKua(i).gangliangbuzhi)
-                        AJsdhui = 0
+                        pointCount = 0
                         Dim jj As Integer
                         For jj = 0 To caifengangliang.Length - 1
-                            AJsdhui = AJsdhui + caifengangliang(jj).num
+                            pointCount = pointCount + caifengangliang(jj).num
 
                         Next
                     Case Else
                 End Select
-                shuzucount1 = shuzucount1 + AJsdhui
+                shuzucount1 = shuzucount1 + pointCount
             End If
         Next
         ReDim Liangzuobiao(ZongTi.taCount + 1, shuzucount1 + 1)
@@ -296,7 +296,7 @@ Partial Module CreateSBAStructure
                         jiaodiantemp(0) = 0
                         Dim jiaodianzuobaio As Double
                         jiaodianzuobaio = 0
-                        AJsdhui = 1  'secondstrNolength
+                        pointCount = 1  'secondstrNolength
                         For j = 0 To JiaJingLiang.arrKua(i).duanCount - 1
                             BeamElementDivision(JiaJingLiang.arrKua(i).arrHunningtu(j, 4)) ' BeamElementTypeStatic ".." 分数组
                             ' Forcing element 0 to zero makes k = 0 give the segment start itself.
@@ -311,34 +311,34 @@ Partial Module CreateSBAStructure
                                 ' 2.0 and only span 3 is built backwards from MidLan(i + 1) when
                                 ' typeDuiChen = 1.
                                 If i > JiaJingLiang.arrKua.Length / 2 And ZongTi.typeDuiChen = 1 Then
-                                    Liangzuobiao(i, AJsdhui + k) = MidLan(i + 1) - (duanleiji + jiaodianzuobaio)
+                                    Liangzuobiao(i, pointCount + k) = MidLan(i + 1) - (duanleiji + jiaodianzuobaio)
                                 Else
-                                    Liangzuobiao(i, AJsdhui + k) = MidLan(i) + duanleiji + jiaodianzuobaio
+                                    Liangzuobiao(i, pointCount + k) = MidLan(i) + duanleiji + jiaodianzuobaio
                                 End If
                                 If j = 0 And k = 0 Then
-                                    tempdouble(ZhiZuoCount + 1) = Liangzuobiao(i, AJsdhui + k)
+                                    tempdouble(ZhiZuoCount + 1) = Liangzuobiao(i, pointCount + k)
                                     ZhiZuoCount += 1
                                 End If
                                 If j = JiaJingLiang.arrKua(i).duanCount - 1 And k = JiaJingLiang.strNoLength.Length - 1 Then
                                     If (i > JiaJingLiang.arrKua.Length / 2 And ZongTi.typeDuiChen = 1) Then
                                         tempdouble(ZhiZuoCount + 1) = Liangzuobiao(i, 1)
                                     Else
-                                        tempdouble(ZhiZuoCount + 1) = Liangzuobiao(i, AJsdhui + k)
+                                        tempdouble(ZhiZuoCount + 1) = Liangzuobiao(i, pointCount + k)
                                     End If
                                     ZhiZuoCount += 1
                                 End If
                                 If (i = 1 And j = JiaJingLiang.arrKua(i).duanCount - 1 And k = JiaJingLiang.strNoLength.Length - 1) Then
-                                    Liangzuobiao(i, AJsdhui + k + 1) = ZuoMaoGuZhuangHao
+                                    Liangzuobiao(i, pointCount + k + 1) = ZuoMaoGuZhuangHao
                                 End If
                                 If (i = JiaJingLiang.arrKua.Length - 1 And j = JiaJingLiang.arrKua(i).duanCount - 1 And k = JiaJingLiang.strNoLength.Length - 1) Then
-                                    Liangzuobiao(i, AJsdhui + k + 1) = YouMaoGuZhuangHao
+                                    Liangzuobiao(i, pointCount + k + 1) = YouMaoGuZhuangHao
                                 End If
 
                             Next
                             ' Advance by Length - 1, not Length, so the next segment's first node
                             ' (k = 0) overwrites this segment's last node and the shared joint is
                             ' stored once.
-                            AJsdhui = AJsdhui + JiaJingLiang.strNoLength.Length - 1
+                            pointCount = pointCount + JiaJingLiang.strNoLength.Length - 1
                             jiaodianzuobaio += duanleiji
 
                         Next
@@ -361,9 +361,9 @@ Partial Module CreateSBAStructure
                         End If
                         Dim j, k, n As Integer, juduiganData, zuoborgangdao As Double
                         juduiganData = 0
-                        AJsdhui = 1
+                        pointCount = 1
 
-                        Liangzuobiao(i, AJsdhui) = MidLan(i)
+                        Liangzuobiao(i, pointCount) = MidLan(i)
                         For j = 0 To caifengangliang.Length - 1
                             zuoborgangdao = 0
                             For k = 1 To caifengangliang(j).num
@@ -374,38 +374,38 @@ Partial Module CreateSBAStructure
                                     gangdaotempdata += JiaJingLiang.strNoLength(n)
                                 Next
                                 zuoborgangdao += gangdaotempdata
-                                Liangzuobiao(i, AJsdhui + k) = MidLan(i) + juduiganData + zuoborgangdao
+                                Liangzuobiao(i, pointCount + k) = MidLan(i) + juduiganData + zuoborgangdao
                                 ' Anchor nodes are appended to steel beams only when typeMaoGu =
                                 ' 1.
                                 If (i = 1 And j = caifengangliang.Length - 1 And k = caifengangliang(j).num And ZongTi.typeMaoGu = 1) Then
-                                    Liangzuobiao(i, AJsdhui + k + 1) = ZuoMaoGuZhuangHao
+                                    Liangzuobiao(i, pointCount + k + 1) = ZuoMaoGuZhuangHao
                                 End If
                                 If (i = JiaJingLiang.arrKua.Length - 1 And j = caifengangliang.Length - 1 And k = caifengangliang(j).num And ZongTi.typeMaoGu = 1) Then
-                                    Liangzuobiao(i, AJsdhui + k + 1) = YouMaoGuZhuangHao
+                                    Liangzuobiao(i, pointCount + k + 1) = YouMaoGuZhuangHao
                                 End If
                                 If j = 0 And k = 1 Then
                                     tempdouble(ZhiZuoCount + 1) = Liangzuobiao(i, k)
                                     ZhiZuoCount += 1
                                 End If
                                 If (i = JiaJingLiang.arrKua.Length - 1 And j = caifengangliang.Length - 1 And k = caifengangliang(j).num) Then
-                                    If Liangzuobiao(i, AJsdhui + k + 1) > Liangzuobiao(i, AJsdhui + k) Then
+                                    If Liangzuobiao(i, pointCount + k + 1) > Liangzuobiao(i, pointCount + k) Then
                                         ' This overwrites the last recorded entry instead of
                                         ' adding one, keeping the larger of the last node and the
                                         ' anchor node.
-                                        tempdouble(ZhiZuoCount) = Liangzuobiao(i, AJsdhui + k + 1)
+                                        tempdouble(ZhiZuoCount) = Liangzuobiao(i, pointCount + k + 1)
                                     Else
-                                        tempdouble(ZhiZuoCount) = Liangzuobiao(i, AJsdhui + k)
+                                        tempdouble(ZhiZuoCount) = Liangzuobiao(i, pointCount + k)
                                     End If
                                 End If
                                 ' When the last span has no beam, the end of the span before it is
                                 ' recorded as a support.
                                 If JiaJingLiang.arrKua(JiaJingLiang.arrKua.Length - 1).youLiang = False And j = caifengangliang.Length - 1 And k = caifengangliang(j).num And i = JiaJingLiang.arrKua.Length - 2 Then
-                                    tempdouble(ZhiZuoCount + 1) = Liangzuobiao(i, AJsdhui + k)
+                                    tempdouble(ZhiZuoCount + 1) = Liangzuobiao(i, pointCount + k)
                                     ZhiZuoCount += 1
                                 End If
                             Next
                             juduiganData += zuoborgangdao
-                            AJsdhui = AJsdhui + caifengangliang(j).num
+                            pointCount = pointCount + caifengangliang(j).num
                         Next
                     Case Else
                 End Select
