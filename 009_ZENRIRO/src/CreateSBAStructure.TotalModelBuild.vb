@@ -750,10 +750,8 @@ Partial Module CreateSBAStructure
         AFJED += ZhiZuoCount
         CreatSBAFlag = False
 
-        Dim vv As Integer
         Dim FilterHengLan As Integer
 
-        vv = ZongTi.taCount
         wulabshu = Convert.ToInt32(TaDingXinZengJieDianInfo(ZongTi.taCount, 1))
 
         FilterHengLan = wulabshu + 3
