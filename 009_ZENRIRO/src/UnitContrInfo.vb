@@ -53,9 +53,7 @@ Module UnitContrInfo
         C = y1 - A * x12 - B * x1
     End Sub
     Public Function ParabolicEquationY(ByVal x As Double) As Double
-        Dim IY As Double
-        IY = A * x ^ 2 + B * x + C
-        Return IY
+        Return A * x ^ 2 + B * x + C
     End Function
     ''' <summary>
     ''' Parses comma-separated "count@typeID" entries into caifengangliang. A bare number means one
