@@ -251,7 +251,7 @@ Module Drawpicture
     For i = 1 To INTY - 1
       Dao = Angle_p1_p2(JX(i, 0), JX(i, 1), JX(i + 1, 0), JX(i + 1, 1)) - Angle_p1_p2(JX(i - 1, 0), JX(i - 1, 1), JX(i, 0), JX(i, 1))
 
-      If Abs(Dao - 3.14159265359) < 0.001 Then
+      If Abs(Dao - pi) < 0.001 Then
         Xy = "第" & (i + 1) & "个平曲线交点处，路线偏角等于180度错！"
         MsgBox(Xy, vbOKOnly, "控制参数转换有限元模型模块")
         Exit Function
@@ -295,7 +295,7 @@ Module Drawpicture
       beta3 = Abs(LXJH.jj(i))
       ' Angle_p1_p2 returns values from -π/2 to 3π/2, so a bearing difference can exceed π; this
       ' folds it into -π..π and keeps the turn side.
-      If beta3 > 3.14159265359 Then
+      If beta3 > pi Then
         beta3 = 6.28318530718 - beta3
         If LXJH.jj(i) > 0 Then
           LXJH.jj(i) = -beta3
@@ -479,7 +479,7 @@ L0:
     ' At a skew angle ZLLDXJJD (degrees) the point also moves along the route by offset / tan.
     ' Example: at 45 degrees an offset of 2 shifts it 2 forward.
     If Abs(ZLLDXJJD - 90) > 1 Then
-      Fx = ZLLDXJJD * 0.0174532925199433
+      Fx = ZLLDXJJD * JIAODU_HUDU
       L = offset / Tan(Fx)
       Xx = Xx + L * Cos(Dao)
       yy = yy + L * Sin(Dao)
@@ -661,13 +661,13 @@ L0:
     If Abs(Fx) < 0.000001 And Abs(z1) < 0.000001 Then
       Angle_p1_p2 = 0
     ElseIf Fx > 0 And Abs(z1) < 0.000001 Then
-      Angle_p1_p2 = 1.570796326795
+      Angle_p1_p2 = pi_2
     ElseIf Fx < 0 And Abs(z1) < 0.000001 Then
       Angle_p1_p2 = 4.7123889803850005
     Else
       Angle_p1_p2 = Atan(Fx / z1)
       If z1 < 0 Then
-        Angle_p1_p2 = 3.14159265359 + Angle_p1_p2
+        Angle_p1_p2 = pi + Angle_p1_p2
       End If
     End If
 

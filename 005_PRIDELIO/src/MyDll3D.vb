@@ -584,7 +584,7 @@ ERR_P:
                         D1 = READWRITE3D.Angle_p1_p2(Jmgl3(N, 2 * (1 - k) + 1), Jmgl3(N, 2 * (1 - k) + 2), Jmgl3(N, 2 * k + 1), Jmgl3(N, 2 * k + 2))
                         For N2 = 1 To 2
                             D12_ge = READWRITE3D.Angle_p1_p2(Jmgl3(AA(N2, 0), 2 * AA(N2, 1) + 1), Jmgl3(AA(N2, 0), 2 * AA(N2, 1) + 2), Jmgl3(AA(N2, 0), 2 * (1 - AA(N2, 1)) + 1), Jmgl3(AA(N2, 0), 2 * (1 - AA(N2, 1)) + 2))
-                            If System.Math.Abs(D1 - D12_ge) < 0.017453292F Then
+                            If System.Math.Abs(D1 - D12_ge) < JIAODU_HUDU Then
                                 D11 = 0.5 * (Jmgl3(N, 2 * k + 1) + Jmgl3(AA(N2, 0), 2 * AA(N2, 1) + 1))
                                 D12 = 0.5 * (Jmgl3(N, 2 * k + 2) + Jmgl3(AA(N2, 0), 2 * AA(N2, 1) + 2))
                                 IDN(N, k) = True
@@ -593,7 +593,7 @@ ERR_P:
                             If N2 = 1 Then yyp = D12_ge
                         Next N2
                         If Not IDN(N, k) Then
-                            If System.Math.Abs(yyp - D12_ge) < 0.017453292F Then
+                            If System.Math.Abs(yyp - D12_ge) < JIAODU_HUDU Then
                                 D11 = 0.5 * (Jmgl3(AA(1, 0), 2 * AA(1, 1) + 1) + Jmgl3(AA(2, 0), 2 * AA(2, 1) + 1))
                                 D12 = 0.5 * (Jmgl3(AA(1, 0), 2 * AA(1, 1) + 2) + Jmgl3(AA(2, 0), 2 * AA(2, 1) + 2))
                                 IDN(N, k) = True

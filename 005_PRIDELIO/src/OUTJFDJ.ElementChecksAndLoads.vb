@@ -386,8 +386,8 @@ Partial Module OUTJFDJ
                         If JZZLXXI(i, j) = 2 Then
                             ' Type 2 points a quarter turn clockwise from angle A0, type 1 points
                             ' along A0, and type 3 points along Z.
-                            NX = CSng(Math.Cos(A0 - 1.570796326795))
-                            NY = CSng(Math.Sin(A0 - 1.570796326795))
+                            NX = CSng(Math.Cos(A0 - pi_2))
+                            NY = CSng(Math.Sin(A0 - pi_2))
                             NZ = 0
                         End If
                         If JZZLXXI(i, j) = 3 Then

@@ -893,7 +893,7 @@ Module READWRITE3D
         ' is fatal.
         For k = 1 To m - 1      '检查平曲线参数是否有误
             alpha = Angle_p1_p2(xx(k, 0), xx(k, 1), xx(k + 1, 0), xx(k + 1, 1)) - Angle_p1_p2(xx(k - 1, 0), xx(k - 1, 1), xx(k, 0), xx(k, 1))
-            If Math.Abs(alpha - 3.1415927F) < 0.001 Then
+            If Math.Abs(alpha - pi) < 0.001 Then
                 MsgBox("第" & k + 1 & "个平曲线交点处，路线偏角等于180度错！", MsgBoxStyle.OkOnly, "桥梁参数有限元3D建模模块")
                 Exit Function
             ElseIf Math.Abs(alpha) < 0.001 Then
@@ -918,7 +918,7 @@ Module READWRITE3D
             LXJH.jj(k) = Py - px : hg = Math.Abs(LXJH.jj(k))
             ' Angle_p1_p2 returns 0 to 2 pi, so the deflection is folded back into magnitude 0 to
             ' pi. The sign of jj then gives the turning side used in every offset below.
-            If hg > 3.1415927F Then hg = 6.2831855F - hg : If LXJH.jj(k) > 0 Then LXJH.jj(k) = -hg Else LXJH.jj(k) = hg
+            If hg > pi Then hg = 6.2831855F - hg : If LXJH.jj(k) > 0 Then LXJH.jj(k) = -hg Else LXJH.jj(k) = hg
             ' Spiral lengths are L = A^2/R and spiral angles are L/(2R). For example, A = 100 and
             ' R = 200 give L = 50 and 0.125 rad. alpha is the turn left for the circular arc.
             xx1 = A1(k + 1) * A1(k + 1) / RR(k + 1) : yy1 = A2(k + 1) * A2(k + 1) / RR(k + 1)
@@ -1253,13 +1253,13 @@ Module READWRITE3D
         If Math.Abs(DY) < 0.000001 And Math.Abs(DX) < 0.000001 Then
             Angle_p1_p2 = 0
         ElseIf DY > 0 And Math.Abs(DX) < 0.000001 Then
-            Angle_p1_p2 = 1.5707964
+            Angle_p1_p2 = pi_2
         ElseIf DY < 0 And Math.Abs(DX) < 0.000001 Then
             Angle_p1_p2 = 4.712389
         Else
             Angle_p1_p2 = Math.Atan(DY / DX)
             If DX < 0 Then
-                Angle_p1_p2 = 3.1415927F + Angle_p1_p2
+                Angle_p1_p2 = pi + Angle_p1_p2
             ElseIf DX > 0 And DY < 0 Then
                 Angle_p1_p2 = 6.2831855F + Angle_p1_p2
             End If

@@ -116,7 +116,7 @@ Partial Module SolidEle
                 Next k2
                 ' Two edges whose angles sum to within 0.2 rad of pi are treated as one straight
                 ' line and merged first. k1 then records the section left over.
-                If Math.Abs(ANGLE(1) + ANGLE(0) - 3.14159265359) < 0.2 Then
+                If Math.Abs(ANGLE(1) + ANGLE(0) - pi) < 0.2 Then
                     '角度1和2合并，最后计算k1,i,j 的对接宽度
                     If Ele_Node(i, j - 1, 1) - Ele_Node(i, j - 1, 0) < Ele_Node(ki, kj - 1, 1) - Ele_Node(ki, kj - 1, 0) Then
                         JD1 = Ele_Node(ki, kj - 1, 0)
@@ -132,7 +132,7 @@ Partial Module SolidEle
 
                     k1 = k2
                 End If
-                If Math.Abs(ANGLE(2) + ANGLE(0) - 3.14159265359) < 0.2 Then
+                If Math.Abs(ANGLE(2) + ANGLE(0) - pi) < 0.2 Then
                     '角度1和3合并,最后计算k1,ki,kj 的对接宽度
                     If Ele_Node(i, j - 1, 1) - Ele_Node(i, j - 1, 0) < Ele_Node(k2, k - 1, 1) - Ele_Node(k2, k - 1, 0) Then
                         JD1 = Ele_Node(k2, k - 1, 0)
@@ -148,7 +148,7 @@ Partial Module SolidEle
 
                     k1 = ki
                 End If
-                If Math.Abs(ANGLE(2) + ANGLE(1) - 3.14159265359) < 0.2 Then
+                If Math.Abs(ANGLE(2) + ANGLE(1) - pi) < 0.2 Then
                     '角度2和3合并,最后计算k1,i,j 的对接宽度
                     If Ele_Node(ki, kj - 1, 1) - Ele_Node(ki, kj - 1, 0) < Ele_Node(k2, k - 1, 1) - Ele_Node(k2, k - 1, 0) Then
                         JD1 = Ele_Node(k2, k - 1, 0)

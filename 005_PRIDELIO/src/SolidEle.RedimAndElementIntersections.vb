@@ -291,7 +291,7 @@ Partial Module SolidEle
                                 Alpha(0) = Math.Abs(JBS - Angle_p1_p2(SXZ(i1, j1 * 4 + 2), SXZ(i1, j1 * 4 + 4), SXZ(i1, j1 * 4 + 1), SXZ(i1, j1 * 4 + 3)))
                                 ' Angles within 0.009 rad below pi are folded down by pi, so
                                 ' opposite directions of the same line compare as equal.
-                                If Alpha(0) > 3.13259265359 Then Alpha(0) = Alpha(0) - 3.14159265359
+                                If Alpha(0) > 3.13259265359 Then Alpha(0) = Alpha(0) - pi
                                 ' Same end midpoint within 9 mm and parallel within 0.009 rad
                                 ' means a continuous plate, so the end keeps its own angle.
                                 If Alpha(0) < 9 / 1000 And Alpha(1) < 9 / 1000 Then
@@ -343,7 +343,7 @@ Partial Module SolidEle
             xx(3) = 0.5 * (SXZ(ki(i), (1 - kj(i)) * 4 + 1) + SXZ(ki(i), (1 - kj(i)) * 4 + 2))
             yy(3) = 0.5 * (SXZ(ki(i), (1 - kj(i)) * 4 + 3) + SXZ(ki(i), (1 - kj(i)) * 4 + 4))
             Alpha(i) = Angle_p1_p2(xx(2), yy(2), xx(3), yy(3))
-            If Alpha(i) > 3.13259265359 Then Alpha(i) = Alpha(i) - 3.14159265359
+            If Alpha(i) > 3.13259265359 Then Alpha(i) = Alpha(i) - pi
             bb = bb + Alpha(i) '单坐标系与x轴夹角之和
         Next i
         Alpha(0) = bb
@@ -351,7 +351,7 @@ Partial Module SolidEle
         ' corner within 9 mm, the end is taken from where this element's long edges cross theirs;
         ' otherwise averaging at 100 is used.
         If kk = 2 Then  '设定在端部坐标系有突变的情况，主要用于两单元端部成转角形式交接的单元
-            If Math.Abs(Math.Abs(Alpha(2) - Alpha(1)) - 3.14159265359) < 0.2 Then
+            If Math.Abs(Math.Abs(Alpha(2) - Alpha(1)) - pi) < 0.2 Then
                 cc = Distance2D(SXZ(ki(1), kj(1) * 4 + 1), SXZ(ki(1), kj(1) * 4 + 3), SXZ(ki(2), kj(2) * 4 + 1), SXZ(ki(2), kj(2) * 4 + 3))
                 If cc > 9 / 1000 Then
                     GoTo 100
@@ -378,7 +378,7 @@ Partial Module SolidEle
                 Xs = xx(0) : Ys = yy(0) : Exit Sub
             End If
         End If
-100:    Alpha(3) = Alpha(0) / (kk + 1) - 1.570796326795
+100:    Alpha(3) = Alpha(0) / (kk + 1) - pi_2
         bb = 0 : cc = 0
         For i = 0 To kk
             xx(i) = 0.5 * (SXZ(ki(i), kj(i) * 4 + 1) + SXZ(ki(i), kj(i) * 4 + 2))

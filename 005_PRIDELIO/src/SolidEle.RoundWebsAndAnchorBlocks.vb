@@ -28,7 +28,7 @@ Partial Module SolidEle
             ' Divisions come from half the outer circumference over the wall thickness, then only
             ' 32 or 64 are used. E.g. r1 = 1, r2 = 0.8 gives 16, so 32; r1 = 1, r2 = 0.95 gives
             ' 63, so 64.
-            JSJSJD = CInt(3.14159265359 * r1 / (r1 - r2))
+            JSJSJD = CInt(pi * r1 / (r1 - r2))
             t = 1
             If JSJSJD < 32 Then
                 JSJSJD = 32
@@ -36,7 +36,7 @@ Partial Module SolidEle
                 JSJSJD = 64
             End If
             b2 = 6.28318530718 / JSJSJD
-            as2 = 3.14159265359
+            as2 = pi
             ' Corners 3-4 (outer) and 5-6 (inner) lie at the start angle, 1-2 (outer) and 7-8
             ' (inner) at the end angle; each quad starts where the previous one ends.
             SXZB(ij, t, 3) = x0 - r1

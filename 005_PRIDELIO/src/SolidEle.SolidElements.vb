@@ -192,7 +192,7 @@ SkipNew1:
                     ZBJIEMIANYN = True
                     ' Adding pi/2 lays the plate's section out perpendicular to the member's plan
                     ' direction.
-                    AngleA = Angle_p1_p2(SXZ(Linear_Number, 1), SXZ(Linear_Number, 3), SXZ(Linear_Number, 5), SXZ(Linear_Number, 7)) + 1.570796326795
+                    AngleA = Angle_p1_p2(SXZ(Linear_Number, 1), SXZ(Linear_Number, 3), SXZ(Linear_Number, 5), SXZ(Linear_Number, 7)) + pi_2
                     For I = 1 To JieDo1
                         x1 = SXZ(Linear_Number, 1) + dblSXZY2(0, I) * Cos(AngleA)
                         ACZJ = dblSXZY(0, I)

@@ -145,7 +145,7 @@ Partial Module SolidEle
                                     ' Two consecutive lines that are both vertical (angle near
                                     ' pi/2 or 3*pi/2) with equal angles are merged into one row by
                                     ' moving its end point. Any other pair starts a new row.
-                                    If Math.Abs(SNMSGJE - SNMDGJEL) < 0.009 And (Math.Abs(SNMSGJE - 1.570796326795) < 0.009 Or Math.Abs(SNMSGJE - 3.14159265359 - 1.570796326795) < 0.009) Then
+                                    If Math.Abs(SNMSGJE - SNMDGJEL) < 0.009 And (Math.Abs(SNMSGJE - pi_2) < 0.009 Or Math.Abs(SNMSGJE - pi - pi_2) < 0.009) Then
                                     Else
                                         If k = Ynmin Then
                                             fmfc(k) = 1
@@ -178,7 +178,7 @@ Partial Module SolidEle
                                 If Math.Abs(JiemianTX(k, j) - mainprog.JiemianTX(MM, 3)) <= 0.009 And Math.Abs(JiemianTX(k, j + 1) - mainprog.JiemianTX(MM, 4)) < 0.009 And (JiemianTX(k, 4 - j) - fmsxfd(ii)) * (JiemianTX(k, 4 - j) - fmsxfd(ii + 1)) <= 0.0 Then
                                     SNMDGJEL = Drawpicture.Angle_p1_p2(JiemianTX(k, 1), JiemianTX(k, 2), JiemianTX(k, 3), JiemianTX(k, 4))
 
-                                    If Math.Abs(SNMSGJE - SNMDGJEL) < 0.009 And (Math.Abs(SNMSGJE - 1.570796326795) < 0.009 Or Math.Abs(SNMSGJE - 3.14159265359 - 1.570796326795) < 0.009) Then
+                                    If Math.Abs(SNMSGJE - SNMDGJEL) < 0.009 And (Math.Abs(SNMSGJE - pi_2) < 0.009 Or Math.Abs(SNMSGJE - pi - pi_2) < 0.009) Then
                                     Else
                                         MM = MM + 1
                                         mainprog.JiemianTX(MM, 1) = JiemianTX(k, j)

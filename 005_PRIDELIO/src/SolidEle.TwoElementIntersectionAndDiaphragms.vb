@@ -40,9 +40,9 @@ Partial Module SolidEle
         Tempa1a2 = Math.Abs(Tempa1 - Tempa1a)
         ' Directions that differ by pi describe the same line, so the gap is folded. For example,
         ' a midline of 0.1 and a candidate of 3.3 give 3.2, which folds to about 0.058.
-        If Tempa1a2 > 3.14159265359 Then Tempa1a2 = Tempa1a2 - 3.14159265359
+        If Tempa1a2 > pi Then Tempa1a2 = Tempa1a2 - pi
         Tempa1b2 = Math.Abs(Tempa1 - Tempa1b)
-        If Tempa1b2 > 3.14159265359 Then Tempa1b2 = Tempa1b2 - 3.14159265359
+        If Tempa1b2 > pi Then Tempa1b2 = Tempa1b2 - pi
         If Tempa1a2 < Tempa1b2 Then
             ' Angle is the turn relative to the Set_Alpha passed in, and Set_Alpha becomes the
             ' chosen line's angle, so successive calls chain along the deck.

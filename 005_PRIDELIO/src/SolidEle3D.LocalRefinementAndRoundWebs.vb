@@ -313,7 +313,7 @@ ERR_HAND:
             ' The segment count is half the circumference over the wall thickness. DL=2 and
             ' DL0=1.6 give about 16, hence 24; anything below 12 becomes 12. Cells start at angle
             ' pi and step clockwise.
-            N = CInt(3.14159265! * DL / (DL - DL0))
+            N = CInt(pi * DL / (DL - DL0))
             N5 = 1
             If N < 12 Then
                 N = 12
@@ -322,7 +322,7 @@ ERR_HAND:
             End If
 
             ZB = -6.2831855! / N
-            R1 = 3.14159265!
+            R1 = pi
 
             SXZB(IJ, N5, 1) = X0 - DL
             SXZB(IJ, N5, 2) = Y0
@@ -356,7 +356,7 @@ ERR_HAND:
             ' the radius, in pi/8 steps.
             DL0 = 0.75 * DL
             ZB = -0.3926991!
-            R1 = 3.14159265!
+            R1 = pi
 
             '--  1
 

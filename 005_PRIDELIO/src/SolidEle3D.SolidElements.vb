@@ -252,7 +252,7 @@ Partial Module SolidEle3D
                     ZBJIEMIANYN = True
                     ' Adding π/2 turns the element direction into its normal. Plate nodes sit at
                     ' the element midpoint, offset along that normal.
-                    ALFA = Angle_p1_p2(SXZ(I, 1), SXZ(I, 3), SXZ(I, 5), SXZ(I, 7)) + 1.5707964F
+                    ALFA = Angle_p1_p2(SXZ(I, 1), SXZ(I, 3), SXZ(I, 5), SXZ(I, 7)) + pi_2
                     For ALM = 1 To NODeS
                         X0 = 0.5 * (SXZ(I, 1) + SXZ(I, 5)) + N4JW2(0, ALM) * Cos(ALFA)
                         Z0 = SXZ(I, 3) + N4JW2(0, ALM) * Sin(ALFA) - LiMianZuoBiao_Z(X0)
@@ -497,7 +497,7 @@ Partial Module SolidEle3D
                                         ' Merging happens only where the two edges are parallel or
                                         ' antiparallel within 0.2 rad. LM picks the side of I_Qk
                                         ' nearer the midpoint.
-                                        If JBG(I_Qk, LM) = False And (alfa0 < 0.2 Or Abs(alfa0 - 3.1415927F) < 0.2) Then
+                                        If JBG(I_Qk, LM) = False And (alfa0 < 0.2 Or Abs(alfa0 - pi) < 0.2) Then
                                             HeBingNodeB(I, L, I_Qk, LM, JMNode, JBG, XYZ_Ele)
                                         End If
                                     End If

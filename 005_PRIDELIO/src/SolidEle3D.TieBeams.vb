@@ -41,7 +41,7 @@ Partial Module SolidEle3D
                         ' Directions opposite within 0.5 rad make ict the symmetric
                         ' counterpart. Exit For leaves only the jct loop, so when several
                         ' elements match, the last one wins.
-                        If Abs(Angle1 - 3.1415927F) < 0.5 Then
+                        If Abs(Angle1 - pi) < 0.5 Then
                             TKJM = ict    '该单元是一个虚单元，是对称单元。
                             Exit For
                         End If
