@@ -111,7 +111,7 @@ Partial Module SolidEle3D
                 For K = 1 To KKK - 1
                     ' Shells have no middle row, so the levels are equal steps; KKK=4 gives 0.25,
                     ' 0.5 and 0.75.
-                    DYFDCD(NE, K) = CInt(K) / KKK
+                    DYFDCD(NE, K) = K / KKK
                 Next K
             Else
                 ' Each solid layer spans two levels: even levels are faces and odd levels are

@@ -370,7 +370,7 @@ Partial Module mainprog3D
     Sub ADDSBXWG(ByVal JJ As Single, ByVal i As Integer, ByVal JM As Integer, ByVal JD As Integer, ByVal JMK() As Integer, ByVal SXZB(,,) As Single)
         Dim K As Integer
         '输入所记录的单元面信息，加入计数
-        SBXCD.JMJJ.Add(JJ) : SBXCD.JMDS.Add(CInt(JD)) : SBXCD.JMBH.Add(CInt(JM)) : SBXCD.JMWG.Add(JMK(i))
+        SBXCD.JMJJ.Add(JJ) : SBXCD.JMDS.Add(JD) : SBXCD.JMBH.Add(JM) : SBXCD.JMWG.Add(JMK(i))
         For K = 1 To JMK(i)
             SBXCD.X1.Add(SXZB(i, K, 1))
             SBXCD.Y1.Add(SXZB(i, K, 2))
