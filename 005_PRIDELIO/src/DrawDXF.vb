@@ -543,7 +543,7 @@ Module DrawDXF
     End Function
 
     Public Function JieMianKuanDuL(ByRef m As Integer, ByRef Xmax As Double) As Double
-        Dim Y, X, ymax, ymin, Xmin As Double
+        Dim Y, ymax, ymin, Xmin As Double
         Dim i As Integer, j As Integer
         ymin = 1000.0#
         ymax = -1000.0#
@@ -587,8 +587,7 @@ Module DrawDXF
         End If
         ' If no end point falls in the band, the width is -1000 - 1000 = -2000. Xmax is also
         ' returned to the caller.
-        X = Xmax - Xmin
-        JieMianKuanDuL = X
+        JieMianKuanDuL = Xmax - Xmin
     End Function
     Public Sub JiaoDian2Line(ByRef X As Double, ByRef Y As Double, x1 As Double, y1 As Double, x2 As Double, Y2 As Double,
                       ByVal x3 As Double, ByVal y3 As Double, ByVal x4 As Double, ByVal y4 As Double)
