@@ -1,7 +1,7 @@
 ' Forms and the sign-in calls share Mono's single WinForms thread state: run the tests one by one.
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
-' The start path of ALTAVEL (MainForm.5.vb MainFormLoad) and the licence check it runs.
+' The start path of ALTAVEL (MainForm.LoadAndFiles.vb MainFormLoad) and the licence check it runs.
 Public Class StartTests
 
     ' GongnengCHECK asks the dongle (RY4ND_BLT stand-in, which always refuses): the check fails,
