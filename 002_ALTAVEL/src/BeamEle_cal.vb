@@ -47,7 +47,7 @@ Public Class BeamEle_cal
 
         ' 82 and 112 are the values of Keys.R and Keys.F1; other codes do nothing.
         If KeyCode = 82 Then LGJMTXJS()
-        If KeyCode = 112 Then
+        If KeyCode = Keys.F1 Then
             Dim path As String = System.IO.Path.GetDirectoryName(Application.ExecutablePath) & "\" & "BLT.chm"
             Help.ShowHelp(Button1, path, HelpNavigator.KeywordIndex, "梁格单元截面几何参数")
         End If
@@ -146,13 +146,13 @@ Public Class BeamEle_cal
         Me.Close()
     End Sub
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
-        HotKey(112)
+        HotKey(Keys.F1)
     End Sub
 
 
     Private Sub BeamEle_cal_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         If e.KeyCode = Keys.F1 Then
-            HotKey(112)
+            HotKey(Keys.F1)
         End If
     End Sub
 

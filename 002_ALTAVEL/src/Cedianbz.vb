@@ -604,14 +604,14 @@ L1:     MsgBox("输入数据有误 !", , "桥梁荷载试验分析系统——BL
             HotKey(68)
         End If
         If e.KeyCode = Keys.F1 Then '112
-            HotKey(112)
+            HotKey(Keys.F1)
         End If
         ' Mirrors the dirty flag to MainForm.
         MainForm.is_Change_Data = Me.is_Change_Data
     End Sub
 
     Private Sub Command5Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command5.Click '帮助
-        HotKey(112)
+        HotKey(Keys.F1)
     End Sub
 
     Private Sub CDBZXXB_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CDBZXXB.KeyDown

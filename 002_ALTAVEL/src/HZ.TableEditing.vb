@@ -379,7 +379,7 @@ L0:
             HotKey(68)
         End If
         If e.KeyCode = Keys.F1 Then
-            HotKey(112)
+            HotKey(Keys.F1)
         End If
         ' The main form's flag is copied on every key press, so it also picks up changes made by
         ' the shift buttons.

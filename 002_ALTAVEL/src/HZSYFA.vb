@@ -195,7 +195,7 @@ Public Class HZSYFA
     ''' </summary>
     Private Sub HZSYFA_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         If e.KeyCode = Keys.F1 Then
-            HotKey(112)
+            HotKey(Keys.F1)
         End If
     End Sub
 
@@ -1430,7 +1430,7 @@ L0:
 
     Private Sub Button5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button5.Click
 
-        HotKey(112)
+        HotKey(Keys.F1)
     End Sub
 
     Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click

@@ -415,13 +415,13 @@ Public Class JfQyBz
             is_Change_Data = True
             Call HotKey(68)
         End If
-        If e.KeyCode = Windows.Forms.Keys.F1 Then Call HotKey(112)
+        If e.KeyCode = Windows.Forms.Keys.F1 Then Call HotKey(Keys.F1)
         ' The main form's change flag mirrors this form's flag after every key.
         MainForm.is_Change_Data = Me.is_Change_Data
     End Sub
 
     Private Sub Command5Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command5.Click
-        Call HotKey(112)
+        Call HotKey(Keys.F1)
     End Sub
 
     Private Sub JfQyXXB_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles JfqyXXB.KeyDown

@@ -246,7 +246,7 @@ wwww:
         Exit Function
     End Function
 	Private Sub Command3Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command3.Click
-		HotKey(112)
+		HotKey(Keys.F1)
 	End Sub
 
 	Private Sub jiegoucailiao_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
@@ -261,7 +261,7 @@ wwww:
             HotKey(69)
 		End If
         If e.KeyCode = Keys.F1 Then
-            HotKey(112)
+            HotKey(Keys.F1)
         End If
         If e.Control And e.KeyCode = Keys.Insert Then   '增加行1格
             is_Change_Data = True
@@ -336,7 +336,7 @@ wwww:
 			FormLoad()
 		End If
 
-		If KeyCode = 112 Then
+		If KeyCode = Keys.F1 Then
             ' BLT.chm must sit beside the executable.
             Dim helpfilestr As String = Path.GetDirectoryName(Application.ExecutablePath) & "\BLT.chm"
             Help.ShowHelp(Command3, helpfilestr, HelpNavigator.KeywordIndex, "结构材料信息")

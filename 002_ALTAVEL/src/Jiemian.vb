@@ -268,7 +268,7 @@ L0:
             HotKey(90)
         End If
         If e.KeyCode = Keys.F1 Then
-            HotKey(112)
+            HotKey(Keys.F1)
         End If
         If e.KeyCode = Keys.F Then
             HotKey(70)
@@ -333,7 +333,7 @@ L0:
     End Sub
 
     Private Sub command7Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command7.Click
-        HotKey(112)
+        HotKey(Keys.F1)
     End Sub
 
     ''' <summary>
@@ -706,7 +706,7 @@ L0:
             MainForm.ReDraw()
         End If
         ' Help opens BLT.chm next to the executable at the index keyword 截面信息.
-        If KeyCode = 112 Then
+        If KeyCode = Keys.F1 Then
             Dim HelpFile As String = Path.GetDirectoryName(Application.ExecutablePath) + "\BLT.chm"
             Help.ShowHelp(Command7, HelpFile, HelpNavigator.KeywordIndex, "截面信息")
             Exit Sub

@@ -110,7 +110,7 @@ Public Class Lasuo
             is_Change_Data = True
             HotKey(&H44)
         End If
-        If e.KeyCode = Keys.F1 Then HotKey(&H70)
+        If e.KeyCode = Keys.F1 Then HotKey(Keys.F1)
 
         MainForm.is_Change_Data = is_Change_Data
         If is_Change_Data Then NodeMax = 5000
@@ -174,7 +174,7 @@ Public Class Lasuo
         MainForm.SectionIni()
     End Sub
     Private Sub Command3Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command3.Click
-        HotKey(&H70)
+        HotKey(Keys.F1)
     End Sub
     Private Function Enterexit() As Boolean
         Dim p2I, j2I, j1, j2, jI, j, J1J, k, k0 As Integer
@@ -462,7 +462,7 @@ L0:
             FormLoad()
         End If
 
-        If KeyCode = &H70 Then
+        If KeyCode = Keys.F1 Then
             ' The help file is expected beside the executable.
             str1 = System.IO.Path.GetDirectoryName(Application.ExecutablePath) + "\BLT.chm"
             Help.ShowHelp(Command3, str1, HelpNavigator.KeywordIndex, "拉索单元信息")   'KeyWord为拉索单元信息

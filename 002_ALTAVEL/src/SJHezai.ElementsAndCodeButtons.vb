@@ -169,7 +169,7 @@ Partial Public Class SJHezai
         If e.KeyCode = Keys.E Then HotKey(69)
         If e.KeyCode = Keys.H Then HotKey(72)
 
-        If e.KeyCode = Keys.F1 Then HotKey(112)
+        If e.KeyCode = Keys.F1 Then HotKey(Keys.F1)
 
         If e.KeyCode = Keys.J Then HotKey(67)
         If e.KeyCode = Keys.O Then HotKey(60)

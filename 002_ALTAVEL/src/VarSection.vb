@@ -128,7 +128,7 @@ Partial Public Class VarSection
 
 
     Private Sub CmdHelpClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdHelp.Click
-        Call HotKey(112)
+        Call HotKey(Keys.F1)
     End Sub
     Private Sub CmdPreviewClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles CmdPreview.Click
         Call HotKey(Asc("S"))
@@ -168,7 +168,7 @@ Partial Public Class VarSection
     ''' </summary>
     Private Sub VarSection_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
         If e.KeyCode = Keys.F1 Then
-            Call HotKey(112)
+            Call HotKey(Keys.F1)
         End If
         If e.KeyCode = Keys.E Then
             Call HotKey(69)

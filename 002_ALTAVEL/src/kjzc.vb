@@ -227,7 +227,7 @@ ERRORHANDLE1:
                 MsgBox("当前页面数据已经保存 !", MsgBoxStyle.OkOnly, "桥梁荷载试验分析系统——BLT")
             End If
         End If
-        If KeyCode = 112 Then
+        If KeyCode = Keys.F1 Then
             help_filepath = IO.Path.GetDirectoryName(Application.ExecutablePath) & "\BLT.chm"
             Help.ShowHelp(Me.CmdHELP, help_filepath, HelpNavigator.KeywordIndex, "支撑杆件元信息")
         End If
@@ -398,7 +398,7 @@ ERRORHANDLE1:
     End Sub
 
     Private Sub CmdHELP_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdHELP.Click
-        HotKey(112)
+        HotKey(Keys.F1)
     End Sub
 
     ''' <summary>
@@ -423,7 +423,7 @@ ERRORHANDLE1:
         End If
 
         If e.KeyCode = Keys.F1 Then  '帮助
-            HotKey(112)
+            HotKey(Keys.F1)
         End If
 
         If e.KeyCode = Keys.E Then  '确定

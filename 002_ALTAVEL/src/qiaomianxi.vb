@@ -326,7 +326,7 @@ L0:
         HotKey(69)
     End Sub
     Private Sub Command5Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command5.Click
-        HotKey(112)
+        HotKey(Keys.F1)
     End Sub
     Private Sub Command9Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command9.Click
         HotKey(67)
@@ -461,7 +461,7 @@ L0:
             is_Change_Data = True
             HotKey(68)
         End If
-        If e.KeyCode = Keys.F1 Then HotKey(112)
+        If e.KeyCode = Keys.F1 Then HotKey(Keys.F1)
         MainForm.is_Change_Data = Me.is_Change_Data
         If is_Change_Data Then NodeMax = 5000
     End Sub

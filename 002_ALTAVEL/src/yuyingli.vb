@@ -453,7 +453,7 @@ L0:
             If ChangeGangGin(jh - 1) = False Then Exit Sub
             MainForm.ReDraw()
         End If
-        If KeyCode = 112 Then
+        If KeyCode = Keys.F1 Then
             ' BLT.chm is expected beside the executable and is opened at its keyword index.
             QuanPath = Path.GetDirectoryName(Application.ExecutablePath) + "\BLT.chm"
             Help.ShowHelp(Button, QuanPath, HelpNavigator.KeywordIndex, "钢筋信息")
@@ -749,7 +749,7 @@ L0:
         MainForm.ReDraw()
     End Sub
     Private Sub ButtonClick(ByVal sender As Object, ByVal e As EventArgs) Handles Button.Click
-        Call HotKey(112)
+        Call HotKey(Keys.F1)
     End Sub
     ''' <summary>
     ''' Applies a new material type count (0..99). Existing rows are kept, and added rows show a
@@ -937,7 +937,7 @@ L0:
         If e.KeyCode = Keys.I Then Call HotKey(70)
         If e.Control And e.KeyCode = Keys.Insert Then is_Change_Data = True : Call HotKey(73)
         If e.Control And e.KeyCode = Keys.Delete Then is_Change_Data = True : Call HotKey(68)
-        If e.KeyCode = Keys.F1 Then Call HotKey(112)
+        If e.KeyCode = Keys.F1 Then Call HotKey(Keys.F1)
         ' Mirrors the unsaved flag to MainForm.
         MainForm.is_Change_Data = is_Change_Data
     End Sub
