@@ -257,7 +257,7 @@ wwww:
 			e.Handled = True
 			CmsPasteDo()
 		End If
-		If e.KeyCode = 69 Then
+		If e.KeyCode = Keys.E Then
             HotKey(69)
 		End If
         If e.KeyCode = Keys.F1 Then

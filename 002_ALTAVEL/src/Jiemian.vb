@@ -1003,7 +1003,7 @@ L0:
         On Error Resume Next
         Dim I, J, K As Integer
         is_Change_Data = True
-        If e.KeyCode = 13 Then
+        If e.KeyCode = Keys.Enter Then
             If Text7.Text = "" Then
                 MsgBox("点数错，请调整 ！", 0, "桥梁荷载试验分析系统——BLT")
                 Text7.Focus()

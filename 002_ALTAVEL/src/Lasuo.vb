@@ -588,9 +588,8 @@ L0:
     End Sub
 
     Private Sub LSDYXX_KeyUp1(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles LSDYXX.KeyUp
-        ' Keys 40 and 38 are Down and Up, and 39 and 37 are Right and Left. KeyUp fires after the
-        ' grid has already moved.
-        If e.KeyCode = 40 Or e.KeyCode = 38 Then
+        ' KeyUp fires after the grid has already moved.
+        If e.KeyCode = Keys.Down Or e.KeyCode = Keys.Up Then
             DanYuanShow = sender.CurrentRow.Index + JE0 - JSCB + 1
             MainForm.ToolStripStatusLabel.Text = CStr(DanYuanShow) & "单元坐标：" & _
             "x1=" & Format(0.5 * (SXZ(DanYuanShow, 1) + SXZ(DanYuanShow, 2)), "0.000") & _
@@ -602,7 +601,7 @@ L0:
             MainForm.SectionIni()
         End If
 
-        If e.KeyCode = 39 Or e.KeyCode = 37 Then
+        If e.KeyCode = Keys.Right Or e.KeyCode = Keys.Left Then
             col = sender.CurrentCell.ColumnIndex
 
         End If

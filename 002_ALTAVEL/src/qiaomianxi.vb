@@ -424,11 +424,11 @@ L0:
 
 
     Private Sub qiaomianxi_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
-        If e.KeyCode = 13 Then
+        If e.KeyCode = Keys.Enter Then
             Enterexit()
             MainForm.ReDraw()
         End If
-        If e.Control = True And e.KeyCode = 86 Then
+        If e.Control = True And e.KeyCode = Keys.V Then
             is_Change_Data = True
             e.Handled = True
             CmsPasteDo()
