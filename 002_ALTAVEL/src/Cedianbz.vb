@@ -767,7 +767,7 @@ L0:     MsgBox("输入数据有误 !", , "桥梁荷载试验分析系统——BL
         strTemp = Clipboard.GetText
         ' Rows are split on CR and cells on tab. Text that ends in CRLF leaves a last element
         ' holding only LF, which is dropped here.
-        strTemp1 = strTemp.Split(Chr(13))
+        strTemp1 = strTemp.Split(ControlChars.Cr)
         oDataGridView = Me.CDBZXXB
         If strTemp1(strTemp1.Length - 1) = vbLf Then
             ReDim Preserve strTemp1(strTemp1.Length - 2)
@@ -790,7 +790,7 @@ L0:     MsgBox("输入数据有误 !", , "桥梁荷载试验分析系统——BL
             Next
             Try
                 For i = 0 To strTemp1.Length - 1
-                    strColContentList = strTemp1(i).Split(Chr(9))
+                    strColContentList = strTemp1(i).Split(ControlChars.Tab)
                     For j = 0 To strColContentList.Length - 1
                         ' Removes the LF that follows each CR at the start of the next row.
                         If strColContentList(j).ToString.Contains(vbLf) = True Then

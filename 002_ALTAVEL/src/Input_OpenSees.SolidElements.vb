@@ -13,7 +13,7 @@ Partial Module Input_OpenSees
             PrintLine(f, "#xxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxx ")
             PrintLine(f, "#定义所有实体单元信息 ")
             PrintLine(f, "#xxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxxx ")
-            PrintLine(f, "puts $fileId " & Chr(34) & "ELEMENT      TYPE     TAG    II    JJ    KK    LL    MM     NN    PP    QQ\n" & Chr(34) & ";")
+            PrintLine(f, "puts $fileId " & ControlChars.Quote & "ELEMENT      TYPE     TAG    II    JJ    KK    LL    MM     NN    PP    QQ\n" & ControlChars.Quote & ";")
         End If
         ' j walks SolidN8 rows across all groups, so each group's solids must sit contiguously in
         ' group order.
@@ -32,10 +32,10 @@ Partial Module Input_OpenSees
                 ' Each solid is split into two bricks, nodes 0-3 with 8-11, then 8-11 with 4-7, so
                 ' LkN advances by two per solid.
                 PrintLine(f, "element stdBrick " & LkN & "   " & XYZ_Ele.SolidN8(j, 0) & " " & XYZ_Ele.SolidN8(j, 1) & " " & XYZ_Ele.SolidN8(j, 2) & " " & XYZ_Ele.SolidN8(j, 3) & " " & XYZ_Ele.SolidN8(j, 8) & " " & XYZ_Ele.SolidN8(j, 9) & " " & XYZ_Ele.SolidN8(j, 10) & " " & XYZ_Ele.SolidN8(j, 11) & " " & nM & "   0   0   " & -XYZ_Ele.SolidGroupD(b))
-                PrintLine(f, "puts $fileId " & Chr(34) & "element stdBrick  " & LkN & " " & XYZ_Ele.SolidN8(j, 0) & " " & XYZ_Ele.SolidN8(j, 1) & " " & XYZ_Ele.SolidN8(j, 2) & " " & XYZ_Ele.SolidN8(j, 3) & " " & XYZ_Ele.SolidN8(j, 8) & " " & XYZ_Ele.SolidN8(j, 9) & " " & XYZ_Ele.SolidN8(j, 10) & " " & XYZ_Ele.SolidN8(j, 11) & Chr(34))
+                PrintLine(f, "puts $fileId " & ControlChars.Quote & "element stdBrick  " & LkN & " " & XYZ_Ele.SolidN8(j, 0) & " " & XYZ_Ele.SolidN8(j, 1) & " " & XYZ_Ele.SolidN8(j, 2) & " " & XYZ_Ele.SolidN8(j, 3) & " " & XYZ_Ele.SolidN8(j, 8) & " " & XYZ_Ele.SolidN8(j, 9) & " " & XYZ_Ele.SolidN8(j, 10) & " " & XYZ_Ele.SolidN8(j, 11) & ControlChars.Quote)
                 LkN = LkN + 1
                 PrintLine(f, "element stdBrick " & LkN & "   " & XYZ_Ele.SolidN8(j, 8) & " " & XYZ_Ele.SolidN8(j, 9) & " " & XYZ_Ele.SolidN8(j, 10) & " " & XYZ_Ele.SolidN8(j, 11) & " " & XYZ_Ele.SolidN8(j, 4) & " " & XYZ_Ele.SolidN8(j, 5) & " " & XYZ_Ele.SolidN8(j, 6) & " " & XYZ_Ele.SolidN8(j, 7) & " " & nM & "   0   0   " & -XYZ_Ele.SolidGroupD(b))
-                PrintLine(f, "puts $fileId " & Chr(34) & "element stdBrick  " & LkN & " " & XYZ_Ele.SolidN8(j, 8) & " " & XYZ_Ele.SolidN8(j, 9) & " " & XYZ_Ele.SolidN8(j, 10) & " " & XYZ_Ele.SolidN8(j, 11) & " " & XYZ_Ele.SolidN8(j, 4) & " " & XYZ_Ele.SolidN8(j, 5) & " " & XYZ_Ele.SolidN8(j, 6) & " " & XYZ_Ele.SolidN8(j, 7) & Chr(34))
+                PrintLine(f, "puts $fileId " & ControlChars.Quote & "element stdBrick  " & LkN & " " & XYZ_Ele.SolidN8(j, 8) & " " & XYZ_Ele.SolidN8(j, 9) & " " & XYZ_Ele.SolidN8(j, 10) & " " & XYZ_Ele.SolidN8(j, 11) & " " & XYZ_Ele.SolidN8(j, 4) & " " & XYZ_Ele.SolidN8(j, 5) & " " & XYZ_Ele.SolidN8(j, 6) & " " & XYZ_Ele.SolidN8(j, 7) & ControlChars.Quote)
                 ' One entry per solid, not per element.
                 SolidGravity.Add(XYZ_Ele.SolidGroupD(b))
             Next

@@ -7,7 +7,7 @@ Partial Module Input_OpenSees
     Private Sub output_solid(ByVal f As Integer, ByVal eleNumStart As Integer, ByVal eleNumEnd As Integer, ByVal outputfilename As String)
         PrintLine(f, "set eleNumStart " & eleNumStart & " ;")
         PrintLine(f, "set eleNumEnd " & eleNumEnd & " ;")
-        PrintLine(f, "puts $fileId " & Chr(34) & "\n S T R E S S   C A L C U L A T I O N S   F O R    S O L I D   E L E M E N T \n" & Chr(34) & ";")
+        PrintLine(f, "puts $fileId " & ControlChars.Quote & "\n S T R E S S   C A L C U L A T I O N S   F O R    S O L I D   E L E M E N T \n" & ControlChars.Quote & ";")
         ' Emitted script prints stresses of every element from eleNumStart to eleNumEnd inclusive;
         ' $fileId must already be open in that script.
         PrintLine(f, "for {set i $eleNumStart} {$i<=$eleNumEnd} {incr i 1} {")
@@ -17,12 +17,12 @@ Partial Module Input_OpenSees
         ' ii from 1.
         PrintLine(f, "for {set j 0} {$j < [llength $stress] } {incr j 6} {")
         PrintLine(f, "set stress1 [lrange $stress $j [expr $j+5]];")
-        PrintLine(f, "puts $fileId " & Chr(34) & "$i $ii $stress1" & Chr(34) & ";")
+        PrintLine(f, "puts $fileId " & ControlChars.Quote & "$i $ii $stress1" & ControlChars.Quote & ";")
         PrintLine(f, "set ii [expr $ii+1];")
 
 
         PrintLine(f, "}")
-        PrintLine(f, "puts $fileId " & Chr(34) & "\n" & Chr(34) & ";")
+        PrintLine(f, "puts $fileId " & ControlChars.Quote & "\n" & ControlChars.Quote & ";")
         PrintLine(f, "}")
 
     End Sub

@@ -393,7 +393,7 @@ wwww:
 		Dim obj As Object
 		Dim str As String = Clipboard.GetText
 		' Copied grid data is tab-separated, with rows ending in CR LF.
-		Dim rows() As String = str.Split(Chr(13))
+		Dim rows() As String = str.Split(ControlChars.Cr)
 		obj = yibancailiao
 
 		If obj.GetCellCount(DataGridViewElementStates.Selected) > 0 Then
@@ -402,7 +402,7 @@ wwww:
 			Dim rmax As Integer = obj.RowCount
 			Dim cmax As Integer = obj.ColumnCount
 			For r = 0 To rows.Length - 1
-				Dim cells() As String = rows(r).Split(Chr(9))
+				Dim cells() As String = rows(r).Split(ControlChars.Tab)
 				For c = 0 To cells.Length - 1
 					' Clipboard cells past the grid's last row or column are dropped. Pasting
 					' never adds rows.

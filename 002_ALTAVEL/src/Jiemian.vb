@@ -1070,7 +1070,7 @@ L0:
     ''' </summary>
     Private Sub CmsPasteDo()
         Dim cellValues As String = Clipboard.GetText '获取剪切板中的数据
-        Dim r() As String = cellValues.Split(Chr(13))
+        Dim r() As String = cellValues.Split(ControlChars.Cr)
         Dim gv As Object
         Dim i, j As Integer
         Dim t() As String
@@ -1079,7 +1079,7 @@ L0:
         gv = biankuan
 
         '在粘帖行缺最后一行时删除最后一行
-        If r(r.Length - 1) = Chr(10) Then ReDim Preserve r(r.Length - 2)
+        If r(r.Length - 1) = ControlChars.Lf Then ReDim Preserve r(r.Length - 2)
         ' Text ending in CR LF leaves a lone LF as the last piece, and the line above drops it.
         If gv.GetCellCount(DataGridViewElementStates.Selected) > 0 Then
             x = gv.RowCount
@@ -1096,7 +1096,7 @@ L0:
             Next
             For m = 0 To r.Length - 1  '粘帖到单元格且为1行时
                 Dim s As String = r(m)
-                t = s.Split(Chr(9))
+                t = s.Split(ControlChars.Tab)
                 For n = 0 To t.Length - 1
                     If n + i < y And m + j < x Then
                         gv.Item(n + i, m + j).Value = t(n)

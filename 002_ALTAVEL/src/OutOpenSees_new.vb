@@ -33,8 +33,8 @@ Module OutOpenSees_new
         PrintLine(f, "model BasicBuilder -ndm " & ndm & " -ndf " & ndf)
 
         ''set (DataDir)
-        PrintLine(f, "set dataDir Data;" + Chr(9) + Chr(9) + Chr(9) + "# set up name of data directory")
-        PrintLine(f, "file mkdir $dataDir; " + Chr(9) + Chr(9) + Chr(9) + "# create data directory")
+        PrintLine(f, "set dataDir Data;" + ControlChars.Tab + ControlChars.Tab + ControlChars.Tab + "# set up name of data directory")
+        PrintLine(f, "file mkdir $dataDir; " + ControlChars.Tab + ControlChars.Tab + ControlChars.Tab + "# create data directory")
         PrintLine(f, "#" & mainprog.DESCRIB)
 
         ''print info
@@ -109,10 +109,10 @@ Module OutOpenSees_new
     ''' </summary>
     Private Sub output_coord(ByVal f As Integer, ByVal nodeNum As Integer, ByVal nDim As Integer, ByVal filename As String)
         PrintLine(f, "set nodeNum " & nodeNum & " ;")
-        PrintLine(f, "set fileId [open " & Chr(34) & filename & ".out" & Chr(34) & " " & Chr(34) & "w" & Chr(34) & "];")
-        PrintLine(f, "puts $fileId " & Chr(34) & "结构非线性动静力分析系统  BLTS\n" & Chr(34) & ";")
-        PrintLine(f, "puts $fileId " & Chr(34) & "\n NODAL  COORDINATES" & Chr(34) & " ;")
-        PrintLine(f, "puts $fileId " & Chr(34) & "\nNODE    Tag       X          Y          Z\n" & Chr(34) & ";")
+        PrintLine(f, "set fileId [open " & ControlChars.Quote & filename & ".out" & ControlChars.Quote & " " & ControlChars.Quote & "w" & ControlChars.Quote & "];")
+        PrintLine(f, "puts $fileId " & ControlChars.Quote & "结构非线性动静力分析系统  BLTS\n" & ControlChars.Quote & ";")
+        PrintLine(f, "puts $fileId " & ControlChars.Quote & "\n NODAL  COORDINATES" & ControlChars.Quote & " ;")
+        PrintLine(f, "puts $fileId " & ControlChars.Quote & "\nNODE    Tag       X          Y          Z\n" & ControlChars.Quote & ";")
         ' Assumes node tags run 1 to nodeNum with no gaps.
         PrintLine(f, "for {set i 1} {$i<=$nodeNum} {incr i 1} {")
         PrintLine(f, "  set x [nodeCoord $i 1];")
@@ -120,9 +120,9 @@ Module OutOpenSees_new
         ' An nDim other than 2 or 3 writes no output line in the loop.
         If nDim = 3 Then
             PrintLine(f, "  set z [nodeCoord $i 3];")
-            PrintLine(f, "puts $fileId " & "[format" & Chr(32) & Chr(34) & "node %5d %10.4f %10.4f %10.4f" & Chr(32) & Chr(34) & Chr(32) & "$i $x $y $z" & Chr(93) & ";")
+            PrintLine(f, "puts $fileId " & "[format" & Chr(32) & ControlChars.Quote & "node %5d %10.4f %10.4f %10.4f" & Chr(32) & ControlChars.Quote & Chr(32) & "$i $x $y $z" & Chr(93) & ";")
         ElseIf nDim = 2 Then
-            PrintLine(f, "puts $fileId " & "[format" & Chr(32) & Chr(34) & "node %5d %10.4f %10.4f" & Chr(32) & Chr(34) & Chr(32) & "$i $x $y " & Chr(93) & ";")
+            PrintLine(f, "puts $fileId " & "[format" & Chr(32) & ControlChars.Quote & "node %5d %10.4f %10.4f" & Chr(32) & ControlChars.Quote & Chr(32) & "$i $x $y " & Chr(93) & ";")
         End If
         PrintLine(f, "}")
     End Sub

@@ -79,7 +79,7 @@ ERR:
         Dim J, k, k0, i1, j2, k1 As Integer
         Dim s As String
         On Error GoTo ERR
-        s = Chr(34)      '双引号
+        s = ControlChars.Quote      '双引号
         k = InStr(foc, s)
         If k > 0 Then
             k0 = kNstr(foc, s) + 1
@@ -213,7 +213,7 @@ ERR:    tm(km + 1) = 0
                 Exit Do
             End If
             c = InputString(f, 1)
-            If c = "," Or c = " " Or c = Chr(13) Or c = Chr(10) Or c = Chr(9) Then
+            If c = "," Or c = " " Or c = ControlChars.Cr Or c = ControlChars.Lf Or c = ControlChars.Tab Then
                 If k = 1 Then
                     k = 2
                 End If
@@ -237,12 +237,12 @@ ERR:    tm(km + 1) = 0
                 Exit Do
             End If
             c = InputString(f, 1)
-            If c = "," Or c = " " Or c = Chr(13) Or c = Chr(10) Or c = Chr(9) Then
+            If c = "," Or c = " " Or c = ControlChars.Cr Or c = ControlChars.Lf Or c = ControlChars.Tab Then
                 If k = 1 Then
                     k = 2
                     ' A token ended by a line break finishes the line; otherwise the rest of the
                     ' line is discarded below.
-                    If c = Chr(13) Or c = Chr(10) Then km = 1
+                    If c = ControlChars.Cr Or c = ControlChars.Lf Then km = 1
                 End If
             Else
                 s = s & c
@@ -257,7 +257,7 @@ ERR:    tm(km + 1) = 0
                 c = InputString(f, 1)
                 ' Stops at the first CR or LF. A following LF is skipped by the next read as a
                 ' leading separator.
-                If c = Chr(13) Or c = Chr(10) Then Exit Do
+                If c = ControlChars.Cr Or c = ControlChars.Lf Then Exit Do
             Loop
         End If
         If s = "" Then s = "0"
