@@ -1,4 +1,4 @@
-/* Stand-in for ExportDXF.dll, the DXF writer that 002_ALTAVEL declares in Common__.vb
+/* Stand-in for ExportDXF.dll, the DXF writer that 002_ALTAVEL declares in Common.DxfDeclaresAndSectionShift.vb
  * (BeginDXFOut, BeginDXFDraw, AddLayer, AddLine, AddArc, AddCircle, AddText, AddPline2D,
  * AddPline, Add3DFace, EndDXFDraw, EndDXFOut). It writes a plain ASCII DXF (R12 layout):
  * a LTYPE/LAYER table of the layers added, then the entities, closed by EOF.
