@@ -279,7 +279,7 @@ Public Class Explorer
                 ExpTree1.RootItem = csi
             ElseIf e.Button = Windows.Forms.MouseButtons.Left Then
                 Event1.WaitOne()
-                ExpTree1.ExpandANode(CType(csi, CShItem))
+                ExpTree1.ExpandANode(csi)
             End If
         Else
             If e.Button = Windows.Forms.MouseButtons.Left Then

@@ -1360,7 +1360,7 @@ checked:
         On Error Resume Next
         ' CurrentRow can be Nothing, for example on a header click. On Error Resume Next skips
         ' that line and the rest runs.
-        Currentrowindex = CInt(Me.GKDY.CurrentRow.Index)
+        Currentrowindex = Me.GKDY.CurrentRow.Index
         If e.RowIndex > -1 Then
             ' kzjmhao is the 1-based case number of the selected row.
             kzjmhao = GKDY.CurrentRow.Index + 1
@@ -1384,7 +1384,7 @@ checked:
             End If
         End If
         If e.KeyCode = Keys.Right Or e.KeyCode = Keys.Left Then
-            col1 = CType(GKDY.CurrentCell.ColumnIndex, Integer)
+            col1 = GKDY.CurrentCell.ColumnIndex
         End If
     End Sub
 
