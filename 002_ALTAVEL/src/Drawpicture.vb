@@ -1008,7 +1008,7 @@ Module Drawpicture
     Public Function GongXian3D1(ByVal wucha As Single, ByVal x1 As Single, ByVal y1 As Single, ByVal x2 As Single, ByVal Y2 As Single, ByVal x3 As Single, ByVal y3 As Single) As Boolean
         Dim angle12 As Single
         angle12 = Math.Abs(Angle_p1_p2(x1, y1, x2, Y2) - Angle_p1_p2(x2, Y2, x3, y3))
-        If angle12 < wucha Or Math.Abs(angle12 - 3.1415927F) < wucha Then
+        If angle12 < wucha Or Math.Abs(angle12 - pi) < wucha Then
             GongXian3D1 = True
         Else
             GongXian3D1 = False
@@ -1024,12 +1024,12 @@ Module Drawpicture
         If Math.Abs(dy) < 0.000001 And Math.Abs(dx) < 0.000001 Then
             Angle_p1_p2 = 0
         ElseIf dy > 0 And Math.Abs(dx) < 0.000001 Then
-            Angle_p1_p2 = 0.5 * 3.1415927F
+            Angle_p1_p2 = 0.5 * pi
         ElseIf dy < 0 And Math.Abs(dx) < 0.000001 Then
-            Angle_p1_p2 = -0.5 * 3.1415927F
+            Angle_p1_p2 = -0.5 * pi
         Else
             Angle_p1_p2 = Math.Atan(dy / dx)
-            If dx < 0 Then Angle_p1_p2 = 3.1415927F + Angle_p1_p2
+            If dx < 0 Then Angle_p1_p2 = pi + Angle_p1_p2
         End If
     End Function
     '---------------------------------------------------------------------
