@@ -1,4 +1,4 @@
-' Analysis run, result views and exports of ALTAVEL (issue: ALTAVEL analysis), behind the
+' Analysis run, result views and exports of ALTAVEL, behind the
 ' licence check: the tests set the model state and call the routines the checks guard.
 Public Class AnalysisTests
 

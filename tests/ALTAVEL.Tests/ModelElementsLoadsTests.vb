@@ -1,7 +1,7 @@
 Imports System.Windows.Forms
 
-' Elements, editing, loads and measuring points, and the bridge-type assistants (issues: ALTAVEL
-' model, BRD beam), run behind the licence and login checks: MainForm is built without its Load.
+' Elements, editing, loads and measuring points, and the bridge-type assistants, run
+' behind the licence and login checks: MainForm is built without its Load.
 Public Class ModelElementsLoadsTests
     Inherits MainFormTest
 

@@ -1,8 +1,8 @@
 Imports System.Drawing
 Imports System.Windows.Forms
 
-' File, view, alignment, material, section and rebar commands of the main window (issue: ALTAVEL
-' model), run behind the login and dongle checks on the program's own MainForm (its default
+' File, view, alignment, material, section and rebar commands of the main window, run
+' behind the login and dongle checks on the program's own MainForm (its default
 ' instance, which the dialogs call back into) without its Load (which asks for the login).
 Public Class ModelFileViewTests
     Implements IDisposable

@@ -1,6 +1,6 @@
 Imports System.Windows.Forms
 
-' The rest of the main window's model commands (issue: ALTAVEL model): status bar, save as and
+' The rest of the main window's model commands: status bar, save as and
 ' the variable-section split, run behind the login and dongle checks on the program's own
 ' MainForm (its default instance) without its Load (which asks for the login).
 Public Class ModelLeftTests

@@ -1,4 +1,4 @@
-' Model-input commands of the main window (issue: ALTAVEL model), run behind the licence and
+' Model-input commands of the main window, run behind the licence and
 ' login checks: the tests build MainForm without its Load (which asks for the login).
 Public Class ModelTests
 

@@ -1,7 +1,7 @@
 Imports System.Drawing
 Imports System.Windows.Forms
 
-' JPG, DXF and contour outputs (issue: ALTAVEL analysis), run from the main window's commands
+' JPG, DXF and contour outputs, run from the main window's commands
 ' behind the login: the window is shown without its Load, which asks for the login.
 Public Class OutputTests
     Inherits MainFormTest

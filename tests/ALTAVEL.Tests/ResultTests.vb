@@ -1,6 +1,6 @@
 Imports System.Windows.Forms
 
-' Result query window (ShowResult3D, issue: ALTAVEL analysis, job 4) on result files written in
+' Result query window (ShowResult3D) on result files written in
 ' the format the readers read: measuring points, section integration and cut, mode and buckling
 ' shapes, grillage beam forces.
 Public Class ResultTests

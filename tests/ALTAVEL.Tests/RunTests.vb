@@ -1,6 +1,6 @@
 Imports System.Windows.Forms
 
-' The analysis run (Kongzhi 计算; issue: ALTAVEL analysis), behind the dongle check and PRIDELIO's
+' The analysis run (Kongzhi 计算), behind the dongle check and PRIDELIO's
 ' licence check: the test sets the FE model as SET3D.GetModel leaves it and calls the routines
 ' the checks guard; and the frequency run of the design-load screen, which has no check. The
 ' solvers are the stand-ins beside ALTAVEL.exe, which take their arguments and input and exit.

@@ -1,4 +1,4 @@
-' Job 1 of MyDll2D.Get2DModel, begun behind its licence check (JIAMI).
+' MyDll2D.Get2DModel, begun behind its licence check (JIAMI).
 Public Class Get2DModelTests
     Private Function NewProjectFolder(ByVal jprc As Integer, ByVal description As String) As String
         Dim dir = Path.Combine(Path.GetTempPath(), "gqjs2d_" & Guid.NewGuid().ToString("N"))

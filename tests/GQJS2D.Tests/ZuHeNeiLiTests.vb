@@ -1,4 +1,4 @@
-' Job 2 of MyDll2D.ZuHeNeiLi, begun behind its licence check (JIAMI): the same routines, in the
+' MyDll2D.ZuHeNeiLi, begun behind its licence check (JIAMI): the same routines, in the
 ' same order, on a project file and a result listing that the test writes.
 Public Class ZuHeNeiLiTests
     ' The solver's listing for the GQA of GqaFile: bars per section end (or, for the stress
