@@ -336,9 +336,8 @@ namespace Geometry
         {
             //被确定的那个点所在的面的法向量必须已知，首先求得已知法向量所在直线的点和要求距离的点的向量
             Point3D p = Point3D.Copy(face1.Point3DList[0]);
-            // When the face has edges, recomputes and stores face1's normal. This changes the caller's face.
-            if (face1.EdgeList != null)
-                face1.GetNormalOfFace(ref face1);
+            // Recomputes and stores face1's normal. This changes the caller's face.
+            face1.GetNormalOfFace(ref face1);
             Vector pt_v = new Vector(pt, p);
             //然后求得刚才的线段与已知法向量的夹角
             float dist = Vector.Dot(pt_v, face1.Normal);
@@ -488,8 +487,9 @@ namespace Geometry
         /// <param name="F"></param>
         public void GetNormalOfFace(ref Face F)
         {
-            // Faces with fewer than 3 edges leave Normal and HaveNormal unchanged.
-            if (F.EdgeList.Count < 3)
+            // Faces with no edge list (made from a point and a normal) or fewer than 3 edges leave
+            // Normal and HaveNormal unchanged.
+            if (F.EdgeList == null || F.EdgeList.Count < 3)
                 return;
             else
             {

@@ -124,8 +124,7 @@ namespace Geometry
         //pt：空间点；face1：空间面
         public static Point3D DtoPaceDY(Point3D pt, Face face1)
         {
-            if (face1.EdgeList != null)
-                face1.GetNormalOfFace(ref face1);
+            face1.GetNormalOfFace(ref face1);
             Vector normal = Vector.Copy(face1.Normal);//获取面的法向量
             normal.Normalize();
             Point3D P = face1.Point3DList[0];//获取面上的任意一点
@@ -267,7 +266,7 @@ namespace Geometry
         public static Point3D GetRotatedPt(float angle, Vector vector, Point3D pt)
         {
             float[,] MatrixOfTransbyAxis = new float[3, 3];
-            vector = new Vector(new Point3D(0, 0, 0), new Point3D(vector.x, vector.y, vector.z));
+            vector = Vector.Copy(vector);
             vector.Normalize();
             float cosA = (float)Math.Cos(angle);
             float sinA = (float)Math.Sin(angle);
