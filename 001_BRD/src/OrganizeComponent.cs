@@ -201,6 +201,12 @@ namespace BRD
         }
 
         /// <summary>
+        /// The layout form that GetValueFromStr reads and the layout boxes accept: comma-separated
+        /// items, each a number or n@number with n a positive integer (an item may be empty).
+        /// </summary>
+        public const string ArrangePattern = @"^([1-9][0-9]*@\d+(\.\d+)?|\d+(\.\d+)?)(,([1-9][0-9]*@\d+(\.\d+)?|\d+(\.\d+)?)?)*$";
+
+        /// <summary>
         /// 从字符串提取值
         /// </summary>
         public static List<float> GetValueFromStr(string str)
@@ -208,7 +214,7 @@ namespace BRD
             // Null or empty input gives an empty list rather than an error.
             if (str == "" || str == null) return new List<float>();
             //按照显示格式逆向分离字符
-            if (!RegularJudge.IsValidString(str, "^([1-9][0-9]*@\\d+(\\.\\d+)?|\\d+(\\.\\d+)?)(,([1-9][0-9]*@\\d+(\\.\\d+)?|\\d+(\\.\\d+)?)?)*$"))
+            if (!RegularJudge.IsValidString(str, ArrangePattern))
             {
                 throw new Exception("请按格式输入，如:100,2@100,5@100,4@400,200,100");
             }

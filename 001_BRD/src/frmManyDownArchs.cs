@@ -1692,7 +1692,7 @@ namespace BRD
         private void txtSpanArrange_TextChanged(object sender, EventArgs e)
         {
             //拱间跨度布置
-            if (RegularJudge.IsValidString(this.txtSpanArrange.Text, "^([1-9][0-9]*@\\d+(\\.\\d+)?|\\d+(\\.\\d+)?)(,([1-9][0-9]*@\\d+(\\.\\d+)?|\\d+(\\.\\d+)?)?)*$")
+            if (RegularJudge.IsValidString(this.txtSpanArrange.Text, OrganizeComponent.ArrangePattern)
               || this.txtSpanArrange.Text == "")
             {
                 List<float> value = OrganizeComponent.GetValueFromStr(txtSpanArrange.Text);
@@ -1725,7 +1725,7 @@ namespace BRD
         //吊杆位置设置
         private void txtLassoSet_TextChanged(object sender, EventArgs e)
         {
-            if (RegularJudge.IsValidString(this.txtLassoSet.Text, "^([1-9][0-9]*@\\d+(\\.\\d+)?|\\d+(\\.\\d+)?)(,([1-9][0-9]*@\\d+(\\.\\d+)?|\\d+(\\.\\d+)?)?)*$")
+            if (RegularJudge.IsValidString(this.txtLassoSet.Text, OrganizeComponent.ArrangePattern)
               || this.txtLassoSet.Text == "")
             {
                 // Both grids are rebuilt with defaults, so any per-row settings are lost.
@@ -1738,7 +1738,7 @@ namespace BRD
         //拱间布置横系梁
         private void txtArchCrossBeamSet_TextChanged(object sender, EventArgs e)
         {
-            if (RegularJudge.IsValidString(this.txtArchCrossBeamSet.Text, "^([1-9][0-9]*@\\d+(\\.\\d+)?|\\d+(\\.\\d+)?)(,([1-9][0-9]*@\\d+(\\.\\d+)?|\\d+(\\.\\d+)?)?)*$")
+            if (RegularJudge.IsValidString(this.txtArchCrossBeamSet.Text, OrganizeComponent.ArrangePattern)
               || this.txtArchCrossBeamSet.Text == "")
             {
                 archCrossBeamSet = OrganizeComponent.GetValueFromStr(txtArchCrossBeamSet.Text);

@@ -351,7 +351,7 @@ namespace BRD
         #region 拱圈跨径分孔
         private void txtSpanArrange_TextChanged(object sender, EventArgs e)
         {
-            if (RegularJudge.IsValidString(txtSpanArrange.Text, @"^([1-9][0-9]*@\d+(\.\d+)?|\d+(\.\d+)?)(,([1-9][0-9]*@\d+(\.\d+)?|\d+(\.\d+)?)?)*$") || txtSpanArrange.Text == "")
+            if (RegularJudge.IsValidString(txtSpanArrange.Text, OrganizeComponent.ArrangePattern) || txtSpanArrange.Text == "")
             {
                 List<float> tmpSpans = OrganizeComponent.GetValueFromStr(txtSpanArrange.Text);
                 // Fewer than two spans leaves archSet and both grids unchanged, even for empty
@@ -389,7 +389,7 @@ namespace BRD
         #region 吊杆间距文本框修改事件
         private void txtLassoSet_TextChanged(object sender, EventArgs e)
         {
-            if (RegularJudge.IsValidString(txtLassoSet.Text, @"^([1-9][0-9]*@\d+(\.\d+)?|\d+(\.\d+)?)(,([1-9][0-9]*@\d+(\.\d+)?|\d+(\.\d+)?)?)*$") || txtLassoSet.Text == "")
+            if (RegularJudge.IsValidString(txtLassoSet.Text, OrganizeComponent.ArrangePattern) || txtLassoSet.Text == "")
             {
                 lassoSet = OrganizeComponent.GetValueFromStr(txtLassoSet.Text);
                 // Both hanger grids are sized to lassoSet.Count, so their row indices line up with
@@ -403,7 +403,7 @@ namespace BRD
         #region 立柱间距文本框修改事件
         private void txtColumnSet_TextChanged(object sender, EventArgs e)
         {
-            if (RegularJudge.IsValidString(txtColumnSet.Text, @"^([1-9][0-9]*@\d+(\.\d+)?|\d+(\.\d+)?)(,([1-9][0-9]*@\d+(\.\d+)?|\d+(\.\d+)?)?)*$") || this.txtColumnSet.Text == "")
+            if (RegularJudge.IsValidString(txtColumnSet.Text, OrganizeComponent.ArrangePattern) || this.txtColumnSet.Text == "")
             {
                 columnSet = OrganizeComponent.GetValueFromStr(txtColumnSet.Text);
                 // The three column grids are kept at one row per column spacing.
@@ -418,7 +418,7 @@ namespace BRD
 
         private void txtArchCrossBeamSet_TextChanged(object sender, EventArgs e)
         {
-            if (RegularJudge.IsValidString(txtArchCrossBeamSet.Text, @"^([1-9][0-9]*@\d+(\.\d+)?|\d+(\.\d+)?)(,([1-9][0-9]*@\d+(\.\d+)?|\d+(\.\d+)?)?)*$") || txtArchCrossBeamSet.Text == "")
+            if (RegularJudge.IsValidString(txtArchCrossBeamSet.Text, OrganizeComponent.ArrangePattern) || txtArchCrossBeamSet.Text == "")
             {
                 archCrossBeamSet = OrganizeComponent.GetValueFromStr(txtArchCrossBeamSet.Text);
                 pictureBox4.Invalidate();

@@ -2138,7 +2138,7 @@ namespace BRD
         private void txtLassoSet_TextChanged(object sender, EventArgs e)
         {
             if (RegularJudge.IsValidString(txtLassoSet.Text,
-                @"^([1-9][0-9]*@\d+(\.\d+)?|\d+(\.\d+)?)(,([1-9][0-9]*@\d+(\.\d+)?|\d+(\.\d+)?)?)*$")
+                OrganizeComponent.ArrangePattern)
                 || txtLassoSet.Text == "")
             {
                 // An accepted change rebuilds both hanger grids with default rows. This discards
@@ -2174,7 +2174,7 @@ namespace BRD
         private void txtColumnSet_TextChanged(object sender, EventArgs e)
         {
             if (RegularJudge.IsValidString(txtColumnSet.Text,
-                @"^([1-9][0-9]*@\d+(\.\d+)?|\d+(\.\d+)?)(,([1-9][0-9]*@\d+(\.\d+)?|\d+(\.\d+)?)?)*$")
+                OrganizeComponent.ArrangePattern)
                 || txtColumnSet.Text == "")
             {
                     // An accepted change rebuilds the column, column cap beam and column cross
@@ -2190,7 +2190,7 @@ namespace BRD
         private void txtArchCrossBeamSet_TextChanged(object sender, EventArgs e)
         {
             if (RegularJudge.IsValidString(txtArchCrossBeamSet.Text,
-                @"^([1-9][0-9]*@\d+(\.\d+)?|\d+(\.\d+)?)(,([1-9][0-9]*@\d+(\.\d+)?|\d+(\.\d+)?)?)*$")
+                OrganizeComponent.ArrangePattern)
                 || txtArchCrossBeamSet.Text == "")
             {
                     // Only the cross beam preview is redrawn on this tab; the grids do not depend

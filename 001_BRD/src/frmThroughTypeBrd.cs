@@ -1175,7 +1175,7 @@ namespace BRD
             // Accepts comma-separated items, each either a number or n@number with n a positive
             // integer; an empty text is also accepted. Invalid text leaves lassoSet and both grids
             // as they were.
-            if (RegularJudge.IsValidString(txtLassoSet.Text, "^([1-9][0-9]*@\\d+(\\.\\d+)?|\\d+(\\.\\d+)?)(,([1-9][0-9]*@\\d+(\\.\\d+)?|\\d+(\\.\\d+)?)?)*$") || this.txtLassoSet.Text == "")
+            if (RegularJudge.IsValidString(txtLassoSet.Text, OrganizeComponent.ArrangePattern) || this.txtLassoSet.Text == "")
             {
                 this.lassoSet = OrganizeComponent.GetValueFromStr(this.txtLassoSet.Text);
 
@@ -1192,7 +1192,7 @@ namespace BRD
         {
             // Same pattern as the hanger layout. An empty text yields the value of GetValueFromStr
             // for "".
-            if (RegularJudge.IsValidString(txtCrossBeamSet.Text, "^([1-9][0-9]*@\\d+(\\.\\d+)?|\\d+(\\.\\d+)?)(,([1-9][0-9]*@\\d+(\\.\\d+)?|\\d+(\\.\\d+)?)?)*$") || this.txtCrossBeamSet.Text == "")
+            if (RegularJudge.IsValidString(txtCrossBeamSet.Text, OrganizeComponent.ArrangePattern) || this.txtCrossBeamSet.Text == "")
             {
                 this.archDivide = OrganizeComponent.GetValueFromStr(this.txtCrossBeamSet.Text);
                 this.pboxArch.Invalidate();
