@@ -166,6 +166,7 @@ Partial Module Assistance
                 End If
             Next
         Next
+        Get3DMxData = True
 10:
     End Function
 
