@@ -15,7 +15,7 @@ Partial Module Assistance
             ' READOUTFILE uses curElement without creating one, so an instance must already be
             ' assigned, as it is here.
             curElement = New openglFramework.Bridge3DShow
-            Dim g_3dWindow As New openglFramework.OpenGLControlProfessional
+            Using g_3dWindow As New openglFramework.OpenGLControlProfessional
             Dim pic_ProgressBar As New System.Windows.Forms.ProgressBar
             '读数据文件
             Get3DMxData()
@@ -57,6 +57,7 @@ Partial Module Assistance
                 Directory.CreateDirectory(SetPath)
             End If
             g_3dWindow.GetPictrue(SetPath & "\" & "三维结构图.jpg")
+            End Using
             GC.Collect()
             GC.WaitForPendingFinalizers()
         Catch ex As Exception
@@ -315,7 +316,10 @@ Partial Module Assistance
             FileStr(3) = Path & "GQJSD.TXT"
 
             FileOpen(NFILE, FileStr(0), OpenMode.Output)
-            If Not WRITEDATAGQJS_GDA(NFILE, 0) Then Exit Function
+            If Not WRITEDATAGQJS_GDA(NFILE, 0) Then
+                FileClose(NFILE)
+                Exit Function
+            End If
             FileClose(NFILE)
             If Not RunGQJS(FileStr) Then Exit Function
 
