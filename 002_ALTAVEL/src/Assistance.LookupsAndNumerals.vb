@@ -109,6 +109,9 @@ Partial Module Assistance
 
         '从文件中得到原始图片   
         Dim initImage As System.Drawing.Image = System.Drawing.Image.FromStream(fromFileStream, True)
+        Dim newImage As System.Drawing.Image = Nothing
+        Dim imgG As Graphics = Nothing
+        Try
 
         '计算等比例缩放的大小   
         Dim newSize As Size
@@ -134,9 +137,9 @@ Partial Module Assistance
         '初始化新创建的缩小图的大小   
         newSize = New Size(CType(newW, Integer), CType(newH, Integer))
         '创建新缩略图   
-        Dim newImage As System.Drawing.Image = New System.Drawing.Bitmap(newSize.Width, newSize.Height)
+        newImage = New System.Drawing.Bitmap(newSize.Width, newSize.Height)
 
-        Dim imgG As Graphics = Graphics.FromImage(newImage)
+        imgG = Graphics.FromImage(newImage)
         imgG.CompositingQuality = CompositingQuality.HighQuality '使图片质量更好   
         imgG.InterpolationMode = InterpolationMode.HighQualityBicubic
         imgG.SmoothingMode = SmoothingMode.HighQuality
@@ -152,15 +155,20 @@ Partial Module Assistance
         Dim b As Brush = New SolidBrush(Color.Black)
         g.DrawString("demo", f, b, 10, 10)
         g.Dispose()
+        f.Dispose()
+        b.Dispose()
 
         '水印操作，这段暂时先不要管   
-        Dim img As System.Drawing.Image = System.Drawing.Image.FromFile("")
-        Dim tg As Graphics = Graphics.FromImage(newImage)
-        tg.DrawImage(img, New Rectangle(newImage.Width - img.Width, newImage.Height - img.Height, img.Width, img.Height), 0, 0, img.Width, img.Height, GraphicsUnit.Pixel)
-        img.Dispose()
-        tg.Dispose()
+        Dim watermarkPath As String = ""
+        If System.IO.File.Exists(watermarkPath) Then
+            Dim img As System.Drawing.Image = System.Drawing.Image.FromFile(watermarkPath)
+            Dim tg As Graphics = Graphics.FromImage(newImage)
+            tg.DrawImage(img, New Rectangle(newImage.Width - img.Width, newImage.Height - img.Height, img.Width, img.Height), 0, 0, img.Width, img.Height, GraphicsUnit.Pixel)
+            img.Dispose()
+            tg.Dispose()
 
-        img.Dispose()
+            img.Dispose()
+        End If
 
         '获取扩展名，这个之前没有，上传的时候只能是JPG的，这里的功能主要是经过这段程序，把.jpg.aspx与.jpg.jpg.aspx全处理成.jpg   
         Dim indexID As Integer = fileSaveUrl.LastIndexOf(".")
@@ -210,10 +218,12 @@ Partial Module Assistance
             newImage.Save(fileSaveUrl, myformat)
         End If
 
-        imgG.Dispose()
-        initImage.Dispose()
-        newImage.Dispose()
         MakeSmallImg = fileExt
+        Finally
+            If imgG IsNot Nothing Then imgG.Dispose()
+            initImage.Dispose()
+            If newImage IsNot Nothing Then newImage.Dispose()
+        End Try
     End Function
     Function GetLoumaNumber(ByVal n As Integer) As String
 
