@@ -191,16 +191,17 @@ Partial Module Assistance
         ReDim JZZLS00(HZGKZS)                            '加载级数数组
         ReDim JZZLXXD00(500, 4, HZGKZS)
         For HZ = 1 To HZGKZS
+            i = 0   '计数器（虚拟梁计数）
+            JZZLS00(HZ) = 0
             For t3 = 1 To JBHZZS(HZ)
                 '计算虚拟梁的截面积
                 dx = Math.Abs(JBHZXXD(t3, 1, HZ) - JBHZXXD(t3, 2, HZ))
                 dy = Math.Abs(JBHZXXD(t3, 3, HZ) - JBHZXXD(t3, 4, HZ))
-                i = 0   '计数器（虚拟梁计数）
                 ' The grid has one virtual beam per unit step in x and y, so the ends are
                 ' inclusive. CInt on a Single rounds half to even, so fractional spans are rounded
                 ' before counting. The count must stay within the 500 rows given by the ReDim
                 ' above.
-                JZZLS00(HZ) = CInt(dx + 1) * CInt(dy + 1)
+                JZZLS00(HZ) = JZZLS00(HZ) + CInt(dx + 1) * CInt(dy + 1)
                 For t0 = 1 To CInt(dx) + 1
                     For t1 = 1 To CInt(dy) + 1
                         i = i + 1
@@ -211,13 +212,17 @@ Partial Module Assistance
                         Else
                             JZZLXXD00(i, 0, HZ) = JBHZXXD(t3, 2, HZ) + t0 - 1
                         End If
-                        JZZLXXD00(i, 1, HZ) = JBHZXXD(t3, 3, HZ) + t1 - 1
+                        If JBHZXXD(t3, 3, HZ) <= JBHZXXD(t3, 4, HZ) Then
+                            JZZLXXD00(i, 1, HZ) = JBHZXXD(t3, 3, HZ) + t1 - 1
+                        Else
+                            JZZLXXD00(i, 1, HZ) = JBHZXXD(t3, 4, HZ) + t1 - 1
+                        End If
                         JZZLXXD00(i, 2, HZ) = 0
                         ' Each virtual beam gets the case's value times dx*dy, shared evenly over
                         ' the grid. For example, x from 2 to 5 (dx=3), y from 1 to 2 (dy=1) and
                         ' value 10 give 4*2=8 beams of 10*3*1/8=3.75 each. If either span is zero,
                         ' every beam of that case gets zero.
-                        JZZLXXD00(i, 3, HZ) = JBHZXXD(t3, 0, HZ) * dx * dy / JZZLS00(HZ)
+                        JZZLXXD00(i, 3, HZ) = JBHZXXD(t3, 0, HZ) * dx * dy / (CInt(dx + 1) * CInt(dy + 1))
                         JZZLXXI00(i, HZ) = 3
                     Next
                 Next
