@@ -133,7 +133,7 @@ Module BMaterialData
         sw.WriteLine(jg)
         ' The header columns must stay in the same order as the values on the value line. Adding a
         ' field means changing both lines.
-        jg = "截面宽度B(mm)" & ss & "截面宽度H(mm)" & ss & "钢筋到边距" & ss & "脚部钢筋直径" & ss & "X方向钢筋1" & ss & "X方向钢筋2" & ss & "Y方向钢筋1" & ss & "Y方向钢筋2" & ss & "划分单元格大小"
+        jg = "截面宽度B(mm)" & ss & "截面高度H(mm)" & ss & "钢筋到边距" & ss & "脚部钢筋直径" & ss & "X方向钢筋1" & ss & "X方向钢筋2" & ss & "Y方向钢筋1" & ss & "Y方向钢筋2" & ss & "划分单元格大小"
         sw.WriteLine(jg)
         jg = Bm_jie.b & ss & Bm_jie.h & ss & Bm_jie.gangjindaobianju & ss & Bm_jie.jiaobuzhijing & ss & Bm_jie.x1 & ss & Bm_jie.x2 & ss & Bm_jie.y1 & ss & Bm_jie.y2 & ss & Bm_jie.danyuangedaxiao
         sw.WriteLine(jg)
