@@ -3,6 +3,8 @@ Imports System.Math
 Public Class BeamEle_cal
      
 
+    Private gridEdited As Boolean = False
+
     Private Sub Lgjmcs_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Lgjmcs.Click
         mainprog.LGJM_YN = True
         HotKey(82)
@@ -12,6 +14,7 @@ Public Class BeamEle_cal
         HXLCLXX.Visible = True
         TextBox1.Visible = True
         TextBox1.Text = "梁格截面数: " + CStr(KJLGJM)
+        gridEdited = False
         HXLCLXX.RowCount = KJLGJM
 
         Dim i As Integer
@@ -55,6 +58,7 @@ Public Class BeamEle_cal
     Private Sub LGJMTXJS()   '通过“横截面总数目”及“横截面信息矩阵”计算梁格截面几何类型
         LGXSECTION()
         TextBox1.Text = "桥面系非桥面系单元横向分段后截面几何类型数: " + CStr(KJLGJM)
+        gridEdited = False
         HXLCLXX.RowCount = KJLGJM
 
         Dim i As Integer
@@ -119,14 +123,18 @@ Public Class BeamEle_cal
 
         PictureNew = True
         PictureNewS1 = True
-        ' Runs on every activation, so unsaved grid edits are replaced by the stored values
-        ' whenever the window regains focus.
-        FormLoad()
+        ' Refills the grid from the stored values on activation only while the user has no
+        ' unsaved grid edits.
+        If Not gridEdited Then FormLoad()
         HZGK = 0
         YXX_YN = False
         row2 = 0
         MainForm.ReDraw()
         adjugN = New Boolean(0) {}
+    End Sub
+
+    Private Sub HXLCLXX_CellBeginEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellCancelEventArgs) Handles HXLCLXX.CellBeginEdit
+        gridEdited = True
     End Sub
 
     Private Sub HXLCLXX_CellClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles HXLCLXX.CellClick
