@@ -267,8 +267,7 @@ Module Bqiujieface
         sw.WriteLine(jg)
         jg = "迭代方法" & ss & "自由度优化策略" & ss & "约束处理方法" & ss & "收敛控制选项" & ss & "收敛容差" & ss & "最大迭代次数" & ss & "输出每个迭代步信息"
         sw.WriteLine(jg)
-        ' Bjisuan_shuchumeigediedaikongzhi is written here and again as the last value of the
-        ' stability section.
+        ' Bjisuan_shuchumeigediedaikongzhi is written here as the last value of this line.
         jg = Bjisuan_diedaikongzhi & ss & Bjisuan_ziyoukongzhi & ss & Bjisuan_yueshuceluokongzhi & ss & Bjisuan_shouliankongzhikongzhi & ss & Bjisuan_Timekong.shoulian & ss & Bjisuan_Timekong.diedai & ss & Bjisuan_shuchumeigediedaikongzhi
         sw.WriteLine(jg)
         jg = "求解器"
@@ -291,7 +290,7 @@ Module Bqiujieface
         sw.WriteLine(jg)
         jg = "自由度预测" & ss & "失稳判别准则" & ss & "失稳特征控制" & ss & "最大分支点数" & ss & "最大极值点数" & ss & "输出每个分支点信息"
         sw.WriteLine(jg)
-        jg = Bjisuan_ziyouduceshi & ss & Bjisuan_shihengpanbie & ss & Bjisuan_shihengkongzhi & ss & bjisuan_zuidafenzhi & ss & bjisuan_zuidajizhijiedian & ss & Bjisuan_shuchumeigediedaikongzhi
+        jg = Bjisuan_ziyouduceshi & ss & Bjisuan_shihengpanbie & ss & Bjisuan_shihengkongzhi & ss & bjisuan_zuidafenzhi & ss & bjisuan_zuidajizhijiedian & ss & Bjisuan_shuchufenzhidian
         sw.WriteLine(jg)
         jg = "弧长法选项"
         sw.WriteLine(jg)
