@@ -229,7 +229,7 @@ Public Class Cedianbz
 
         ' i keeps its value after the loop. It is JE0 + 1 when no element enclosed the point,
         ' otherwise the index of the enclosing element.
-        If (d > dmin) And (i > JE0 - JSCB) Then
+        If (d > dmin) And (i > JE0) Then
             If icd <> -1 Then
                 MsgBox(icd + 1 & " 号测点不在结构上 !", , "桥梁荷载试验分析系统——BLT")
             End If
@@ -455,7 +455,7 @@ L0:         MsgBox("输入数据有误！", , "桥梁荷载试验分析系统—
     ''' </summary>
     Private Function Enterexit(ByVal queding As Boolean) As Boolean   '取得所有参数
         On Error GoTo L1
-        Dim i As Integer, j As Integer, cedianshu0 As Integer
+        Dim i As Integer, j As Integer, cedianshu0 As Integer, cdBacked As Boolean
         Dim x0 As Single, y0 As Single, z0 As Single, x1 As Single, y1 As Single, h As Single
         enterexit = False
         HZGK = GKCOMBOX.Text
@@ -474,6 +474,7 @@ L0:         MsgBox("输入数据有误！", , "桥梁荷载试验分析系统—
         ' The backup has to be taken before the ReDim below, which clears the live arrays. The *0
         ' copies are then the only source for the other load cases' points.
         BackupCD()
+        cdBacked = True
         ' Points are stored grouped by load case in ascending order, so changing this case's count
         ' shifts every later case. cedianshu0 is that shift. Example: case 3 had 5 points and now
         ' has 7, so cedianshu0 = 2 and old point 16 becomes point 18.
@@ -571,7 +572,8 @@ L0:
         SAVEBAK()
         Exit Function
 ' Any conversion error in the grid or in Text1 ends here, and the function returns False.
-L1:     MsgBox("输入数据有误 !", , "桥梁荷载试验分析系统——BLT")
+L1:     If cdBacked Then RestoreCD()
+        MsgBox("输入数据有误 !", , "桥梁荷载试验分析系统——BLT")
     End Function
 
     Private Sub cedianbz_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
@@ -811,8 +813,8 @@ L0:     MsgBox("输入数据有误 !", , "桥梁荷载试验分析系统——BL
     End Sub
 
     ''' <summary>
-    ''' Copies the live point arrays into the *0 copies. Index 0 of each array, including GKCD0(0),
-    ''' is not copied.
+    ''' Copies the live point arrays into the *0 copies. Index 0 of the point arrays is not copied;
+    ''' GKCD0(0) is.
     ''' </summary>
     Public Sub BackupCD()
         On Error Resume Next
@@ -826,7 +828,7 @@ L0:     MsgBox("输入数据有误 !", , "桥梁荷载试验分析系统——BL
                 CedianXXD0(i, j) = CedianXXD(i, j)
             Next
         Next
-        For i = 1 To HZGKZS
+        For i = 0 To HZGKZS
             GKCD0(i) = GKCD(i)
         Next
     End Sub
@@ -844,7 +846,7 @@ L0:     MsgBox("输入数据有误 !", , "桥梁荷载试验分析系统——BL
                 CedianXXD(i, j) = CedianXXD0(i, j)
             Next
         Next
-        For i = 1 To HZGKZS
+        For i = 0 To HZGKZS
             GKCD(i) = GKCD0(i)
         Next
     End Sub
@@ -883,15 +885,19 @@ L0:     MsgBox("输入数据有误 !", , "桥梁荷载试验分析系统——BL
         s = CDBZXXB.Rows(r).Cells(2).Value.ToString
         ' Acts only while is_Change_Data is set, which the dirty-state handler does on a user
         ' edit. Choosing 位移 also sets the horizontal angle to 90, the value auto placement uses.
-        ' The row maps to global index r + 1.
+        ' The row maps to global index f + r + 1, where f counts the points of earlier load cases.
+        Dim f As Integer = 0
+        For g As Integer = 1 To HZGK - 1
+            f = f + GKCD(g)
+        Next
         If c = 2 And s = "位移" And is_Change_Data = True Then
             CDBZXXB.Rows(r).Cells(7).Value = "90"
             Currentrowindex = r
-            CedianXXI(Currentrowindex + 1) = 2
+            CedianXXI(f + Currentrowindex + 1) = 2
             MainForm.ReDraw()
         ElseIf c = 2 And s = "应力" And is_Change_Data = True Then
             Currentrowindex = r
-            CedianXXI(Currentrowindex + 1) = 1
+            CedianXXI(f + Currentrowindex + 1) = 1
             MainForm.ReDraw()
         End If
     End Sub
@@ -1003,7 +1009,7 @@ L0:     MsgBox("输入数据有误 !", , "桥梁荷载试验分析系统——BL
                 End If
             Next
             ' H2 and H3 are the first lines longer than deltax after and before H1.
-            For i = H1(j) + 1 To (j - 1) * XIANSHU / col1 + j * XIANSHU / col1
+            For i = H1(j) + 1 To j * XIANSHU / col1
                 ddx = Drawpicture.Distance2D(JiemianTX(i, 1), JiemianTX(i, 2), JiemianTX(i, 3), JiemianTX(i, 4))
                 If ddx > deltax Then H2(j) = i : Exit For
             Next
@@ -1106,7 +1112,7 @@ L0:     MsgBox("输入数据有误 !", , "桥梁荷载试验分析系统——BL
                     dmin = JiemianTX(i, 2) + JiemianTX(i, 4) : H1(j) = i
                 End If
             Next
-            For i = H1(j) + 1 To (j - 1) * XIANSHU / col1 + j * XIANSHU / col1
+            For i = H1(j) + 1 To j * XIANSHU / col1
                 ddx = Drawpicture.Distance2D(JiemianTX(i, 1), JiemianTX(i, 2), JiemianTX(i, 3), JiemianTX(i, 4))
                 If ddx > deltax Then H2(j) = i : Exit For
             Next
