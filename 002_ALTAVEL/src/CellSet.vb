@@ -16,8 +16,8 @@ Public Class CellSet
     Public Sub New(ByVal Trusswidth As Single, ByVal Beamwidth As Single, ByVal TrussColor As Color, ByVal BeamColor As Color, ByVal GangBColor As Color, ByVal LunKColor As Color, ByVal ShowWay As Integer, ByVal IsaddGB As Boolean, ByVal IsAddLK As Boolean)
 
         InitializeComponent()
-        BeamWidth = Beamwidth
-        TrussWidth = Trusswidth
+        Me.BeamWidth = Beamwidth
+        Me.TrussWidth = Trusswidth
         Me.BeamColor = BeamColor
         Me.TrussColor = TrussColor
 
@@ -37,9 +37,14 @@ Public Class CellSet
     End Sub
 
     Private Sub BtnSure_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnSure.Click
-        ' Empty or non-numeric text throws here, before any field below or IsDone is set.
-        BeamWidth = Convert.ToDouble(TxtBeamCellRadius.Text)
-        TrussWidth = Convert.ToDouble(TxtTrussCellRadius.Text)
+        ' Empty or non-numeric text keeps the dialog open, before any field below or IsDone is set.
+        Dim bw, tw As Single
+        If Not Single.TryParse(TxtBeamCellRadius.Text, bw) OrElse Not Single.TryParse(TxtTrussCellRadius.Text, tw) Then
+            MsgBox("输入数据有误 !", , "桥梁荷载试验分析系统——BLT")
+            Exit Sub
+        End If
+        BeamWidth = bw
+        TrussWidth = tw
         ' Colours are read back from the button backgrounds that Load filled, so a colour not
         ' picked again comes back unchanged.
         TrussColor = BtnTrussCellcolr.BackColor

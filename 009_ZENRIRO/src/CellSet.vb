@@ -19,7 +19,12 @@ Public Class CellSet
     '点击"确定"按钮
     Private Sub BtnSure_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnSure.Click
         '设置梁（杆）单元半径
-        Me.BeamWidth = Convert.ToSingle(Me.TxtBeamCellRadius.Text)
+        Dim bw As Single
+        If Not Single.TryParse(Me.TxtBeamCellRadius.Text, bw) Then
+            MsgBox("输入数据有误 !", , Drawpicture.TileName)
+            Exit Sub
+        End If
+        Me.BeamWidth = bw
         '设置完毕
         Me.IsDone = True
         '关闭窗口
