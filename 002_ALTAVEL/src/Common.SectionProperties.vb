@@ -53,8 +53,8 @@ Partial Module Common
                 Next
             Next
         ElseIf m = 1 Then
-            ' Only endpoints with y below KB1 count. With ss1 = -2 and ss2 = 8, KB1 = 4.2.
-            KB1 = 0.7 * ss1 + 0.7 * ss2
+            ' Only endpoints with y below KB1 count. With ss1 = -2 and ss2 = 8, KB1 = 1.0.
+            KB1 = 0.7 * ss1 + 0.3 * ss2
             For k = 1 To XIANSHU Step j
                 For Jd2 = 0 To 2 Step 2
                     If ss3 > JiemianTX(k, 1 + Jd2) And JiemianTX(k, 2 + Jd2) < KB1 Then ss3 = JiemianTX(k, 1 + Jd2)
@@ -91,7 +91,7 @@ Partial Module Common
         If SSC(3, ks2) < 0 Then
             If SSC(3, ks2) < -10 Then
                 Sx = 0 : Sy = 0 : Area(0) = 0 : IXX(0) = 0 : IYY(0) = 0 : IZZ(0) = 0
-                ss = -1000 : ss1 = 1000 : KB = -1000 : KB2 = 1000
+                ss = -1000 : ss1 = 1000 : KB = -1000 : KB2 = 1000 : ss3 = 1000 : ss4 = -1000
                 For xin = ks1 To ks2
                     ' Points pair up as segment ends at even and odd offsets from ks1. Thickness
                     ' comes from SSC(3) of the first point of each pair. With an odd count the
