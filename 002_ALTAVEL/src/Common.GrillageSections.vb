@@ -126,6 +126,8 @@ a1:
                 ' failed.
                 If Area(1) < 0.0001 Then
                     MsgBox(JEOR(i, 3) & " 号截面和 " & JEOR(i, 4) & "号截面几何特性计算有误！请检查数据!")
+                    MainForm.ToolStripStatusLabel.Text = ""
+                    MainForm.Cursor = Cursors.Default
                     Exit Sub
                 End If
             End If
