@@ -33,9 +33,10 @@ Partial Module Common
                 ' or last deck element for QUYU.
                 If XX < SXZ(1, 1) Then XX = XX + 0.005
                 If XX > SXZ(JED, 5) Then XX = XX - 0.005
-                large = False
+                large = False : JMTM = 0
                 For i = 1 To JED + FJED
                     If QUYU(XX, YY, SXZ(i, 1), SXZ(i, 3), SXZ(i, 5), SXZ(i, 7), SXZ(i, 6), SXZ(i, 8), SXZ(i, 2), SXZ(i, 4)) = True Then
+                        JMTM = i
                         ' Secondary elements count only when ZHQMXTRUE marks them.
                         If i <= JED Or (i > JED And ZHQMXTRUE(i)) Then
                             large = True : JMTM = i
@@ -127,7 +128,7 @@ Partial Module Common
                                         ' minus half the section width.
                                         x0 = -0.5 * (QMXHXFDSHU - 1) * QMXHXFDJU : NNJS = QMXHXFDSHU : Yw = QMXHXFDJU
                                     Else
-                                        Yw = JieMianKuanDu(NDJS, Mp + 1, 1, 0, x0) : x0 = -0.5 * Yw : NNJS = 2
+                                        Yw = JieMianKuanDu(JMTM, Mp + 1, 1, 0, x0) : x0 = -0.5 * Yw : NNJS = 2
                                     End If
                                     For j = 1 To NNJS
                                         ZCHGJYZS = ZCHGJYZS + 1 : TYZD(ZCHGJYZS, 0) = SXZ(JMTM, 4 * Mp + 2)
@@ -206,7 +207,7 @@ Partial Module Common
                                         For CC = LSS To CCW Step 2
                                             ZCHGJYZS = ZCHGJYZS + 1 : TYZD(ZCHGJYZS, 0) = XX
                                             TYZD(ZCHGJYZS, 1) = x0 + CC * v
-                                            TYZD(ZCHGJYZS, 2) = YY - LiMianZuoBiao_Z(LXJH, XX)
+                                            TYZD(ZCHGJYZS, 2) = YY
                                             If i = 2 Then Tzd(ZCHGJYZS, 0) = 1
                                             If i = 5 Then Tzd(ZCHGJYZS, 0) = 2
                                             If i = 3 Then Tzd(ZCHGJYZS, 0) = 3
@@ -214,6 +215,7 @@ Partial Module Common
 
                                         x0 = x0 + FQMXDYXXD(JMTM, Mp)
                                     Next j
+                                    JMTM = JMTM + JED
                                 End If
                             ElseIf JSCB > 0 Then
                                 XX = SXZ(JE0 + jW, 1) : YY = SXZ(JE0 + jW, 3)
