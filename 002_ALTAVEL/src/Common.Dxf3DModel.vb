@@ -29,7 +29,12 @@ Partial Module Common
             Call SAVEG10BAK() '备份工程文件
             Call OPENBLTBAK() '数组的内容恢复
             ' Returns False without any message.
-            If SET3D.GetModel(False, JMWGLX, XYZ_Ele) = False Then Exit Function
+            If SET3D.GetModel(False, JMWGLX, XYZ_Ele) = False Then
+                MainForm.Cursor = System.Windows.Forms.Cursors.Default
+                SHITIDYCD = oldxxbl
+                SHITIDYCC = oldyybl
+                Exit Function
+            End If
             Call BeginDXFOut(OUTPath & "PRIDELIOModel.dxf")
             stuff1 = "PRIDELIOModel.dxf"
             ' k is a running element index across all groups of one type, so it restarts at -1 for
@@ -89,6 +94,8 @@ Partial Module Common
             ' Ends the output even when writing fails part way. The function then returns False.
             Call EndAcad()
             MainForm.Cursor = System.Windows.Forms.Cursors.Default
+            SHITIDYCD = oldxxbl
+            SHITIDYCC = oldyybl
             MsgBox("三维DXF模型文件输出失败！", MsgBoxStyle.Exclamation, "桥梁荷载试验分析系统——BLT")
             Exit Function
         End Try
