@@ -50,8 +50,14 @@ Partial Module Common
         ' Mmax, matching the axial, shear and moment labels above. Any other code takes the Else
         ' branch.
         If JTST(HZGK, 4) < 3 Then
-            Aline(weiyiduan(0, 0), weiyiduan(0, 1) / XX, weiyiduan(0, 0), 0, "影响线")
-            Aline(weiyiduan(JED + 1, 0), weiyiduan(0, 1) / XX, weiyiduan(JED + 1, 0), 0, "影响线")
+            Dim YC As Integer = 0, YM As Single = 0
+            If JTST(HZGK, 4) = 2 Then YC = 1 : YM = Nmax
+            If JTST(HZGK, 4) = 1 Then YC = 2 : YM = Qmax
+            If JTST(HZGK, 4) = 0 Then YC = 3 : YM = Mmax
+            If YM > 0 Then
+                Aline(weiyiduan(0, 0), weiyiduan(0, YC) / YM * BL, weiyiduan(0, 0), 0, "影响线")
+                Aline(weiyiduan(JED + 1, 0), weiyiduan(JED + 1, YC) / YM * BL, weiyiduan(JED + 1, 0), 0, "影响线")
+            End If
             ' The max > 0 tests keep a zero maximum out of the divisor, so that curve is simply
             ' not drawn.
             If JTST(HZGK, 4) = 2 And Nmax > 0 Then
@@ -110,9 +116,9 @@ Partial Module Common
         Else
             ' This branch always plots the shear column scaled by Qmax, and it starts from point 1
             ' rather than point 0.
-            Aline(weiyiduan(1, 0), weiyiduan(0, 2) / XX, weiyiduan(1, 0), 0, "影响线")
-            Aline(weiyiduan(JED + 1, 0), weiyiduan(0, 2) / XX, weiyiduan(JED + 1, 0), 0, "影响线")
-            Aline(weiyiduan(Qi, 0), weiyiduan(Qi, 2) / Qmax * BL, weiyiduan(Qi, 0), 0, "影响线")
+            If Qmax > 0 Then Aline(weiyiduan(1, 0), weiyiduan(1, 2) / Qmax * BL, weiyiduan(1, 0), 0, "影响线")
+            If Qmax > 0 Then Aline(weiyiduan(JED + 1, 0), weiyiduan(JED + 1, 2) / Qmax * BL, weiyiduan(JED + 1, 0), 0, "影响线")
+            If Qmax > 0 Then Aline(weiyiduan(Qi, 0), weiyiduan(Qi, 2) / Qmax * BL, weiyiduan(Qi, 0), 0, "影响线")
             X1 = weiyiduan(Qi, 0) - 2 * DYCD : Y1 = 0.5 * DXY
             YX = Format(weiyiduan(Qi, 0), "0.00")
             AText(X1, Y1, DXY, KX, YX, 0, "影响线")
@@ -127,7 +133,7 @@ Partial Module Common
             Aline(weiyiduan(JED + 1, 0) + 0.5 * DYCD, -0.1 * DYCD, weiyiduan(JED + 1, 0) + 0.9 * DYCD, 0, "标线")
             AText(weiyiduan(JED + 1, 0) + 0.4 * DYCD, 0.5 * DXY, DXY, KX, "x", 0, "文本")
             For N = 2 To JED + 1
-                Aline(weiyiduan(N - 1, 0), weiyiduan(N - 1, 2) / Qmax * BL, weiyiduan(N, 0), weiyiduan(N, 2) / Qmax * BL, "影响线")
+                If Qmax > 0 Then Aline(weiyiduan(N - 1, 0), weiyiduan(N - 1, 2) / Qmax * BL, weiyiduan(N, 0), weiyiduan(N, 2) / Qmax * BL, "影响线")
             Next
             X = weiyiduan(1, 0) : Y1 = -1.5 * DXY
             For N = 1 To 11
@@ -164,6 +170,7 @@ Partial Module Common
 L0:
 100:
         ' From here on, an error shows the message at L1 and resets the cursor.
+        On Error GoTo -1
         On Error GoTo L1
         Dim Y0 As Single, X0 As Single
         ' Subtracting Y0 from every Y places the elevation 30*DXY below the last text line.
@@ -191,9 +198,6 @@ L0:
                 Aline(SXZ(N, 5), SXZ(N, 7) - Y0, SXZ(N, 6), SXZ(N, 8) - Y0, ABCX)
                 Aline(SXZ(N, 6), SXZ(N, 8) - Y0, SXZ(N, 2), SXZ(N, 4) - Y0, ABCX)
 
-                ' The layer switch comes after element JED's own lines, so JED stays on the deck
-                ' layer and only later elements move.
-                If N = JED Then ABCX = "非桥面系"
                 If danyuanhao Then
                     X1 = 0.25 * (SXZ(N, 1) + SXZ(N, 2) + SXZ(N, 5) + SXZ(N, 6))
                     Y1 = 0.25 * (SXZ(N, 3) + SXZ(N, 4) + SXZ(N, 7) + SXZ(N, 8)) - Y0
@@ -202,6 +206,9 @@ L0:
                     AText(X1, Y1 - 0.3 * zfgd, zfgd, KX, YX, 1, "单元号")
                 End If
             End If
+            ' The layer switch comes after element JED's own lines, so JED stays on the deck
+            ' layer and only later elements move.
+            If N = JED Then ABCX = "非桥面系"
         Next N
         ABCX = "单元号"
         ' JTST(HZGK,1) picks the element group: 0 uses the number as is, 1 offsets it by JED, 2
@@ -244,6 +251,7 @@ L0:
                     Next j1
                 End If
             Next J
+            If NJ = 0 Then Continue For
             X2 = X2 / NJ : Y2 = Y2 / NJ - Y0
             ' Y3 keeps the lowest node, which later places the plan view.
             If Y3 > Y2 Then Y3 = Y2
@@ -396,8 +404,9 @@ L0:
         '车辆
         Dim QCKD As Single
 
-        ABCX = "汽车" : BKD = QCLXD(QCHZXXI(N, 1, HZGK), 1) / 2 '半车宽
+        ABCX = "汽车"
         For N = 1 To QCHZS(HZGK)
+            BKD = QCLXD(QCHZXXI(N, 1, HZGK), 1) / 2 '半车宽
             X0 = QCHZXXD(N, 1, HZGK) : JMKD = X0
             For J = 1 To 5 '计算每辆车竖向集中力的位置
                 If J > 1 Then
@@ -446,6 +455,7 @@ L0:
 L1:
         MsgBox("影响线数据有误，无法形成计算结果.dxf文件！重新计算后再试 ！", 0, "桥梁荷载试验分析系统——BLT")
         MainForm.Cursor = Cursors.Default
+        EndAcad()
     End Sub
 
 End Module
