@@ -39,9 +39,8 @@ Partial Module Common
     ''' drawing is refreshed before or after the shift.
     ''' </summary>
     Public Sub CHANGE_BKD_ZZD()
-        ' A failing statement is skipped and the loop carries on, so a bad section can be left
-        ' partly shifted without notice.
-        On Error Resume Next
+        ' A failing statement stops the loop and the error is passed on to the caller.
+        On Error GoTo 0
 
         Dim ZGAO As Single
         Dim i, j, n As Integer
