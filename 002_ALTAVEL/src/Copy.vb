@@ -17,9 +17,13 @@ Public Class Copy
         Dim BinCi2 As Integer, ZuiZhongSi As Integer
         Dim I As Integer
         Dim FinallyNo As Integer, XianShi As Integer
+        Dim QiShi As Integer, JieShu As Integer, BuChang As Integer
         Dim ZhuangHao As Single
-        ' Text boxes convert implicitly, so non-numeric text throws an InvalidCastException here
-        ' and no check below runs.
+        ' Text boxes convert implicitly, so non-numeric text is rejected before the conversion.
+        If Not (IsNumeric(Text1.Text) And IsNumeric(Text2.Text) And IsNumeric(Text3.Text) And IsNumeric(Text4.Text)) Then
+            MsgBox("输入数据有误！请输入数值", , "桥梁荷载试验分析系统——BLT")
+            Exit Sub
+        End If
         BinCi1 = Text1.Text
         BinCi2 = Text2.Text
         XianShi = Text3.Text
@@ -44,15 +48,26 @@ Public Class Copy
         ' Last row number written. For example, copying rows 2 to 4 after row 10 gives 10 + 4 - 2
         ' + 1 = 13, so rows 11 to 13 are written.
         FinallyNo = XianShi + BinCi2 - BinCi1 + 1
+        ' When the target lies after the source start, rows are written from the last one back,
+        ' so no source row is overwritten before it is read.
+        If XianShi >= BinCi1 Then
+            QiShi = FinallyNo
+            JieShu = XianShi + 1
+            BuChang = -1
+        Else
+            QiShi = XianShi + 1
+            JieShu = FinallyNo
+            BuChang = 1
+        End If
         If FinallyNo > BiaoGe.RowCount Then
             ' The limit of 100 applies only to ww 301 and 302, and only when the table must grow;
             ' other tables grow without a limit.
-            If ww = 301 AndAlso (FinallyNo < 0 Or FinallyNo >= 100) Then
-                MsgBox("集中荷载数 " & CInt(Text1.Text) & " 不得超出系统容许值范围 " & 1 & " ～ " & 100 & "，请调整 ！", , "桥梁荷载试验分析系统——BLT")
+            If ww = 301 AndAlso (FinallyNo < 0 Or FinallyNo > 100) Then
+                MsgBox("集中荷载数 " & FinallyNo & " 不得超出系统容许值范围 " & 1 & " ～ " & 100 & "，请调整 ！", , "桥梁荷载试验分析系统——BLT")
                 HZ.Text2.Focus()
                 Exit Sub
-            ElseIf ww = 302 AndAlso (FinallyNo < 0 Or FinallyNo >= 100) Then
-                MsgBox("汽车荷载数 " & CInt(Text2.Text) & " 不得超出系统容许值范围 " & 1 & " ～ " & 100 & "，请调整 ！", , "桥梁荷载试验分析系统——BLT")
+            ElseIf ww = 302 AndAlso (FinallyNo < 0 Or FinallyNo > 100) Then
+                MsgBox("汽车荷载数 " & FinallyNo & " 不得超出系统容许值范围 " & 1 & " ～ " & 100 & "，请调整 ！", , "桥梁荷载试验分析系统——BLT")
                 HZ.Text1.Focus()
                 Exit Sub
             Else
@@ -69,7 +84,7 @@ Public Class Copy
             End If
             ' Source row index I - XianShi + BinCi1 - 2 is zero-based: for I = XianShi + 1 it
             ' reads row number BinCi1, and each later target reads the next source row.
-            For I = XianShi + 1 To FinallyNo
+            For I = QiShi To JieShu Step BuChang
                 BiaoGe.Rows(I - 1).Cells(0).Value = Format(I, "0")
                 ZhuangHao = BiaoGe.Item(1, I - XianShi + BinCi1 - 2).Value
                 If Option1.Checked Then
@@ -90,7 +105,7 @@ Public Class Copy
             If CInt(HZ.Text5.Text) < FinallyNo Then
                 HZ.Text5.Text = FinallyNo
             End If
-            For I = XianShi + 1 To FinallyNo
+            For I = QiShi To JieShu Step BuChang
                 BiaoGe.Rows(I - 1).Cells(0).Value = Format(I, "0")
                 ZhuangHao = BiaoGe.Item(1, I - XianShi + BinCi1 - 2).Value
                 If Option1.Checked Then
@@ -109,7 +124,7 @@ Public Class Copy
             If CInt(HZ.Text1.Text) < FinallyNo Then
                 HZ.Text1.Text = FinallyNo
             End If
-            For I = XianShi + 1 To FinallyNo
+            For I = QiShi To JieShu Step BuChang
                 BiaoGe.Rows(I - 1).Cells(0).Value = Format(I, "0")
                 ' In this table the chainage is column 3; columns 1, 2 and 4 are copied unchanged.
                 BiaoGe.Rows(I - 1).Cells(1).Value = BiaoGe.Item(1, I - XianShi + BinCi1 - 2).Value
@@ -132,7 +147,7 @@ Public Class Copy
             If CInt(SYhezaiDef.TextQCLX.Text) < FinallyNo Then
                 SYhezaiDef.TextQCLX.Text = FinallyNo
             End If
-            For I = XianShi + 1 To FinallyNo
+            For I = QiShi To JieShu Step BuChang
                 BiaoGe.Rows(I - 1).Cells(0).Value = Format(I, "0")
                 For ZuiZhongSi = 1 To 10
                     BiaoGe.Rows(I - 1).Cells(ZuiZhongSi).Value = BiaoGe.Item(ZuiZhongSi, I - XianShi + BinCi1 - 2).Value
@@ -143,7 +158,7 @@ Public Class Copy
             If CInt(GkDef.Text1.Text) < FinallyNo Then
                 GkDef.Text1.Text = FinallyNo
             End If
-            For I = XianShi + 1 To FinallyNo
+            For I = QiShi To JieShu Step BuChang
                 BiaoGe.Rows(I - 1).Cells(0).Value = Format(I, "0")
                 For ZuiZhongSi = 1 To 6
                     BiaoGe.Rows(I - 1).Cells(ZuiZhongSi).Value = BiaoGe.Item(ZuiZhongSi, I - XianShi + BinCi1 - 2).Value
@@ -156,7 +171,7 @@ Public Class Copy
             If CInt(Cedianbz.Text1.Text) < FinallyNo Then
                 Cedianbz.Text1.Text = FinallyNo
             End If
-            For I = XianShi + 1 To FinallyNo
+            For I = QiShi To JieShu Step BuChang
                 BiaoGe.Rows(I - 1).Cells(0).Value = Format(I, "0")
                 ' The name is rebuilt from the new row number instead of copied.
                 BiaoGe.Rows(I - 1).Cells(1).Value = "测点" & I
@@ -177,7 +192,7 @@ Public Class Copy
             If CInt(JfQyBz.Text1.Text) < FinallyNo Then
                 JfQyBz.Text1.Text = FinallyNo
             End If
-            For I = XianShi + 1 To FinallyNo
+            For I = QiShi To JieShu Step BuChang
                 BiaoGe.Rows(I - 1).Cells(0).Value = Format(I, "0")
                 BiaoGe.Rows(I - 1).Cells(1).Value = BiaoGe.Item(1, I - XianShi + BinCi1 - 2).Value
                 ' Both columns 2 and 3 hold chainages and receive the same shift or mirror.
@@ -288,7 +303,7 @@ Public Class Copy
 
     Private Sub Option1_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Option1.KeyDown
         Dim KeyCode As Integer
-        Call HotKey(KeyCode)
+        Call HotKey(e.KeyCode)
     End Sub
 
     Private Sub Option2_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Option2.CheckedChanged
@@ -298,7 +313,7 @@ Public Class Copy
 
     Private Sub Option2_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Option2.KeyDown
         Dim keycode As Integer
-        Call HotKey(keycode)
+        Call HotKey(e.KeyCode)
     End Sub
 
     Private Sub Text5_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs)
@@ -308,22 +323,22 @@ Public Class Copy
 
     Private Sub Text1_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Text1.KeyDown
         Dim keycode As Integer
-        Call HotKey(keycode)
+        Call HotKey(e.KeyCode)
     End Sub
 
     Private Sub Text2_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Text2.KeyDown
         Dim keycode As Integer
-        Call HotKey(keycode)
+        Call HotKey(e.KeyCode)
     End Sub
 
     Private Sub Text3_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Text3.KeyDown
         Dim KeyCode As Integer
-        Call HotKey(KeyCode)
+        Call HotKey(e.KeyCode)
     End Sub
 
     Private Sub Text4_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Text4.KeyDown
         Dim KeyCode As Integer
-        Call HotKey(KeyCode)
+        Call HotKey(e.KeyCode)
     End Sub
 
     Private Sub Option1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Option1.CheckedChanged
