@@ -43,6 +43,12 @@ Public Class CopyGJ
             yylSTRs(i) = yylSTR(i)
         Next i
 
+        If Not (IsNumeric(Text1.Text) And IsNumeric(Text2.Text) And IsNumeric(Text3.Text) And IsNumeric(Text6.Text)) _
+            Or (Option1.Checked And Not (IsNumeric(Text4.Text) And IsNumeric(Text5.Text))) Then
+            MsgBox("输入数据错！", , "桥梁荷载试验分析系统——BLT")
+            Exit Function
+        End If
+
         KT2 = CInt(Text1.Text)
         If KT2 > JC0 Or KT2 < 0 Then
             MsgBox("参考钢筋组号错！", , "桥梁荷载试验分析系统——BLT")
@@ -51,6 +57,21 @@ Public Class CopyGJ
 
         GC = CInt(Text6.Text)
         a = CSng(Text2.Text)
+
+        ' Walk the copy on a scratch count array first, so no group is changed unless every
+        ' reference group has points.
+        k = CInt(Text3.Text)
+        Dim JNCT(Math.Max(JC0, GC + k - 1)) As Integer
+        For i = 0 To JC0
+            JNCT(i) = JNC0(i)
+        Next i
+        For i = 0 To k - 1
+            If KT2 + i > UBound(JNCT) OrElse JNCT(KT2 + i) < 1 Then
+                MsgBox(CStr(KT2 + i) & "号参考钢筋组导线点数为:" & CStr(If(KT2 + i > UBound(JNCT), 0, JNCT(KT2 + i))) & ",错！", , "桥梁荷载试验分析系统——BLT")
+                Exit Function
+            End If
+            If GC + i >= 1 Then JNCT(GC + i) = JNCT(KT2 + i)
+        Next i
 
         KX = yuyingli.GANJIN.RowCount() + 1
 
