@@ -1,9 +1,9 @@
 Public Class DXF_show
 
     Private Sub sure_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles sure.Click
-        If JM_1.Checked And JM_1.Enabled Then IsJM1 = True
-        If JM_2.Checked And JM_2.Enabled Then IsJM2 = True
-        If LMT.Checked And LMT.Enabled Then IsLM = True
+        If JM_1.Checked And JM_1.Enabled Then IsJM1 = True Else IsJM1 = False
+        If JM_2.Checked And JM_2.Enabled Then IsJM2 = True Else IsJM2 = False
+        If LMT.Checked And LMT.Enabled Then IsLM = True Else IsLM = False
 
         ' With nothing ticked the dialog stays open and nothing is drawn.
         If IsJM1 Or IsJM2 Or IsLM Then 'DXF函数

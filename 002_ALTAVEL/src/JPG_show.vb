@@ -11,15 +11,23 @@ Public Class JPG_show
     Private Sub sure_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles sure.Click
         If (JM1.Checked And JM1.Enabled) Then
             IsJPGJM1 = True
+        Else
+            IsJPGJM1 = False
         End If
         If (JM2.Checked And JM2.Enabled) Then
             IsJPGJM2 = True
+        Else
+            IsJPGJM2 = False
         End If
         If (LMT.Checked And LMT.Enabled) Then
             IsJPGLM = True
+        Else
+            IsJPGLM = False
         End If
         If (PMT.Checked And PMT.Enabled) Then
             IsJPGPM = True
+        Else
+            IsJPGPM = False
         End If
 
         If (IsJPGJM1 = True Or IsJPGJM2 = True Or IsJPGLM = True Or IsJPGPM = True) Then
