@@ -59,10 +59,14 @@ Public Class Explorer
     Private Sub FrmExplorerLike_DragLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.DragLeave
         If Len(filename) > 1 Then
             f = FreeFile()
-            FileOpen(f, filename, OpenMode.Input)
-            READDATAFILE(f)
-            FileClose(f)
-            MainForm.SaveFile5()
+            Try
+                FileOpen(f, filename, OpenMode.Input)
+                READDATAFILE(f)
+                FileClose(f)
+                MainForm.SaveFile5()
+            Catch ex As Exception
+                FileClose(f)
+            End Try
         End If
     End Sub
     Private Sub FrmExplorerLike_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
@@ -193,12 +197,17 @@ Public Class Explorer
         loadThread.Start()
     End Sub
     Private Sub DoLoadLv()
-        If lv1.Items.Count = 0 Then Exit Sub
-        Dim li As ListViewItem
-        For Each li In lv1.Items
-            li.ImageIndex = SystemImageListManager.GetIconIndex(li.Tag, False)
-        Next
-        Event1.Set()
+        Try
+            If lv1.Items.Count = 0 Then Exit Sub
+            Dim li As ListViewItem
+            For Each li In lv1.Items
+                Dim item As ListViewItem = li
+                Dim idx As Integer = SystemImageListManager.GetIconIndex(li.Tag, False)
+                lv1.BeginInvoke(New MethodInvoker(Sub() item.ImageIndex = idx))
+            Next
+        Finally
+            Event1.Set()
+        End Try
     End Sub
     Private Sub ShowFiles(ByVal strDir As String, ByVal strExtend As String)
         Dim csiCol1 As ArrayList = New ArrayList
@@ -347,6 +356,7 @@ Public Class Explorer
         End If
         Exit Sub
 L0:
+        FileClose(f)
         MsgBox("数据文件错，请另选其它文件 ！", vbOKOnly, "桥梁荷载试验分析系统——BLT")
     End Sub
 
@@ -365,8 +375,10 @@ L0:
                     Exit Sub
                 End If
                 Dim csi As CShItem = CType(lv1.SelectedItems(0).Tag, CShItem)
-                Event1.WaitOne()
-                ExpTree1.RootItem = csi
+                If csi.IsFolder Then
+                    Event1.WaitOne()
+                    ExpTree1.RootItem = csi
+                End If
                 str_path = csi.Path
                 Fileclick(str_path)
             End If
