@@ -217,11 +217,12 @@ Public Class Fuzhi
                             SXZ(JE0 + L, 3) = XDQB(JE0 + I, 3)
                         Next
                     Else  '镜像复制
-                        For I = SXSB To DDM
+                        ' Walked from DDM down so the rows L, and so the SDKD entries, come in row order.
+                        For I = DDM To SXSB Step -1
                             L = DDMT + K - I + SXSB
                             For J = 2 To 7 : JLBR(L, J) = JBBa(I, J) : Next
                             If (JLBR(L, 2) + JLBR(L, 3) + JLBR(L, 4)) > 10 Then
-                                LL = 0 : For J = JLB - K To I Step -1
+                                LL = 0 : For J = 1 To I
                                     If (JBBa(J, 2) + JBBa(J, 3) + JBBa(J, 4)) > 10 Then LL = LL + 1
                                 Next
                                 JDRD = JDRD + 1
@@ -237,7 +238,7 @@ Public Class Fuzhi
                         For J = 1 To 7 : JLBR(I, J) = JBBa(I - K, J) : Next
                         If (JLBR(I, 2) + JLBR(I, 3) + JLBR(I, 4)) > 10 Then
                             LL = 0 : For J = 1 To I - K
-                                If (JLBR(J, 2) + JLBR(J, 3) + JLBR(J, 4)) > 10 Then LL = LL + 1
+                                If (JBBa(J, 2) + JBBa(J, 3) + JBBa(J, 4)) > 10 Then LL = LL + 1
                             Next
                             JDRD = JDRD + 1
                             SDKD(JDRD) = SSSCL1(LL)
@@ -263,7 +264,7 @@ Public Class Fuzhi
                     If ww = 3 Then JSCB = JSCB + K
                     JE0 = JE0 + K : JE1 = JE1 + K
                     ReDim JEOR(JE0, 6) : ReDim SXZ(JE1, 8)
-                    ReDim QMXHLJM(JED, 1)
+                    If ww = 1 Then ReDim QMXHLJM(JED, 1)
                     FJED = JE0 - JED - JSCB
                     ' FQMXDYXXI and FQMXDYXXD are indexed within the non-deck group (1..FJED), not
                     ' by absolute row.
@@ -277,6 +278,10 @@ Public Class Fuzhi
                         For I = 1 To FJED - K
                             For J = 0 To 2 : FQMXDYXXI(I, J) = FQXI(I, J) : Next
                             For J = 0 To 2 : FQMXDYXXD(I, J) = FF(I, J) : Next
+                        Next
+                        For I = DDMT + K + 1 To FJED
+                            For J = 0 To 2 : FQMXDYXXI(I, J) = FQXI(I - K, J) : Next
+                            For J = 0 To 2 : FQMXDYXXD(I, J) = FF(I - K, J) : Next
                         Next
 
                         For I = SXSB To DDM
@@ -305,6 +310,10 @@ Public Class Fuzhi
                         For I = 1 To JSCB - K
                             LSDYXXI(I) = LFX(I)
                             For J = 0 To 4 : LSDYXXD(I, J) = LSDYXXD1(I, J) : Next
+                        Next
+                        For I = DDMT + K + 1 To JSCB
+                            LSDYXXI(I) = LFX(I - K)
+                            For J = 0 To 4 : LSDYXXD(I, J) = LSDYXXD1(I - K, J) : Next
                         Next
                         For I = SXSB To DDM
                             If Option1.Checked = True Then '平移复制
@@ -364,17 +373,19 @@ Public Class Fuzhi
                     For I = JEK + DDMT + K + 1 To JE0
                         For J = 1 To 6 : JEOR(I, J) = FFX(I - K, J) : If J < 3 Then JEOR(I, J) = JEOR(I, J) + K
                         Next
+                        If ww = 1 And I <= JED Then
+                            For J = 0 To 1 : QMXHLJM(I, J) = JBB(I - K, J) : Next : End If
                     Next
                     For I = JEK + DDMT + K + 1 To JE1
                         For J = 1 To 8 : SXZ(I, J) = XDQB(I - K, J) : Next
-                        If I < JED Then
+                        If I <= JED Then
                             ' Deck rows after the insertion move along by the copied span, the end
                             ' x of row DDM minus the start x of row SXSB. Example: 10 to 40 shifts
                             ' them by 30.
-                            SXZ(I, 1) = SXZ(I, 1) + XDQB(DDM, 2) - XDQB(SXSB, 1)
-                            SXZ(I, 2) = SXZ(I, 2) + XDQB(DDM, 2) - XDQB(SXSB, 1)
-                            SXZ(I, 5) = SXZ(I, 5) + XDQB(DDM, 2) - XDQB(SXSB, 1)
-                            SXZ(I, 6) = SXZ(I, 6) + XDQB(DDM, 2) - XDQB(SXSB, 1)
+                            SXZ(I, 1) = SXZ(I, 1) + XDQB(DDM, 5) - XDQB(SXSB, 1)
+                            SXZ(I, 2) = SXZ(I, 2) + XDQB(DDM, 5) - XDQB(SXSB, 1)
+                            SXZ(I, 5) = SXZ(I, 5) + XDQB(DDM, 5) - XDQB(SXSB, 1)
+                            SXZ(I, 6) = SXZ(I, 6) + XDQB(DDM, 5) - XDQB(SXSB, 1)
                         End If
                     Next
 
@@ -429,6 +440,7 @@ Public Class Fuzhi
             If JEOR(I, 2) > JL0 Then JL0 = JEOR(I, 2)
         Next
         JDZBJS(YQM)
+        K0 = JE0 - JSCB
         For I = 1 To JSCB
             SMALL = 9999999
             For J = 1 To JL0
