@@ -221,7 +221,7 @@ lj1:
         ' so this adds the two. For single cases xc1 is still zero.
         xc(1) = xc(1) + xc1(1)
         xc(2) = xc(2) + xc1(2)
-        J1 = J1 + 1
+        J1 = Node_yxx + 1
         ' The plot arrays are 1-based. Point i1 takes row i1 - 1, so the first influence-line row
         ' becomes point 1.
         ReDim xbj1(J1 + 1), ybj1(J1 + 1)
@@ -273,8 +273,9 @@ lj1:
         Next
         ' Type 3 is deflection, as mapped in Button8_Click, and its effect is scaled by 0.001.
         If JTST(HZGK, 4) = 3 Then c0 = 0.001 * c0
-        If c0 > 0 Then HZipt = c0 / xc(1)
-        ' HZipt stays 0 when c0 is zero or negative, so such a case always passes. For example, c0
+        If c0 > 0 And xc(1) > 0 Then HZipt = c0 / xc(1)
+        If c0 < 0 And xc(2) < 0 Then HZipt = c0 / xc(2)
+        ' HZipt stays 0 when c0 is zero or the design extreme of its sign is 0, so such a case always passes. For example, c0
         ' = 950 against a maximum of 1000 gives 0.95, which is below the 1.05 limit.
         If HZipt < 1.05 Then
             tiao = True

@@ -11,6 +11,7 @@ Partial Public Class HZ
     Inherits System.Windows.Forms.Form
     Dim SJJSZ(,) As Single '设计静力试验值
     Dim CXDY As Integer '沿桥纵向移动的单元
+    Dim YZJS1CW As Boolean
     Friend WithEvents HZXLJG As System.Windows.Forms.DataGridView
 
     Private Function HZJS1() As Boolean
@@ -247,6 +248,7 @@ Partial Public Class HZ
                 names(2) = pathname + "GQJSD1.YXX"
                 names(3) = pathname + "GQJSD1.TXT"
                 FileOpen(ls1, names(1), OpenMode.Input)
+                YZJS1CW = False
                 ' The file is not reopened or rewound between elements, so each YZJS1 call resumes
                 ' reading where the previous one stopped. Elements are tried from 2 to JED in
                 ' order, and the first one that leaves tiao False ends the search.
@@ -261,6 +263,7 @@ Partial Public Class HZ
                         JTST(HZGK, 2) = DQDANYUAN
                         JTST(HZGK, 3) = 1
                         YZJS1(HZGK, hzlxa(HZGK), ls1)
+                        If YZJS1CW Then Exit For
                         If tiao = False Then
                             CXDY = j
                             ' Restoring first means SYhzjs runs with the caller's settings. CXDY
@@ -270,6 +273,7 @@ Partial Public Class HZ
                             JTST(HZGK, 3) = jd3
                             JTST(HZGK, 4) = jd4
                             If SYhzjs() = False Then
+                                FileClose(ls1)
                                 Exit Sub
                             Else
                                 Exit For
@@ -313,6 +317,7 @@ Partial Public Class HZ
         Nmax = 0
         Qmax = 0
         Mmax = 0
+        Node_yxx = 0
         Do While Not EOF(f)
             tz = LineInput(f)
             If InStr(tz, "********* 内  力  影  响  线") > 0 Then
@@ -546,9 +551,9 @@ Partial Public Class HZ
 
         '------- 求取所有纵梁单元的内力------------------------
 
-        J1 = J1 + 1
-        ' J1 is a class field, so every call to YZJS1 raises it by one, and the next ReDim of
-        ' weiyiduan, here or in HZJS, is one row larger. xbj1 and ybj1 are the arrays HZJS1 and
+        J1 = Node_yxx + 1
+        ' J1 is a class field, so every call to YZJS1 sets it to the number of rows read, and the
+        ' next ReDim of weiyiduan, here or in HZJS, uses that size. xbj1 and ybj1 are the arrays HZJS1 and
         ' HZJS pass to YXXCZ, so this rebuilt line replaces theirs. Points 1 to J1 come from
         ' weiyiduan rows 0 to J1 - 1, and indexes 0 and J1 + 1 stay zero.
         ReDim xbj1(J1 + 1), ybj1(J1 + 1)
@@ -600,9 +605,11 @@ Partial Public Class HZ
         ' Here only code 3 is scaled.
         If JTST(HZGK, 4) = 3 Then AYXX = CSng(0.001 * AYXX)
         '******* 求取计算值和设计值的系数***********************
-        If AYXX > 0 Then
-            ' When AYXX is 0 or less, xl1 stays 0, which counts as below 1.05.
+        If AYXX > 0 And A(1) > 0 Then
+            ' When AYXX is 0, or the design extreme of the same sign is 0, xl1 stays 0, which counts as below 1.05.
             xl1 = AYXX / A(1)
+        ElseIf AYXX < 0 And A(2) < 0 Then
+            xl1 = AYXX / A(2)
         End If
         ' A ratio under 1.05 sets tiao True, and the caller moves on to the next element. For
         ' example, 8.4 / 8.0 = 1.05 clears tiao and stops the search there.
@@ -614,10 +621,11 @@ Partial Public Class HZ
         End If
         Exit Sub
 1:
-        ' Closes the caller's file number too, so later reads in HZJS use a closed file.
+        ' Closes the caller's file number too, and the flag makes HZJS end its element loop.
         Dim fls(0) As Integer
         fls(0) = f
         FileClose(fls)
+        YZJS1CW = True
         MsgBox("输入数据有误！", MsgBoxStyle.OkOnly + MsgBoxStyle.ApplicationModal, "桥梁试验荷载分析系统——BLT")
 
     End Sub
