@@ -173,11 +173,10 @@ L0:
         End If
         If ww = 305 Then
             For R = 1 To JBHZZS(HZGK)
-                ' Columns 1 and 2 are rebuilt from columns 3 and 4 plus the offset rather than
-                ' added to. Pressing again with the same value gives the same result instead of
-                ' adding up. Each press replaces the earlier offset.
-                JBHZXXD(R, 1, HZGK) = JBHZXXD(R, 3, HZGK) + HYJL
-                JBHZXXD(R, 2, HZGK) = JBHZXXD(R, 4, HZGK) + HYJL
+                ' Columns 3 and 4 have the offset added to them. Each press adds to the earlier
+                ' offset.
+                JBHZXXD(R, 3, HZGK) = JBHZXXD(R, 3, HZGK) + HYJL
+                JBHZXXD(R, 4, HZGK) = JBHZXXD(R, 4, HZGK) + HYJL
             Next
         End If
         formChange()
@@ -224,6 +223,7 @@ L0:
     Public Sub ZLPY(ByVal PYJL As Single, ByVal ZH As Integer)
 
         On Error GoTo L0
+        is_Change_Data = True
         Cursor = Cursors.WaitCursor
         If ww = 301 Then
             HBJZL()
@@ -430,7 +430,7 @@ L0:
             Loop
             icount = 0
             Do While icount <= rows.Length - 1
-                rowsTemp = rows(icount)
+                rowsTemp = rows(icount).TrimStart(ControlChars.Lf)
                 lines = rowsTemp.Split(ControlChars.Tab)
                 Dim I1 As Integer = 0
                 Do While I1 <= lines.Length - 1
