@@ -261,7 +261,7 @@ lll2:
 
             tiao = False
             ' SYhzjs reports its own error, and the remaining cases are not run.
-            If Not (SYhzjs()) Then Exit Sub
+            If Not (SYhzjs()) Then PROSTOP() : Me.Cursor = Cursors.Default : Exit Sub
             Me.TextBox1.Text = zdyx_M : Me.TextBox2.Text = zdyx_N
             ' ZWPX positions are computed only on the QJJS2/QJJS3 paths. A nonzero ZYK selects
             ' QJJS1 or QJJS3.
@@ -357,7 +357,7 @@ caldd:
             Exit Sub
         End If
         tiao = False
-        If Not (SYhzjs()) Then Exit Sub
+        If Not (SYhzjs()) Then PROSTOP() : Me.Cursor = Cursors.Default : Exit Sub
 
         If JTST(HZGK, 1) = 0 Then ' ‘－－－λ－－－ 1
             If ZF(HZGK) = 2 Then      '－－－λ－－－ 2
