@@ -434,6 +434,14 @@ LA20:       '进入穷举法求解载重
                                             AAA = I1
                                         End If
 
+                                        If AAA = 20 Then
+                                            If CXZ Mod QCLS(mainprog.HZGK) = 0 Then
+                                                AAA = Int(CXZ / QCLS(mainprog.HZGK)) + 1
+                                            Else
+                                                AAA = Int(CXZ / QCLS(mainprog.HZGK)) + 2
+                                            End If
+                                        End If
+
                                         ' M is the number of rows in use, ceil(CXZ / QCLS); for
                                         ' QCLS 4 and CXZ 6, M = 2.
                                         If CXZ Mod QCLS(mainprog.HZGK) = 0 Then
@@ -909,6 +917,13 @@ LA20:       '进入穷举法求解载重
                                             End If
 
                                             AAA = I1
+                                        End If
+                                        If AAA = 20 Then
+                                            If CXZ Mod QCLS(mainprog.HZGK) = 0 Then
+                                                AAA = Int(CXZ / QCLS(mainprog.HZGK)) + 1
+                                            Else
+                                                AAA = Int(CXZ / QCLS(mainprog.HZGK)) + 2
+                                            End If
                                         End If
                                         If CXZ Mod QCLS(mainprog.HZGK) = 0 Then
                                             M = CXZ / QCLS(mainprog.HZGK)
