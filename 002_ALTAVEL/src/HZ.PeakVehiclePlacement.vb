@@ -326,6 +326,13 @@ a1:         For i = 1 To mainprog.QCLXZS '循环次数
                                     End If
                                     af = j
                                 End If
+                                If af = 20 Then
+                                    If k Mod Assistance.QCLS(mainprog.HZGK) = 0 Then
+                                        af = Int(k / Assistance.QCLS(mainprog.HZGK)) + 1
+                                    Else
+                                        af = Int(k / Assistance.QCLS(mainprog.HZGK)) + 2
+                                    End If
+                                End If
                                 If k Mod Assistance.QCLS(mainprog.HZGK) = 0 Then
                                     ' YZZZX is the number of occupied rows, k/QCLS rounded up.
                                     YZZZX = k / Assistance.QCLS(mainprog.HZGK)
@@ -869,9 +876,9 @@ a1:         For i = 1 To mainprog.QCLXZS '循环次数
                     Next
                 End If
 
-                ' Reached after a vehicle type ends with tiao False.
-                If tiao = False Then
-                    ' This lowers the efficiency band once a vehicle type fails to qualify. The
+                ' Reached after the last vehicle type ends with tiao False.
+                If tiao = False AndAlso i = mainprog.QCLXZS Then
+                    ' This lowers the efficiency band once every vehicle type fails to qualify. The
                     ' old lower bound becomes the new upper bound. Below 0.86 the band steps down
                     ' by 0.05; otherwise the lower bound jumps straight to 0.85. For example,
                     ' 0.95–1.05 becomes 0.85–0.95, then 0.80–0.85, 0.75–0.80, and so on. A lower

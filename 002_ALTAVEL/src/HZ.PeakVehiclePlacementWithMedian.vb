@@ -1126,14 +1126,14 @@ LA20:       '进入穷举法求解载重
                     End If
 
 
-                    ' This runs after each vehicle type's pass while tiao is still 0. A lower
+                    ' This runs after the last vehicle type's pass while tiao is still 0. A lower
                     ' bound above 0.85 is replaced by 0.85, and the old lower bound becomes the
                     ' upper one. Otherwise the band slides down by 0.05, again with the old lower
                     ' bound as the new upper. The 0.86 limit makes a lower bound just set to 0.85
                     ' step down rather than be reset to 0.85 again; 0.855 steps to 0.805. Example
                     ' from [0.95, 1.05]: [0.85, 0.95], [0.80, 0.85] and so on, until the lower
                     ' bound would fall below 0.5.
-                    If tiao = 0 Then
+                    If tiao = 0 AndAlso CX = QCLXZS Then
                         If XLBZ(mainprog.HZGK) < 0.86 AndAlso tiao = 0 Then
                             XLBZ1(mainprog.HZGK) = XLBZ(mainprog.HZGK)
                             XLBZ(mainprog.HZGK) = XLBZ(mainprog.HZGK) - 0.05

@@ -207,6 +207,8 @@ Partial Public Class HZ
                             Return JSGT
                         End If
                     Next
+                    ' The target is lowered only once every vehicle type has failed.
+                    If tiao = False And I < QCLXZS Then Continue For
                     If tiao = False Then
                         ' Targets below 0.86 are lowered by 0.05 per restart, and a target above
                         ' 0.85 is first clamped to 0.85. Example starting from 1.0: the targets
