@@ -19,6 +19,7 @@ Partial Public Class HZ
         Dim panduan As Single
         Dim zzx As Single
         Dim q As Integer
+        Dim hx As Integer
         Dim ps2() As Single
 
         jieM() '取界面点X坐标值
@@ -513,6 +514,7 @@ Partial Public Class HZ
 
                                 For j = k1 To 12 Step 2
                                     mainprog.QCHZS(mainprog.HZGK) = j + j1
+                                    hx = 1
                                     If j1 > 0 Then
                                         For m = j + 1 To j + j1                          '布载
                                             mainprog.QCHZXXI(m, 1, mainprog.HZGK) = q
@@ -584,12 +586,13 @@ Partial Public Class HZ
                                     Else
                                         ' With no opposite group, the forward group moves
                                         ' ahead while its last vehicle plus QCC is short of
-                                        ' YXXJZZD. Otherwise it moves back.
-                                        If mainprog.QCHZXXD(j, 1, mainprog.HZGK) + Assistance.QCC < mainprog.YXXJZZD Then
+                                        ' YXXJZZD. Otherwise it moves back and keeps moving back.
+                                        If hx = 1 AndAlso mainprog.QCHZXXD(j, 1, mainprog.HZGK) + Assistance.QCC < mainprog.YXXJZZD Then
                                             For k = 1 To j
                                                 mainprog.QCHZXXD(k, 1, mainprog.HZGK) = mainprog.QCHZXXD(k, 1, mainprog.HZGK) + 1
                                             Next k
                                         Else
+                                            hx = -1
                                             For k = 1 To j
                                                 mainprog.QCHZXXD(k, 1, mainprog.HZGK) = mainprog.QCHZXXD(k, 1, mainprog.HZGK) - 1
                                             Next k
