@@ -344,7 +344,7 @@ Partial Public Class HZ
                                     For P = 1 To T
                                         QCHZXXI(P, 1, HZGK) = I
                                         QCHZXXI(P, 2, HZGK) = -1
-                                        If (P - (T Mod QCLS(HZGK))) Mod QCLS(HZGK) = 0 Then
+                                        If P Mod QCLS(HZGK) = 0 Then
                                             QCHZXXD(P, 2, HZGK) = QCZHUA(QCLS(HZGK), QCLS(HZGK))
                                         Else
                                             QCHZXXD(P, 2, HZGK) = QCZHUA(QCLS(HZGK), P Mod QCLS(HZGK))
@@ -449,9 +449,9 @@ Partial Public Class HZ
                             End If
                         Else '偶数线路添加结束之后进行平移测试（向右布置，也可以先进行向左布置）
                             ' If the layout runs past the range end, one backward vehicle is
-                            ' dropped (M = L - 1), and the forward count S grows from J up to 6.
+                            ' dropped (M = L - 1, not below 0), and the forward count S grows from J up to 6.
                             If QCHZXXD(J + L, 1, HZGK) - 1 > YXXJZZD Then
-                                M = L - 1
+                                M = Math.Max(L - 1, 0)
                                 For S = J To 6 '从左往右依次增加剩余的车道，不含最后一个车道，也就是去掉最左端的一个车道
                                     QCHZS(HZGK) = S + M
                                     If M > 0 Then
@@ -505,6 +505,7 @@ Partial Public Class HZ
                                         Return JSGT
                                     End If
 
+                                    Dim QCQJ As Boolean = False
                                     Do While tiao = False
                                         JZQD_jz = QCHZXXD(1, 1, HZGK)
                                         If QCHZXXD(1, 1, HZGK) + 1 < YXXJZQD Then Exit Do
@@ -519,12 +520,14 @@ Partial Public Class HZ
                                         Else
                                             ' With no backward vehicles, the forward group moves
                                             ' up while its last vehicle plus QCC is still inside
-                                            ' the range, and moves back otherwise.
-                                            If QCHZXXD(S, 1, HZGK) + QCC < YXXJZZD Then
+                                            ' the range, and moves back otherwise. Once it moves
+                                            ' back it keeps moving back, down to the range start.
+                                            If Not QCQJ AndAlso QCHZXXD(S, 1, HZGK) + QCC < YXXJZZD Then
                                                 For P = 1 To S
                                                     QCHZXXD(P, 1, HZGK) = QCHZXXD(P, 1, HZGK) + 1
                                                 Next
                                             Else
+                                                QCQJ = True
                                                 For P = 1 To S
                                                     QCHZXXD(P, 1, HZGK) = QCHZXXD(P, 1, HZGK) - 1
                                                 Next
