@@ -385,12 +385,6 @@ ErrLabel:
         JTPSTR2(2, 2) = "kN"
         JTPSTR2(2, 3) = "mm"
         JTPSTR2(2, 4) = "mm"
-        ' Kind 3 (support members) shows support reaction in place of shear.
-        If JTST(HZGK, 1) < 3 Then
-            JTPSTR2(1, 1) = "  剪力"
-        Else
-            JTPSTR2(1, 1) = "  支反力"
-        End If
         lfx(1) = "顺桥方向"
         lfx(2) = "横桥方向"
         lfx(3) = "竖桥方向"
@@ -403,6 +397,12 @@ ErrLabel:
             HZGK = 1
         ElseIf HZGK > HZGKZS Then
             HZGK = HZGKZS
+        End If
+        ' Kind 3 (support members) shows support reaction in place of shear.
+        If JTST(HZGK, 1) < 3 Then
+            JTPSTR2(1, 1) = "  剪力"
+        Else
+            JTPSTR2(1, 1) = "  支反力"
         End If
         PictureNew = True            '改变图形
         PictureNewPM = True          '改变图形
