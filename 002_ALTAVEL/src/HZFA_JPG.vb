@@ -6,15 +6,9 @@ Public Class HZFA_JPG
     ''' boxes, so unchecked ones end False.
     ''' </summary>
     Private Sub sure_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles sure.Click
-        If HZ_LMT.Checked = True Then
-            IsJPGLM_HZ = True
-        End If
-        If HZ_PMT.Checked = True Then
-            isJPGPM_HZ = True
-        End If
-        If HZ_YXX.Checked = True Then
-            IsJPGYXX = True
-        End If
+        IsJPGLM_HZ = HZ_LMT.Checked
+        isJPGPM_HZ = HZ_PMT.Checked
+        IsJPGYXX = HZ_YXX.Checked
         OUT_HZJPG()
 
         Me.Close()
