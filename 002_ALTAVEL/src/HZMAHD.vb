@@ -68,9 +68,11 @@ Partial Public Class HZ
         Next
         ' Only elements whose SXZ range touches x1 to y1 are checked, and the first failure stops
         ' the loop.
+        Dim inSpan As Boolean = False
         For i As Integer = 2 To JED
 
             If SXZ(i, 5) >= x1 And SXZ(i, 1) <= y1 Then
+                inSpan = True
                 DQDANYUAN = i
                 JTST(HZGK, 1) = 0
                 JTST(HZGK, 2) = DQDANYUAN
@@ -83,6 +85,9 @@ Partial Public Class HZ
                 End If
             End If
         Next
+        If Not inSpan Then
+            PROSTOP()
+        End If
         ' If no element lies in the span, tiao stays False and neither message is shown.
         If tiao = True Then
             PROSTOP()
