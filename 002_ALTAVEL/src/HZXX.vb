@@ -250,12 +250,12 @@ On Error GoTo LE
             ' count.
             If JAN <> CInt(Text1.Text) + 1 Then
                 QCHZXX.RowCount = Text1.Text
-                ' I1 is the smaller of the stored count and the new count. For example, 3 stored
-                ' and 5 entered gives I1 = 3, so rows 4 and 5 are filled.
-                If QCHZS(HZGK) > CInt(Text1.Text) Then
+                ' I1 is the smaller of the previous grid row count and the new count. For example,
+                ' 3 rows and 5 entered gives I1 = 3, so rows 4 and 5 are filled.
+                If JAN - 1 > CInt(Text1.Text) Then
                     I1 = CInt(Text1.Text)
                 Else
-                    I1 = QCHZS(HZGK)
+                    I1 = JAN - 1
                 End If
                 ' With no rows to copy from, new rows get type 1, direction cfx(0), a position of
                 ' YXXJZQD + 8 and a second value of 0.
