@@ -16,6 +16,8 @@ Partial Public Class Hbdy
         With e
             If .KeyCode = Keys.E Then
                 HotKey(69)
+            ElseIf .KeyCode = Keys.Q Or .KeyCode = Keys.Escape Then
+                HotKey(CInt(.KeyCode))
             End If
         End With
     End Sub
@@ -48,7 +50,7 @@ Partial Public Class Hbdy
         End If
         ' Both ends must lie in the deck elements (up to JED) or both between JED and JE0 - JSCB.
         ' A start beyond JE0 - JSCB is always refused.
-        If (L2 < JED And L3 > JED) Or _
+        If (L2 <= JED And L3 > JED) Or _
         (L2 > JED And L2 < JE0 - JSCB And L3 > JED And L3 > JE0 - JSCB) Or L2 > JE0 - JSCB Then
             MsgBox("起始单元号和终止累计单元号应该同在桥面系或非桥面系单元内！", , "桥梁荷载试验分析系统——BLT")
             Exit Sub
