@@ -37,7 +37,7 @@ Partial Module Input_OpenSees
                     ' Thickness is scaled by 0.001 (200 becomes 0.2) and ShellGroupD divided by
                     ' 9.81 (25 gives about 2.548).
                     PrintLine(f, "section ElasticMembranePlateSection   " & Drawpicture.FORMATL(numeleM, 5) & "   " & XYZ_Ele.ShellGroupE(i) & _
-                        "   " & XYZ_Ele.ShellGroupPR(i) & " " & Format(XYZ_Ele.ShellN4(NET, 0) * 0.001, 5) & " " & XYZ_Ele.ShellGroupD(i) / 9.81)
+                        "   " & XYZ_Ele.ShellGroupPR(i) & " " & XYZ_Ele.ShellN4(NET, 0) * 0.001 & " " & XYZ_Ele.ShellGroupD(i) / 9.81)
                 End If
                 PrintLine(f, "element ShellMITC4   " & FORMATL(LkN, 5) & " " & FORMATL(XYZ_Ele.ShellN4(NET, 1), 5) & " " & FORMATL(XYZ_Ele.ShellN4(NET, 2), 5) _
                 & " " & FORMATL(XYZ_Ele.ShellN4(NET, 3), 5) & " " & FORMATL(XYZ_Ele.ShellN4(NET, 4), 5) & "  " & FORMATL(numeleM, 5))
