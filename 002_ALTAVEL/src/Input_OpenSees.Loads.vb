@@ -63,7 +63,7 @@ Partial Module Input_OpenSees
 
                 '===施加壳单元=============
                 If ShellGravity.Count > 0 Then
-                    For Potn = 0 To ShellGravity.Count
+                    For Potn = 0 To ShellGravity.Count - 1
                         PrintLine(f, " eleLoad -ele " & Potn + 1 & " -type -selfWeight ;")
                     Next
                 End If
@@ -103,7 +103,7 @@ Partial Module Input_OpenSees
                     ' Pattern tags are ihzgklp + kpp. With self-weight on, case 1 keeps pattern 1,
                     ' and case 2 removes pattern 2 (case 1) before adding pattern 3, so test cases
                     ' do not accumulate on top of each other.
-                    If ihzgklp + kpp > 2 Then
+                    If kpp > 1 Then
                         PrintLine(f, "remove loadPattern  " & kpp + (ihzgklp - 1))
                     End If
                     PrintLine(f, "pattern Plain " & (ihzgklp + kpp) & " Linear { ")
@@ -231,7 +231,7 @@ Partial Module Input_OpenSees
             Case 5
                 GetOSLoadDir = " 0  0  0  0 " & LoadValue & " 0 "
             Case Else
-                GetOSLoadDir = " 0  0  0  0 0 0 " & LoadValue
+                GetOSLoadDir = " 0  0  0  0 0 " & LoadValue
         End Select
     End Function
 
