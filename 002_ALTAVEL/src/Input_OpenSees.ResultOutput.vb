@@ -64,9 +64,9 @@ Partial Module Input_OpenSees
                 If nDof = 2 Then
                     PrintLine(f, "puts $fileId [format ""node %5d %7.6E %7.6E "" $i $dispX $dispY ];")
                 ElseIf nDof = 3 Then
-                    ' In 2D with three DOFs per node, the rotation is read from dofTag6 here,
-                    ' while the mode-shape branch reads it from dofTag3.
-                    PrintLine(f, "set rotZ [nodeDisp $i $dofTag6];")
+                    ' In 2D with three DOFs per node, the rotation is read from dofTag3 here,
+                    ' as the mode-shape branch also does.
+                    PrintLine(f, "set rotZ [nodeDisp $i $dofTag3];")
                     PrintLine(f, "puts $fileId [format ""node %5d %7.6E %7.6E %7.6E"" $i $dispX $dispY $rotZ];")
                 End If
             ElseIf nDim = 3 Then
