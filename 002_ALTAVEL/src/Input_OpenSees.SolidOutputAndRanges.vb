@@ -37,7 +37,7 @@ Partial Module Input_OpenSees
         Dim m As Regex = New Regex("\w*")
         'Match on incoming string object
         Dim fromtoregex As Regex = New Regex("(?<name>\d+)[t][o](?<value>\d+)", RegexOptions.IgnoreCase)
-        Dim fromtonumberonly As Regex = New Regex("\d+[^a-zA-Z]", RegexOptions.IgnoreCase)
+        Dim fromtonumberonly As Regex = New Regex("\d+(?:[^a-zA-Z]|$)", RegexOptions.IgnoreCase)
         ' Loop over Matches
 
         For Each t As Match In m.Matches(Input)
