@@ -87,11 +87,11 @@ Partial Public Class JFPZ
         End If
 
         Call BackupCl()
-        ' ReDim without Preserve empties these arrays. Rows 1 to JM0 are refilled from the B0
+        ' ReDim without Preserve empties SEG and HNTBH, while HNTLQ keeps its values. Rows 1 to JM0 are refilled from the B0
         ' copies, and the extra row holds the rubber material.
         ReDim SEG(JM0 + 1, 5)
         ReDim HNTBH(JM0 + 1)
-        ReDim HNTLQ(JM0 + 1)
+        ReDim Preserve HNTLQ(JM0 + 1)
         Dim CLBHA As Integer
         If InStr(ComboBoxCL.Text, "C") > 0 Then
             ' "C30" gives 30. Up to three characters after the C are read.
