@@ -189,7 +189,7 @@ L0:
     End Sub
 
     ''' <summary>
-    ''' Each activation resets the drawing flags, reloads the grids from SSC and clears the change
+    ''' Each activation resets the drawing flags, reloads the grids from SSC and keeps the change
     ''' flag.
     ''' </summary>
     Private Sub jiemian_Activated(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Activated
@@ -217,7 +217,6 @@ L0:
         MainForm.ReDraw()
         TextBox.Visible = False
 
-        is_Change_Data = False
         ReDim adjugN(0)
     End Sub
 
@@ -241,6 +240,7 @@ L0:
         If is_Change_Data Then
             If MsgBox("是否保存截面信息当前所做的修改?", MsgBoxStyle.YesNo, "桥梁荷载试验分析系统——BLT") = MsgBoxResult.Yes Then
                 HotKey(69)
+                If is_Change_Data Then e.Cancel = True
             Else
                 RestoreEle()
                 is_Change_Data = False
@@ -249,8 +249,8 @@ L0:
     End Sub
 
     ''' <summary>
-    ''' With KeyPreview set, the form sees these keys before the focused control. Letter keys are
-    ''' tested without a modifier check, so they fire with or without Ctrl.
+    ''' With KeyPreview set, the form sees these keys before the focused control. Letter keys fire
+    ''' only with Ctrl held.
     ''' </summary>
     Private Sub jiemian_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
         If e.Control And e.KeyCode = Keys.V Then
@@ -258,31 +258,31 @@ L0:
             e.Handled = True
             CmsPasteDo()
         End If
-        If e.KeyCode = Keys.Z Then
+        If e.Control And e.KeyCode = Keys.Z Then
             HotKey(81)
         End If
-        If e.KeyCode = Keys.E Then
+        If e.Control And e.KeyCode = Keys.E Then
             HotKey(69)
         End If
-        If e.KeyCode = Keys.I Then
+        If e.Control And e.KeyCode = Keys.I Then
             HotKey(90)
         End If
         If e.KeyCode = Keys.F1 Then
             HotKey(Keys.F1)
         End If
-        If e.KeyCode = Keys.F Then
+        If e.Control And e.KeyCode = Keys.F Then
             HotKey(70)
         End If
-        If e.KeyCode = Keys.J Then
+        If e.Control And e.KeyCode = Keys.J Then
             HotKey(74)
         End If
-        If e.KeyCode = Keys.L Then
+        If e.Control And e.KeyCode = Keys.L Then
             HotKey(82)
         End If
-        If e.KeyCode = Keys.T Then
+        If e.Control And e.KeyCode = Keys.T Then
             HotKey(67)
         End If
-        If e.KeyCode = Keys.O Then
+        If e.Control And e.KeyCode = Keys.O Then
             HotKey(80)
         End If
         If e.Control And e.KeyCode = Keys.Insert Then
@@ -677,7 +677,7 @@ L0:
         End If
 
         If KeyCode = 74 Then
-            Dim SelectedKjjm As Integer
+            Dim SelectedKjjm As Integer = CurrentKJJM
             If SelectedKjjm < 1 Or SelectedKjjm > KJLGJM Then
                 MsgBox("请在表格中选择计算那个截面的抗扭惯矩!", 0, "桥梁荷载试验分析系统——BLT")
                 Exit Sub
@@ -1095,7 +1095,7 @@ L0:
                 End If
             Next
             For m = 0 To r.Length - 1  '粘帖到单元格且为1行时
-                Dim s As String = r(m)
+                Dim s As String = r(m).TrimStart(Chr(10))
                 t = s.Split(ControlChars.Tab)
                 For n = 0 To t.Length - 1
                     If n + i < y And m + j < x Then
