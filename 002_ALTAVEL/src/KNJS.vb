@@ -111,7 +111,7 @@ Module KNJS
             ReDim ELE_ST.JLBR(JLB, 7)
             For i As Integer = 0 To JLB
 
-                For j As Integer = 0 To 5
+                For j As Integer = 0 To JLBR.GetUpperBound(1)
                     ELE_ST.JLBR(i, j) = JLBR(i, j)
                 Next
             Next
@@ -311,9 +311,14 @@ Module KNJS
 
         KNJ = 0
         KangNiuJiSuan = KNJ
-        ' The backup must run before any global below is overwritten. Every exit after this point
-        ' has to call RestoreXYZ_Ele_ST. KNJ is already 0, so the early exit returns 0.
+        ' The backup must run before any global below is overwritten. The Finally below calls
+        ' RestoreXYZ_Ele_ST on every exit. KNJ is already 0, so the early exit returns 0.
         Call BackupXYZ_Ele_ST()
+        Dim SEG1(5) As Single
+        For iSeg As Integer = 1 To 5
+            SEG1(iSeg) = SEG(1, iSeg)
+        Next
+        Try
 
         ' This is the mean of the two Distance2D values, one for each end of element NE. It
         ' becomes the depth between the top and bottom load nodes.
@@ -389,7 +394,6 @@ Module KNJS
         If JEOR(NE, 3) <> JEOR(NE, 4) Then
             If JVS(JEOR(NE, 3)) <> JVS(JEOR(NE, 4)) Then
                 MsgBox(NE & " 单元两端号截面不相似无法计算抗扭惯矩！请检查数据!")
-                Call RestoreXYZ_Ele_ST()
                 Exit Function
             End If
             Di = LeiJi(JEOR(NE, 3), JVS)
@@ -487,7 +491,12 @@ Module KNJS
         ' lever arm.
         KNJ = KNJISUAN(SNDISP, dl, XNod_Low, 1000, Gj)
         KangNiuJiSuan = KNJ
-        Call RestoreXYZ_Ele_ST()
+        Finally
+            For iSeg As Integer = 1 To 5
+                SEG(1, iSeg) = SEG1(iSeg)
+            Next
+            Call RestoreXYZ_Ele_ST()
+        End Try
 
     End Function
     'listvectors按单元长度排序，在跨中间的节点
@@ -1191,7 +1200,7 @@ AA44:
                 If nDof = 2 Then
                     PrintLine(f, "puts $fileId [format ""node %5d %7.6E %7.6E "" $i $dispX $dispY ];")
                 ElseIf nDof = 3 Then
-                    PrintLine(f, "set rotZ [nodeDisp $i $dofTag6];")
+                    PrintLine(f, "set rotZ [nodeDisp $i $dofTag3];")
                     PrintLine(f, "puts $fileId [format ""node %5d %7.6E %7.6E %7.6E"" $i $dispX $dispY $rotZ];")
                 End If
             ElseIf nDim = 3 Then
