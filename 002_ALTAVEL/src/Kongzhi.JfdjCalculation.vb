@@ -34,7 +34,13 @@ Partial Public Class Kongzhi
         SAVEFILENAME = SAVEFILENAME & Mid(filename, locatein + 1, Len(filename) - 4 - locatein) & ".jfd"
         Dim FILENO As Integer
         FILENO = FreeFile()
+        Err.Clear()
         FileOpen(FILENO, SAVEFILENAME, OpenMode.Output)
+        If Err.Number <> 0 Then
+            PROSTOP()
+            MsgBox("计算文件写入失败：" & SAVEFILENAME, MsgBoxStyle.OkOnly, "桥梁荷载试验分析系统——BLT")
+            Exit Sub
+        End If
         PrintLine(FILENO, DESCRIB)
         Dim JDians As Integer
         Dim UNTIS As Integer
@@ -50,7 +56,7 @@ Partial Public Class Kongzhi
             ' Group counters hold the last 0-based index, so each adds one; setting the unused
             ' counters to -1 makes their loops below run zero times.
             JDians = XYZ_Ele.ShellGN + XYZ_Ele.SolidGN + 2
-            XYZ_Ele.BeamNode = -1
+            XYZ_Ele.BeamGN = -1
         Else
             UNTIS = 1
             NSFunDian = 0
