@@ -301,9 +301,9 @@ Oh:
                 Exit Sub
             End If
             MainForm.ToolStripStatusLabel.Text = "计算分析开始，请稍后！"
-            ' VB's And does not short-circuit, so Enterexit runs, validates and writes the globals
-            ' whichever button is pressed. Its error box can appear even after No.
-            If MsgBox("离散方案为: " & Fanname() & "，是否进行有限元计算分析？", MsgBoxStyle.YesNo, "桥梁荷载试验分析系统——BLT") = MsgBoxResult.Yes And Enterexit() = True Then
+            ' AndAlso short-circuits, so Enterexit runs, validates and writes the globals
+            ' only when Yes is pressed.
+            If MsgBox("离散方案为: " & Fanname() & "，是否进行有限元计算分析？", MsgBoxStyle.YesNo, "桥梁荷载试验分析系统——BLT") = MsgBoxResult.Yes AndAlso Enterexit() = True Then
                 TH = Hour(Now)
                 TI = Minute(Now)
                 TJ = Second(Now)
@@ -374,8 +374,8 @@ Oh:
                 End If
             End If
             MainForm.ToolStripStatusLabel.Text = "ANSYS数据转换开始，请稍后！"
-            ' And evaluates both sides here too, so Enterexit runs even when the user answers No.
-            If MsgBox("离散方案为: " & Fanname() & "，是否进行ANSYS数据转换？", MsgBoxStyle.YesNo, "桥梁荷载试验分析系统——BLT") = MsgBoxResult.Yes And Enterexit() = True Then
+            ' AndAlso short-circuits here too, so Enterexit runs only when the user answers Yes.
+            If MsgBox("离散方案为: " & Fanname() & "，是否进行ANSYS数据转换？", MsgBoxStyle.YesNo, "桥梁荷载试验分析系统——BLT") = MsgBoxResult.Yes AndAlso Enterexit() = True Then
                 PROSTART(104)
                 ' Drops the last four characters of the model file name, such as ".MDB", and
                 ' appends the suffix; "D:\b.mdb" becomes "D:\b_ANSYS.MAC".
