@@ -70,6 +70,10 @@ Public Class Lasuo
         If is_Change_Data = True Then
             If MsgBox("是否保存拉索信息当前所做的修改?", MsgBoxStyle.YesNo, "桥梁荷载试验分析系统——BLT") = MsgBoxResult.Yes Then
                 HotKey(&H45)   '保存当前页面输入的内容
+                If is_Change_Data = True Then
+                    e.Cancel = True
+                    Exit Sub
+                End If
             Else
                 RestoreEle()
                 is_Change_Data = False
@@ -538,7 +542,7 @@ L0:
                 SetText(LSDYXX, I, 11, Format(SXZ(1, 5), "0.000"))
                 SetText(LSDYXX, I, 12, Format(SXZ(1, 7) - LiMianZuoBiao_Z(LXJH, SXZ(1, 5)), "0.000"))
                 SetText(LSDYXX, I, 13, Format(SXZ(JED + 1, 1), "0.000"))
-                SetText(LSDYXX, I, 14, Format(SXZ(JED + 1, 7) - LiMianZuoBiao_Z(LXJH, SXZ(JED + 1, 1)), "0.000"))
+                SetText(LSDYXX, I, 14, Format(SXZ(JED + 1, 3) - LiMianZuoBiao_Z(LXJH, SXZ(JED + 1, 1)), "0.000"))
                 SetText(LSDYXX, I, 15, 1)
                 SetText(LSDYXX, I, 16, JED + FJED + I)
             Next I
