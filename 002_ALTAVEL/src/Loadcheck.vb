@@ -140,7 +140,9 @@ Module Loadcheck
 
         For Each _node As System.Xml.XmlNode In xDoc.FirstChild.ChildNodes
             _row = _table.NewRow()
-            _row.Item("Title") = _node.Attributes("ows_Title").Value
+            If _node.Attributes("ows_Title") IsNot Nothing Then
+                _row.Item("Title") = _node.Attributes("ows_Title").Value
+            End If
             _table.Rows.Add(_row)
         Next
 
