@@ -31,14 +31,16 @@ Public Class LoginForm
     End Sub
 
     Private Sub btRegister_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btRegister.Click
-        Dim zhuces As New Zhuce
-        zhuces.ShowDialog()
+        Using zhuces As New Zhuce
+            zhuces.ShowDialog()
+        End Using
     End Sub
 
     Private Sub showchek_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ymm.CheckedChanged
         If ymm.Checked Then
             If String.IsNullOrEmpty(tbUserName.Text) Or String.IsNullOrEmpty(tbPwd.Text) Then
                 MsgBox("请输入用户名和密码！", , "登录提示")
+                ymm.Checked = False
                 Return
             Else
                 loadform = 1
