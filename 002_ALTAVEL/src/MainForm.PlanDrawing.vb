@@ -219,7 +219,7 @@ Partial Public Class MainForm
                 For l1 = 1 To JED
                     ' Each second support line takes its width dimension from the element whose
                     ' station range contains it.
-                    If SXZ(l1, 1) <= SXZ(JE0 + j, 1) And SXZ(l1 + 1, 1) >= SXZ(JE0 + j, 1) Then
+                    If SXZ(l1, 1) <= SXZ(JE0 + j, 1) And SXZ(l1, 5) >= SXZ(JE0 + j, 1) Then
                         X1 = SXZBPM(l1, 3) : EH = SXZBPM(l1, 4)
                         Ld1(1) = Math.Abs(SXZBPM(l1, 4) - SXZBPM(l1, 2))
                         Call DrawDIM(3, p, e, 1, CSng(X1 + 1.5 * BH), EH, Ld1, 180 - ZLLDXJJD)
@@ -374,7 +374,7 @@ Partial Public Class MainForm
                 Call pFillcircle(3, p, e, X1, EH, BH, BH, C1)
             End If
 10:         At = At + BZYDS_xy(2, 0) * Math.PI / 180
-            X4 = X4 + 2 * BH * Math.Cos(Abs(At)) : y4 = y4 + 2 * BH * Math.Sin(Abs(At))
+            X4 = X4 + 2 * BH * Math.Cos(At) : y4 = y4 + 2 * BH * Math.Sin(At)
             Call changeXY(X4, y4, Xq, Yq, angleQ)
             ' No direction line is drawn when BZYDS_xy(2,1) is plus or minus 90.
             If BZYDS_xy(2, 1) <> 90 And BZYDS_xy(2, 1) <> -90 Then Call pLine(3, p, e, X1, EH, X4, y4, C1)
