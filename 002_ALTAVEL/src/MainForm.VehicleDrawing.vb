@@ -20,6 +20,7 @@ Partial Public Class MainForm
         Dim Color0 As Color
         Dim Dy, X0, Y0, x1, x2, Jdl, LxDd, cs As Single
         Dim i, k As Integer
+        Static lastHzMsg As String
         '荷载位置绘制在距桥面左侧x0=0.01*Xmax处
         '即长度Xmax的1%，H=0.1m的前方向处
 
@@ -127,10 +128,14 @@ Partial Public Class MainForm
 
             '判断相应的汽车类型是否在容许值范围内
             If QCHZXXI(i, 1, HZGK) > QCLXZS Or QCHZXXI(i, 1, HZGK) < 1 Then
-                ' Exit Sub leaves the whole drawing, so vehicles after the bad one are not drawn
-                ' on this paint.
-                MsgBox("第" & HZGK & " 工况第" & i & "个汽车类型超出容许值范围 1 ～ " & QCLXZS & "，请调整 ！", MsgBoxStyle.OkOnly, "桥梁荷载试验分析系统——BLT")
-                Exit Sub
+                ' The bad vehicle is skipped and the rest are still drawn. The message is shown
+                ' after painting, once for each distinct text.
+                Dim hzMsg As String = "第" & HZGK & " 工况第" & i & "个汽车类型超出容许值范围 1 ～ " & QCLXZS & "，请调整 ！"
+                If hzMsg <> lastHzMsg Then
+                    lastHzMsg = hzMsg
+                    Me.BeginInvoke(New Action(Sub() MsgBox(hzMsg, MsgBoxStyle.OkOnly, "桥梁荷载试验分析系统——BLT")))
+                End If
+                Continue For
 
             End If
 
