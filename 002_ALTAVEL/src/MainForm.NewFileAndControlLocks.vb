@@ -212,7 +212,7 @@ Partial Public Class MainForm
     '主模块退出时的询问并保存数据
     Function checkSave() As Boolean
         ' Any error here, such as failing to create the folder, delete the backup or save, is
-        ' skipped silently and execution continues with the next statement.
+        ' skipped and execution continues with the next statement; after Yes, it is reported.
         On Error Resume Next
         Dim BLTfilepath As String = Mypic_Path & "\Data"
         If Not (My.Computer.FileSystem.DirectoryExists(BLTfilepath)) Then
@@ -241,7 +241,13 @@ Partial Public Class MainForm
                 SaveFile5()
                 RYDOGCLOSE()
                 ClearTmpfiles()
+                Err.Clear()
                 SAVEDATA()
+                If Err.Number <> 0 Then
+                    MsgBox("数据保存失败：" & Err.Description, MsgBoxStyle.Exclamation, "桥梁荷载试验分析系统——BLT")
+                    checkSave = False
+                    Exit Function
+                End If
                 is_Change_Data = False
                 checkSave = True
             End If
