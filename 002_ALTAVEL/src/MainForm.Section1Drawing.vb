@@ -156,7 +156,9 @@ Partial Public Class MainForm
             color21_ = Color.Red
             If XYZ_True Then
                 If row1 > 0 And row1 <= JS0 Then
-                    e.Graphics.DrawString("截面号" & CStr(row1), p.Font, New SolidBrush(color21_), 5, 5)
+                    Using br As New SolidBrush(color21_)
+                        e.Graphics.DrawString("截面号" & CStr(row1), p.Font, br, 5, 5)
+                    End Using
                 End If
             End If
         End If
@@ -216,15 +218,19 @@ Partial Public Class MainForm
             Next
 
             '标尺
+            Dim nEdge As Integer = 0
+            For ii = 1 To 2 * QCLS(HZGK)
+                If CCYY0(ii) < 1000 Then nEdge = ii
+            Next
             CCYY(1) = CCYY0(1) - YminV1
-            For ii = 2 To 2 * QCLS(HZGK)
+            For ii = 2 To nEdge
                 CCYY(ii) = CCYY0(ii) - CCYY0(ii - 1)
             Next
-            CCYY(2 * QCLS(HZGK) + 1) = YmaxV1 - CCYY0(2 * QCLS(HZGK))
+            CCYY(nEdge + 1) = YmaxV1 - CCYY0(nEdge)
 
             ' The chain is drawn only when there is at least one lane. It is placed 25 steps right
             ' of the outline.
-            If QCLS(HZGK) > 0 Then DrawDIM(1, p, e, 2 * QCLS(HZGK) + 1, YminV1, XXmax + 25 * Drawpomhzg, CCYY, 0)
+            If QCLS(HZGK) > 0 Then DrawDIM(1, p, e, nEdge + 1, YminV1, XXmax + 25 * Drawpomhzg, CCYY, 0)
         End If
         If CCBZTU = True Then
             ' ST has room for ten distinct section positions, indices 1 to 10. They are collected
@@ -303,7 +309,7 @@ Partial Public Class MainForm
                     ' go below the marker. Indices of 10 or more move further, 2.5 units instead
                     ' of 2.
                     If QMXHXFDSHU > 1 And TS1 - QMXHXFDJU * (QMXHXFDSHU - 1) <= 1.1 Then
-                        If j - (HZGK - 1) * GKCD(HZGK) < 10 Then
+                        If j - sgkcds < 10 Then
                             YYY = BZYDS_xy(1, 0) - 2 * CDBZTG
                         Else
                             YYY = BZYDS_xy(1, 0) - 2.5 * CDBZTG
@@ -311,7 +317,7 @@ Partial Public Class MainForm
                     Else
                         If BZYDS_xy(1, 0) > 0 Then YYY = BZYDS_xy(1, 0) + 0.5 * CDBZTG
                         If BZYDS_xy(1, 0) <= 0 Then
-                            If j - (HZGK - 1) * GKCD(HZGK) < 10 Then
+                            If j - sgkcds < 10 Then
                                 YYY = BZYDS_xy(1, 0) - 2 * CDBZTG
                             Else
                                 YYY = BZYDS_xy(1, 0) - 2.5 * CDBZTG
@@ -363,7 +369,7 @@ Partial Public Class MainForm
                     ElseIf CedianXXI(j) = 2 Then
                         pCircle(1, p, e, BZYDS_xy(1, 0), BZYDS_xy(1, 1), CDBZTG, CDBZTG, Drawing.Color.Blue)
                         pLine(1, p, e, BZYDS_xy(1, 0), BZYDS_xy(1, 1) + 0.75 * CDBZTG, BZYDS_xy(1, 0), BZYDS_xy(1, 1) - 1 * CDBZTG, Drawing.Color.Blue)
-                        pLine(1, p, e, BZYDS_xy(1, 0) - 1 * CDBZTG, BZYDS_xy(1, 1) - 1 * CDBZTG, BZYDS_xy(1, 0) + 0.5 * CDBZTG, BZYDS_xy(1, 1) - 1 * CDBZTG, Drawing.Color.Blue)
+                        pLine(1, p, e, BZYDS_xy(1, 0) - 0.5 * CDBZTG, BZYDS_xy(1, 1) - 1 * CDBZTG, BZYDS_xy(1, 0) + 0.5 * CDBZTG, BZYDS_xy(1, 1) - 1 * CDBZTG, Drawing.Color.Blue)
 
 
                         pString(1, p, e, BZXX, YYY, xxx, System.Drawing.Color.White)
@@ -500,7 +506,7 @@ Partial Public Class MainForm
 
                                         If danyuanhao = True Then
                                             xx = BCOGK(1)
-                                            yy = YCOGK(1) + YCOGK(0) + Y1
+                                            yy = YCOGK(1) - YCOGK(0) + Y1
                                             pString(1, p, e, CStr(kc), xx, yy, System.Drawing.Color.Red)
                                         End If
                                     End If
