@@ -95,7 +95,11 @@ Partial Public Class MainForm
 
         col = Color.Red
         If XYZ_True Then
-            If row2 > 0 And row2 <= JS0 Then e.Graphics.DrawString("截面号" + CStr(row2), p.Font, New System.Drawing.SolidBrush(col), 5.0F, 5.0F)
+            If row2 > 0 And row2 <= JS0 Then
+                Using br As New System.Drawing.SolidBrush(col)
+                    e.Graphics.DrawString("截面号" + CStr(row2), p.Font, br, 5.0F, 5.0F)
+                End Using
+            End If
         End If
 
         If BZYDSHU > 0 Then
@@ -454,7 +458,9 @@ REXT4:
             For n = 1 To JE0
                 For I = 3 To 4
                     If JEOR(n, I) = row1 Then
-                        Call SET3D.ElementWebS(Kongzhi.CheckJDYS.Checked, SectZH_YN, SolidChange, DAOJIAOCC, n, JMK, SXZB, ELE_ST)
+                        If SET3D.ElementWebS(Kongzhi.CheckJDYS.Checked, SectZH_YN, SolidChange, DAOJIAOCC, n, JMK, SXZB, ELE_ST) = False Then
+                            MsgBox(n & "单元两端截面四边形网格有问题，请调整！", , "公路桥梁结构设计系统--GQJS") : Exit Sub
+                        End If
                         Exit For
                     End If
                 Next I
@@ -538,7 +544,9 @@ REXT4:
                 For bb = 1 To JE0
                     For i6 = 3 To 4
                         If JEOR(bb, i6) = row1 Then
-                            Call SET3D.ElementWebS(Kongzhi.CheckJDYS.Checked, SectZH_YN, SolidChange, DAOJIAOCC, bb, JMK, SXZB, ELE_ST)
+                            If SET3D.ElementWebS(Kongzhi.CheckJDYS.Checked, SectZH_YN, SolidChange, DAOJIAOCC, bb, JMK, SXZB, ELE_ST) = False Then
+                                MsgBox(bb & "单元两端截面四边形网格有问题，请调整！", , "公路桥梁结构设计系统--GQJS") : Exit Sub
+                            End If
                             Exit For
                         End If
                     Next i6
