@@ -325,6 +325,10 @@ Partial Public Class MainForm
 
                 End If
                 If CheckJM() = False Then
+                    If kaishi = 1 Then
+                        PROSTOP()
+                        Cursor = Cursors.Default
+                    End If
                     Return
                 End If
                 Show3D_JD.MdiParent = Me
