@@ -86,7 +86,7 @@ Partial Public Class MainForm
                         x1 = xr - 0.8 * G1 * Math.Cos(th + g2)
                         y1 = yr - 0.8 * G1 * Math.Sin(th + g2)
                         Call pLine(ip, p, e, xr, yr, x1, y1, clr)
-                        Call pLine(ip, p, e, xr, yr, x1 - G1 * Math.Cos(th + g2), y2, clr)
+                        Call pLine(ip, p, e, xr, yr, x1 - G1 * Math.Cos(th + g2), yr, clr)
                         x1 = 0.5 * (x1 + x2) - 0.2 * G1 * Math.Sin(th)
                         y1 = 0.5 * (y1 + y2) + 1.2 * G1 * Math.Cos(th)
                     End If
@@ -128,7 +128,9 @@ Partial Public Class MainForm
         y1 = 0.5 * p.Height - RateY * (y1 - 0.5 * (YmaxA(ip) + YminA(ip)))
         x2 = 0.5 * p.Width + RateX * (x2 - 0.5 * (XmaxA(ip) + XminA(ip)))
         y2 = 0.5 * p.Height - RateY * (y2 - 0.5 * (YmaxA(ip) + YminA(ip)))
-        e.Graphics.DrawLine(New Pen(MyColor), x1, y1, x2, y2)
+        Using pn As New Pen(MyColor)
+            e.Graphics.DrawLine(pn, x1, y1, x2, y2)
+        End Using
     End Sub
     '继续采用----按相同比例画直线，不按原始安全比例画线----------------------------------------------------------------------------------------------------------
     Private Sub pLine(ByVal ip As Integer, ByVal p As PictureBox, ByVal e As PaintEventArgs, ByVal x1 As Single, ByVal y1 As Single, ByVal x2 As Single, ByVal y2 As Single, ByVal MyColor As Color)
@@ -145,7 +147,9 @@ Partial Public Class MainForm
         y1 = 0.5 * p.Height - RateX * (y1 - 0.5 * (YmaxA(ip) + YminA(ip)))
         x2 = 0.5 * p.Width + RateX * (x2 - 0.5 * (XmaxA(ip) + XminA(ip)))
         y2 = 0.5 * p.Height - RateX * (y2 - 0.5 * (YmaxA(ip) + YminA(ip)))
-        e.Graphics.DrawLine(New Pen(MyColor), x1, y1, x2, y2)
+        Using pn As New Pen(MyColor)
+            e.Graphics.DrawLine(pn, x1, y1, x2, y2)
+        End Using
     End Sub
     '绘画弧线-------------------------------------------------------------------------------------------------------------------
     Public Sub pArc(ByVal ip As Integer, ByVal p As Control, ByVal e As PaintEventArgs, ByVal x1 As Single, ByVal y1 As Single, ByVal x2 As Single, ByVal y2 As Single, ByVal angle1 As Single, ByVal angle2 As Single)
@@ -155,9 +159,9 @@ Partial Public Class MainForm
         If (RateX > RateY) Then RateX = RateY
         x1 = 0.5 * p.Width + RateX * (x1 - 0.5 * (XmaxA(ip) + XminA(ip)))
         y1 = 0.5 * p.Height - RateX * (y1 - 0.5 * (YmaxA(ip) + YminA(ip)))
-        x2 = 0.5 * p.Width + RateX * (x2 - 0.5 * (XmaxA(ip) + XminA(ip)))
-        y2 = 0.5 * p.Height - RateX * (y2 - 0.5 * (YmaxA(ip) + YminA(ip)))
-        e.Graphics.DrawArc(New Pen(Color.Black), x1, y1, x2, y2, angle1, angle2)
+        x2 = RateX * x2
+        y2 = RateX * y2
+        e.Graphics.DrawArc(New Pen(Color.Black), CSng(x1 - 0.5 * x2), CSng(y1 - 0.5 * y2), x2, y2, angle1, angle2)
     End Sub
 
     '绘画空心圆-------------------------------------------------------------------------------------------------------------------
@@ -172,7 +176,9 @@ Partial Public Class MainForm
         ' ellipse is centred on (x1,y1).
         x2 = RateX * x2
         y2 = RateX * y2
-        e.Graphics.DrawEllipse(New Pen(MyColor), CSng(x1 - 0.5 * x2), CSng(y1 - 0.5 * y2), x2, y2)
+        Using pn As New Pen(MyColor)
+            e.Graphics.DrawEllipse(pn, CSng(x1 - 0.5 * x2), CSng(y1 - 0.5 * y2), x2, y2)
+        End Using
     End Sub
     '绘画实心圆-----------------------------------------------------------------------------------------------------------------
     Private Sub pFillcircle(ByVal ip As Integer, ByVal p As PictureBox, ByVal e As PaintEventArgs, ByVal x1 As Single, ByVal y1 As Single, ByVal x2 As Single, ByVal y2 As Single, ByVal MyColor As Color)
@@ -184,7 +190,9 @@ Partial Public Class MainForm
         y1 = 0.5 * p.Height - RateX * (y1 - 0.5 * (YmaxA(ip) + YminA(ip)))
         x2 = RateX * x2
         y2 = RateX * y2
-        e.Graphics.FillEllipse(New SolidBrush(MyColor), CSng(x1 - 0.5 * x2), CSng(y1 - 0.5 * y2), x2, y2)
+        Using br As New SolidBrush(MyColor)
+            e.Graphics.FillEllipse(br, CSng(x1 - 0.5 * x2), CSng(y1 - 0.5 * y2), x2, y2)
+        End Using
     End Sub
     '绘画实心正方形-----------------------------------------------------------------------------------------------------------------
     Private Sub pFillRectangle(ByVal ip As Integer, ByVal p As PictureBox, ByVal e As PaintEventArgs, ByVal x1 As Single, ByVal y1 As Single, ByVal x2 As Single, ByVal y2 As Single, ByVal MyColor As Color)
@@ -197,7 +205,9 @@ Partial Public Class MainForm
         x2 = RateX * x2
         y2 = RateX * y2
         ' The rectangle is centred on (x1,y1), with width x2 and height y2.
-        e.Graphics.FillRectangle(New SolidBrush(MyColor), CSng(x1 - 0.5 * x2), CSng(y1 - 0.5 * y2), x2, y2)
+        Using br As New SolidBrush(MyColor)
+            e.Graphics.FillRectangle(br, CSng(x1 - 0.5 * x2), CSng(y1 - 0.5 * y2), x2, y2)
+        End Using
     End Sub
     '绘画实心斜四边形：中心(x1,y1)，宽 x2，高 y2，两侧边与桥轴线成 angle 度（斜交角，90 度时即 pFillRectangle）
     Private Sub pFillRectangle2(ByVal ip As Integer, ByVal p As PictureBox, ByVal e As PaintEventArgs, ByVal x1 As Single, ByVal y1 As Single, ByVal x2 As Single, ByVal y2 As Single, ByVal angle As Single, ByVal MyColor As Color)
@@ -210,7 +220,9 @@ Partial Public Class MainForm
         x2 = RateX * x2
         y2 = RateX * y2
         If Math.Abs(angle - 90) > 1 And Math.Abs(angle) > 1 Then dx = 0.5 * y2 / Math.Tan(angle * 0.01745329)
-        e.Graphics.FillPolygon(New SolidBrush(MyColor), New PointF() {New PointF(x1 - 0.5 * x2 + dx, y1 - 0.5 * y2), New PointF(x1 + 0.5 * x2 + dx, y1 - 0.5 * y2), New PointF(x1 + 0.5 * x2 - dx, y1 + 0.5 * y2), New PointF(x1 - 0.5 * x2 - dx, y1 + 0.5 * y2)})
+        Using br As New SolidBrush(MyColor)
+            e.Graphics.FillPolygon(br, New PointF() {New PointF(x1 - 0.5 * x2 + dx, y1 - 0.5 * y2), New PointF(x1 + 0.5 * x2 + dx, y1 - 0.5 * y2), New PointF(x1 + 0.5 * x2 - dx, y1 + 0.5 * y2), New PointF(x1 - 0.5 * x2 - dx, y1 + 0.5 * y2)})
+        End Using
     End Sub
     '输出字符串----------------------------------------------------------------------------------------------------------------------
     Private Sub pString_X_Y(ByVal ip As Integer, ByRef p As PictureBox, ByVal e As PaintEventArgs, ByVal s As String, ByVal x1 As Single, ByVal y1 As Single, ByVal MyColor As Color)
@@ -219,7 +231,9 @@ Partial Public Class MainForm
         RateY = p.Height / (YmaxA(ip) - YminA(ip))
         x1 = 0.5 * p.Width + RateX * (x1 - 0.5 * (XmaxA(ip) + XminA(ip)))
         y1 = 0.5 * p.Height - RateY * (y1 - 0.5 * (YmaxA(ip) + YminA(ip)))
-        e.Graphics.DrawString(s, p.Font, New SolidBrush(MyColor), x1, y1)
+        Using br As New SolidBrush(MyColor)
+            e.Graphics.DrawString(s, p.Font, br, x1, y1)
+        End Using
     End Sub
     '输出的汉字大小与尺寸都能随着窗口的变化而随时窗口的长宽等比例的变化----------------------------------------------
     Private Sub pString(ByVal ip As Integer, ByRef p As PictureBox, ByVal e As PaintEventArgs, ByVal s As String, ByVal x1 As Single, ByVal y1 As Single, ByVal MyColor As Color)
@@ -231,7 +245,9 @@ Partial Public Class MainForm
         y1 = 0.5 * p.Height - RateX * (y1 - 0.5 * (YmaxA(ip) + YminA(ip)))
         ' The point is the text's top-left corner. The font stays p.Font, so text size does not
         ' follow zoom.
-        e.Graphics.DrawString(s, p.Font, New SolidBrush(MyColor), x1, y1)
+        Using br As New SolidBrush(MyColor)
+            e.Graphics.DrawString(s, p.Font, br, x1, y1)
+        End Using
     End Sub
     '将屏幕坐标转为世界坐标-----------------------------------------------------------
     Private Sub ScreenToWorld(ByVal ip As Integer, ByVal p As PictureBox, ByRef x1 As Single, ByRef y1 As Single)
@@ -428,6 +444,7 @@ Partial Public Class MainForm
                     End If
                 End If
             Next
+            DANYUANHAO = DanYuanShow
             If DANYUANHAO > 0 And DANYUANHAO <= JE0 Then
                 ToolStripStatusLabel.Text = DANYUANHAO & "单元节点号：" & JEOR(DANYUANHAO, 1) & "," & JEOR(DANYUANHAO, 2) & ",坐标：x1=" & Format(0.5 * (SXZ(DANYUANHAO, 1) + SXZ(DANYUANHAO, 2)), "0.000") & ",y1=" & Format(0.5 * (SXZ(DANYUANHAO, 3) + SXZ(DANYUANHAO, 4)), "0.000") & ",x2=" & Format(0.5 * (SXZ(DANYUANHAO, 5) + SXZ(DANYUANHAO, 6)), "0.000") & ",y2=" & Format(0.5 * (SXZ(DANYUANHAO, 7) + SXZ(DANYUANHAO, 8)), "0.000")
             End If
