@@ -10,7 +10,8 @@ Partial Public Class Newprogram
 
     Private Sub ViewFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ViewFile.Click
         Dim path As String = Workfilename.Text
-        Workfilename.Text = FolderBrowser.ShowDialog
+        Dim selected As String = FolderBrowser.ShowDialog
+        If selected <> "" Then Workfilename.Text = selected
     End Sub
 
     Private Sub Create_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Create.Click
