@@ -116,7 +116,7 @@ Partial Module OUTJFDJ
                                 ' Takes the far end of a beam that touches a node already found,
                                 ' choosing the end nearest the picked point.
                                 For n = 1 To m
-                                    If XYZ_Ele.BeamN3(t, k) = k4(n) Then
+                                    If XYZ_Ele.BeamN3(t, k) = k4(n) AndAlso Array.IndexOf(k4, CInt(XYZ_Ele.BeamN3(t, 1 - k)), 0, m + 1) < 0 Then
                                         D2 = Drawpicture.Distance3D(xx, yy, zz, XYZ_Ele.X(XYZ_Ele.BeamN3(t, 1 - k)), XYZ_Ele.Y(XYZ_Ele.BeamN3(t, 1 - k)), XYZ_Ele.Z(XYZ_Ele.BeamN3(t, 1 - k)))
                                         If DMIN > D2 Then
                                             k4(m + 1) = XYZ_Ele.BeamN3(t, 1 - k)

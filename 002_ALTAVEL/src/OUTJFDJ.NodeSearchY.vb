@@ -128,7 +128,7 @@ nextNode:
                         If dis1 > 0.7853982F Then '角度的差大于45度
                             For ii = 0 To 1
                                 For j1 = 1 To g
-                                    If XYZ_Ele.BeamN3(e, ii) = k4(j1) Then
+                                    If XYZ_Ele.BeamN3(e, ii) = k4(j1) AndAlso Array.IndexOf(k4, CInt(XYZ_Ele.BeamN3(e, 1 - ii)), 0, g + 1) < 0 Then
                                         '找到重分节点的另一端
                                         dis1 = Distance3D(xx, yy, zz, XYZ_Ele.X(XYZ_Ele.BeamN3(e, 1 - ii)), _
                                             XYZ_Ele.Y(XYZ_Ele.BeamN3(e, 1 - ii)), XYZ_Ele.Z(XYZ_Ele.BeamN3(e, 1 - ii)))
