@@ -158,8 +158,8 @@ Partial Module OUTJFDJ
                     If QUYU(xx, yy, XYZ_Ele.X(XYZ_Ele.BeamN3(k, 0)), _
                             XYZ_Ele.Y(XYZ_Ele.BeamN3(k, 0)), XYZ_Ele.X(XYZ_Ele.BeamN3(k, 1)), _
                             XYZ_Ele.Y(XYZ_Ele.BeamN3(k, 1)), XYZ_Ele.X(XYZ_Ele.BeamN3(n9, 1)), _
-                            XYZ_Ele.Y(XYZ_Ele.BeamN3(n9, 1)), XYZ_Ele.X(XYZ_Ele.BeamN3(n9, 2)), _
-                            XYZ_Ele.Y(XYZ_Ele.BeamN3(n9, 2))) = True Then
+                            XYZ_Ele.Y(XYZ_Ele.BeamN3(n9, 1)), XYZ_Ele.X(XYZ_Ele.BeamN3(n9, 0)), _
+                            XYZ_Ele.Y(XYZ_Ele.BeamN3(n9, 0))) = True Then
                         k4(0) = XYZ_Ele.BeamN3(k, 0)
                         k4(1) = XYZ_Ele.BeamN3(k, 1)
                         k4(2) = XYZ_Ele.BeamN3(n9, 0)
