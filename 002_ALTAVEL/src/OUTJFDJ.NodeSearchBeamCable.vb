@@ -67,6 +67,8 @@ Partial Module OUTJFDJ
                             End If
                         End If
                     Next L
+                Else
+                    n = n + XYZ_Ele.TrussGroup(q)
                 End If
             Next q
             FindNode4BT = False
