@@ -40,10 +40,10 @@ Module OutAnsys_new
             Flag3dModel = JM.Read3DMS(JMOLD)
             If Flag3dModel = False Then JMOLD = Nothing
         End If
-        ' And binds tighter than Or, so this reads (LISANFA > 0 And JMOLD.JDYS = 0) Or
-        ' Flag3dModel = False. When no 3DM file exists, Flag3dModel keeps its default False
+        ' This reads Flag3dModel = False Or (LISANFA > 0 And JMOLD.JDYS = 0), testing
+        ' Flag3dModel first. When no 3DM file exists, Flag3dModel keeps its default False
         ' and a new model is always built.
-        If LISANFA > 0 And JMOLD.JDYS = 0 Or Flag3dModel = False Then    '产生新的模型
+        If Flag3dModel = False OrElse (LISANFA > 0 AndAlso JMOLD.JDYS = 0) Then    '产生新的模型
             Dim AllSeconds As Integer
             ' Seconds since midnight, e.g. 10:02:03 gives 36000 + 120 + 3 = 36123.
             AllSeconds = Hour(Now) * 3600 + Minute(Now) * 60 + Second(Now)
@@ -233,7 +233,7 @@ Module OutAnsys_new
                     Else
                         PrintLine(f, "CE," & FORMATL(FN, 6) & ",0," & FORMATL(NODEF.g(i, 0), 6) & "," & GetLabel(shiyan_Group) _
                                    & ",-1," & FORMATL(NODEF.g(i, 1), 6) & "," & GetLabel(shiyan_Group) & "," & FORMATR(NODEF.g(i, 5) / 1000.0, 10, 3) _
-                                   & "," & FORMATL(NODEF.g(i, 2), 6) & "," & GetLabel(shiyan_Group) & "," & FORMATR(1.0 - NODEF.g(i, 6) / 1000.0, 10, 3))
+                                   & "," & FORMATL(NODEF.g(i, 2), 6) & "," & GetLabel(shiyan_Group) & "," & FORMATR(NODEF.g(i, 6) / 1000.0, 10, 3))
                         ' A negative g(i,3) holds a negated node number. This CE has no
                         ' equation number, so ANSYS adds its terms to the highest-numbered
                         ' equation, the one just written.
