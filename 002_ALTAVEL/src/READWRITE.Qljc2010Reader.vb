@@ -345,7 +345,7 @@ Partial Module READWRITE
             KJLGJM = CInt(Mid(str, l - 4, 5))
             str = LineInput(F)
             str = LineInput(F)
-            ReDim KJLGXXSTR(KJLGJM), KJLGXXI(KJLGJM, 2), KJLGXXD(JED + FJED, 11)
+            ReDim KJLGXXSTR(KJLGJM), KJLGXXI(KJLGJM, 2), KJLGXXD(Math.Max(KJLGJM, JED + FJED), 11)
             For k = 1 To KJLGJM
                 Input(F, l)
                 Input(F, KJLGXXI(k, 0))
