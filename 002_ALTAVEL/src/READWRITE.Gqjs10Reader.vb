@@ -878,7 +878,7 @@ Partial Module READWRITE
             STR = LineInput(F)
             ReDim KJLGXXSTR(KJLGJM)
             ReDim KJLGXXI(KJLGJM, 2)
-            ReDim KJLGXXD(JED + FJED, 11)
+            ReDim KJLGXXD(Math.Max(KJLGJM, JED + FJED), 11)
             For i = 1 To KJLGJM
                 Input(F, NN)
                 Input(F, KJLGXXI(i, 0)) '梁杆内力单元号
@@ -1024,9 +1024,9 @@ Partial Module READWRITE
         Next
         Return True
 ReadError:
-        ' The line shown to the user is the one after the point where reading failed, which helps
-        ' locate the bad data.
-        STR = LineInput(F)
+        ' The line shown to the user is the one after the point where reading failed, or the last
+        ' line read when the file has ended, which helps locate the bad data.
+        If Not EOF(F) Then STR = LineInput(F)
         ' The warning is shown only when filename has more than two characters. The file is closed
         ' either way.
         If Len(filename) > 2 Then MsgBox("读文件（" & filename & "）时出错,请查文件（" & STR & "）所在行前数据！", MsgBoxStyle.Exclamation, "桥梁荷载试验分析系统——BLT")
