@@ -14,7 +14,7 @@ Partial Module READWRITE
                 End If
             Next J
             ' Values start at index 1; back-to-back separators leave J = 1 and add nothing.
-            If J > 1 Then J1 += 1 : TD(J1) = CInt(Mid$(foc, 1, J - 1)) ' read the string
+            If J > 1 Then TD(J1 + 1) = CInt(Mid$(foc, 1, J - 1)) : J1 += 1 ' read the string
             If J = K Then Exit Do
             foc = Trim(Mid(foc, J + 1, K))
         Loop
