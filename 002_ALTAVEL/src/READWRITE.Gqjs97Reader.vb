@@ -495,7 +495,9 @@ L0:     JAUTO = 1 : FJED = JE0 - JSCB - JED
         Exit Sub
 ' The two lines after the failure point are shown to the user; F is closed afterwards, so the
 ' caller must not read from it again.
-L2:     DESCRIB = LineInput(F) : JSTR = LineInput(F)
+L2:     DESCRIB = "" : JSTR = ""
+        If Not EOF(F) Then DESCRIB = LineInput(F)
+        If Not EOF(F) Then JSTR = LineInput(F)
         MsgBox("读文件时出错,请查本文件" & DESCRIB & "和" & JSTR & "行的前一行数据！", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "桥梁荷载试验分析系统——BLT")
         FileClose(F)
         ' This runs only on the error path; L0 sets SHITIDYCC to 2 instead.
