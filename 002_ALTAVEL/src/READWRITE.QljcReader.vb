@@ -548,7 +548,7 @@ Partial Module READWRITE
 		
 		ReDim KJLGXXSTR(KJLGJM)
 		ReDim KJLGXXI(KJLGJM, 2)
-		ReDim KJLGXXD(JED + FJED, 11)
+		ReDim KJLGXXD(Math.Max(KJLGJM, JED + FJED), 11)
 		
 		For II = 1 To KJLGJM
 			KJLGXXSTR(II) = LineInput(f)
