@@ -291,8 +291,11 @@ ERR:    tm(km + 1) = 0
         ' Output mode replaces any existing content.
         FileOpen(f, filename, OpenMode.Output, OpenAccess.Write)
 
-        WRITEDATAFILE2010(f)
-        FileClose(f)
+        Try
+            WRITEDATAFILE2010(f)
+        Finally
+            FileClose(f)
+        End Try
 
 
     End Sub
@@ -316,6 +319,7 @@ ERR:    tm(km + 1) = 0
 
             FileClose(f)
         Catch ex As Exception
+            FileClose(f)
             PROSTOP()
             MsgBox("计算数据备份出错！", MsgBoxStyle.Exclamation, "桥梁荷载试验分析系统——BLT")
 
@@ -346,6 +350,7 @@ ERR:    tm(km + 1) = 0
             End If
             FileClose(f)
         Catch ex As Exception
+            FileClose(f)
             PROSTOP()
             MsgBox("读取计算备份数据出错！", MsgBoxStyle.Exclamation, "桥梁荷载试验分析系统——BLT")
 
@@ -375,6 +380,7 @@ ERR:    tm(km + 1) = 0
             WRITEDATAFILE2010(f)
             FileClose(f)
         Catch ex As Exception
+            FileClose(f)
             PROSTOP()
             MsgBox("计算数据备份出错！", MsgBoxStyle.Exclamation, "桥梁荷载试验分析系统——BLT")
 
