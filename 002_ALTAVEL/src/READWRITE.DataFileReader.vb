@@ -261,6 +261,8 @@ Partial Module READWRITE
                     YXXJZQD = RREAD(f)
                     YXXJZZD = RREAD(f)
 L0:
+                    On Error GoTo -1
+                    On Error GoTo L4
                     DataString1 = LineInput(f)
                     j = 1
                     ' V9.1 and later may carry an optional coefficients line. The label is checked
@@ -475,7 +477,7 @@ L0:
                     ReDim JTPSTR(JST0)
                     ReDim JTPQ(JST0, 4)
                     ReDim ShuChuKZ(JST0)
-                    ReDim JTST1(JST0)
+                    If JCS > 0 Then ReDim Preserve JTST1(JST0) Else ReDim JTST1(JST0)
                     If JXGF = 0 Then ReDim SLT(JST0)
                     If JST0 > 0 Then
                         If InStr(DESCRIB, VJGW11) > 0 Or InStr(DESCRIB, VJGW12) > 0 Then
@@ -1635,11 +1637,11 @@ L0:
 
                         For i = 1 To KJLGJM
                             KJLGXXSTR(i) = LineInput(f)
-                            Do While Not EOF(f)
+                            If Not EOF(f) Then
                                 For j = 0 To 2
                                     ElementXX2(i, j) = LineInput(f)
                                 Next
-                            Loop
+                            End If
                             For j = 0 To 6
                                 SolidXXD2(i, j) = CInt(LineInput(f))
                             Next
@@ -1791,8 +1793,8 @@ L3:
 L4:
         ' DAOJIAOCC values outside 0 to 1 are replaced by 0.1.
         If DAOJIAOCC < 0 Or DAOJIAOCC > 1 Then DAOJIAOCC = 0.1
-        DESCRIB = LineInput(f)
-        DataString1 = LineInput(f)
+        If Not EOF(f) Then DESCRIB = LineInput(f)
+        If Not EOF(f) Then DataString1 = LineInput(f)
         PROSTOP()
         MsgBox("读文件时出错,请查本文件" & DESCRIB & "和" & DataString1 & "行的前一行数据 ！", vbExclamation, "桥梁荷载试验分析系统——BLT")
         FileClose(f)
