@@ -117,7 +117,7 @@ Partial Module READWRITE
             For i = 1 To YYLJC0
                 JNC0(i) = YYLJNC0(i)
                 yylSTR(i) = YYLyylSTR(i)
-                For N1 = 1 To 2
+                For N1 = 0 To 2
                     yylpmcsR(i, N1) = YYLyylpmcsR(i, N1)
                 Next
                 For N1 = 0 To 4

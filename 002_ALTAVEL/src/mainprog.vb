@@ -498,7 +498,7 @@ Module mainprog
         For j = 1 To JC0
             JNC0(j) = YYLJNC0(j)
             yylSTR(j) = YYLyylSTR(j)
-            For k = 1 To 2
+            For k = 0 To 2
                 yylpmcsR(j, k) = YYLyylpmcsR(j, k)
             Next
             For k = 0 To 4
