@@ -29,6 +29,7 @@ Partial Module READWRITE
         Dim SY0() As Single
         Dim JE9(100, 6) As Integer
         Dim JY(2000) As Integer
+        Dim JSTU As Integer
         '  读建模处理文件
         On Error GoTo 75
         ReDim SEG(100, 5), HNTBH(100), HNTLQ(100)
@@ -311,7 +312,7 @@ Partial Module READWRITE
                     kk2 = Len(st1)
                     st1 = Mid(st1, 9, kk2)
                     k3 = kNstr(st1, ",")
-                    yylSTR(y) = DMid(st1, 1, k3 - 1)
+                    yylSTR(y) = Trim(Mid(st1, 1, k3 - 1))
                     If Len(yylSTR(y)) < 1 Then
                         yylSTR(y) = "N" & CStr(y)
                     End If
@@ -655,6 +656,7 @@ Partial Module READWRITE
         JNTV = 0
         JVET = 1
         JQPS(1) = 0
+        JSTU = JST0
         Do While InStr(st1, "单元几何信息") = 0 And InStr(st1, "钢束几何信息") = 0 And InStr(st1, "//End") = 0
             st1 = LineInput(f)
             If InStr(st1, "//收缩徐变天数") > 0 Then
@@ -784,6 +786,10 @@ Partial Module READWRITE
             If InStr(st1, "USE.L.C.M") > 0 Then SETA1(1, 4) = str_Dou(st1, "=", ";")
         Loop
         '  读使用阶段信息结束
+        If JST0 = JSTU Then
+            JST0 = JST0 + 1
+            ArrH(JST0) = ArrH(JST0 - 1)
+        End If
         JTPQ(JST0, 1) = JSZS
         JTPQ(JST0, 2) = JFBS
         JTPQ(JST0, 3) = JQPZS
@@ -1215,8 +1221,12 @@ Partial Module READWRITE
                         K2 = 1
                     End If
                 End If
+            ElseIf K2 > 1 Then
+                st2 = st2 & CStr(k3 - 1) & ","
+                K2 = 1
             End If
         Next k3
+        If K2 > 1 Then st2 = st2 & CStr(JED) & ","
         CW = st2
         Do While InStr(st1, "//End") = 0
             st1 = LineInput(f)
@@ -1505,10 +1515,11 @@ Partial Module READWRITE
         ReDim yylpmcsI(JC0, 2), yylpmcsR(JC0, 2)
         GoTo 80
 75:
-        ' This point is reached only through the error handler. One more line is read before the
-        ' message is shown, and this routine closes f only here. Execution then falls through into
-        ' the defaults at label 80, which work on whatever was filled before the error.
-        st1 = LineInput(f)
+        ' This point is reached only through the error handler. One more line is read, unless the
+        ' file has ended, before the message is shown, and this routine closes f only here.
+        ' Execution then falls through into the defaults at label 80, which work on whatever was
+        ' filled before the error.
+        If Not EOF(f) Then st1 = LineInput(f)
         MsgBox("读文件时出错,请查本文件" & DESCRIB & "行的前一行数据！", MsgBoxStyle.OkOnly, "桥梁荷载试验分析系统--BLT  ")
         FileClose(f)
 80: '   读建模处理文件结束
