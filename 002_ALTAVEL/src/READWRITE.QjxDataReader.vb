@@ -16,8 +16,8 @@ Partial Module READWRITE
 		Dim DIS, TEMP1, TEMP2, TEMP3 As Single
 		Dim csp(1000) As Integer
 		Dim x(1000), sp(1000) As Single
-		' Any read or conversion error jumps to label 500, which reads one more line, reports it
-		' and closes f. Tables already filled stay as read.
+		' Any read or conversion error jumps to label 500, which reads one more line if the file
+		' has one, reports it and closes f. Tables already filled stay as read.
 		On Error GoTo 500
 		DESCRIB = LineInput(f)
 		DESCRIB = DESCRIB & "    公路桥梁结构设计系统计算数据    " & Vision
@@ -39,7 +39,7 @@ Partial Module READWRITE
 			SEG(I, 4) = RREADLN(f)
 		Next I
 		ReDim STCS(JM0, 5)
-		For I = 1 To JM0 : For J = 1 To 4
+		For I = 1 To JM0 : For J = 1 To 3
 				STCS(I, J) = RREAD(f)
 			Next J
 			STCS(I, 4) = RREADLN(f)
@@ -139,9 +139,9 @@ Partial Module READWRITE
 					JiemianTX(XIANSHU - 1, 3) = JiemianTX(XIANSHU, 1)
 					JiemianTX(XIANSHU - 1, 4) = JiemianTX(XIANSHU, 2)
 				End If
-				For L = 1 To J - 1
-					DIS = Sqrt((JiemianTX(J, 1) - JiemianTX(L, 1)) * (JiemianTX(J, 1) - JiemianTX(L, 1)) +
-						 (JiemianTX(J, 2) - JiemianTX(L, 2)) * (JiemianTX(J, 2) - JiemianTX(L, 2)))
+				For L = 1 To XIANSHU - 1
+					DIS = Sqrt((JiemianTX(XIANSHU, 1) - JiemianTX(L, 1)) * (JiemianTX(XIANSHU, 1) - JiemianTX(L, 1)) +
+						 (JiemianTX(XIANSHU, 2) - JiemianTX(L, 2)) * (JiemianTX(XIANSHU, 2) - JiemianTX(L, 2)))
 					' A point closer than 0.005 to an earlier point is not counted. XIANSHU is not
 					' advanced, so the next point overwrites it.
 					If (DIS < 0.005F And J < JVS(I)) Then M = J + 1 : GoTo 200
@@ -398,7 +398,7 @@ Partial Module READWRITE
 		' Keeps the success path out of the handler.
 		Exit Sub
 500:
-		DESCRIB = LineInput(f) '错误信息，跳到此处
+		If Not EOF(f) Then DESCRIB = LineInput(f) '错误信息，跳到此处
 		MsgBox("读文件时出错,请查本文件" & DESCRIB & "行的前一行数据 ！", MsgBoxStyle.Exclamation, "桥梁荷载试验分析系统——BLT")
 		FileClose(f)
 	End Sub
