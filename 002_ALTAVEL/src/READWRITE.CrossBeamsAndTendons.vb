@@ -141,9 +141,9 @@ Partial Module READWRITE
             cw = 1
             dis = 0
             For jc = 1 To JSIP
-                If jc = (dis + JNC0(cw)) Then
+                If jc > (dis + JNC0(cw)) Then
                     cw = cw + 1
-                    dis = jc
+                    dis = jc - 1
                     sdsum = 0
                     anglesum = 0
                 End If
@@ -291,7 +291,7 @@ ChangeGJERR:
     ''' split, or the arrays overflow.
     ''' </summary>
     Public Sub ChangeGJ96()
-        Dim jc, cw, gjs, jcw, Jzhu, qxcw, zhucw As Integer
+        Dim jc, cw, gjs, gjsip, jcw, Jzhu, qxcw, zhucw As Integer
         Dim gdcl(,) As Integer, pdgd() As Integer, GDYYL() As Integer, GDSCIP(,) As Single, gdcsr() As Single
         On Error GoTo ChangeGJ96ERR
         ReDim gdcl(JC0, 8)
@@ -312,7 +312,7 @@ ChangeGJERR:
             Next
             GDYYL(jc) = JYYL(jc)
         Next
-        gjs = JC0 : cw = JSIP : JC0 = 0 : JSIP = 0
+        gjs = JC0 : gjsip = JSIP : cw = JSIP : JC0 = 0 : JSIP = 0
         cw = 0
         For jc = 1 To gjs
             If gdcl(jc, 4) > 0 Then
@@ -343,6 +343,7 @@ qxf0:
         ReDim JNC0(JC0)
         ReDim SCIP(JSIP, 4)
         ReDim JYYL(JSIP)
+        ReDim yylpmcsR(JC0, 2)
         JC0 = 0 : JSIP = 0 : cw = 0
         For jc = 1 To gjs
             If gdcl(jc, 4) > 0 Then
@@ -403,11 +404,11 @@ QXF1:
         Exit Sub
 ChangeGJ96ERR:
         ' The tendon data is rebuilt from the copies taken on entry.
-        JC0 = gjs : JSIP = cw
+        JC0 = gjs : JSIP = gjsip
         ReDim JTCN(JC0, 8)
         ReDim JNC0(JC0)
         ReDim SCIP(JSIP, 4)
-        ReDim GDYYL(JSIP)
+        ReDim JYYL(JSIP)
         ReDim yylpmcsR(JC0, 2)
         For jc = 1 To JC0
             JNC0(jc) = pdgd(jc)
