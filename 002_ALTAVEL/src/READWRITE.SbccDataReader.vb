@@ -759,7 +759,7 @@ Partial Module READWRITE
         If nfjcs(4) = 1 Then
             JLBR(4, 4) = 0
         Else
-            JEOR(JED + FJED - nfjcs(4) + 2, 6) = 1
+            JEOR(JED + nfjcs(1) + nfjcs(2) + nfjcs(3) + 4, 6) = 1
         End If
 
         For kg = 1 To JE0
