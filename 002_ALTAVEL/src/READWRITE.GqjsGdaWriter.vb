@@ -33,11 +33,11 @@ Partial Module READWRITE
         End If
 
         ' Cuts the title at the first "ver"/"Ver", e.g. "Bridge A ver 2.1" (length 16, found at 10
-        ' < 13) becomes "Bridge A ". With no match i ends at Len-2 and nothing is cut.
-        For i = 1 To Len(DESCRIB) - 3
+        ' < 15) becomes "Bridge A ". With no match i ends at Len-1 and nothing is cut.
+        For i = 1 To Len(DESCRIB) - 2
             If Mid(DESCRIB, i, 3) = "ver" Or Mid(DESCRIB, i, 3) = "Ver" Then Exit For
         Next
-        If i < (Len(DESCRIB) - 3) Then DESCRIB = Mid(DESCRIB, 1, i - 1)
+        If i < (Len(DESCRIB) - 1) Then DESCRIB = Mid(DESCRIB, 1, i - 1)
         DESCRIB = Mid(DESCRIB, 1, 70) + " Version V9L"
         PrintLine(f, filename + "  数据文件标题：" + DESCRIB)
 
@@ -281,7 +281,7 @@ Partial Module READWRITE
             PrintLine(f, dd1)
         Next i
         For i = 1 To JM0
-            dd1 = FORMATE(SEG(i, 2), 13, 5)
+            dd1 = FORMATE(SEG(i, 1), 13, 5)
             For ik = 2 To 4
                 dd1 = dd1 & FORMATE(SEG(i, ik), 13, 5)
             Next ik
@@ -327,7 +327,7 @@ Partial Module READWRITE
                 PrintLine(f, dd1)
             Next i
         End If
-        If JGXS = 6 And JSCB > 1 Then
+        If JGXS = 6 And JSCB > 0 Then
             For i = 1 To JSCB
                 dd1 = ""
                 dd1 = dd1 & FORMATR(0.0, 15, 4) & FORMATR(0.0, 15, 4) & FORMATR(0.0, 15, 4) '共三个
