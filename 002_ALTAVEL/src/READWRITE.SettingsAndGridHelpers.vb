@@ -37,12 +37,12 @@ L0:
         lpApplicationName = "[" + lpApplicationName + "]"
         lpKeyName = lpKeyName + "="
         For m = 1 To ilinenumber
-            ' Matching uses InStr, so a header or key name found anywhere inside a line counts as
-            ' a match.
+            ' Matching uses InStr, so a header found anywhere inside a line counts as a match; a
+            ' key name must start the line.
             If InStr(s(m), lpApplicationName) > 0 And i > 0 Then ' 看是否在所代表的特性项之中
                 i = m  ' 是的话，记录下行号
             End If
-            If InStr(s(m), lpKeyName) > 0 And i < m And i > 0 Then ' 是，并是所代表的项中有lpCaption关键字
+            If InStr(LTrim(s(m)), lpKeyName) = 1 And i < m And i > 0 Then ' 是，并是所代表的项中有lpCaption关键字
                 s(m) = lpKeyName + lpString  ' 就用新的字符串取代
                 i = -1
             End If
@@ -55,8 +55,9 @@ L0:
             PrintLine(cs, s(m)) ' 输出原有文本
             ' The section was the last one in the file and held no such key, so the key is
             ' appended at the end.
-            If m = ilinenumber And i > 0 And i < ilinenumber Then ' 是文件尾吗
+            If m = ilinenumber And i > 0 And (i < ilinenumber Or InStr(s(m), lpApplicationName) > 0) Then ' 是文件尾吗
                 PrintLine(cs, lpKeyName + lpString) '是，插入它
+                i = -1
             End If
         Next
 L1:
@@ -75,15 +76,17 @@ L1:
     ''' </summary>
     Function GetFloat(ByVal eventSender As System.Windows.Forms.DataGridView, ByVal i As Integer, ByVal j As Integer) As Single
         Dim S As String
-        If i <= eventSender.RowCount And j <= eventSender.ColumnCount Then
+        If i <= eventSender.RowCount And j < eventSender.ColumnCount Then
             S = eventSender.Rows(i - 1).Cells(j).Value
+            If S Is Nothing Then Exit Function
             GetFloat = CSng(S.Trim)
         End If
     End Function
     Function GetInt(ByVal eventSender As System.Windows.Forms.DataGridView, ByVal i As Integer, ByVal j As Integer) As Integer
         Dim S As String
-        If i <= eventSender.RowCount And j <= eventSender.ColumnCount Then
+        If i <= eventSender.RowCount And j < eventSender.ColumnCount Then
             S = eventSender.Rows(i - 1).Cells(j).Value
+            If S Is Nothing Then Exit Function
             GetInt = CInt(S.Trim)
         End If
     End Function
@@ -546,6 +549,7 @@ L1:
         If SCIP(ip, 1) > SXZ(JED, 5) Then
             j = JED
         End If
+        If j > JED Then GoTo 200
         ad = SXZ(j, 3) + (SCIP(ip, 1) - SXZ(j, 1)) / (SXZ(j, 5) - SXZ(j, 1)) * (SXZ(j, 7) - SXZ(j, 3))
         ab = SXZ(j, 4) + (SCIP(ip, 1) - SXZ(j, 1)) / (SXZ(j, 5) - SXZ(j, 1)) * (SXZ(j, 8) - SXZ(j, 4))
         SCIP(ip, 3) = ad - ab - SCIP(ip, 3)

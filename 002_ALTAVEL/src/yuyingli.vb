@@ -34,6 +34,7 @@ Public Class yuyingli
       ' element.
       If SCIP(ip, 1) < SXZ(1, 1) Then ipz = 1
       If SCIP(ip, 1) > SXZ(JED, 5) Then ipz = JED
+      If ipz > JED Then Exit Sub
       AsixYI = SXZ(ipz, 3) + (SCIP(ip, 1) - SXZ(ipz, 1)) / (SXZ(ipz, 5) - SXZ(ipz, 1)) * (SXZ(ipz, 7) - SXZ(ipz, 3))
       AsixYJ = SXZ(ipz, 4) + (SCIP(ip, 1) - SXZ(ipz, 1)) / (SXZ(ipz, 5) - SXZ(ipz, 1)) * (SXZ(ipz, 8) - SXZ(ipz, 4))
       SCIP(ip, 3) = AsixYI - AsixYJ - SCIP(ip, 3)
