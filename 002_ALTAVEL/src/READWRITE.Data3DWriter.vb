@@ -101,11 +101,11 @@ Partial Module READWRITE
         For I = 1 To JE0
             SSTR = FORMATI(I, 5)
             For J = 1 To 6
-                ' Stops the whole write for an element numbered below JE0 - JSCB whose mesh count
+                ' Stops the whole write for an element numbered up to JE0 - JSCB whose mesh count
                 ' exceeds 4. Exit Sub bypasses ERR1, so PROSTOP is not called and the file keeps
                 ' only the lines already printed. The check runs before any column of that row is
                 ' added.
-                If JEOR(I, 6) > 4 And I < JE0 - JSCB Then MsgBox("单元网格数不能超过4！", MsgBoxStyle.OkOnly, "桥梁荷载试验分析系统——BLT") : Exit Sub
+                If JEOR(I, 6) > 4 And I <= JE0 - JSCB Then MsgBox("单元网格数不能超过4！", MsgBoxStyle.OkOnly, "桥梁荷载试验分析系统——BLT") : Exit Sub
                 SSTR = SSTR + FORMATI(JEOR(I, J), 6)
             Next J
 
