@@ -129,10 +129,9 @@ Partial Module READWRITE
             MM = FORMATI(I, 5)
 
             For J = 1 To 6
-                ' The check skips cable elements and also element JE0-JSCB itself, since it uses
-                ' "<". Exit Sub here bypasses QERR and leaves a partly written file with no error
-                ' message.
-                If (JEOR(I, 6) > 4) And (I < JE0 - JSCB) Then
+                ' The check covers every non-cable element, up to and including JE0-JSCB. Exit Sub
+                ' here bypasses QERR and leaves a partly written file with no error message.
+                If (JEOR(I, 6) > 4) And (I <= JE0 - JSCB) Then
                     MsgBox("单元网格数不能超过4！", vbOKOnly, "桥梁荷载试验分析系统——BLT")
                     Exit Sub
                 End If

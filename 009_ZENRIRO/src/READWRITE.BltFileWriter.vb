@@ -100,9 +100,9 @@ Partial Module READWRITE
             ZFC = FORMATI(I, 5)
             For J = 1 To 6
                 ' Returning here leaves the file ending inside the element table and shows only
-                ' this message, not the one at GSCWJCX. The check covers only elements below JE0 -
+                ' this message, not the one at GSCWJCX. The check covers elements up to JE0 -
                 ' JSCB.
-                If JEOR(I, 6) > 4 And I < JE0 - JSCB Then
+                If JEOR(I, 6) > 4 And I <= JE0 - JSCB Then
                     MsgBox("单元网格数不能超过4！", , "桥梁荷载试验分析系统——BLT")
                     Exit Sub
                 End If

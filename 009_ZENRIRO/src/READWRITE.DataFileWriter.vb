@@ -95,9 +95,9 @@ Partial Module READWRITE
             For J = 1 To 6
                 ' The test does not depend on J, so a failing element exits on its first pass.
                 ' Leaving here skips both the rest of the file and the error handler, so the file
-                ' ends after the element lines already written. Only elements below JE0-JSCB are
+                ' ends after the element lines already written. Elements up to JE0-JSCB are
                 ' tested, and cables are not.
-                If JEOR(I, 6) > 4 And I < JE0 - JSCB Then
+                If JEOR(I, 6) > 4 And I <= JE0 - JSCB Then
                     MsgBox("单元网格数不能超过4！", , TileName)
                     Exit Sub
                 End If
