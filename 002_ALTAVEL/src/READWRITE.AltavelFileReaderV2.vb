@@ -493,9 +493,8 @@ LL1000:
 
                 ReDim KJLGXXSTR(0 To KJLGJM)
                 ReDim KJLGXXI(0 To KJLGJM, 2)
-                ' Rows here are indexed by section number up to KJLGJM, so KJLGJM may not exceed
-                ' JED + FJED.
-                ReDim KJLGXXD(0 To JED + FJED, 11)
+                ' Rows here are indexed by section number up to KJLGJM, and by element elsewhere.
+                ReDim KJLGXXD(0 To Math.Max(KJLGJM, JED + FJED), 11)
                 ' FORMAT(4(F5.0,2I4,3X))
                 For II = 1 To KJLGJM
                     Input(F, LEN2)

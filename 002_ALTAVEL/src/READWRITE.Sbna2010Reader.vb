@@ -399,7 +399,7 @@ Partial Module READWRITE
             s = LineInput(F)
             ReDim KJLGXXSTR(KJLGJM)
             ReDim KJLGXXI(KJLGJM, 2)
-            ReDim KJLGXXD(JED + FJED, 11)
+            ReDim KJLGXXD(Math.Max(KJLGJM, JED + FJED), 11)
             For i = 1 To KJLGJM
                 Input(F, j)
 
