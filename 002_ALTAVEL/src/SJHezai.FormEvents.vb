@@ -149,16 +149,17 @@ L10:
         Text8.Text = Format(YXXJZZD, "0.000")
         Dim a As Integer, b As Integer
         Dim bhgs As Integer
-        ' The span is only recomputed when CJSKJ is outside 0 to 1000. It must also exceed the
-        ' extent of the sorted coordinates, and more than one coordinate must remain after paixu.
-        If Not (CJSKJ < 0.0 Or CJSKJ > 1000.0) Then GoTo 600
+        ' The span is only recomputed when CJSKJ is zero, negative or above 1000. A value above
+        ' 1000 must also exceed the extent of the sorted coordinates, and more than one coordinate
+        ' must remain after paixu.
+        If Not (CJSKJ <= 0.0 Or CJSKJ > 1000.0) Then GoTo 600
         For a = 1 To JLB
             YXXSSD(a) = SXZ(JE0 + a, 1)
         Next a
         b = JLB
         Call paixu(5.0, b, YXXSSD)
         If Not (b > 1) Then GoTo 600
-        If Not (CJSKJ = 0.0 Or CJSKJ > YXXSSD(b) - YXXSSD(1)) Then GoTo 600
+        If Not (CJSKJ <= 0.0 Or CJSKJ > YXXSSD(b) - YXXSSD(1)) Then GoTo 600
 
         ' Starting at -1000 lets the first gap win. The span becomes the largest gap between
         ' neighbouring sorted coordinates, e.g. 0, 20, 50 gives gaps 20 and 30, so CJSKJ = 30.
