@@ -284,10 +284,10 @@ L0:
     ''' </summary>
     Private Sub Text1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
         On Error Resume Next
+        is_Change_Data = True
         If e.KeyCode = Keys.Return Then
             Call Enterexit(True)
         End If
-        is_Change_Data = True
         MainForm.is_Change_Data = is_Change_Data
 
     End Sub
@@ -440,10 +440,10 @@ L0:
                 SJHZ.Rows.Clear()
                 For Hz = 1 To mainprog.HZGKZS
                     ' HZGK holds the current case number and is reset to 0 afterwards. A failing
-                    ' case leaves the sub before prostop and that reset.
+                    ' case ends the loop, and prostop and that reset still run.
                     mainprog.HZGK = Hz
                     If Not Sjhzjs() Then
-                        Exit Sub
+                        Exit For
                     End If
                 Next Hz
                 Call mainprog.prostop()
