@@ -76,7 +76,7 @@ Partial Public Class SJHezai
                     Input(f, JGJP2)
                     Input(f, JGJP2)
                     If JGJP2 < 1.5 Then CHJIXSH2 = 0.05
-                    If JGJP2 >= 1.5 And CHJIXSH2 <= 14 Then CHJIXSH2 = 0.1767 * Math.Log(JGJP2) - 0.0157
+                    If JGJP2 >= 1.5 And JGJP2 <= 14 Then CHJIXSH2 = 0.1767 * Math.Log(JGJP2) - 0.0157
                     If JGJP2 > 14 Then CHJIXSH2 = 0.45
                     FileClose(f)
                     Exit Sub
@@ -108,7 +108,7 @@ L0:     Cursor = Cursors.Default
         Call IniZC(Xyz0)
         Dim Xhi, Xlow As Single
         Xhi = -1000 : Xlow = -1000
-        For I = 1 To NodeNumber - 1
+        For I = 1 To NodeNumber
             If Xhi < Xyz0(I, 1) Then Xhi = Xyz0(I, 1)
             If Xlow < Xyz0(I, 2) Then Xlow = Xyz0(I, 2)
         Next
