@@ -257,11 +257,11 @@ ERROR_handle:
     End Sub
     Public Sub BackupSJHZ()
         Assistance.QCLXZSB = mainprog.QCLXZS
-        Assistance.QCLXDB = mainprog.QCLXD
+        Assistance.QCLXDB = If(mainprog.QCLXD Is Nothing, Nothing, mainprog.QCLXD.Clone())
     End Sub
     Public Sub RestoreSJHZ()
         mainprog.QCLXZS = Assistance.QCLXZSB
-        mainprog.QCLXD = Assistance.QCLXDB
+        mainprog.QCLXD = If(Assistance.QCLXDB Is Nothing, Nothing, Assistance.QCLXDB.Clone())
     End Sub
     Private Sub Command1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command1.Click
         ' 70 is Keys.F, the restore branch.
