@@ -55,6 +55,7 @@ Partial Public Class ShowResult3D
     End Sub
     Private Sub DataGridViewJF_CellClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridViewJF.CellClick
         Dim i As Integer
+        If e.RowIndex < 0 Then Exit Sub
         ' ContainsKey skips gaps in the keys. Only Point and TriangularFace entities are
         ' hidden, which also hides cut planes added by earlier clicks.
         For i = 0 To ProgressBar.entities.Count - 1
@@ -91,7 +92,7 @@ Partial Public Class ShowResult3D
         ' Column 0 holds the region number (a query need not start at region 1); index + 1 is the
         ' ProfileInfor key and numbers the section in ProSection and in the error message.
         Dim index As Integer = CInt(DataGridViewJF.Rows(e.RowIndex).Cells(0).Value) - 1
-        ProfileInfor.TryGetValue(index + 1, Interestplane)
+        If Not ProfileInfor.TryGetValue(index + 1, Interestplane) OrElse Interestplane Is Nothing Then Exit Sub
         Dim tp1 As New TriangularFace(Interestplane._n1, Interestplane._n2, Interestplane._n3, Color.Red)
         Dim tp2 As New TriangularFace(Interestplane._n3, Interestplane._n4, Interestplane._n1, Color.Red)
 
@@ -430,7 +431,7 @@ errorSR:    Beep()
                 groupentities.Visible = False
             End If
         Next
-        If index = -1 Then Exit Sub
+        If index = -1 OrElse Not visible Then Exit Sub
         ' Marker coordinates come from columns 9, 10 and 11, with GetText given the row as
         ' index + 1.
         Dim x As Single = CSng(GetText(DataGridViewCD, index + 1, 9))
