@@ -156,14 +156,13 @@ L0:
         Dim tsRows As String()
         Dim ctrl
 
-        ' The String argument is narrowed to its first character, so the text is split on carriage
-        ' returns only; when the clipboard text ends with a line break, the last element holds
-        ' just a line feed.
-        tsRows = tsPaste.Split(vbCrLf)   '通过换行符对粘贴板中的文本进行分行
+        ' The text is split on whole carriage return and line feed pairs; when the clipboard text
+        ' ends with a line break, the last element is empty.
+        tsRows = tsPaste.Split(New String() {vbCrLf}, StringSplitOptions.None)   '通过换行符对粘贴板中的文本进行分行
         ctrl = DataGridViewCD
 
-        If tsRows(tsRows.Length - 1) = vbLf Then
-            '上一行语句以换行符分行后会在最后增加一个元素，该元素是一个换行符，需要剔除
+        If tsRows(tsRows.Length - 1) = "" Then
+            '上一行语句以换行符分行后会在最后增加一个空元素，需要剔除
             ReDim Preserve tsRows(tsRows.Length - 2)
         End If
 
@@ -268,6 +267,7 @@ L0:
                 Beep()
                 PROSTOP()
                 MsgBox("反应谱数据读取有误！", vbInformation, "结果查询模块")
+                sreader.Close()
                 Exit Sub
             End Try
         Loop While Not Modalname Is Nothing
