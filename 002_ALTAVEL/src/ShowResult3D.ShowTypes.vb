@@ -94,8 +94,8 @@ Partial Public Class ShowResult3D
 
     Private Sub CDShow_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CDShow.CheckedChanged
 
-        ' Any runtime error in this handler jumps to Line1 and shows the radius warning, including
-        ' errors raised by the redraw calls below.
+        ' A runtime error up to the radius conversion jumps to Line1 and shows the radius warning;
+        ' errors raised by the redraw calls below are not handled here.
         On Error GoTo Line1
 
         Dim Stepfactor As Single
@@ -110,6 +110,7 @@ Partial Public Class ShowResult3D
             ' This is an implicit String-to-Single conversion. Empty or non-numeric text raises an
             ' error here and goes to Line1.
             CD3D_Radius = CD3D_TextBox.Text
+            On Error GoTo 0
             '显示或者关闭测点，需要更新显示
             If stressState.IsshowModal Then
                 '显示模态，暂时只考虑全显示
@@ -137,6 +138,7 @@ Partial Public Class ShowResult3D
             ' This still runs when none of the display flags is set and no redraw has happened.
             CD3Dchange(CDrow, CD3D_Radius, CD3D_Color, True)
         Else
+            On Error GoTo 0
             If stressState.IsshowModal Then
                 '显示模态，暂时只考虑全显示
                 curElement.UpdateQLJCModelWithModal(ProgressBar, stressState.TimeStep, Stepfactor, ProgressBar1)
