@@ -77,11 +77,11 @@ Partial Public Class VarSection
         Dim fm As Dxf
         fm = New Dxf
         If fm.ShowDialog() = Windows.Forms.DialogResult.OK Then
-            intVarSecXianShu = JVS(CInt(fm.Text5.Text))
             If JVS(CInt(fm.Text5.Text)) <> intVarSecXianShu Then
                 MsgBox("提示：所读DXF转换截面与本单元截面边宽点数不符，请检查！", MsgBoxStyle.OkOnly, "桥梁荷载试验分析系统——BLT")
                 Exit Sub
             End If
+            intVarSecXianShu = JVS(CInt(fm.Text5.Text))
             ' The DXF points are read from the SSC slot after JBV0.
             J = JBV0
             Dim grdtemp As New Windows.Forms.DataGridView
@@ -370,7 +370,7 @@ Partial Public Class VarSection
             If Not blnBridge Then
                 LabelY1.Visible = True
                 txtOneY.Visible = True
-                ty = (tx - SXZ(DanYuanShow, 1)) / (SXZ(DanYuanShow, 5) - SXZ(DanYuanShow, 1)) * (SXZ(DanYuanShow, 7) - SXZ(DanYuanShow, 3)) - LiMianZuoBiao_Z(LXJH, tx)
+                ty = SXZ(DanYuanShow, 3) + (tx - SXZ(DanYuanShow, 1)) / (SXZ(DanYuanShow, 5) - SXZ(DanYuanShow, 1)) * (SXZ(DanYuanShow, 7) - SXZ(DanYuanShow, 3)) - LiMianZuoBiao_Z(LXJH, tx)
                 txtOneY.Text = Format(ty, "0.000")
 
             End If
@@ -483,16 +483,18 @@ Partial Public Class VarSection
             ' section seeds the grid.
             If Math.Abs(SXZ(DanYuanShow, 3) - SXZ(DanYuanShow, 4)) > Math.Abs(SXZ(DanYuanShow, 7) - SXZ(DanYuanShow, 8)) Then
                 tx = 0.1 * (SXZ(DanYuanShow, 1) + SXZ(DanYuanShow, 2)) + 0.4 * (SXZ(DanYuanShow, 5) + SXZ(DanYuanShow, 6))
+                ty = 0.1 * (SXZ(DanYuanShow, 3) + SXZ(DanYuanShow, 4)) + 0.4 * (SXZ(DanYuanShow, 7) + SXZ(DanYuanShow, 8))
                 IJ = JEOR(DanYuanShow, 4)
             Else
                 tx = 0.4 * (SXZ(DanYuanShow, 1) + SXZ(DanYuanShow, 2)) + 0.1 * (SXZ(DanYuanShow, 5) + SXZ(DanYuanShow, 6))
+                ty = 0.4 * (SXZ(DanYuanShow, 3) + SXZ(DanYuanShow, 4)) + 0.1 * (SXZ(DanYuanShow, 7) + SXZ(DanYuanShow, 8))
                 IJ = JEOR(DanYuanShow, 3)
             End If
             txtOne.Text = Format(tx, "0.000")
             If Not blnBridge Then
                 LabelY1.Visible = True
                 txtOneY.Visible = True
-                ty = 0.4 * (SXZ(DanYuanShow, 3) + SXZ(DanYuanShow, 4)) + 0.1 * (SXZ(DanYuanShow, 7) + SXZ(DanYuanShow, 8)) - LiMianZuoBiao_Z(LXJH, tx)
+                ty = ty - LiMianZuoBiao_Z(LXJH, tx)
                 txtOneY.Text = Format(ty, "0.000")
 
             End If
@@ -552,7 +554,7 @@ Partial Public Class VarSection
     Public Sub DXFSECTION()
         On Error Resume Next
         ReDim Preserve JVS(JS0 + 1)
-        ReDim Preserve SSC(4 - 1, JBV0 + JVS(JVS(JEOR(DanYuanShow, 3))))
+        ReDim Preserve SSC(4 - 1, JBV0 + JVS(JEOR(DanYuanShow, 3)))
         MidsecDXF = True
     End Sub
     ''' <summary>
@@ -810,7 +812,7 @@ L0:
                 dblC0 = 0.0001 * Math.Sign(ybj1(i) - ybj1(1))
                 Do While (tmpSecXY(2, 1) - ybj1(i)) * (tmpSecXY(2, 1) + 10 * dblC0 - ybj1(i)) > 0
                     tmpSecXY(2, 2) = tmpSecXY(2, 1) + dblC0
-                    tmpSecXY(1, 2) = LAGn(i, tmpSecXY(2, 1), ybj1, xbj1)
+                    tmpSecXY(1, 2) = LAGn(i, tmpSecXY(2, 2), ybj1, xbj1)
                     DD = Math.Sqrt((tmpSecXY(1, 2) - tmpSecXY(1, 1)) * (tmpSecXY(1, 2) - tmpSecXY(1, 1)) + (tmpSecXY(2, 2) - tmpSecXY(2, 1)) * (tmpSecXY(2, 2) - tmpSecXY(2, 1)))
                     SumX = SumX + DD
                     tmpSecXY(1, 1) = tmpSecXY(1, 2)
@@ -876,7 +878,7 @@ Label300:
                     tmpSecXY(2, 2) = LAGn(i, tmpSecXY(1, 2), xbj1, ybj1)
                 Else
                     tmpSecXY(2, 2) = tmpSecXY(2, 1) + dblC0
-                    tmpSecXY(1, 2) = LAGn(i, tmpSecXY(2, 1), ybj1, xbj1)
+                    tmpSecXY(1, 2) = LAGn(i, tmpSecXY(2, 2), ybj1, xbj1)
                 End If
                 DD = Math.Sqrt((tmpSecXY(1, 2) - tmpSecXY(1, 1)) * (tmpSecXY(1, 2) - tmpSecXY(1, 1)) + (tmpSecXY(2, 2) - tmpSecXY(2, 1)) * (tmpSecXY(2, 2) - tmpSecXY(2, 1)))
                 SumX = SumX + DD
@@ -1107,8 +1109,8 @@ LAND1:
                 Next i
                 DW1 = 1 / (xbj1(KK) - xbj1(1))
                 ybj1(1) = DH : ybj1(KK) = DW
-                If Math.Abs(wC1 - xbj1(1)) < Math.Abs(wC1 - xbj1(KK)) Then DW1 = 1 / (xbj1(KK) - wC1) Else DW1 = 1 / (wC1 - xbj1(1))
                 wC1 = CDbl(Text5.Text) : shC1 = CDbl(Text2.Text)
+                If Math.Abs(wC1 - xbj1(1)) < Math.Abs(wC1 - xbj1(KK)) Then DW1 = 1 / (xbj1(KK) - wC1) Else DW1 = 1 / (wC1 - xbj1(1))
                 ' Each new block is then lifted by its own reference height. That height is
                 ' interpolated between the two ends' reference heights using the bottom-band
                 ' settings.
@@ -1146,7 +1148,7 @@ LAND1:
                         ' the cut segment that contains it and adds the distance from that
                         ' segment's start.
                         For J = 0 To intTotal - 1
-                            If ((xbj1(2) - inX(J)) * (xbj1(2) - inX(J + 1)) <= 0 And Math.Abs(inY(J) - inX(J + 1)) > 0.005) Or ((ybj1(2) - inY(J)) * (ybj1(2) - inY(J + 1)) <= 0 And Math.Abs(inY(J) - inY(J + 1)) > 0.005) Then
+                            If ((xbj1(2) - inX(J)) * (xbj1(2) - inX(J + 1)) <= 0 And Math.Abs(inX(J) - inX(J + 1)) > 0.005) Or ((ybj1(2) - inY(J)) * (ybj1(2) - inY(J + 1)) <= 0 And Math.Abs(inY(J) - inY(J + 1)) > 0.005) Then
                                 xbj1(2) = dblElemNoLength(J) + Math.Sqrt((xbj1(2) - inX(J)) * (xbj1(2) - inX(J)) + (ybj1(2) - inY(J)) * (ybj1(2) - inY(J)))
                                 Exit For
                             End If
@@ -1160,7 +1162,7 @@ LAND1:
                             xbj1(3) = CDbl(txtTwo.Text)
                             ybj1(3) = CDbl(txtTwoY.Text) + LiMianZuoBiao_Z(LXJH, xbj1(3))
                             For J = 0 To intTotal - 1
-                                If ((xbj1(3) - inX(J)) * (xbj1(3) - inX(J + 1)) <= 0 And Math.Abs(inY(J) - inX(J + 1)) > 0.005) Or ((ybj1(3) - inY(J)) * (ybj1(3) - inY(J + 1)) <= 0 And Math.Abs(inY(J) - inY(J + 1)) > 0.005) Then
+                                If ((xbj1(3) - inX(J)) * (xbj1(3) - inX(J + 1)) <= 0 And Math.Abs(inX(J) - inX(J + 1)) > 0.005) Or ((ybj1(3) - inY(J)) * (ybj1(3) - inY(J + 1)) <= 0 And Math.Abs(inY(J) - inY(J + 1)) > 0.005) Then
                                     xbj1(3) = dblElemNoLength(J) + Math.Sqrt((xbj1(3) - inX(J)) * (xbj1(3) - inX(J)) + (ybj1(3) - inY(J)) * (ybj1(3) - inY(J)))
                                     Exit For
                                 End If
@@ -1309,7 +1311,7 @@ LAND1:
         End If
         ReDim QMXHLJM(JED, 2 - 1)
         ' QMXHLJM rows after the split element move down by intTotal - 1.
-        For i = 1 To JED - intTotal + 1
+        For i = 1 To UBound(JRC, 1)
             For J = 0 To 1
                 If i > intVarSecElemNo Then
                     QMXHLJM(i + intTotal - 1, J) = JRC(i, J)
@@ -1634,7 +1636,7 @@ LAND1:
                 DH1 = LAGn(KK, DW1, xbj1, ybj1)
             Else
                 DH1 = DH2 + chd(i) * Math.Sin(AngleP11_P22)
-                DW1 = LAGn(KK, DH2, ybj1, xbj1)
+                DW1 = LAGn(KK, DH1, ybj1, xbj1)
             End If
             dblElemNoLength(i) = dblElemNoLength(i - 1) + Math.Sqrt((DW1 - DW2) * (DW1 - DW2) + (DH1 - DH2) * (DH1 - DH2))
             DW2 = DW1 : DH2 = DH1
@@ -1709,14 +1711,14 @@ LAND1:
                 Next i
                 DW1 = 1 / (xbj1(KK) - xbj1(1))
                 ybj1(1) = DH : ybj1(KK) = DW
+                WIdx = 2
+                wC1 = MiZh(3 + WIdx)
+                PowD = MiZh(WIdx)
                 If Math.Abs(wC1 - xbj1(1)) < Math.Abs(wC1 - xbj1(KK)) Then
                     DW1 = 1 / (xbj1(KK) - wC1)
                 Else
                     DW1 = 1 / (wC1 - xbj1(1))
                 End If
-                WIdx = 2
-                wC1 = MiZh(3 + WIdx)
-                PowD = MiZh(WIdx)
                 For K = 0 To intTotal - 2
                     If Math.Abs(wC1 - xbj1(1)) < Math.Abs(wC1 - xbj1(KK)) Then
                         If inX(K + 1) <= wC1 Then DH = ybj1(1) Else DH = ybj1(1) + (ybj1(KK) - ybj1(1)) * ((inX(K + 1) - wC1) * DW1) ^ (PowD)
