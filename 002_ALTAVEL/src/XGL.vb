@@ -68,8 +68,8 @@ Err_:
     Private Sub XGL_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
         Dim KeyCode As Integer
         HotKey(KeyCode)
-        If e.KeyCode = Keys.E Then Enterexit()
-        If e.KeyCode = Keys.Q Or e.KeyCode = Keys.Escape Then row = 0 : Me.Close()
+        If e.KeyCode = Keys.E AndAlso Not TypeOf Me.ActiveControl Is TextBoxBase Then Enterexit()
+        If (e.KeyCode = Keys.Q AndAlso Not TypeOf Me.ActiveControl Is TextBoxBase) Or e.KeyCode = Keys.Escape Then row = 0 : Me.Close()
     End Sub
 
     Private Sub XGLLoad(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
