@@ -16,10 +16,10 @@ Public Class YunTuDisplaySet
     End Sub
 
     Private Sub btnsure_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnsure.Click
-        ' Each failing statement is skipped and execution continues, so the dialog always closes
-        ' with IsDone set to True. If the ExportData constructor throws, its assignment is skipped
+        ' A failing statement jumps to InvalidInput, which reports the error and leaves the dialog
+        ' open without setting IsDone. If the ExportData constructor throws, its assignment is skipped
         ' and exportdata keeps its previous value.
-        On Error Resume Next
+        On Error GoTo InvalidInput
         Assistance.stressState.Increasefactor = txtIncreasefactor.Text
         If RaBtnDeformation.Checked = True Then
             ' The item order in cboxAimstress must match the case order in GetAimstress.
@@ -31,6 +31,9 @@ Public Class YunTuDisplaySet
         End If
         IsDone = True
         Me.Close()
+        Exit Sub
+InvalidInput:
+        MsgBox("输入数据有误！", , "结果查询模块")
     End Sub
 
     Private Sub btncancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btncancel.Click
