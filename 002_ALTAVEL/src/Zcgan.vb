@@ -93,6 +93,7 @@ Public Class Zcgan
         If is_Change_Data Then
             If MsgBox("是否保存支撑信息当前所做的修改?", MsgBoxStyle.YesNo, "桥梁荷载试验分析系统——BLT") = MsgBoxResult.Yes Then
                 HotKey(69)
+                If is_Change_Data Then e.Cancel = True
             Else
                 RestoreZC()
                 is_Change_Data = False
@@ -505,7 +506,7 @@ L0:
     Private Sub Text1_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Text1.KeyDown
         If e.KeyCode = Keys.Enter Then
             Dim i As Integer, j As Integer, NewRowNum As Integer
-            If Text1.Text = "" Then
+            If Not IsNumeric(Text1.Text) Then
                 MsgBox("支撑杆件元数错，请调整 ！", MsgBoxStyle.OkOnly, "桥梁荷载试验分析系统——BLT")
                 Text1.Focus()
                 Exit Sub
