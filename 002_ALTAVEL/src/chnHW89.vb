@@ -44,7 +44,8 @@ Public Class chnHW89
             ElseIf Deta >= 1.0 And Deta <= _TTimes Then
                 DT = 0.1
             End If
-            Deta = (i - 1) * DT : _Times(i) = Deta ' T 不断变化的量
+            If i > 1 Then Deta = CSng(Math.Round(Deta + DT, 2))
+            _Times(i) = Deta ' T 不断变化的量
             ' Returns the internal array itself, so the next call overwrites what callers hold.
             _Vals(i) = Me.Spectrum_Val(Deta) * Me.Fac
         Next
@@ -59,7 +60,8 @@ Public Class chnHW89
             ElseIf Deta >= 1.0 And Deta <= _TTimes Then
                 DT = 0.1
             End If
-            Deta = (i - 1) * DT : _Times(i) = Deta ' T 不断变化的量
+            If i > 1 Then Deta = CSng(Math.Round(Deta + DT, 2))
+            _Times(i) = Deta ' T 不断变化的量
         Next
         Return _Times
     End Function
@@ -158,7 +160,7 @@ Public Class chnHW89
         ElseIf T > 0.1 And T <= Me.GetALF Then          '周期为0.1,至特征周期的处理
             Spectrum_value = 2.25
             Return Spectrum_value
-        ElseIf Me.GetALF < T And T < 5.0 Then                       '特征周期至5秒钟时的处理
+        ElseIf Me.GetALF < T Then                       '特征周期之后的处理
             ' Example for soil class 1 (ALF 0.3, BETA 0.98) at T = 0.6: 2.25 * 0.5^0.98 ≈ 1.14.
             ' Results are floored at 0.3.
             Spectrum_value = 2.25 * ((Me.GetALF / T) ^ Me.GetBETA)
@@ -168,7 +170,7 @@ Public Class chnHW89
                 Return Spectrum_value
             End If
         End If
-        ' Periods of 5.0 or more fall through and return 1.0.
+        ' A period that matches no branch falls through and returns 1.0.
         Return Spectrum_value
     End Function
 End Class
