@@ -71,8 +71,13 @@ Partial Module Common
                     k1 = (x2 - x1) / (Y2 - y1)
                     k2 = (y4 - y3) / (x4 - x3)
                     k3 = k1 * k2
-                    Y = (y3 + (x1 - x3) * k2 - y1 * k3) / (1 - k3)
-                    X = x1 + (Y - y1) * k1
+                    If Math.Abs(1 - k3) < 0.000001 Then
+                        X = -999
+                        Y = -999
+                    Else
+                        Y = (y3 + (x1 - x3) * k2 - y1 * k3) / (1 - k3)
+                        X = x1 + (Y - y1) * k1
+                    End If
                 End If
             End If
         End If
