@@ -426,7 +426,7 @@ ERRORHANDLE1:
             HotKey(Keys.F1)
         End If
 
-        If e.KeyCode = Keys.E Then  '确定
+        If e.Control = True And e.KeyCode = Keys.E Then  '确定
             HotKey(69)
         End If
 
@@ -434,7 +434,7 @@ ERRORHANDLE1:
             is_Change_Data = True
             HotKey(70)
         End If
-        If e.KeyCode = Keys.S Then  '空间支撑自动计算 
+        If e.Control = True And e.KeyCode = Keys.S Then  '空间支撑自动计算 
             HotKey(60)
         End If
 
@@ -494,7 +494,7 @@ ERRORHANDLE1:
         is_Change_Data = True
         MainForm.is_Change_Data = is_Change_Data
         If e.KeyCode = Keys.Enter Then
-            If Text2.Text = "" Then
+            If Text2.Text = "" OrElse Not IsNumeric(Text2.Text) Then
                 MsgBox("空间支撑杆件元数错，请调整 ！", MsgBoxStyle.OkOnly, "桥梁荷载试验分析系统——BLT")
                 Text2.Focus()
                 Exit Sub
