@@ -12,6 +12,7 @@ Partial Module lineandface
         Dim i As Integer, JZ As Integer, WZ As Integer, N3 As Integer, N6 As Integer, N7 As Integer
         Dim JED As Integer, iWZ As Integer, IJKL As Integer, KK As Integer, JMX As Integer, jjEle As Integer
         Dim KKV As Boolean, D1 As Single, D2 As Single, D3 As Single, D4 As Single
+        Dim Used(4) As Boolean
         On Error GoTo ErrorHandler
         GetNode4D = False
         ' Zeroing first means every early exit leaves no stale nodes.
@@ -135,7 +136,7 @@ Partial Module lineandface
                     Next JED
                     N3 = 3                                  '四边形单元有四个节点
                     For JED = 0 To 3
-                        kD(JED, 0) = XYZ_Ele.ShellN4(IJKL, JED)
+                        kD(JED, 0) = XYZ_Ele.ShellN4(IJKL, JED + 1)
                     Next JED
                 End If
             Else                                    '如果离散法不等于1
@@ -222,6 +223,8 @@ Partial Module lineandface
                             GoTo 100
                         End If
                     Next i
+                Else
+                    JED = JED + CInt(XYZ_Ele.TrussGroup(JZ))
                 End If
             Next JZ
             Exit Function
@@ -242,8 +245,9 @@ Partial Module lineandface
             Call paixu(0.000001, JED, A)
             For i = 0 To N3
                 For JZ = 1 To JED
-                    ' Two distances within 1e-6 of each other find the same rank.
-                    If Math.Abs(A(JZ) - B(i)) < 0.000001F Then
+                    ' Two distances within 1e-6 of each other take separate ranks.
+                    If Not Used(JZ) AndAlso Math.Abs(A(JZ) - B(i)) < 0.000001F Then
+                        Used(JZ) = True
                         XUHAO(i) = JED - JZ
                         Exit For
                     End If
