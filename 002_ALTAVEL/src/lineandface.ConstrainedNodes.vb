@@ -47,7 +47,7 @@ Partial Module lineandface
                                 law(n) = XYZ_Ele.Restrict(NeighborNode(m))
                                 If n = 3 Then Exit For
                             End If
-                            If XYZ_Ele.Restrict(XYZ_Ele.Restrict1(NeighborNode(m))) <= 0 Then
+                            If XYZ_Ele.Restrict1(NeighborNode(m)) > 0 AndAlso XYZ_Ele.Restrict(XYZ_Ele.Restrict1(NeighborNode(m))) <= 0 Then
                                 n = n + 1
                                 law(n) = XYZ_Ele.Restrict1(NeighborNode(m))
                                 If n = 3 Then Exit For
@@ -183,8 +183,8 @@ ErrorHandler:
         Else
             QUYUSJX = False
         End If
-        ' Any nonzero dot product rejects the point, so only exactly coplanar points pass.
-        If Vector.Dot(ao, fa1.Normal) <> 0 Then
+        ' A dot product larger than wucha in size rejects the point, so only points near the plane pass.
+        If Math.Abs(Vector.Dot(ao, fa1.Normal)) > wucha Then
             QUYUSJX = False
         End If
 
