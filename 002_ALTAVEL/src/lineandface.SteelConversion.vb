@@ -77,7 +77,7 @@ Partial Module lineandface
         ReDim SSCL2(JSCB, 3)
         For i = 1 To JSCB
 
-            SSCL2(i, 1) = SSCL(JSCB)
+            SSCL2(i, 1) = SSCL(i)
         Next i
         '------边条件定义--------
         Dim JLBR1(,) As Integer
