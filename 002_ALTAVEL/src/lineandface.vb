@@ -317,8 +317,8 @@ Partial Module lineandface
                             Nodey(1) = Nodey(1) - Aqy
                             Iz = Iz - LoadP.QCHZCS(Sumj, 7 + fi) * LoadP.QCHZCS(Sumj, 2)
 
-                            Nodex2(0) = Format(-JMXL * (JMKD / 2 + QCHZXXD(J, 2, K) - 0.5 * LoadP.QCHZCS(Sumj, 6)), "0.000")
-                            Nodex2(1) = Format(-JMXL * (JMKD / 2 + QCHZXXD(J, 2, K) + 0.5 * LoadP.QCHZCS(Sumj, 6)), "0.000")
+                            Nodex2(0) = Format(LiMianZuoBiao_Z(LXJH, Iz) - JMXL * (JMKD / 2 + QCHZXXD(J, 2, K) - 0.5 * LoadP.QCHZCS(Sumj, 6)), "0.000")
+                            Nodex2(1) = Format(LiMianZuoBiao_Z(LXJH, Iz) - JMXL * (JMKD / 2 + QCHZXXD(J, 2, K) + 0.5 * LoadP.QCHZCS(Sumj, 6)), "0.000")
                         End If
                     Next
                 Next
