@@ -57,19 +57,21 @@ Partial Public Class MainForm
                 ' DrawRectangle needs a non-negative width and height, so the top-left of the two
                 ' corners is chosen. With pre = (100,50) and cur = (40,80), it draws x = 40, y =
                 ' 50, w = 60, h = 30.
+                Using bandPen As New Pen(Color.FromArgb(0, 255, 255))
                 If curEx - preEx > 0 Then
                     If curEy - preEy > 0 Then
-                        e.Graphics.DrawRectangle(New Pen(Color.FromArgb(0, 255, 255)), preEx, preEy, curEx - preEx, curEy - preEy)
+                        e.Graphics.DrawRectangle(bandPen, preEx, preEy, curEx - preEx, curEy - preEy)
                     Else
-                        e.Graphics.DrawRectangle(New Pen(Color.FromArgb(0, 255, 255)), preEx, curEy, curEx - preEx, preEy - curEy)
+                        e.Graphics.DrawRectangle(bandPen, preEx, curEy, curEx - preEx, preEy - curEy)
                     End If
                 Else
                     If curEy - preEy < 0 Then
-                        e.Graphics.DrawRectangle(New Pen(Color.FromArgb(0, 255, 255)), curEx, curEy, preEx - curEx, preEy - curEy)
+                        e.Graphics.DrawRectangle(bandPen, curEx, curEy, preEx - curEx, preEy - curEy)
                     Else
-                        e.Graphics.DrawRectangle(New Pen(Color.FromArgb(0, 255, 255)), curEx, preEy, preEx - curEx, curEy - preEy)
+                        e.Graphics.DrawRectangle(bandPen, curEx, preEy, preEx - curEx, curEy - preEy)
                     End If
                 End If
+                End Using
             End If
             DRAW(sender, e, DanYuanShow, ZhiDianShow, GangJinShow, CaiLiaoShow, JieMianShow)
         End If
@@ -85,19 +87,21 @@ Partial Public Class MainForm
                 PictureNewS1 = False
             End If
             If key_code = 1 And is_mouse_move = True Then
+                Using bandPen As New Pen(Color.FromArgb(0, 255, 255))
                 If curEx - preEx > 0 Then
                     If curEy - preEy > 0 Then
-                        e.Graphics.DrawRectangle(New Pen(Color.FromArgb(0, 255, 255)), preEx, preEy, curEx - preEx, curEy - preEy)
+                        e.Graphics.DrawRectangle(bandPen, preEx, preEy, curEx - preEx, curEy - preEy)
                     Else
-                        e.Graphics.DrawRectangle(New Pen(Color.FromArgb(0, 255, 255)), preEx, curEy, curEx - preEx, preEy - curEy)
+                        e.Graphics.DrawRectangle(bandPen, preEx, curEy, curEx - preEx, preEy - curEy)
                     End If
                 Else
                     If curEy - preEy < 0 Then
-                        e.Graphics.DrawRectangle(New Pen(Color.FromArgb(0, 255, 255)), curEx, curEy, preEx - curEx, preEy - curEy)
+                        e.Graphics.DrawRectangle(bandPen, curEx, curEy, preEx - curEx, preEy - curEy)
                     Else
-                        e.Graphics.DrawRectangle(New Pen(Color.FromArgb(0, 255, 255)), curEx, preEy, preEx - curEx, curEy - preEy)
+                        e.Graphics.DrawRectangle(bandPen, curEx, preEy, preEx - curEx, curEy - preEy)
                     End If
                 End If
+                End Using
             End If
         End If
 
@@ -114,19 +118,21 @@ Partial Public Class MainForm
                 PictureNewS2 = False
             End If
             If key_code = 1 And is_mouse_move = True Then
+                Using bandPen As New Pen(Color.FromArgb(0, 255, 255))
                 If curEx - preEx > 0 Then
                     If curEy - preEy > 0 Then
-                        e.Graphics.DrawRectangle(New Pen(Color.FromArgb(0, 255, 255)), preEx, preEy, curEx - preEx, curEy - preEy)
+                        e.Graphics.DrawRectangle(bandPen, preEx, preEy, curEx - preEx, curEy - preEy)
                     Else
-                        e.Graphics.DrawRectangle(New Pen(Color.FromArgb(0, 255, 255)), preEx, curEy, curEx - preEx, preEy - curEy)
+                        e.Graphics.DrawRectangle(bandPen, preEx, curEy, curEx - preEx, preEy - curEy)
                     End If
                 Else
                     If curEy - preEy < 0 Then
-                        e.Graphics.DrawRectangle(New Pen(Color.FromArgb(0, 255, 255)), curEx, curEy, preEx - curEx, preEy - curEy)
+                        e.Graphics.DrawRectangle(bandPen, curEx, curEy, preEx - curEx, preEy - curEy)
                     Else
-                        e.Graphics.DrawRectangle(New Pen(Color.FromArgb(0, 255, 255)), curEx, preEy, preEx - curEx, curEy - preEy)
+                        e.Graphics.DrawRectangle(bandPen, curEx, preEy, preEx - curEx, curEy - preEy)
                     End If
                 End If
+                End Using
             End If
         End If
         DrawSection2(section2, e)
@@ -196,19 +202,21 @@ Partial Public Class MainForm
                     PictureNewPM = False
                 End If
                 If key_code = 1 And is_mouse_move = True Then
+                    Using bandPen As New Pen(Color.FromArgb(0, 255, 255))
                     If curEx - preEx > 0 Then
                         If curEy - preEy > 0 Then       '右下
-                            e.Graphics.DrawRectangle(New Pen(Color.FromArgb(0, 255, 255)), preEx, preEy, curEx - preEx, curEy - preEy)
+                            e.Graphics.DrawRectangle(bandPen, preEx, preEy, curEx - preEx, curEy - preEy)
                         Else        '右上
-                            e.Graphics.DrawRectangle(New Pen(Color.FromArgb(0, 255, 255)), preEx, curEy, curEx - preEx, preEy - curEy)
+                            e.Graphics.DrawRectangle(bandPen, preEx, curEy, curEx - preEx, preEy - curEy)
                         End If
                     Else
                         If curEy - preEy < 0 Then
-                            e.Graphics.DrawRectangle(New Pen(Color.FromArgb(0, 255, 255)), curEx, curEy, preEx - curEx, preEy - curEy)
+                            e.Graphics.DrawRectangle(bandPen, curEx, curEy, preEx - curEx, preEy - curEy)
                         Else
-                            e.Graphics.DrawRectangle(New Pen(Color.FromArgb(0, 255, 255)), curEx, preEy, preEx - curEx, curEy - preEy)
+                            e.Graphics.DrawRectangle(bandPen, curEx, preEy, preEx - curEx, curEy - preEy)
                         End If
                     End If
+                    End Using
                 End If
                 UltraDockManager1.ControlPanes("结构平面").Text = "结构平面"
                 DrawPM(sender, e)
