@@ -109,7 +109,7 @@ Public Class qiaomianquxian
             LXJH.xzh(Index) = GetFloat(shuqvxian, Index, 1)
             LXJH.zgc(Index) = GetFloat(shuqvxian, Index, 2)
             LXJH.rbj(Index) = GetFloat(shuqvxian, Index, 3)
-            If Index > 2 And LXJH.xzh(Index) <= LXJH.xzh(Index - 1) Then
+            If Index > 1 And LXJH.xzh(Index) <= LXJH.xzh(Index - 1) Then
                 MsgBox("竖曲线导线点" & CStr(Index) & "处坐标Xi<=Xi-1错，请调整 ！", , "桥梁荷载试验分析系统——BLT")
                 GoTo errorhandle1
             End If
