@@ -386,6 +386,8 @@ wwww:
 	End Sub
 	Private WithEvents CmsPaste As New ToolStripMenuItem
 	Private Sub CmsPasteClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmsPaste.Click
+		is_Change_Data = True
+		MainForm.is_Change_Data = is_Change_Data
 		CmsPasteDo()
 	End Sub
 	Private Sub CmsPasteDo()

@@ -413,6 +413,8 @@ L0:
     End Sub
 
     Private Sub CmsPasteClick(ByVal sender As Object, ByVal e As EventArgs) Handles CmsPaste.Click
+        is_Change_Data = True
+        MainForm.is_Change_Data = is_Change_Data
         CmsPasteDo()
     End Sub
 
@@ -449,7 +451,7 @@ L0:
             Next
             Dim str_l() As String
             For r = 0 To str.Length - 1
-                str_l = str(r).Split(vbTab)
+                str_l = str(r).TrimStart(CChar(vbLf)).Split(vbTab)
                 For c = 0 To str_l.Length - 1
                     If c + c0 < colmax And r + r0 < rowmax Then
                         d.Item(c + c0, r + r0).Value = str_l(c)

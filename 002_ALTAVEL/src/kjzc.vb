@@ -479,7 +479,7 @@ ERRORHANDLE1:
             Next
             For r = 0 To aa.Length - 1
                 Dim a() As String
-                a = aa(r).Split(CChar(vbTab))
+                a = aa(r).TrimStart(CChar(vbLf)).Split(CChar(vbTab))
                 For c = 0 To a.Length - 1
                     ' Cells past the last row or column are dropped; no rows are added.
                     If (c + Currentcols) < maxc And (r + CurrentRows) < maxr Then

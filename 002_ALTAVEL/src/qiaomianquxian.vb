@@ -393,7 +393,7 @@ errorhandle:  '错误处理
             Next
             For j = 0 To Lines.Length - 1
                 Dim Cells As String()
-                Cells = Lines(j).Split(ControlChars.Tab)
+                Cells = Lines(j).TrimStart(ControlChars.Lf).Split(ControlChars.Tab)
                 For i = 0 To Cells.Length - 1
                     ' Values falling past the last row or column are discarded rather than adding
                     ' rows.

@@ -73,10 +73,10 @@ Public Class qiaomianxi
             ReDim QMXHLJM(JED, 1)
             For J2 = JED + 1 To JE0
                 For J8 = 1 To 2
-                    ' Node numbers above JED also move by G0, so non-deck elements still point at
-                    ' the same nodes after deck nodes are added or removed. Numbers at or below
-                    ' JED are kept as they are.
-                    If JEORB2(J2 - G0, J8) > JED Then
+                    ' Node numbers above the smaller of JED and JEDB also move by G0, so non-deck
+                    ' elements still point at the same nodes after deck nodes are added or removed.
+                    ' Numbers at or below it are kept as they are.
+                    If JEORB2(J2 - G0, J8) > Math.Min(JED, JEDB) Then
                         JEOR(J2, J8) = JEORB2(J2 - G0, J8) + G0
                     Else
                         JEOR(J2, J8) = JEORB2(J2 - G0, J8)
@@ -209,6 +209,10 @@ Public Class qiaomianxi
             SXZ(J2 + 1, 2) = SXZ(J2 + 1, 1)
         Next
         ' After the loop J2 equals JED, or 1 when JED is 1, so this closes the last element.
+        If JEOR(J2, 6) > 4 Then
+            MsgBox(J2 & "单元网格数不能超过4！", MsgBoxStyle.OkOnly, "桥梁荷载试验分析系统——BLT")
+            Exit Function
+        End If
         SXZ(J2, 5) = SXZ(J2, 1) + danyuanchang(J2)    '桥面系末单元 x 坐标
         SXZ(J2, 6) = SXZ(J2, 5)
 
@@ -294,8 +298,8 @@ Public Class qiaomianxi
                     Exit Function
                 End If
                 Sdel = SXZ(J2 + 1, 5) - SXZ(J2 + 1, 1)
-                Sdel = Sdel / S4
-                If Sdel < 1.1 Then
+                M4 = Sdel / S4
+                If M4 < 1.1 Then
                     Cursor = Cursors.Default
                     MsgBox(J2 + 1 & "号桥面系单元长度（" & Format(Sdel, "0.###") & _
                            "）与系梁半厚度（" & Format(S4, "0.###") & _
@@ -412,6 +416,7 @@ L0:
         If is_Change_Data Then
             If MsgBox("是否保存桥面系信息当前所做的修改?", MsgBoxStyle.YesNo, "桥梁荷载试验分析系统——BLT") = MsgBoxResult.Yes Then
                 HotKey(69)
+                If is_Change_Data Then e.Cancel = True
             Else
                 RestoreEle()
                 is_Change_Data = False
@@ -583,7 +588,7 @@ L0:
         On Error Resume Next
         If KeyCode = 77 Then  '形成桥面系铰缝连接实体单元
             ww = 1
-            Enterexit()
+            If Not Enterexit() Then Exit Sub
             num = FJED
             Dim tempjfpz As New JFPZ '定义窗体
             tempjfpz.ShowDialog()
@@ -729,6 +734,8 @@ L0:
     End Sub
 
     Private Sub CmsPasteClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmsPaste.Click
+        is_Change_Data = True
+        MainForm.is_Change_Data = Me.is_Change_Data
         CmsPasteDo()
     End Sub
     ''' <summary>
@@ -760,7 +767,7 @@ L0:
                 End If
             Next
             For yui = 0 To RowAry.Length - 1
-                Dim results() As String = RowAry(yui).Split(ChrW(9))
+                Dim results() As String = RowAry(yui).TrimStart(ChrW(10)).Split(ChrW(9))
                 For j As Integer = 0 To results.Length - 1
                     If j + mincol < Col0 And yui + minrow < Row0 Then
                         cy.Item(j + mincol, yui + minrow).Value = results(j)
