@@ -301,11 +301,11 @@ line1:
         SD1 = 0
         ' X(0) collects the lowest y and Y1(0) the highest. X(1) and X(3) collect the min and max
         ' x and are later scaled by 0.6, while X(2) stays 0.
-        X(0) = 1000 : X(1) = 1000 : X(2) = 0 : X(3) = -100000000.0#
-        Y1(0) = -100000000.0#
         ' CInt throws on non-numeric text.
         J2min = CInt(TextBox6.Text)
         For J1 = J2min To CInt(TextBox5.Text)
+            X(0) = 1000 : X(1) = 1000 : X(2) = 0 : X(3) = -100000000.0#
+            Y1(0) = -100000000.0#
             J2max = LeiJi(J1, mainprog.JVS)
             ' Only sections carrying the -11 marker in their second column are simplified.
             If mainprog.SSC(3, J2max + 2) < -10 Then
