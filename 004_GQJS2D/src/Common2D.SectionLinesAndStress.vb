@@ -154,7 +154,7 @@ Partial Module Common2D
         strd.kk = 1
         strd.RH = SEG(JEOR(LC, 5), 5)
         strd.no = JMK3(LC, L, 0)
-        ReDim strd.NT(strd.no), strd.NB(strd.no), strd.Di(strd.no), strd.Xg(strd.no), strd.yg(strd.no), strd.dx(strd.no), strd.dx(strd.no), strd.co(strd.no), strd.RL(strd.no), strd.Ra(strd.no)
+        ReDim strd.NT(strd.no), strd.NB(strd.no), strd.Di(strd.no), strd.Xg(strd.no), strd.yg(strd.no), strd.dx(strd.no), strd.dy(strd.no), strd.co(strd.no), strd.RL(strd.no), strd.Ra(strd.no)
         For i = 1 To strd.no
             no = JMK3(LC, L, i)
             RL = SCAA(JTCN(no, 2), 9)
@@ -185,7 +185,7 @@ Partial Module Common2D
         On Error Resume Next
         ' 0.35 is kept when no table row applies, e.g. RH >= 32.
         strd.gb = 0.35
-        If strd.no > 0 And JPRC = 0 Or JPRC = 2 Then
+        If strd.no > 0 And (JPRC = 0 Or JPRC = 2) Then
             RL = 0
             For i = 1 To strd.no
                 ' The factor is chosen by the largest RL among the bars. Example: RL = 300 gives
@@ -290,6 +290,7 @@ Partial Module Common2D
                             JiemianTX(XIANSHU, 4) = wyz(iq)
                             khwi(shuz) = True
                             khwi(iq) = True
+                            Exit For
                         End If
                     End If
                 Next
