@@ -570,8 +570,9 @@ line1:
             End If
         End If
         Exit Sub
-' Any runtime error lands here, leaving the outputs partly computed.
+' Any runtime error lands here. MYr is cleared; the other outputs stay partly computed.
 L1:
+        MYr = 0.0#
         CW = "正截面抗弯强度验算时出错,请检查数据是否异常！"
     End Sub
     ''' <summary>
@@ -625,6 +626,7 @@ L1:
         strd.My(1) = 0.0#
         '强度计算
         J = 1
+        MYr = 0.0#
         STRENGTH(J, PeiJinLv)                   '配筋强度设计值：MPa 、面积：cm*cm     X=a*RH/RC 
         ' A resisting moment whose sign opposes Mx0 is reported as zero.
         If Mx0 > 0.0# And MYr < 0.0# Then MYr = 0.0
@@ -756,6 +758,7 @@ L1:
             ' original order.
             JT = JT + JNC0(i)
         Next i
+        JC0 = JJ0
     End Sub
     ''' <summary>
     ''' Returns the trimmed text with every space and asterisk removed. For example, " *A B* " gives
