@@ -28,9 +28,10 @@ Partial Module Common2D
                         For I = 1 To 2
                             ' Column 1 + 4*(I-1) of SXZ is column 1 for end 1 and column 5 for end
                             ' 2 of the element.
-                            If danyuanmax2 < YINGLI3(jieduandanyuan(j), I, 1) Then danyuanmax2 = YINGLI3(jieduandanyuan(j), I, 1) : Xmax = SXZ(jieduandanyuan(j), (1 + 4 * (I - 1)))
-                            ' For axial force only columns 1 and 31 of YINGLI3 are compared.
-                            If danyuanmax2 < YINGLI3(jieduandanyuan(j), I, 31) Then danyuanmax2 = YINGLI3(jieduandanyuan(j), I, 31) : Xmax = SXZ(jieduandanyuan(j), (1 + 4 * (I - 1)))
+                            ' For axial force columns 1, 7, 13, 19, 25 and 31 of YINGLI3 are compared.
+                            For k = 1 To 6
+                                If danyuanmax2 < YINGLI3(jieduandanyuan(j), I, ((k - 1) * 6 + 1)) Then danyuanmax2 = YINGLI3(jieduandanyuan(j), I, ((k - 1) * 6 + 1)) : Xmax = SXZ(jieduandanyuan(j), (1 + 4 * (I - 1)))
+                            Next
                         Next
                     End If
                 Next
@@ -281,7 +282,7 @@ Partial Module Common2D
         Dim xx As Double, yy As Double, jg As Double, gg As Double
         Dim xj1 As Double, yj1 As Double
         Dim I As Integer, JJ As Integer
-        Dim q1 As Double, q2 As Double, q3 As Double, h3 As Double, a As Double
+        Dim q1 As Double, q2 As Double, q3 As Double, h3 As Double, a As Double, hx As Double
         Dim x1 As Double, x2 As Double, y1 As Double, y2 As Double
         Dim Ymax1 As Double, Ymin1 As Double, Xcent As Double, Ycent As Double
         Dim q As Double, m As Integer, mx As Integer, mn As Integer, N As Integer
@@ -308,6 +309,8 @@ Partial Module Common2D
                 IZZ(0) = 0
                 Ymax1 = -1000
                 Ymin1 = 1000
+                q1 = 1000
+                q2 = -1000
                 Ycent = -1000
                 Xcent = 1000
                 For BBB = JJ To L1
@@ -332,15 +335,16 @@ Partial Module Common2D
                         a = Angle_p1_p2(x1, y1, x2, y2)  '获取两点所连之线段与X轴正方向的夹角
                         ' Half the thickness, scaled by the cosine of the strip angle, widens the
                         ' extents. A horizontal strip of thickness 0.1 adds 0.05 above and below.
+                        hx = 0.5 * jg * Abs(Sin(a))
                         jg = 0.5 * jg * Cos(a) '对Y坐标最大值的影响
                         If Ymin1 > y1 - jg Then Ymin1 = y1 - jg
                         If Ymin1 > y2 - jg Then Ymin1 = y2 - jg
                         If Ymax1 < y1 + jg Then Ymax1 = y1 + jg
                         If Ymax1 < y2 + jg Then Ymax1 = y2 + jg
-                        If q1 > x1 - jg Then q1 = x1 - jg
-                        If q1 > x2 - jg Then q1 = x2 - jg
-                        If q2 < x1 + jg Then q2 = x1 + jg
-                        If q2 < x2 + jg Then q2 = x2 + jg
+                        If q1 > x1 - hx Then q1 = x1 - hx
+                        If q1 > x2 - hx Then q1 = x2 - hx
+                        If q2 < x1 + hx Then q2 = x1 + hx
+                        If q2 < x2 + hx Then q2 = x2 + hx
 
                     End If
                 Next BBB
