@@ -1785,7 +1785,7 @@ L_1:        k1 = b1 - a1      ' 第一步到二步的差值
             AA1 = 8 * (AA - ww * a1 - BB * k1) / HH
             dy = ww * a1 * a1 * a1 / 12 + ww * a1 * (yy - 0.5 * a1) * (yy - 0.5 * a1) + BB * k1 * k1 * k1 / 12 + BB * k1 * (7 / 16 * HH + 0.5 * a1 - yy) * (7 / 16 * HH + 0.5 * a1 - yy) + AA1 * HH * HH * HH / 6144 + AA1 * HH * (15 / 16 * HH - yy) * (15 / 16 * HH - yy) / 8 - ii
             If a1 > b1 Then
-                If MsgBox("截面特征值A、I、H、y比例失调无解！是否按不考虑截面顶面宽度B值情况再试？", MsgBoxStyle.YesNo, "桥梁荷载试验分析系统——BLT") <> MsgBoxResult.Yes Then Exit Function Else GoTo L_2
+                If MsgBox("截面特征值A、I、H、y比例失调无解！是否按不考虑截面顶面宽度B值情况再试？", MsgBoxStyle.YesNo, "桥梁荷载试验分析系统——BLT") <> MsgBoxResult.Yes Then Exit Function Else yy = HH - yy : GoTo L_2
             End If
             If ii_temp = 0.0# Or dy * ii_temp > 0.0# Then
                 a1 = a1 + ABS_3
@@ -1795,6 +1795,7 @@ L_1:        k1 = b1 - a1      ' 第一步到二步的差值
             ' Declining returns False; accepting falls through to the next method.
             If BB < WUCHA100 Or AA1 < WUCHA100 Then
                 If MsgBox("截面特征值A、I、H、y比例失调无解！是否按不考虑截面顶面宽度B值情况再试？", MsgBoxStyle.YesNo, "桥梁荷载试验分析系统——BLT") <> MsgBoxResult.Yes Then Exit Function
+                yy = HH - yy
             Else
                 dy = HH / 8
                 b1 = HH - a1

@@ -145,6 +145,7 @@ Partial Module Common2D
                 S0 = ww * h1 * h1 * h1 / 12 + ww * h1 * (yy - 0.5 * h1) * (yy - 0.5 * h1) + B1 * aa1 * aa1 * aa1 / 12 + B1 * aa1 * (0.4375 * HH + 0.5 * h1 - yy) * (0.4375 * HH + 0.5 * h1 - yy) + b * HH * HH * HH / 6144 + b * HH * (0.9375 * HH - yy) * (0.9375 * HH - yy) / 8 - ii
                 If h1 > h2 Then
                     If MsgBox("截面特征值A、I、H、y比例失调无解！是否按不考虑截面顶面宽度B值情况再试？", 4 + 0, "公路桥梁结构设计系统——GQJS") = MsgBoxResult.Yes Then
+                        yy = HH - yy
                         GoTo 1
                     Else
                         GoTo 3
@@ -158,6 +159,7 @@ Partial Module Common2D
             If B1 < WUCHA100 Or b < WUCHA100 Then
                 ' A top width b or web B1 below WUCHA100 counts as no solution.
                 If MsgBox("截面特征值A、I、H、y比例失调无解！是否按不考虑截面顶面宽度B值情况再试？", 4 + 0, "公路桥梁结构设计系统——GQJS") = MsgBoxResult.Yes Then
+                    yy = HH - yy
                     GoTo 1
                 Else
                     GoTo 3
@@ -353,7 +355,7 @@ Partial Module Common2D
 
     Public Sub JiaoDiao2Line(ByRef X As Double, ByRef Y As Double, ByVal x1 As Double, ByVal y1 As Double, ByVal x2 As Double, ByVal Y2 As Double, ByVal x3 As Double, ByVal y3 As Double, ByVal x4 As Double, ByVal y4 As Double)
         ' Intersects the infinite lines through (x1,y1),(x2,Y2) and (x3,y3),(x4,y4). Both outputs
-        ' −999 mark two horizontal or two vertical lines.
+        ' −999 mark two parallel lines.
         On Error Resume Next
         If Math.Abs(Y2 - y1) < MINWUCHA And Math.Abs(y4 - y3) > MINWUCHA Then
             Y = y1
@@ -371,8 +373,13 @@ Partial Module Common2D
             KK1 = (x2 - x1) / (Y2 - y1)
             KK2 = (y4 - y3) / (x4 - x3)
             k = KK1 * KK2
-            Y = (y3 + (x1 - x3) * KK2 - y1 * k) / (1 - k)
-            X = x1 + (Y - y1) * KK1
+            If Math.Abs(1 - k) < MINWUCHA Then
+                X = -999
+                Y = -999
+            Else
+                Y = (y3 + (x1 - x3) * KK2 - y1 * k) / (1 - k)
+                X = x1 + (Y - y1) * KK1
+            End If
         End If
     End Sub
 

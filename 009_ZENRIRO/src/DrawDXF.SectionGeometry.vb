@@ -461,7 +461,7 @@ Partial Module DrawDXF
                     smooth_level = smooth_level + ro * bigt * bigt * bigt / 12 + ro * bigt * (0.4375 * HH + 0.5 * clx - yy) * (0.4375 * HH + 0.5 * clx - yy)
                     smooth_level = smooth_level + theta * HH * HH * HH / 6144 + theta * HH * (0.9375 * HH - yy) * (0.9375 * HH - yy) / 8 - ii
                     If clx > beta Then
-                        If MsgBox("截面特征值A、I、H、y比例失调无解！是否按不考虑截面顶面宽度B值情况再试？", MsgBoxStyle.YesNo, TileName) = MsgBoxResult.Yes Then GoTo 20
+                        If MsgBox("截面特征值A、I、H、y比例失调无解！是否按不考虑截面顶面宽度B值情况再试？", MsgBoxStyle.YesNo, TileName) = MsgBoxResult.Yes Then yy = HH - yy : GoTo 20
                         Exit Function
                     End If
                     ' The top thickness clx grows by 0.001 per pass until the inertia residual
@@ -475,7 +475,7 @@ Partial Module DrawDXF
                     End If
                 Loop
                 If ro < 0.01 Or theta < 0.01 Then
-                    If MsgBox("截面特征值A、I、H、y比例失调无解！是否按不考虑截面顶面宽度B值情况再试？", MsgBoxStyle.YesNo, TileName) = MsgBoxResult.Yes Then GoTo 20
+                    If MsgBox("截面特征值A、I、H、y比例失调无解！是否按不考虑截面顶面宽度B值情况再试？", MsgBoxStyle.YesNo, TileName) = MsgBoxResult.Yes Then yy = HH - yy : GoTo 20
                     Exit Function
                 End If
                 bigt = HH / 8
