@@ -182,7 +182,7 @@ Partial Module Common
         Return True
     End Function
     Public Sub ARArc3D(ByRef ang0 As Single, ByRef ang1 As Single, ByRef radius As Single, _
-                       ByVal x1 As Single, ByVal y1 As Single, ByVal x2 As Single, ByVal y2 As Single, ByVal x3 As Single, ByVal y3 As Single)
+                       ByRef x1 As Single, ByRef y1 As Single, ByVal x2 As Single, ByVal y2 As Single, ByVal x3 As Single, ByVal y3 As Single)
 
         Dim a As Single, b As Single, c As Single, d As Single, e As Single, f As Single
         Dim sv() As Single, kl As Single

@@ -1749,7 +1749,7 @@ L0:
             Next
         Next
     End Sub
-    Public Sub exchange3(ByVal a1 As Single, ByVal a2 As Single, ByVal a3 As Single, ByVal b1 As Single, ByVal b2 As Single, ByVal b3 As Single)
+    Public Sub exchange3(ByRef a1 As Single, ByRef a2 As Single, ByRef a3 As Single, ByRef b1 As Single, ByRef b2 As Single, ByRef b3 As Single)
         Dim a As Single, b As Single, c As Single
         a = b1
         b = b2
@@ -2095,15 +2095,14 @@ L_6:    AA1 = AA / HH '变化后相应信息存入SSC
     End Function
     ' 求点之间的倾角  (x1,y1)相邻两点
     Public Function Atn_angle(ByVal center() As Single, ByVal p() As Single) As Single
-        ' Polar angle of p about center, from 0 to 2π. A point level with center, or directly
-        ' above or below it, gives 0, so 90°, 180° and 270° all read as 0. p = (-1, -1) about the
-        ' origin gives π/4 + π = 3.927; p = (1, -1) gives -π/4 + 2π = 5.498.
+        ' Polar angle of p about center, from 0 to 2π; only p at center itself gives 0. p = (-1,
+        ' -1) about the origin gives π/4 + π = 3.927; p = (1, -1) gives -π/4 + 2π = 5.498.
         Dim Tan As Single
-        If p(0) <> center(0) And p(1) <> center(1) Then
+        If p(0) <> center(0) Or p(1) <> center(1) Then
             Tan = Math.Atan((p(1) - center(1)) / (p(0) - center(0)))
             If p(0) - center(0) < 0 Then
                 Tan = Tan + pi
-            ElseIf p(1) - center(1) < 0 And p(0) - center(0) > 0 Then
+            ElseIf p(1) - center(1) < 0 And p(0) - center(0) >= 0 Then
                 Tan = Tan + 360 * JIAODU_HUDU      '2 * pi
             End If
         Else

@@ -188,13 +188,13 @@ Partial Module Common2D
 
     Public Function Atn_angle(ByVal center() As Double, ByVal p() As Double) As Double
         Dim ang As Double
-        ' A point sharing either coordinate with the centre gives 0.
-        If p(0) <> center(0) And p(1) <> center(1) Then
+        ' Only a point at the centre itself gives 0.
+        If p(0) <> center(0) Or p(1) <> center(1) Then
             ang = Math.Atan((p(1) - center(1)) / (p(0) - center(0)))
             ' The result lies in [0, 2π). For example, (-1,-1) about the origin gives π/4 + π, and
             ' (1,-1) gives -π/4 + 2π.
             If p(0) - center(0) < 0 Then ang = ang + pi
-            If p(1) - center(1) < 0 And p(0) - center(0) > 0 Then ang = ang + 6.28318530718
+            If p(1) - center(1) < 0 And p(0) - center(0) >= 0 Then ang = ang + 6.28318530718
         Else
             ang = 0
         End If
@@ -205,7 +205,7 @@ Partial Module Common2D
     ''' Finds the circumcentre of the three points by solving two linear equations. ang0 and ang1
     ''' come back ordered counterclockwise, and radius is measured to the first point.
     ''' </summary>
-    Public Sub ARArc3D(ByRef ang0 As Double, ByRef ang1 As Double, ByRef radius As Double, ByVal x1 As Double, ByVal y1 As Double, ByVal x2 As Double, ByVal y2 As Double, ByVal x3 As Double, ByVal y3 As Double)
+    Public Sub ARArc3D(ByRef ang0 As Double, ByRef ang1 As Double, ByRef radius As Double, ByRef x1 As Double, ByRef y1 As Double, ByVal x2 As Double, ByVal y2 As Double, ByVal x3 As Double, ByVal y3 As Double)
         Dim dx12, dx23, dy12, dy23, c1, c2 As Double
         Dim center() As Double
         Dim det As Double
@@ -269,7 +269,7 @@ Partial Module Common2D
         Return result
     End Function
 
-    Public Sub exchange3(ByVal a1 As Double, ByVal a2 As Double, ByVal a3 As Double, ByVal b1 As Double, ByVal b2 As Double, ByVal b3 As Double)
+    Public Sub exchange3(ByRef a1 As Double, ByRef a2 As Double, ByRef a3 As Double, ByRef b1 As Double, ByRef b2 As Double, ByRef b3 As Double)
         Dim t1 As Double = b1
         Dim t2 As Double = b2
         Dim t3 As Double = b3
@@ -297,10 +297,11 @@ Partial Module Common2D
             End If
         Next i
         paixu(ABS_3, n, ys)
-        ' With more than two crossings, inside means Y is outside the band from ys(2) to ys(3).
-        ' Otherwise Y must lie between ys(1) and ys(2). Both tests are widened by ABS_3.
+        ' With more than two crossings, inside means Y lies between ys(1) and ys(n) but outside the
+        ' band from ys(2) to ys(3). Otherwise Y must lie between ys(1) and ys(2). Both tests are
+        ' widened by ABS_3.
         If n > 2 Then
-            If Not (Y > ys(2) - ABS_3 And Y < ys(3) + ABS_3) Then inside = True
+            If Not (Y > ys(2) - ABS_3 And Y < ys(3) + ABS_3) And Y > ys(1) - ABS_3 And Y < ys(n) + ABS_3 Then inside = True
         Else
             If Y > ys(1) - ABS_3 And Y < ys(2) + ABS_3 Then inside = True
         End If

@@ -659,8 +659,8 @@ Module mainprog
     ''' <param name="b2">第2个数</param>
     ''' <param name="b3">第3个数</param>
     ''' <remarks></remarks>
-    Public Sub exchange3(ByVal a1 As Double, ByVal a2 As Double, ByVal a3 As Double, ByVal b1 As Double,
-                         ByVal b2 As Double, ByVal b3 As Double) '将a1到a3三个数与b1到b3三个数互换
+    Public Sub exchange3(ByRef a1 As Double, ByRef a2 As Double, ByRef a3 As Double, ByRef b1 As Double,
+                         ByRef b2 As Double, ByRef b3 As Double) '将a1到a3三个数与b1到b3三个数互换
 
         Dim c1, c2, c3 As Double
         c1 = b1
