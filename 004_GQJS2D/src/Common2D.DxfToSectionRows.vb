@@ -388,12 +388,12 @@ Partial Module Common2D
         ' Sub-sections 2..JMS are added into sub-section 1. Rows at a matching height add width
         ' and thickness.
         For k1 = 2 To JMS
-            ReDim Flag(2 * L(k1))
+            ReDim Flag(2 * (L(1) + L(k1)))
             ReDim adjug1(2 * L(1))
             For myk = 1 To L(k1)
                 If Not adjug1(myk) Then
                     For sk = 1 To L(1)
-                        If (Not adjug1(sk) And Math.Abs(CC(k1, myk, 2) - CC(1, sk, 2)) < WUCHA100) Then
+                        If (Not Flag(sk) And Math.Abs(CC(k1, myk, 2) - CC(1, sk, 2)) < WUCHA100) Then
                             CC(1, sk, 1) = CC(1, sk, 1) + CC(k1, myk, 1)
                             CC(1, sk, 3) = CC(1, sk, 3) + CC(k1, myk, 3)
                             If Math.Abs(CC(1, sk + 1, 2) - CC(1, sk, 2)) < WUCHA100 Then
@@ -408,7 +408,7 @@ Partial Module Common2D
                                 Else
                                     CC(1, sk + 1, 1) = CC(1, sk + 1, 1) + CC(k1, myk, 1)
                                     CC(1, sk + 1, 3) = CC(1, sk + 1, 3) + CC(k1, myk, 3)
-                                    adjug1(myk + 1) = True
+                                    Flag(sk + 1) = True
                                 End If
                             Else
                                 '   相邻两点不在一线段截面上
@@ -423,7 +423,7 @@ Partial Module Common2D
                     Next sk
                     For sk = 1 To L(1)
                         If CC(k1, myk, 2) > CC(1, sk, 2) And CC(k1, myk, 2) < CC(1, sk + 1, 2) Then
-                            For sk2 = L(1) + 1 To sk + 1
+                            For sk2 = L(1) + 1 To sk + 2 Step -1
                                 CC(1, sk2, 1) = CC(1, sk2 - 1, 1)
                                 CC(1, sk2, 2) = CC(1, sk2 - 1, 2)
                                 CC(1, sk2, 3) = CC(1, sk2 - 1, 3)
@@ -432,9 +432,9 @@ Partial Module Common2D
                             ' between rows sk and sk+2, plus the merged row. For example, heights
                             ' 2 and 6 with widths 4 and 8, inserted height 3 and width 1, give
                             ' 4+(8-4)/(6-2)*(3-2)+1 = 6.
-                            CC(1, sk, 1) = CC(k1, myk, 1) + CC(1, sk, 1) + (CC(1, sk + 2, 1) - CC(1, sk, 1)) / (CC(1, sk + 2, 2) - CC(1, sk, 2)) * (CC(k1, myk, 2) - CC(1, sk, 2))
-                            CC(1, sk, 2) = CC(k1, myk, 2)
-                            CC(1, sk, 3) = CC(k1, myk, 3) + CC(1, sk, 3) + (CC(1, sk + 2, 3) - CC(1, sk, 3)) / (CC(1, sk + 2, 2) - CC(1, sk, 2)) * (CC(k1, myk, 2) - CC(1, sk, 2))
+                            CC(1, sk + 1, 1) = CC(k1, myk, 1) + CC(1, sk, 1) + (CC(1, sk + 2, 1) - CC(1, sk, 1)) / (CC(1, sk + 2, 2) - CC(1, sk, 2)) * (CC(k1, myk, 2) - CC(1, sk, 2))
+                            CC(1, sk + 1, 2) = CC(k1, myk, 2)
+                            CC(1, sk + 1, 3) = CC(k1, myk, 3) + CC(1, sk, 3) + (CC(1, sk + 2, 3) - CC(1, sk, 3)) / (CC(1, sk + 2, 2) - CC(1, sk, 2)) * (CC(k1, myk, 2) - CC(1, sk, 2))
                             L(1) = L(1) + 1
                             GoTo 60
                         End If
