@@ -89,8 +89,18 @@ Partial Module Common2D
             Next j
         Next i
         FJED = FJEDB
+        For i = 1 To JED
+            QMXHLJM(i, 0) = QMXHLJM2(i, 0)
+            QMXHLJM(i, 1) = QMXHLJM2(i, 1)
+        Next i
+        For i = 1 To FJED
+            For j = 1 To 2
+                FQMXDYXXI(i, j) = FQMXDYXXI2(i, j)
+                FQMXDYXXD(i, j) = FQMXDYXXD2(i, j)
+            Next j
+        Next i
         JSCB = JSCBB
-        ReDim SSCL(JSCB)
+        ReDim SSCL2(JSCB, 3)
         For i = 1 To JSCB
             For j = 0 To 3
                 SSCL2(i, j) = SSCLB(i, j)
@@ -127,7 +137,7 @@ Partial Module Common2D
             Next j
         Next i
         For i = 1 To JE0
-            For j = 1 To 18
+            For j = 0 To 18
                 JEORB2(i, j) = JEOR(i, j)
             Next j
         Next i
