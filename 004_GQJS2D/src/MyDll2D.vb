@@ -6,7 +6,9 @@ Public Class MyDll2D
         If JIAMI() = False Then Exit Function
         OpenBLTSAVEBAK()
         ' The element data is backed up before writing and restored after the write completes.
+        Dim bak As Boolean
         BackupEle()
+        bak = True
         Dim k1 As Integer
         k1 = FreeFile()
         FileOpen(k1, VbArrays(0), OpenMode.Output)
@@ -15,6 +17,7 @@ Public Class MyDll2D
         FileClose(k1)
         Exit Function
 ErrEnd:
+        If bak Then Call RestoreEle()
         MsgBox("提取2D结构数据时出错！请与开发商联系？", MsgBoxStyle.OkCancel, "控制参数转换有限元模型模块")
         FileClose(k1)
     End Function
@@ -125,8 +128,11 @@ ErrEnd:
                 QCHZXS = 0.7
                 RQHZXS = 1
                 For iii = 1 To JYDS
-                    If JEBE(iii, 3) > 2 Then WDZYXS(iii) = 0.8 Else WDZYXS(iii) = 1
+                    WDZYXS(iii) = 1
                 Next iii
+                For jj = 0 To ii - 1
+                    WDZYXS(jlwdzh(jj)) = 0.8
+                Next jj
             End If
         Else
             ReDim GJYL4(JED, 1, k3, 1)
@@ -143,6 +149,7 @@ ErrEnd:
         k4 = FreeFile()
         FileOpen(k4, OUTFile, OpenMode.Input)
         ' ii ends at the last backslash, so OUTPath keeps the trailing separator.
+        ii = 0
         For iii = 1 To Len(OUTFile)
             If Mid(OUTFile, iii, 1) = "\" Then ii = iii
         Next
@@ -236,8 +243,10 @@ ErrBack2:
                             End If
                             STRENGTH_M(iii, jj, 1) = STRENGTH_ELE(kxint1, False, iii, jj + 1, -1)
                             If NM1(jj, 4) * NM1(jj, 5) < 0 Or (NM1(jj, 4) * NM1(jj, 5) >= 0 And NM1(jj, 4) < 0) Then
-                                If Abs(STRENGTH_M(iii, jj, 1)) > 0.001 And kxint Then kxint = kxint1
-                                If kxint = False Then ii = ii + 2
+                                If Abs(STRENGTH_M(iii, jj, 1)) > 0.001 And kxint1 = False Then
+                                    kxint = False
+                                    ii = ii + 2
+                                End If
                             End If
                             If STRENGTH_M(iii, jj, 0) = 0 And STRENGTH_M(iii, jj, 1) = 0 Then
                                 str1 = str1 & CW
@@ -293,7 +302,7 @@ A302:
                                 ' V, M and N, giving Vmax, M_Vmax and N_Vmax.
                                 NM1(0, 6 * jj + 3 * (j4 - 1) + ii) = NM(0, kk)
                                 NM1(1, 6 * jj + 3 * (j4 - 1) + ii) = NM(1, kk)
-                                If iii <= JE0 And JEOR(iii, 15) > 0 And (JEOR(iii, 16) = 0 Or JEOR(iii, 16) = 2) And JEOR(iii, 10) <= JST0 And JEOR(iii, 11) > JST0 Then
+                                If Sum2 > 0 And iii <= JE0 And JEOR(iii, 15) > 0 And (JEOR(iii, 16) = 0 Or JEOR(iii, 16) = 2) And JEOR(iii, 10) <= JST0 And JEOR(iii, 11) > JST0 Then
                                     ' Sum was raised by the same test in this iteration, so this
                                     ' element's row index matches. The stored values are the
                                     ' differences from XYJZNEILI scaled by 0.001.
@@ -403,7 +412,7 @@ ErrBack1:
 ErrBack:
         FileClose(k4)
         FileClose(k1)
-        Kill(OUTPath & "GQJSJ.OUT")
+        If System.IO.File.Exists(OUTPath & "GQJSJ.OUT") Then Kill(OUTPath & "GQJSJ.OUT")
         YINGLI4 = Nothing
         ZDNQM = Nothing
         STRENGTH_M = Nothing
