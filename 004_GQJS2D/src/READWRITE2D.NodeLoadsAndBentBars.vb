@@ -230,12 +230,12 @@ Partial Module READWRITE2D
         'fh=-1/1  qh  "1---左梁端,2---右梁端,0---中间"
         '将荷载添加到节点荷载表中:k---荷载序号,i---节点号
       On Error Resume Next
-        k1 = k1 + 1
-        JTPQ(i, 1) = JTPQ(i, 1) + 1
         Dim j As Integer
         'X1---荷载的位置
         For j = 1 To JED
             If (x1 - SXZ(j, 1)) * (x1 - SXZ(j, 5)) <= 0 Then
+                k1 = k1 + 1
+                JTPQ(i, 1) = JTPQ(i, 1) + 1
                 If Math.Abs(x1 - SXZ(j, 1)) < 0.005 Then
                     STP1B(k1, 1) = -j
                 ElseIf Math.Abs(x1 - SXZ(j, 5)) < 0.005 Then
