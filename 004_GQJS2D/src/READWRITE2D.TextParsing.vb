@@ -8,8 +8,8 @@ Partial Module READWRITE2D
         objItems = objWMIService.InstancesOf("Win32_Process")
         For Each objItem In objItems
             ' The test ignores case and checks whether a process description occurs inside
-            ' szExeFileName, so a path or a name with extension still matches.
-            If (InStr(UCase(szExeFileName), UCase(objItem.Description)) <> 0) Then
+            ' the file name part of szExeFileName, so a path or a name with extension still matches.
+            If (InStr(UCase(Mid(szExeFileName, InStrRev(szExeFileName, "\") + 1)), UCase(objItem.Description)) <> 0) Then
                 bIsRuning = True
                 If (objItems IsNot Nothing) Then
                     objItems = Nothing
@@ -191,7 +191,7 @@ Err_Renamed:
             ' where CDbl ignores them.
             If ((Mid(CHRACTER, i, 1) = str1 And (Mid(CHRACTER, i - 1, 1) <> str1)) Or i = iL) Then
                 km = km + 1
-                tm(km) = CDbl(Mid(CHRACTER, ii, i - ii))
+                tm(km) = CDbl(Mid(CHRACTER, ii, i - ii + If(i = iL And Mid(CHRACTER, i, 1) <> str1, 1, 0)))
                 If (i = iL) Then Exit Sub
                 ii = i + 1
                 ' Jumping back restarts the For loop from the new ii.
@@ -321,27 +321,27 @@ FileClose(iFile)
         On Error GoTo 200
         FileClose(iFile)
         FileOpen(iFile, lpFileName, OpenMode.Output)
-        ' LL2 holds NLine until the section header is met, then that header's line number, and -1
+        ' LL2 holds NLine + 1 until the section header is met, then that header's line number, and -1
         ' once the key has been written.
-        LL2 = NLine
+        LL2 = NLine + 1
         lpApplicationName = "[" & lpApplicationName & "]"
         lpKeyName = lpKeyName & "="
         For I = 1 To NLine
             If InStr(Alllines(I), lpApplicationName) > 0 And LL2 > 0 Then LL2 = I
-            If InStr(Alllines(I), lpKeyName) > 0 And LL2 < I And LL2 > 0 Then Alllines(I) = lpKeyName & lpString : LL2 = -1
+            If InStr(LTrim(Alllines(I)), lpKeyName) = 1 And LL2 < I And LL2 > 0 Then Alllines(I) = lpKeyName & lpString : LL2 = -1
             ' Reaching the next header before the key inserts the key at the end of the section,
             ' ahead of that header.
             If InStr(Alllines(I), "[") > 0 And LL2 < I And LL2 > 0 Then PrintLine(iFile, lpKeyName & lpString) : LL2 = -1
             PrintLine(iFile, Alllines(I))
             ' If the section has no key and no later header follows, the key goes after the last
             ' line.
-            If I = NLine And LL2 > 0 And LL2 < NLine Then PrintLine(iFile, lpKeyName & lpString)
+            If I = NLine And LL2 > 0 And LL2 <= NLine Then PrintLine(iFile, lpKeyName & lpString)
         Next
 200:
-        ' LL2 still equal to NLine means the section was never seen, so the section and key are
+        ' LL2 still equal to NLine + 1 means the section was never seen, so the section and key are
         ' appended. A missing file leaves NLine at zero, so it is created with only these two
         ' lines.
-        If LL2 = NLine Then PrintLine(iFile, lpApplicationName) : PrintLine(iFile, lpKeyName & lpString)
+        If LL2 = NLine + 1 Then PrintLine(iFile, lpApplicationName) : PrintLine(iFile, lpKeyName & lpString)
         FileClose(iFile)
     End Sub
     '##########################################################################################################################################################
