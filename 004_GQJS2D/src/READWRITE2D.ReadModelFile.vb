@@ -157,6 +157,11 @@ Partial Module READWRITE2D
         End If
 
         JLB = str_int(STR, "：", "")
+        If JE0 + JLB > UBound(SXZ, 1) Then
+            Dim SXZB As Array = SXZ
+            ReDim SXZ(JE0 + JLB, 8)
+            Array.Copy(SXZB, SXZ, SXZB.Length)
+        End If
         ReDim JLBR(JLB, 7)
         JE1 = JE0 + JLB
         Do While InStr(STR, "截面几何类型总数") = 0
