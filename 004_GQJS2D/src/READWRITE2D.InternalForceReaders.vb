@@ -192,12 +192,12 @@ Partial Module READWRITE2D
                 b = LineInput(F)
                 If Left(Trim(b), 17) = "*************** 第" Then
                     DrawJieduan = CShort(Mid(Trim(b), 18, 3))
-                    If Not ReadSGJD(F, statics) Then Exit Function
+                    If Not ReadSGJD(F, statics) Then GoTo Err_Renamed
                     Exit Function
                 End If
                 e = Left(Trim(b), 21)
                 If e = "************* 运 营 阶 段" Then
-                    If Not ReadSYJD(F, jieduan, statics) Then Exit Function
+                    If Not ReadSYJD(F, jieduan, statics) Then GoTo Err_Renamed
                     Exit Function
                 End If
             Loop
