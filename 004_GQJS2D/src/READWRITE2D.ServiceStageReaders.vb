@@ -244,6 +244,7 @@ L0:
 
                             End If
                         Next J
+                        NQ = 1
                     End If
                 End If
                 Do Until EOF(F) '次内力及其它内力
