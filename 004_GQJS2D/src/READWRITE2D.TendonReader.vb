@@ -30,9 +30,9 @@ Partial Module READWRITE2D
                                 GJYL4(j, k, L, 0) = Mid(st, 40, 7)
                             End If
                         Next
-                        ' Unless JPRC is 2, the file's own count stays, because the JPRC = 0 block
+                        ' When JPRC is 0, the file's own count stays, because the JPRC = 0 block
                         ' reads exactly that many pairs.
-                        If JPRC = 2 Then JMK3(j, k, 0) = L
+                        If JPRC <> 0 Then JMK3(j, k, 0) = L
                         st = LineInput(f)
                     Next
                 Next
