@@ -20,10 +20,9 @@ Partial Module READWRITE2D
         'End--20061008---------------------------------------------------------------
 
         ReDim kp(2), kn(2)
-        ' Any runtime error skips to the next statement, so the report still completes with
-        ' whatever values were left. Division of Doubles by a zero section value gives Infinity or
-        ' NaN, not an error.
-        On Error Resume Next
+        ' Any runtime error ends the report with a line giving the error. Division of Doubles by
+        ' a zero section value gives Infinity or NaN, not an error.
+        On Error GoTo ZuheyingliError
 
         PrintLine(FB, " ")
         PrintLine(FB, "                    ******** 截面沿高度分布六点组合应力 ********")
@@ -496,7 +495,11 @@ Partial Module READWRITE2D
                 PrintLine(FB, "  该钢筋钢筋抗拉强度标准值fpk=" & Format(wcy, "0.00") & "  (桥规 JTG D62-2004 7.1.5 规定:钢筋最大拉应力≤0.65fpk=" & Format(0.65 * wcy, "0.00") & ")")
             End If
         Next K
+        Exit Sub
 
+ZuheyingliError:
+        PrintLine(FB, " ")
+        PrintLine(FB, "  组合应力计算出错,以上结果不完整: " & Err.Description)
     End Sub
 
 End Module
