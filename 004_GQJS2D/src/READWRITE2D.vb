@@ -19,6 +19,7 @@ Partial Module READWRITE2D
         FileClose(filenumber)
         Return True
 Cantfind:
+        FileClose(filenumber)
         Return YESNO
     End Function
 End Module
