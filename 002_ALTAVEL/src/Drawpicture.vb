@@ -92,10 +92,10 @@ Module Drawpicture
                 Next jj
             Next ii
             For jj = 0 To 2
-                FJEDI(ke - JED + 1, jj) = FQMXDYXXI(ke - JED + 1, jj)
-                FJEDD(ke - JED + 1, jj) = FQMXDYXXD(ke - JED + 1, jj)
+                FJEDI(ke - JED + 1, jj) = FQMXDYXXI(ke - JED, jj)
+                FJEDD(ke - JED + 1, jj) = FQMXDYXXD(ke - JED, jj)
             Next jj
-            For ii = ke + 2 To FJED
+            For ii = ke - JED + 2 To FJED
                 For jj = 0 To 2
                     FJEDI(ii, jj) = FQMXDYXXI(ii - 1, jj)
                     FJEDD(ii, jj) = FQMXDYXXD(ii - 1, jj)
@@ -476,7 +476,7 @@ Module Drawpicture
             End If
         Next ii
         '求缓和曲线坐标点计算公式
-        i1 = 2 * LXJH.jdzs - 3 - i1
+        i1 = i1 - 1
         ReDim LXJH.jj(i1)
         ' Each curve adds four points (spiral start, arc start, arc end, spiral end), plus the
         ' route start and end. Example: 3 curves give 14 points, indices 0..13.

@@ -52,7 +52,7 @@ Module Drawpicture
         YK2(j, i) = SBC(ke, i)
       Next i
       For i = 0 To 1
-        QMXHLJMB(j, i) = QMXHLJM(j, i)
+        QMXHLJMB(j, i) = QMXHLJM(ke, i)
       Next i
 
       For j = ke + 2 To JED
@@ -87,11 +87,11 @@ Module Drawpicture
       Next j
       j = ke - JED + 1
       For i = 0 To 2
-        FQMXDYXXI255(j, i) = FQMXDYXXI(j, i)
-        YK3(j, i) = FQMXDYXXD(j, i)
+        FQMXDYXXI255(j, i) = FQMXDYXXI(ke - JED, i)
+        YK3(j, i) = FQMXDYXXD(ke - JED, i)
       Next i
 
-      For j = ke + 2 To FJED
+      For j = ke - JED + 2 To FJED
         For i = 0 To 2
           FQMXDYXXI255(j, i) = FQMXDYXXI(j - 1, i)
           YK3(j, i) = FQMXDYXXD(j - 1, i)
@@ -273,7 +273,7 @@ Module Drawpicture
     Next i
 
     ' With no point removed this gives jdzs - 2, one curve per interior intersection point.
-    INTY = (2 * LXJH.jdzs - 3) - INTY
+    INTY = INTY - 1
     ReDim LXJH.jj(INTY)
 
     ' Each curve adds four break points (spiral start, arc start, arc end, spiral end), plus the

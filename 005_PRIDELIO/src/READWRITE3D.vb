@@ -905,7 +905,7 @@ Module READWRITE3D
                 m = m - 1
             End If
         Next k
-        m = 2 * LXJH.jdzs - 3 - m
+        m = m - 1
         ' With no vertex removed, m = jdzs - 2, one curve per interior vertex. fdzs = 4m + 2 key
         ' points: the start, four per curve (spiral start, arc start, arc end, spiral end) and the
         ' end. For example, 4 vertices give m = 2 and points 0 to 9.

@@ -934,7 +934,7 @@ ERR1:
             End If
         Next I
         '/******************************/
-        N1 = 2 * LXJH.jdzs - 3 - N1 '/*去掉小于0度和180度路线偏角的平曲线个数*/
+        N1 = N1 - 1 '/*去掉小于0度和180度路线偏角的平曲线个数*/
         ' N1 now sizes the curve arrays. With no vertex removed it equals jdzs - 2, one curve per
         ' interior vertex.
         ReDim LXJH.jj(N1)
