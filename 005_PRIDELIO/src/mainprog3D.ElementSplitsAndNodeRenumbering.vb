@@ -345,9 +345,9 @@ Partial Module mainprog3D
         Next
 
         JE0 = JE0 + 1 : JE1 = JE1 + 1 : JL0 = JL0 + 1        '全面屈服面的总面数,所有面的节点数，弱面数
-        ' Rows from JED + 1 on rebuild their two node references from the snapshot. They are
+        ' Rows after the element rows rebuild their two node references from the snapshot. They are
         ' raised only when above ki, which replaces the unconditional raise made earlier.
-        For K0 = JED + 1 To JE0 - 1
+        For K0 = JED To JE0 - 1
             For K1 = 1 To 2
                 If JEORB(K0, K1) <= ki Then
                     JEOR(K0 + 1, K1) = JEORB(K0, K1)
