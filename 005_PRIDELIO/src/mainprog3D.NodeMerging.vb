@@ -52,7 +52,7 @@ Partial Module mainprog3D
 
                 ' An angle difference within 0.2 rad (about 11.5°) of pi is treated as one line
                 ' through the joint and joined with JMNode. Any other angle uses JMNodeCM.
-                If Math.Abs(Angle(0) - Angle(1) - pi) < 0.2 Then
+                If Math.Abs(Math.Abs(Angle(0) - Angle(1)) - pi) < 0.2 Then
                     Call JMNode(ki, kj, i, j, Ele_Node, XYZ_Ele)
                 Else
                     Call JMNodeCM(ki, kj, i, j, Ele_Node, XYZ_Ele)
@@ -119,7 +119,7 @@ Partial Module mainprog3D
                         ANGLE(1) = Angle_p1_p2(SXZ(JEJD(imax, 0), (JEJD(imax, 1) - 1) * 4 + 1), SXZ(JEJD(imax, 0), (JEJD(imax, 1) - 1) * 4 + 3), SXZ(JEJD(imax, 0), 5 - (JEJD(imax, 1) - 1) * 4), SXZ(JEJD(imax, 0), 7 - (JEJD(imax, 1) - 1) * 4))
                         ' Here both the same direction and the opposite direction, within 0.2 rad,
                         ' count as one line.
-                        If Math.Abs(ANGLE(0) - ANGLE(1) - pi) < 0.2 Or Math.Abs(ANGLE(0) - ANGLE(1)) < 0.2 Then
+                        If Math.Abs(Math.Abs(ANGLE(0) - ANGLE(1)) - pi) < 0.2 Or Math.Abs(ANGLE(0) - ANGLE(1)) < 0.2 Then
                             Call JMNode(JEJD(imin, 0), JEJD(imin, 1), JEJD(imax, 0), JEJD(imax, 1), Ele_Node, XYZ_Ele)
                         Else
 
@@ -267,8 +267,8 @@ Partial Module mainprog3D
                     Y = Y / 4
                     Z = Z / 4
                     ' A face counts as lying on the end when its centroid falls in triangle 0-1-2
-                    ' or triangle 0-1-3 of the corner points.
-                    If TriQUYU3D(X, Y, Z, Sjd(min, 0, 0), Sjd(min, 0, 1), Sjd(min, 0, 2), Sjd(min, 1, 0), Sjd(min, 1, 1), Sjd(min, 1, 2), Sjd(min, 2, 0), Sjd(min, 2, 1), Sjd(min, 2, 2)) = True Or TriQUYU3D(X, Y, Z, Sjd(min, 0, 0), Sjd(min, 0, 1), Sjd(min, 0, 2), Sjd(min, 1, 0), Sjd(min, 1, 1), Sjd(min, 1, 2), Sjd(min, 3, 0), Sjd(min, 3, 1), Sjd(min, 3, 2)) = True Then
+                    ' or triangle 1-2-3 of the corner points.
+                    If TriQUYU3D(X, Y, Z, Sjd(min, 0, 0), Sjd(min, 0, 1), Sjd(min, 0, 2), Sjd(min, 1, 0), Sjd(min, 1, 1), Sjd(min, 1, 2), Sjd(min, 2, 0), Sjd(min, 2, 1), Sjd(min, 2, 2)) = True Or TriQUYU3D(X, Y, Z, Sjd(min, 2, 0), Sjd(min, 2, 1), Sjd(min, 2, 2), Sjd(min, 1, 0), Sjd(min, 1, 1), Sjd(min, 1, 2), Sjd(min, 3, 0), Sjd(min, 3, 1), Sjd(min, 3, 2)) = True Then
                         For k = 0 To 3
                             ' Faces share nodes, so each node is kept only once in S_I.
                             For k1 = 0 To S_I.Count - 1
@@ -299,7 +299,7 @@ Partial Module mainprog3D
                 Y = Y / 4
                 Z = Z / 4
 
-                If TriQUYU3D(X, Y, Z, Sjd(min, 0, 0), Sjd(min, 0, 1), Sjd(min, 0, 2), Sjd(min, 1, 0), Sjd(min, 1, 1), Sjd(min, 1, 2), Sjd(min, 2, 0), Sjd(min, 2, 1), Sjd(min, 2, 2)) = True Or TriQUYU3D(X, Y, Z, Sjd(min, 0, 0), Sjd(min, 0, 1), Sjd(min, 0, 2), Sjd(min, 1, 0), Sjd(min, 1, 1), Sjd(min, 1, 2), Sjd(min, 3, 0), Sjd(min, 3, 1), Sjd(min, 3, 2)) = True Then
+                If TriQUYU3D(X, Y, Z, Sjd(min, 0, 0), Sjd(min, 0, 1), Sjd(min, 0, 2), Sjd(min, 1, 0), Sjd(min, 1, 1), Sjd(min, 1, 2), Sjd(min, 2, 0), Sjd(min, 2, 1), Sjd(min, 2, 2)) = True Or TriQUYU3D(X, Y, Z, Sjd(min, 2, 0), Sjd(min, 2, 1), Sjd(min, 2, 2), Sjd(min, 1, 0), Sjd(min, 1, 1), Sjd(min, 1, 2), Sjd(min, 3, 0), Sjd(min, 3, 1), Sjd(min, 3, 2)) = True Then
                     For k = 1 To 4
                         For k1 = 0 To S_I.Count - 1
                             If XYZ_Ele.ShellN4(js, k) = S_I.Item(k1) Then
@@ -366,7 +366,7 @@ Partial Module mainprog3D
                     X = X / 4
                     Y = Y / 4
                     Z = Z / 4
-                    If TriQUYU3D(X, Y, Z, Sjd(max, 0, 0), Sjd(max, 0, 1), Sjd(max, 0, 2), Sjd(max, 1, 0), Sjd(max, 1, 1), Sjd(max, 1, 2), Sjd(max, 2, 0), Sjd(max, 2, 1), Sjd(max, 2, 2)) = True Or TriQUYU3D(X, Y, Z, Sjd(max, 0, 0), Sjd(max, 0, 1), Sjd(max, 0, 2), Sjd(max, 1, 0), Sjd(max, 1, 1), Sjd(max, 1, 2), Sjd(max, 3, 0), Sjd(max, 3, 1), Sjd(max, 3, 2)) = True Then
+                    If TriQUYU3D(X, Y, Z, Sjd(max, 0, 0), Sjd(max, 0, 1), Sjd(max, 0, 2), Sjd(max, 1, 0), Sjd(max, 1, 1), Sjd(max, 1, 2), Sjd(max, 2, 0), Sjd(max, 2, 1), Sjd(max, 2, 2)) = True Or TriQUYU3D(X, Y, Z, Sjd(max, 2, 0), Sjd(max, 2, 1), Sjd(max, 2, 2), Sjd(max, 1, 0), Sjd(max, 1, 1), Sjd(max, 1, 2), Sjd(max, 3, 0), Sjd(max, 3, 1), Sjd(max, 3, 2)) = True Then
                         For k = 0 To 3
                             ' Nodes already on the min face are left out, so S_J holds only the
                             ' max face nodes that are not shared and still need a tie.
@@ -403,7 +403,7 @@ Partial Module mainprog3D
                 Y = Y / 4
                 Z = Z / 4
 
-                If TriQUYU3D(X, Y, Z, Sjd(max, 0, 0), Sjd(max, 0, 1), Sjd(max, 0, 2), Sjd(max, 1, 0), Sjd(max, 1, 1), Sjd(max, 1, 2), Sjd(max, 2, 0), Sjd(max, 2, 1), Sjd(max, 2, 2)) = True Or TriQUYU3D(X, Y, Z, Sjd(max, 0, 0), Sjd(max, 0, 1), Sjd(max, 0, 2), Sjd(max, 1, 0), Sjd(max, 1, 1), Sjd(max, 1, 2), Sjd(max, 3, 0), Sjd(max, 3, 1), Sjd(max, 3, 2)) = True Then
+                If TriQUYU3D(X, Y, Z, Sjd(max, 0, 0), Sjd(max, 0, 1), Sjd(max, 0, 2), Sjd(max, 1, 0), Sjd(max, 1, 1), Sjd(max, 1, 2), Sjd(max, 2, 0), Sjd(max, 2, 1), Sjd(max, 2, 2)) = True Or TriQUYU3D(X, Y, Z, Sjd(max, 2, 0), Sjd(max, 2, 1), Sjd(max, 2, 2), Sjd(max, 1, 0), Sjd(max, 1, 1), Sjd(max, 1, 2), Sjd(max, 3, 0), Sjd(max, 3, 1), Sjd(max, 3, 2)) = True Then
                     For k = 1 To 4
                         For k1 = 0 To S_I.Count - 1
                             If XYZ_Ele.ShellN4(js, k) = S_I.Item(k1) Then
@@ -443,7 +443,7 @@ Partial Module mainprog3D
                         X = X / 4
                         Y = Y / 4
                         Z = Z / 4
-                        If TriQUYU3D(X, Y, Z, Sjd(min, 0, 0), Sjd(min, 0, 1), Sjd(min, 0, 2), Sjd(min, 1, 0), Sjd(min, 1, 1), Sjd(min, 1, 2), Sjd(min, 2, 0), Sjd(min, 2, 1), Sjd(min, 2, 2)) = True Or TriQUYU3D(X, Y, Z, Sjd(min, 0, 0), Sjd(min, 0, 1), Sjd(min, 0, 2), Sjd(min, 1, 0), Sjd(min, 1, 1), Sjd(min, 1, 2), Sjd(min, 3, 0), Sjd(min, 3, 1), Sjd(min, 3, 2)) = True Then
+                        If TriQUYU3D(X, Y, Z, Sjd(min, 0, 0), Sjd(min, 0, 1), Sjd(min, 0, 2), Sjd(min, 1, 0), Sjd(min, 1, 1), Sjd(min, 1, 2), Sjd(min, 2, 0), Sjd(min, 2, 1), Sjd(min, 2, 2)) = True Or TriQUYU3D(X, Y, Z, Sjd(min, 2, 0), Sjd(min, 2, 1), Sjd(min, 2, 2), Sjd(min, 1, 0), Sjd(min, 1, 1), Sjd(min, 1, 2), Sjd(min, 3, 0), Sjd(min, 3, 1), Sjd(min, 3, 2)) = True Then
                             x1 = XYZ_Ele.X(S_J.Item(k))
                             y1 = XYZ_Ele.Y(S_J.Item(k))
                             z1 = XYZ_Ele.Z(S_J.Item(k))
@@ -509,7 +509,7 @@ Partial Module mainprog3D
                     Y = Y / 4
                     Z = Z / 4
 
-                    If TriQUYU3D(X, Y, Z, Sjd(min, 0, 0), Sjd(min, 0, 1), Sjd(min, 0, 2), Sjd(min, 1, 0), Sjd(min, 1, 1), Sjd(min, 1, 2), Sjd(min, 2, 0), Sjd(min, 2, 1), Sjd(min, 2, 2)) = True Or TriQUYU3D(X, Y, Z, Sjd(min, 0, 0), Sjd(min, 0, 1), Sjd(min, 0, 2), Sjd(min, 1, 0), Sjd(min, 1, 1), Sjd(min, 1, 2), Sjd(min, 3, 0), Sjd(min, 3, 1), Sjd(min, 3, 2)) = True Then
+                    If TriQUYU3D(X, Y, Z, Sjd(min, 0, 0), Sjd(min, 0, 1), Sjd(min, 0, 2), Sjd(min, 1, 0), Sjd(min, 1, 1), Sjd(min, 1, 2), Sjd(min, 2, 0), Sjd(min, 2, 1), Sjd(min, 2, 2)) = True Or TriQUYU3D(X, Y, Z, Sjd(min, 2, 0), Sjd(min, 2, 1), Sjd(min, 2, 2), Sjd(min, 1, 0), Sjd(min, 1, 1), Sjd(min, 1, 2), Sjd(min, 3, 0), Sjd(min, 3, 1), Sjd(min, 3, 2)) = True Then
                         x1 = XYZ_Ele.X(S_J.Item(k))
                         y1 = XYZ_Ele.Y(S_J.Item(k))
                         z1 = XYZ_Ele.Z(S_J.Item(k))
