@@ -24,6 +24,7 @@ Public Class MyDll3D
         OpenSAVEBAK = True
         Exit Function
 L100:
+        FileClose(ID3)
 
     End Function
 
@@ -184,6 +185,7 @@ L100:
         JVS(JS0 + 1) = k2 - JBV0
         Exit Sub
 ERR_P:
+        MsgBox("将线段转换为转折点截面信息时出错？", MsgBoxStyle.OkCancel, "桥梁参数有限元3D建模模块")
     End Sub
 
     Public Sub CHANGEDXF2B(ByVal KFD As Integer, ByVal JMH As Integer, ByRef XIANSHU As Integer, ByRef JS0 As Integer, ByRef JBV0 As Integer, ByRef JVS() As Integer, ByRef SSC(,) As Single, ByRef JiemianTX(,) As Single)
@@ -764,7 +766,8 @@ ERR_P:
                 N11 = N11 + 1 : SSC(1, JBV0 + N11) = Jmgl3(N, 1) : SSC(2, JBV0 + N11) = Jmgl3(N, 2) : SSC(3, JBV0 + N11) = Jmgl3(N, 5)
                 N11 = N11 + 1 : SSC(1, JBV0 + N11) = Jmgl3(N, 3) : SSC(2, JBV0 + N11) = Jmgl3(N, 4) : SSC(3, JBV0 + N11) = -11
             Next N2
-            JVS(JS0 + 1) = N11
+            JVD1(JS0 + 1) = N11
+            JVS = JVD1
 
         Else
 
@@ -1169,12 +1172,12 @@ L100:
 
     Public Function SectionXLS(ByVal SolidChangeS As Boolean, ByVal NE As Integer, ByRef JMKS() As Integer, ByRef SXZBS(,,) As Single, ByVal ELE_ST As Object) As Boolean
         Dim i, i2 As Integer
-        On Error Resume Next
+        On Error GoTo L100
         SolidChange = SolidChangeS
         RestoreEle_ST(ELE_ST)
         ReDim SXZB(1, 5000, 8)
         Dim Dx As Single
-        SolidEle3D.SectionXL(NE, Dx)
+        If SolidEle3D.SectionXL(NE, Dx) = False Then Exit Function
 
         ReDim SXZBS(0, SolidEle3D.JMK(0), 8)
         JMKS = SolidEle3D.JMK
@@ -1184,6 +1187,8 @@ L100:
             Next i2
         Next i
         SectionXLS = True
+        Exit Function
+L100:
     End Function
 
     Public Function JIAMI() As Boolean
