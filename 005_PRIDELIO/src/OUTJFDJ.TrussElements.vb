@@ -201,7 +201,7 @@ Partial Module OUTJFDJ
                                     ' skipped above. Any elements it adds to XYZ_Ele.Truss are
                                     ' counted in this group, because the count is taken after
                                     ' it.
-                                    LaSuoChaiFen(I, Area(0) / LSDYXXI(J), XYZ_Ele)
+                                    LaSuoChaiFen(I, Area(0) / (2 * ISB), XYZ_Ele)
                                 Next I
                                 XYZ_Ele.TrussGN = XYZ_Ele.TrussGN + 1
                                 XYZ_Ele.TrussGroup(XYZ_Ele.TrussGN) = XYZ_Ele.Truss - Y
@@ -213,7 +213,7 @@ Partial Module OUTJFDJ
                                 XYZ_Ele.TrussGroupD(XYZ_Ele.TrussGN) = SEG(JEOR(N + J, 5), 3)
                                 XYZ_Ele.TrussGroupPR(XYZ_Ele.TrussGN) = 0.17
                                 XYZ_Ele.TrussGroupTE(XYZ_Ele.TrussGN) = 0.000012
-                                XYZ_Ele.TrussGroupA(XYZ_Ele.TrussGN) = Area(0) / LSDYXXI(J)
+                                XYZ_Ele.TrussGroupA(XYZ_Ele.TrussGN) = Area(0) / (2 * ISB)
                                 K = K + 1
                                 ' FeixianXS keeps whatever the last cable with JEOR(I, 6) > 0
                                 ' set, including one from an earlier group. The linear or
@@ -481,7 +481,7 @@ Partial Module OUTJFDJ
                                 ' Repeats whose first coordinate fails QMXDYTRUE_X create no
                                 ' elements, but the shift below still applies to them.
                                 If QMXDYTRUE_X(DOXSYJS) Then
-                                    If yylzbjs3D(T, ISS, JCJD_XB1, JCJD_zb1, JCJD_Xb2, JCJD_Yb1) = False Then GoTo 500
+                                    If yylzbjs3D(T, ISS, JCJD_XB1, JCJD_zb1, JCJD_Xb2, JCJD_Yb1) = False Then Exit For
                                     For J2 = 1 To JTCN(T, 4)
                                         XYZ_Ele.TrussGN = XYZ_Ele.TrussGN + 1
                                         XYZ_Ele.TrussGroup(XYZ_Ele.TrussGN) = ISS - 1
@@ -590,7 +590,7 @@ Partial Module OUTJFDJ
 
                         For KS = 1 To JTCN(T, 0)
 
-                            If yylzbjs3D(T, ISS, PCSCZBJS1, PCSCZBJS2, PCSCZBJS3, PCSCZBJS4) = False Then GoTo 500
+                            If yylzbjs3D(T, ISS, PCSCZBJS1, PCSCZBJS2, PCSCZBJS3, PCSCZBJS4) = False Then Exit For
                             JDS = 0
                             For J = 1 To N
                                 If JEOR(J, 6) > 0 Then
@@ -741,8 +741,10 @@ Partial Module OUTJFDJ
                     DW = Distance3D(Xyz(XYZ_Ele.TrussN2(T, 0), 0), Xyz(XYZ_Ele.TrussN2(T, 0), 1), Xyz(XYZ_Ele.TrussN2(T, 0), 2), Xyz(XYZ_Ele.TrussN2(T, 1), 0), Xyz(XYZ_Ele.TrussN2(T, 1), 1), Xyz(XYZ_Ele.TrussN2(T, 1), 2))
                     If XYZ_Ele.TrussN2(T, 0) = XYZ_Ele.TrussN2(T, 1) Or DW < 0.009 Then
                         MsgBox(XYZ_Ele.TrussGroupS(I) & "，其中第" & J & "个单元两端节点号(" & XYZ_Ele.TrussN2(T, 0) & "," & XYZ_Ele.TrussN2(T, 1) & ")相同或单元长度小于1cm错！请检查输入数据。", MsgBoxStyle.OkOnly, "控制参数转换有限元模型模块")
+                        XYZ_Ele.TrussGroup(I) = XYZ_Ele.TrussGroup(I) - 1
                     Else
                         ISB = ISB + 1
+                        XYZ_Ele.TrussST(ISB) = XYZ_Ele.TrussST(T)
                         For K = 0 To 1
                             xh(ISB, K) = XYZ_Ele.TrussN2(T, K)
                         Next K
@@ -750,6 +752,7 @@ Partial Module OUTJFDJ
                 Next J
             Next I
             XYZ_Ele.Truss = ISB
+            ReDim Preserve XYZ_Ele.TrussST(XYZ_Ele.Truss)
             ReDim XYZ_Ele.TrussN2(XYZ_Ele.Truss, 1)
             XYZ_Ele.TrussN2 = xh
         End If
@@ -759,7 +762,7 @@ Partial Module OUTJFDJ
         XYZ_Ele.Node = NodeNumber
         ReDim XYZ_Ele.X(NodeNumber), XYZ_Ele.Y(NodeNumber), XYZ_Ele.Z(NodeNumber), XYZ_Ele.Free(NodeNumber), XYZ_Ele.Restrict(NodeNumber)
 
-        ' Free is set True for shell corners and, when BeamGN > 0, for beam ends. Nodes used
+        ' Free is set True for shell corners and, when BeamGN >= 0, for beam ends. Nodes used
         ' only by truss elements keep the default False.
         If XYZ_Ele.Shell >= 0 Then
             For I = 0 To XYZ_Ele.Shell
@@ -769,7 +772,7 @@ Partial Module OUTJFDJ
             Next I
         End If
 
-        If XYZ_Ele.BeamGN > 0 Then
+        If XYZ_Ele.BeamGN >= 0 Then
             T = -1
             Y = -1
             For I = 0 To XYZ_Ele.BeamGN

@@ -202,7 +202,7 @@ Partial Module OUTJFDJ3D
                                         End If
                                     Next J
                                 End If
-                                Call LaSuoChaiFen(I, Area(0) / LSDYXXI(LLs), XYZ_Ele)
+                                Call LaSuoChaiFen(I, Area(0) / (2 * L2), XYZ_Ele)
                             Next I
                             XYZ_Ele.TrussGN = XYZ_Ele.TrussGN + 1
                             Call AddTrussGroup(XYZ_Ele.TrussGN, XYZ_Ele)
@@ -216,7 +216,7 @@ Partial Module OUTJFDJ3D
                             ' whatever its material.
                             XYZ_Ele.TrussGroupPR(XYZ_Ele.TrussGN) = 0.17
                             XYZ_Ele.TrussGroupTE(XYZ_Ele.TrussGN) = 0.000012
-                            XYZ_Ele.TrussGroupA(XYZ_Ele.TrussGN) = Area(0) / LSDYXXI(LLs)
+                            XYZ_Ele.TrussGroupA(XYZ_Ele.TrussGN) = Area(0) / (2 * L2)
                             ID = ID + 1
                             If Yss Then
                                 XYZ_Ele.TrussGroupS(XYZ_Ele.TrussGN) = "第" & ID & "组拉索单元非线性单元组(" & CCHH(IB) & IC + 1 & " 排" & LLs & "-" & Y & "号拉索单元）杆(索)单元数：" & XYZ_Ele.TrussGroup(XYZ_Ele.TrussGN)

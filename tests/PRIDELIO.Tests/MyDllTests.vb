@@ -69,15 +69,17 @@ Public Class MyDllTests
 
     <Fact>
     Public Sub LoadsGoToTheNodesBesideThem()
-        ' Load case 1 holds 100 downwards at stake 5, halfway between nodes 1 and 3.
+        ' Load case 1 holds 100 downwards at stake 5, halfway between nodes 1 and 3. Beam ends
+        ' are free nodes, so each half also gets its moment (code 5) about the load point.
         Dim xyz As Object = Model("BLTSAVEBAK.BLT", False)
         Dim dll As New MyDll
         Dim loadP As Object = Nothing, loadF As Object = Nothing
         Assert.True(dll.GetLoadS(loadP))
         Assert.True(dll.GetNode_ForceS(xyz, loadP, loadF))
         Dim f As mainprog.Node_Force = loadF
-        Assert.Equal(1, f.JZLZS)
-        Assert.Equal({1, 3, -50000, 3, 3, -50000}, {f.JZLCSI(0, 0), f.JZLCSI(0, 1), f.JZLCSI(0, 2), f.JZLCSI(1, 0), f.JZLCSI(1, 1), f.JZLCSI(1, 2)})
+        Assert.Equal(3, f.JZLZS)
+        Assert.Equal({1, 3, -50000, 1, 5, 250000, 3, 3, -50000, 3, 5, -250000}, {f.JZLCSI(0, 0), f.JZLCSI(0, 1), f.JZLCSI(0, 2), f.JZLCSI(1, 0), f.JZLCSI(1, 1), f.JZLCSI(1, 2),
+                                                                            f.JZLCSI(2, 0), f.JZLCSI(2, 1), f.JZLCSI(2, 2), f.JZLCSI(3, 0), f.JZLCSI(3, 1), f.JZLCSI(3, 2)})
     End Sub
 
     ''' <summary>The element data that ElementWebS puts back, as the callers' backup holds it.</summary>
