@@ -163,8 +163,8 @@ XiaTiao:
                             ' where this one starts.
                             XYZ_Ele.BeamN3(XYZ_Ele.Beam - 1, 1) = mainprog.NodeNumber
                         End If
-                        If TRUEYUESHU(TIAO, 2) Then mainprog.JLBRB(mainprog.NodeNumber) = -1
-                        If XYZ_Ele.BeamN3(XYZ_Ele.Beam - 1, 1) = XYZ_Ele.BeamN3(XYZ_Ele.Beam - 1, 0) Then
+                        If TRUEYUESHU(TIAO - 1, 2) Then mainprog.JLBRB(mainprog.NodeNumber) = -1
+                        If XYZ_Ele.Beam > 0 AndAlso XYZ_Ele.BeamN3(XYZ_Ele.Beam - 1, 1) = XYZ_Ele.BeamN3(XYZ_Ele.Beam - 1, 0) Then
                             MsgBox(CStr(TIAO) & "号桥面系单元转换为空间梁格时节点号重合错！请检查输入数据。",, "控制参数转换有限元模型模块")
                             Exit Function '节点号重合！
                         End If
