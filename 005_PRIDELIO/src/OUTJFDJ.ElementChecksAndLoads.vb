@@ -228,6 +228,7 @@ Partial Module OUTJFDJ
         For i = 1 To KF
             If KFJ(i, 1) < 0 Then
                 MINDXY = 10000
+                kkj = 0
                 ' This takes the nearest end node of beams after KB that have JLBRB = 0, skipping
                 ' beams that touch either node of this edge. The start value of 10000 limits the
                 ' search distance.
@@ -279,7 +280,7 @@ Partial Module OUTJFDJ
         ' This compacts the list. Rows that are degenerate (same positive node twice), repeated
         ' later, or rejected by KFJTRUE2 are removed by shifting later rows up.
         i = 0
-        Do While i <= KF
+        Do While i < KF - kkj
             i = i + 1
             If KFJ(i, 1) = KFJ(i, 0) And KFJ(i, 0) > 0 Or
             KFJTRUE(KFJ, KF, i, kkj) Or
@@ -666,7 +667,7 @@ Partial Module OUTJFDJ
     '计算点到线距离
     Function DianXianJu3D(ByVal x0 As Double, ByVal y0 As Double, ByVal z0 As Double, ByVal x1 As Double, ByVal y1 As Double, ByVal z1 As Double,
                    ByVal x2 As Double, ByVal y2 As Double, ByVal z2 As Double) As Double
-        Dim DD0 As Double, Dd1 As Double, DD2 As Double, DD3 As Double
+        Dim DD0 As Double, Dd1 As Double, DD2 As Double, DD3 As Double, DDZ As Double
         Dim DX1 As Double, DY1 As Double, DZ1 As Double
 
         DX1 = x2 - x1
@@ -674,18 +675,19 @@ Partial Module OUTJFDJ
         DZ1 = z2 - z1
         Dd1 = Math.Sqrt(DX1 * DX1 + DY1 * DY1 + DZ1 * DZ1)
 
+        DD0 = y0 - 0.5 * (y1 + y2)
+        DDZ = z0 - 0.5 * (z1 + z2)
+        DD2 = x0 - 0.5 * (x1 + x2)
+        DD3 = Math.Sqrt(DD0 * DD0 + DDZ * DDZ + DD2 * DD2)
+
         If Dd1 < 0.009 Or DD3 > Dd1 Then
-            DianXianJu3D = Dd1
+            DianXianJu3D = DD3
         Else
-            DD0 = y0 - 0.5 * (y1 + y2)
-            DD1 = z0 - 0.5 * (z1 + z2)
-            DD2 = x0 - 0.5 * (x1 + x2)
-            DD3 = Math.Sqrt(DD0 * DD0 + DD1 + DD1 + DD2 * DD2)
 
             DD0 = (y0 - y1) * DZ1 - (z0 - z1) * DY1
-            DD1 = (z0 - z1) * DX1 - (x0 - x1) * DZ1
+            DDZ = (z0 - z1) * DX1 - (x0 - x1) * DZ1
             DD2 = (x0 - x1) * DY1 - (y0 - y1) * DX1
-            DD3 = Math.Sqrt(DD0 * DD0 + DD1 * DD1 + DD2 * DD2)
+            DD3 = Math.Sqrt(DD0 * DD0 + DDZ * DDZ + DD2 * DD2)
             DianXianJu3D = DD3 / Dd1
         End If
 

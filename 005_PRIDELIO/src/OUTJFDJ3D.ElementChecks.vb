@@ -176,7 +176,7 @@ Partial Module OUTJFDJ3D
             ' A negative second node marks a hook member; its magnitude names a node to avoid, and
             ' the nearest free end of a beam after KB touching neither row node replaces it.
             If KFJ(KK, 1) < 0 Then '是否直接是槽钢子梁1--节点
-                TG = 100000000.0!
+                TG = 100000000.0! : KSS = 0
                 For j = KB + 1 To XYZ_Ele.Beam
                     For m1 = 0 To 1
                         If XYZ_Ele.BeamN3(j, m1) <> -KFJ(KK, 1) And XYZ_Ele.BeamN3(j, m1) <> KFJ(KK, 0) _
@@ -217,7 +217,7 @@ Partial Module OUTJFDJ3D
         '尽量找一个节点不同的节点
         KSS = 0
         KK = 0
-        Do Until KK > KF
+        Do Until KK >= KF - KSS
             KK = KK + 1
             ' And binds before Or, so a row goes when its two ends are equal and positive, or it
             ' repeats a later live row, or KFJTRUE2 holds.
