@@ -7,15 +7,9 @@ Partial Module OUTJFDJ
         Dim i As Single, j As Single, k As Single, q As Integer, L As Integer, a As Single, b As Single
         FindNode4BT = True
         Dim n As Integer = -1
-        Dim GLJ As Integer
-        If XYZ_Ele.BeamGN > 0 Then
-            GLJ = 1
-        Else
-            GLJ = 0
-        End If
-        ' With BeamGN zero the loop still runs once for group 0. n keeps counting across groups,
-        ' so it is a flat row index into BeamN3.
-        For q = 0 To XYZ_Ele.BeamGN - GLJ
+        ' Every beam group, 0 to BeamGN, is scanned. n keeps counting across groups, so it is a
+        ' flat row index into BeamN3.
+        For q = 0 To XYZ_Ele.BeamGN
             For L = 1 To XYZ_Ele.BeamGroup(q)
                 n = n + 1
                 i = 0.5 * (XYZ_Ele.X(XYZ_Ele.BeamN3(n, 0)) + XYZ_Ele.X(XYZ_Ele.BeamN3(n, 1)))

@@ -19,14 +19,8 @@ Partial Module OUTJFDJ
 
         Dim k2 As Integer = -1
 
-        Dim kk As Integer
-        ' With BeamGN above 0 the last beam group is not scanned; with BeamGN = 0 group 0 is.
-        If XYZ_Ele.BeamGN > 0 Then
-            kk = 1
-        Else
-            kk = 0
-        End If
-        For i As Integer = 0 To XYZ_Ele.BeamGN - kk
+        ' Every beam group, 0 to BeamGN, is scanned.
+        For i As Integer = 0 To XYZ_Ele.BeamGN
             For j = 1 To XYZ_Ele.BeamGroup(i)
                 ' k2 counts beams in the same group order as the axis search in FindNode4X, so kM
                 ' indexes BeamN3 directly.
@@ -95,6 +89,8 @@ Partial Module OUTJFDJ
                             End If
                         End If
                     Next j
+                Else
+                    k3 += XYZ_Ele.TrussGroup(i)
                 End If
             Next i
 
