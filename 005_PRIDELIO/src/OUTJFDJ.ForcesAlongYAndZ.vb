@@ -288,7 +288,7 @@ loop107:
                             End If
                         Next
                         '先找一节点 再找另一节点
-                        If QUYU(xx, yy, XYZ_Ele.X(XYZ_Ele.BeamN3(EleNo, 0)), XYZ_Ele.Y(XYZ_Ele.BeamN3(EleNo, 0)), XYZ_Ele.X(XYZ_Ele.BeamN3(EleNo, 1)), XYZ_Ele.Y(XYZ_Ele.BeamN3(EleNo, 1)), XYZ_Ele.X(XYZ_Ele.BeamN3(TT, 1)), XYZ_Ele.Y(XYZ_Ele.BeamN3(TT, 1)), XYZ_Ele.X(XYZ_Ele.BeamN3(TT, 2)), XYZ_Ele.Y(XYZ_Ele.BeamN3(TT, 2))) Then
+                        If QUYU(xx, yy, XYZ_Ele.X(XYZ_Ele.BeamN3(EleNo, 0)), XYZ_Ele.Y(XYZ_Ele.BeamN3(EleNo, 0)), XYZ_Ele.X(XYZ_Ele.BeamN3(EleNo, 1)), XYZ_Ele.Y(XYZ_Ele.BeamN3(EleNo, 1)), XYZ_Ele.X(XYZ_Ele.BeamN3(TT, 1)), XYZ_Ele.Y(XYZ_Ele.BeamN3(TT, 1)), XYZ_Ele.X(XYZ_Ele.BeamN3(TT, 0)), XYZ_Ele.Y(XYZ_Ele.BeamN3(TT, 0))) Then
                             k4(0) = XYZ_Ele.BeamN3(EleNo, 0)
                             k4(1) = XYZ_Ele.BeamN3(EleNo, 1)
                             k4(2) = XYZ_Ele.BeamN3(TT, 0)
