@@ -160,7 +160,7 @@ OutSolidNod0:
                                     For k = 1 To 2
                                         MinDist = Distance3D(Dx, Dy, Dz, XYZ_Ele.X(tmpNodeFun(i, k)), XYZ_Ele.Y(tmpNodeFun(i, k)), XYZ_Ele.Z(tmpNodeFun(i, k)))
                                         If MinDist < R04main Then
-                                            tmpNodeFun(i, 1) = XYZ_Ele.ShellN4(isnod0, k)
+                                            tmpNodeFun(i, 1) = tmpNodeFun(i, k)
                                             tmpNodeFun(i, 2) = 0
                                             tmpNodeFun(i, 3) = 1000
                                             GoTo OutShellNod
@@ -241,6 +241,7 @@ OutShellNod:
                                 i = i + 1
                                 tmpNodeFun(i, 0) = CurrNod
                                 MinDist = 1000.0
+                                midx = 0
                                 For m = 1 To 5
                                     ' Both ends must be free. The first pair within R04main
                                     ' becomes a two-master entry; otherwise the closest pair is
@@ -286,13 +287,13 @@ OutShellNod:
                                     tmpNodeFun(i, 2) = XYZ_Ele.SolidN8(SolidNod0, TmpNode(1))
 
                                     MinDist2 = Distance3D(Dx, Dy, Dz, XYZ_Ele.X(XYZ_Ele.SolidN8(SolidNod0, TmpNode(2))), XYZ_Ele.Y(XYZ_Ele.SolidN8(SolidNod0, TmpNode(2))), XYZ_Ele.Z(XYZ_Ele.SolidN8(SolidNod0, TmpNode(2))))
-                                    MinDist = Distance3D(Dx, Dy, Dz, XYZ_Ele.X(XYZ_Ele.SolidN8(SolidNod0, TmpNode(5))), XYZ_Ele.Y(XYZ_Ele.SolidN8(SolidNod0, TmpNode(5))), XYZ_Ele.Z(XYZ_Ele.SolidN8(SolidNod0, TmpNode(5))))
+                                    MinDist = Distance3D(Dx, Dy, Dz, XYZ_Ele.X(XYZ_Ele.SolidN8(SolidNod0, TmpNode(4))), XYZ_Ele.Y(XYZ_Ele.SolidN8(SolidNod0, TmpNode(4))), XYZ_Ele.Z(XYZ_Ele.SolidN8(SolidNod0, TmpNode(4))))
                                     If MinDist2 < MinDist Then
                                         tmpNodeFun(i, 3) = XYZ_Ele.SolidN8(SolidNod0, TmpNode(2))
-                                        tmpNodeFun(i, 4) = XYZ_Ele.SolidN8(SolidNod0, TmpNode(0)) + 1 : If tmpNodeFun(i, 4) > 11 Then tmpNodeFun(i, 4) = 8
+                                        tmpNodeFun(i, 4) = XYZ_Ele.SolidN8(SolidNod0, TmpNode(2) + TmpNode(0) - kk)
                                     Else
-                                        tmpNodeFun(i, 3) = XYZ_Ele.SolidN8(SolidNod0, TmpNode(5))
-                                        tmpNodeFun(i, 4) = XYZ_Ele.SolidN8(SolidNod0, TmpNode(0)) - 1 : If tmpNodeFun(i, 4) < 8 Then tmpNodeFun(i, 4) = 11
+                                        tmpNodeFun(i, 3) = XYZ_Ele.SolidN8(SolidNod0, TmpNode(4))
+                                        tmpNodeFun(i, 4) = XYZ_Ele.SolidN8(SolidNod0, TmpNode(4) + TmpNode(0) - kk)
                                     End If
 
                                 End If
@@ -333,10 +334,10 @@ OutNodeFun:
         ReDim XYZ_Ele.NodeFunction(i, 8)
         m = 0
         For k = 1 To i
-            ' Column 3 is an Integer, so these tests mean exactly 1 or exactly 0. A weight of 0
+            ' Column 3 is an Integer, so these tests mean exactly 1000 or exactly 0. A weight of 0
             ' keeps only the second master.
             If tmpNodeFun(k, 3) >= 0 Then
-                If Math.Abs(tmpNodeFun(k, 3) - 1) < 0.001 Then  'if this function =1 only 1 node dispace can be used
+                If Math.Abs(tmpNodeFun(k, 3) - 1000) < 0.001 Then  'if this function =1 only 1 node dispace can be used
                     tmpNodeFun(k, 2) = 0  ' special for geostudio
                 ElseIf Math.Abs(tmpNodeFun(k, 3)) < 0.001 Then
                     tmpNodeFun(k, 1) = tmpNodeFun(k, 2)
@@ -378,6 +379,7 @@ Optional3Node:
                             tmpNodeFun(k, 2) = 0
                             tmpNodeFun(k, 3) = 1000
                         End If
+                        Exit For
                     End If
                 Next j
             End If
