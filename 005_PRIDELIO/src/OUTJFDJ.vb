@@ -284,7 +284,7 @@ L0:
             For k = JE0 - JSCB + 1 To JE0
                 If JEOR(k, 6) <= 0 Then GoTo 200
                 If k > JE0 - JSCB + 1 Then
-                    dtotal = 0.5 * Distance2D(SXZ(k, 1), SXZ(k, 3), SXZ(k, 2), SXZ(k, 4))
+                    dtotal = 0.5 * Distance2D(SXZ(k, 1), SXZ(k, 3), SXZ(k, 5), SXZ(k, 7))
                     Angle = Math.Abs(Angle_p1_p2(SXZ(k, 1), SXZ(k, 3), SXZ(k, 5), SXZ(k, 7)) - Angle_p1_p2(SXZ(k - 1, 1), SXZ(k - 1, 3), SXZ(k - 1, 5), SXZ(k - 1, 7)))
                     ' A new group starts if this element's start lies off the end of element k-1
                     ' by more than dtotal, or if LSDYXXI, JEOR column 3 or JEOR column 5 differs.
