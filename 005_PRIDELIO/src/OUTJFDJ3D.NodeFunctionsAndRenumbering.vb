@@ -41,7 +41,7 @@ Partial Module OUTJFDJ3D
                                 TJD(TL) = XYZ_Ele.Restrict(JLS(i))
                                 If TL = 3 Then Exit For
                             End If
-                            If XYZ_Ele.Restrict(XYZ_Ele.Restrict1(JLS(i))) <= 0 Then
+                            If XYZ_Ele.Restrict1(JLS(i)) > 0 AndAlso XYZ_Ele.Restrict(XYZ_Ele.Restrict1(JLS(i))) <= 0 Then
                                 TL = TL + 1
                                 TJD(TL) = XYZ_Ele.Restrict1(JLS(i))
                                 If TL = 3 Then Exit For
