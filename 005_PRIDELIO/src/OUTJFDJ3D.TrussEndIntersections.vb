@@ -82,7 +82,7 @@ Partial Module OUTJFDJ3D
                     RX1 = XYZ_Ele.X(XYZ_Ele.TrussN2(i)) + (RZ1 - XYZ_Ele.Z(XYZ_Ele.TrussN2(i))) / (XYZ_Ele.Z(XYZ_Ele.TrussN1(i)) - XYZ_Ele.Z(XYZ_Ele.TrussN2(i))) * (XYZ_Ele.X(XYZ_Ele.TrussN1(i)) - XYZ_Ele.X(XYZ_Ele.TrussN2(i)))
                 End If
 
-                If JIAODIAN3D(ICol, RX1, RY1, RZ1, XYZ_Ele.X(XYZ_Ele.TrussN2(i)), XYZ_Ele.Y(XYZ_Ele.TrussN2(i)), XYZ_Ele.Z(XYZ_Ele.TrussN2(i)), True, Ele_Node, XYZ_Ele) Then
+                If JIAODIAN3D(ICol, RX1, RY1, RZ1, XYZ_Ele.X(XYZ_Ele.TrussN1(i)), XYZ_Ele.Y(XYZ_Ele.TrussN1(i)), XYZ_Ele.Z(XYZ_Ele.TrussN1(i)), True, Ele_Node, XYZ_Ele) Then
                     XYZ_Ele.Restrict(XYZ_Ele.TrussN2(i)) = ICol(0)
                     XYZ_Ele.Restrict1(XYZ_Ele.TrussN2(i)) = ICol(1)
                     XYZ_Ele.Restrict2(XYZ_Ele.TrussN2(i)) = ICol(2)
