@@ -39,10 +39,10 @@ Partial Module OUTJFDJ3D
                     L1 = KS0 + N - 1
                 Else
                     If KD(1) = 1 Then
-                        KS0 = LC : L1 = LC + XYZ_Ele.SolidGroup(L0) / 2
+                        KS0 = LC : L1 = LC + XYZ_Ele.SolidGroup(L0) / 2 - 1
                     Else
                         KS0 = LC + XYZ_Ele.SolidGroup(L0) / 2
-                        L1 = LC + XYZ_Ele.SolidGroup(L0)
+                        L1 = LC + XYZ_Ele.SolidGroup(L0) - 1
                     End If
                     If SLM = 7 Then JX0 = 23 : JX1 = 30 Else JX0 = 7 : JX1 = 22
                 End If
@@ -71,6 +71,10 @@ NextGroup:
                 ' without the JED offset.
                 If FX Then
                     Do
+                        ' This advances the outer loop's L0, so the outer scan resumes after the
+                        ' last group checked here.
+                        If L0 >= XYZ_Ele.SolidGN Then Exit Do
+                        L0 += 1
                         If InStr(XYZ_Ele.SolidGroupS(L0), "齿") > 0 Then
                             KS = str_int(XYZ_Ele.SolidGroupS(L0), "第", "号")
                             If KS = KD(0) Then
@@ -87,10 +91,6 @@ NextGroup:
                                 GoTo NextGroup
                             End If
                         End If
-                        ' This advances the outer loop's L0, so the outer scan resumes after the
-                        ' last group checked here.
-                        If L0 >= XYZ_Ele.SolidGN Then Exit Do
-                        L0 += 1
                     Loop
                 End If
             End If
