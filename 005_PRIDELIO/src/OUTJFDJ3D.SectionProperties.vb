@@ -17,7 +17,7 @@ Partial Module OUTJFDJ3D
         If SSC(3, n) < 0 Then '圆形截面设置
             If SSC(3, n) < -10 Then
                 YN = 0 : ZN = 0 : Area(0) = 0 : IXX(0) = 0 : IYY(0) = 0 : IZZ(0) = 0
-                zmax1 = -100000000.0 : zmin = 100000000.0 : zmax2 = -100000000.0 : ymin = 100000000.0
+                zmax1 = -100000000.0 : zmin = 100000000.0 : zmax2 = -100000000.0 : ymin = 100000000.0 : ymax1 = 100000000.0 : ymax2 = -100000000.0
                 For k = i To n
                     If (k - i) Mod 2 = 1 Then
                         dy1 = SSC(1, k - 1) : dx1 = SSC(2, k - 1) : plxxx = SSC(3, k - 1)
