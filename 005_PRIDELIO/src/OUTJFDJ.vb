@@ -283,7 +283,7 @@ L0:
             kls(0) = 0
             For k = JE0 - JSCB + 1 To JE0
                 If JEOR(k, 6) <= 0 Then GoTo 200
-                If k > JE0 - JSCB + 1 Then
+                If kls(0) > 0 Then
                     dtotal = 0.5 * Distance2D(SXZ(k, 1), SXZ(k, 3), SXZ(k, 5), SXZ(k, 7))
                     Angle = Math.Abs(Angle_p1_p2(SXZ(k, 1), SXZ(k, 3), SXZ(k, 5), SXZ(k, 7)) - Angle_p1_p2(SXZ(k - 1, 1), SXZ(k - 1, 3), SXZ(k - 1, 5), SXZ(k - 1, 7)))
                     ' A new group starts if this element's start lies off the end of element k-1
@@ -294,7 +294,7 @@ L0:
                         XYZ_Ele.TrussGN = XYZ_Ele.TrussGN + LSDYXXI(k - (JE0 - JSCB)) * JEOR(k, 6) : kls(0) = kls(0) + 1
                     End If
                 Else
-                    kls(0) = 1 : XYZ_Ele.TrussGN = XYZ_Ele.TrussGN + LSDYXXI(1) * JEOR(k, 6)
+                    kls(0) = 1 : XYZ_Ele.TrussGN = XYZ_Ele.TrussGN + LSDYXXI(k - (JE0 - JSCB)) * JEOR(k, 6)
                 End If
                 ' kls(i) holds the group number of the i-th cable element counted from JE0-JSCB.
                 ' Skipped elements keep 0.

@@ -39,8 +39,8 @@ Partial Module OUTJFDJ3D
             kls(0) = 0
             For I = JE0 - JSCB + 1 To JE0
                 If JEOR(I, 10) <= JEND And JEOR(I, 11) > JEND And JEOR(I, 0) > 0 Then
-                    If I > JE0 - JSCB + 1 Then
-                        DL1 = 0.5 * Distance2D(SXZ(I, 1), SXZ(I, 3), SXZ(I, 2), SXZ(I, 4))
+                    If kls(0) > 0 Then
+                        DL1 = 0.5 * Distance2D(SXZ(I, 1), SXZ(I, 3), SXZ(I, 5), SXZ(I, 7))
                         DL = System.Math.Abs(Angle_p1_p2(SXZ(I, 1), SXZ(I, 3), SXZ(I, 5), SXZ(I, 7)) - Angle_p1_p2(SXZ(I - 1, 1), SXZ(I - 1, 3), SXZ(I - 1, 5), SXZ(I - 1, 7)))
 
                         ' A new group starts in any of these cases: the start point (columns 1 and
