@@ -32,7 +32,7 @@ Partial Module OUTJFDJ3D
                             Next
                         End If
                         For I3 = 1 To JTCN(NUMR, 0)
-                            If yylzbjs3D(NUMR, NUMR4, YYENQ, YYR, ZZR) = False Then GoTo 100
+                            If yylzbjs3D(NUMR, NUMR4, YYENQ, YYR, ZZR) = False Then Exit For
                             H1 = 0
                             For H = 1 To NUMY_N
                                 If JEOR(H, 10) <= JEND And JEOR(H, 11) > JEND Then
@@ -158,7 +158,7 @@ Partial Module OUTJFDJ3D
                                 ' Each point opens a new element, so the one opened by the last
                                 ' point has no end node and is dropped. H1 points give H1-1
                                 ' elements.
-                                XYZ_Ele.Truss = XYZ_Ele.Truss - 1
+                                If H1 > 0 Then XYZ_Ele.Truss = XYZ_Ele.Truss - 1
                                 XYZ_Ele.TrussGroup(XYZ_Ele.TrussGN) = XYZ_Ele.Truss - N5
                                 TrussS = TrussS + 1
                                 XYZ_Ele.TrussGroupS(XYZ_Ele.TrussGN) = "第" & TrussS & "组纵向钢筋非线性单元（" & NUMR & "号钢筋纵向第" & I3 & "组横向第" & I4 & "束钢筋单元数：" & XYZ_Ele.TrussGroup(XYZ_Ele.TrussGN) & "）"
