@@ -47,9 +47,9 @@ Partial Module OUTJFDJ3D
                     Next
                 End If
                 For J = 1 To JTCN(N1, 0)
-                    ' On failure the rest of this bar is skipped, and control goes straight to
+                    ' On failure the rest of this bar is skipped, and column 1 is restored before
                     ' advancing SumKN.
-                    If Not yylzbjs3D(N1, SingleSpringN, HH, HH3, HH2) Then GoTo AA1
+                    If Not yylzbjs3D(N1, SingleSpringN, HH, HH3, HH2) Then Exit For
                     For K = 1 To JTCN(N1, 4)
                         XYZ_Ele.TrussGN = XYZ_Ele.TrussGN + 1
                         AddTrussGroup(XYZ_Ele.TrussGN, XYZ_Ele)
@@ -277,6 +277,7 @@ Partial Module OUTJFDJ3D
                                 XYZ_Ele.Restrict2(XYZ_Ele.Node) = JieDianList2(0)
                                 XYZ_Ele.Restrict3(XYZ_Ele.Node) = JieDianList3(0)
                             End If
+                            PObj = TheCorner(0)
                             For i = 1 To TheCorner.Count - 1
                                 ' Points within 0.05 of the last created node are skipped.
                                 ' TheCorner(0) is then replaced by the point just kept, so spacing
@@ -303,10 +304,10 @@ Partial Module OUTJFDJ3D
                                     If JDYSYN = True Then
                                         If AddJiPoint = True Then
                                             If JTCN(N1, 7) = JEND Or JBGN = 0 And JTCN(N1, 7) <= JEND Then
-                                                X2 = 0.5 * (TheCorner(i - 1).x + TheCorner(i).x)
-                                                Y2 = 0.5 * (TheCorner(i - 1).y + TheCorner(i).y)
-                                                Z2 = 0.5 * (TheCorner(i - 1).z + TheCorner(i).z)
-                                                PointDis = Distance3D(X2, Y2, Z2, TheCorner(0).x, TheCorner(0).y, TheCorner(0).z) + HH(1)
+                                                X2 = 0.5 * (XYZ_Ele.X(XYZ_Ele.Node - 1) + TheCorner(i).x)
+                                                Y2 = 0.5 * (XYZ_Ele.Y(XYZ_Ele.Node - 1) + TheCorner(i).y)
+                                                Z2 = 0.5 * (XYZ_Ele.Z(XYZ_Ele.Node - 1) + TheCorner(i).z)
+                                                PointDis = Distance3D(X2, Y2, Z2, PObj.x, PObj.y, PObj.z) + HH(1)
                                                 ' The stress from GetGJYL is divided by SCAA column
                                                 ' 3 unscaled, while the group's E above uses that
                                                 ' column times 1000.
@@ -315,7 +316,7 @@ Partial Module OUTJFDJ3D
                                                 XYZ_Ele.TrussST(XYZ_Ele.Truss) = 0.0
                                             End If
                                         Else
-                                            XYZ_Ele.TrussST(XYZ_Ele.Truss - 1) = READWRITE3D.GetSXGJYL(N1)
+                                            XYZ_Ele.TrussST(XYZ_Ele.Truss) = READWRITE3D.GetSXGJYL(N1)
                                         End If
                                     End If
                                 End If
