@@ -202,6 +202,49 @@ Public Class ModelElementsLoadsTests
         Assert.Equal(-1, ALTAVEL.mainprog.QCHZXXI(2, 2, 1))
     End Sub
 
+    ' 复制 of rows 1 to 2 after row 1 (the target inside the source range): row 3 takes the
+    ' second source row (14.5), not the copy of row 1 just written over row 2.
+    <Fact>
+    Public Sub LayoutCopyIntoItsOwnRangeKeepsEachSourceRow()
+        Dim h = PlaceVehicle()
+        drv.Answer(Of ALTAVEL.Copy)(
+            Sub(c)
+                c.Text4.Text = "10"
+                c.Command1.PerformClick()
+            End Sub)
+        Press(h.Button3)
+        drv.Answer(Of ALTAVEL.Copy)(
+            Sub(c)
+                c.Text2.Text = "2"
+                c.Text3.Text = "1"
+                c.Command1.PerformClick()
+            End Sub)
+        Press(h.Button3)
+        Assert.True(drv.Done)
+        Assert.Equal("3", h.Text1.Text)
+        Assert.Equal({"4.500", "14.500"}, {h.QCHZXX.Rows(1).Cells(3).Value, h.QCHZXX.Rows(2).Cells(3).Value})
+    End Sub
+
+    ' JBTOJZL (run by every backup) spreads each basic load of a case over virtual beams, one
+    ' per unit step: load 1 (x 0-1, y 0-1) fills rows 1-4 and load 2 (x 5-6, y given 3 to 2)
+    ' rows 5-8 from y 2, each beam with value * dx * dy / its own beam count.
+    <Fact>
+    Public Sub EveryBasicLoadOfACaseBecomesVirtualBeams()
+        ALTAVEL.mainprog.HZGKZS = 1
+        ALTAVEL.Assistance.JBHZZS = {0, 2}
+        ReDim ALTAVEL.Assistance.JBHZXXD(100, 4, 1)
+        For Each r In {({1, 8, 0, 1, 0, 1}), ({2, 6, 5, 6, 3, 2})}
+            For c = 0 To 4
+                ALTAVEL.Assistance.JBHZXXD(r(0), c, 1) = r(c + 1)
+            Next
+        Next
+        ALTAVEL.Assistance.JBTOJZL()
+        Assert.Equal(8, ALTAVEL.Assistance.JZZLS00(1))
+        Assert.Equal({0!, 0!, 2.0!}, {ALTAVEL.Assistance.JZZLXXD00(1, 0, 1), ALTAVEL.Assistance.JZZLXXD00(1, 1, 1), ALTAVEL.Assistance.JZZLXXD00(1, 3, 1)})
+        Assert.Equal({5.0!, 2.0!, 1.5!}, {ALTAVEL.Assistance.JZZLXXD00(5, 0, 1), ALTAVEL.Assistance.JZZLXXD00(5, 1, 1), ALTAVEL.Assistance.JZZLXXD00(5, 3, 1)})
+        Assert.Equal({6.0!, 3.0!}, {ALTAVEL.Assistance.JZZLXXD00(8, 0, 1), ALTAVEL.Assistance.JZZLXXD00(8, 1, 1)})
+    End Sub
+
     ' 还原 on the layout (Button1): on a Yes the page goes back to the one last saved, without
     ' the copied vehicle.
     <Fact>
@@ -275,6 +318,28 @@ Public Class ModelElementsLoadsTests
         Key(c, Keys.Enter)
         Assert.Empty(Said())
         Assert.Equal(2, c.CDBZXXB.RowCount)
+    End Sub
+
+    ' A point of case 2 turned to 应力 in the grid is that point (global 2): case 1's point
+    ' keeps its type 位移.
+    <Fact>
+    Public Sub PointTypeChangedOnTheSecondCaseLeavesTheFirstCase()
+        NewProject()
+        CutDeck("4", "2.5")
+        Dim g = Open(Of ALTAVEL.GkDef)("定义工况")
+        g.ComboBox2.SelectedIndex = 0
+        Press(g.Button1)
+        Press(g.Command3)
+        Dim c = Open(Of ALTAVEL.Cedianbz)("测点布置")
+        For Each gk In {"1", "2"}
+            c.GKCOMBOX.Text = gk
+            c.Text1.Text = "1"
+            Key(c, Keys.Enter)
+            If gk = "2" Then c.CDBZXXB.Rows(0).Cells(2).Value = "应力"
+            Press(c.Command3)
+        Next
+        Assert.Equal(2, ALTAVEL.mainprog.CDZS)
+        Assert.Equal({2, 1}, {ALTAVEL.mainprog.CedianXXI(1), ALTAVEL.mainprog.CedianXXI(2)})
     End Sub
 
     ' 推荐工况 on 连续梁桥 runs the engine (GQJS), which the dongle check refuses: the model keeps
