@@ -516,6 +516,8 @@ Public Class ModelElementsLoadsTests
             Sub(j)
                 Assert.True(j.OptionD.Checked)
                 Assert.Equal("C30", j.ComboBoxCL.Text)
+                ' the deck material's 混和度, as a model file gives it, which the paving keeps
+                ReDim ALTAVEL.mainprog.HNTLQ(ALTAVEL.mainprog.JM0) : ALTAVEL.mainprog.HNTLQ(1) = 3
                 j.Text1.Text = "0.1"
                 j.Text2.Text = "1"
                 j.Command1.PerformClick()
@@ -530,6 +532,7 @@ Public Class ModelElementsLoadsTests
     <Fact>
     Public Sub PavingBecomesNonDeckElements()
         Pave()
+        Assert.Equal(3, ALTAVEL.mainprog.HNTLQ(1))
         Assert.Equal(1, ALTAVEL.mainprog.FJED)
         Assert.Equal(2, ALTAVEL.mainprog.JS0)
         Assert.Equal({1, 2, 2, 2}, {ALTAVEL.mainprog.JEOR(2, 1), ALTAVEL.mainprog.JEOR(2, 2), ALTAVEL.mainprog.JEOR(2, 3), ALTAVEL.mainprog.JEOR(2, 4)})
