@@ -172,6 +172,20 @@ Public Class RunTests
         Next
     End Sub
 
+    ' The OpenSees input with self-weight off (计算 with OpenSees, the two cases as two steps):
+    ' each case stands alone, so case 2 takes pattern 1 (case 1) away before its own pattern 2.
+    <Fact>
+    Public Sub OpenSeesCasesWithoutSelfWeightDoNotAddUp()
+        TwoCaseModel()
+        ALTAVEL.mainprog.ZIZHONG = 0
+        Using k As New ALTAVEL.Kongzhi
+            k.OPENSEESCAL()
+        End Using
+        Dim tcl = File.ReadAllText(Directory.GetFiles(dir, "*.tcl").Single())
+        Assert.Contains("(NSTE)    =  2""", tcl)
+        Assert.Matches("remove loadPattern +1\r?\npattern Plain 2 ", tcl)
+    End Sub
+
     ' The OpenSees input of a beam model (计算 with OpenSees on the two-span beam, static): every
     ' beam takes its self-weight, and the beam forces are written for every beam.
     <Fact>
