@@ -422,6 +422,31 @@ Public Class ModelFileViewTests
         Assert.Equal(-0.8!, ALTAVEL.mainprog.SCIP(4, 3))
     End Sub
 
+    ' The tendon screen backs the tendons up when it opens (backupGJ) and restores them when its
+    ' changes are given up (RestoreGJ): every column of the tendon parameters comes back.
+    <Fact>
+    Public Sub GivenUpTendonEditRestoresEveryParameter()
+        ALTAVEL.mainprog.JC0 = 1 : ALTAVEL.mainprog.JSIP = 0 : ALTAVEL.mainprog.JGSY = 0
+        ReDim ALTAVEL.mainprog.JTCN(1, 4), ALTAVEL.mainprog.JNC0(1), ALTAVEL.mainprog.yylSTR(1),
+              ALTAVEL.mainprog.yylpmcsR(1, 2), ALTAVEL.mainprog.JYYL(0), ALTAVEL.mainprog.SCIP(0, 4), ALTAVEL.mainprog.SCAA(0, 3)
+        ALTAVEL.mainprog.yylpmcsR(1, 0) = 0.1! : ALTAVEL.mainprog.yylpmcsR(1, 1) = 0.2! : ALTAVEL.mainprog.yylpmcsR(1, 2) = 0.3!
+        ALTAVEL.mainprog.backupGJ()
+        ALTAVEL.mainprog.yylpmcsR(1, 0) = 5.0!
+        ALTAVEL.mainprog.RestoreGJ()
+        Assert.Equal({0.1!, 0.2!, 0.3!}, {0, 1, 2}.Select(Function(k) ALTAVEL.mainprog.yylpmcsR(1, k)))
+    End Sub
+
+    ' A QJX data file opened from the recent-file list: each material row holds four values,
+    ' and reading goes on with the next line.
+    <Fact>
+    Public Sub QjxMaterialRowsKeepTheirFourValues()
+        File.WriteAllLines(dir & "/bridge.qjx", {"bridge", "", "", "", "1", "1", "0", "0", "0", "0", "1", "0", "0", "0", "0", "1",
+                                                 "1 2 3 4", "5 6 7 8", "3", "0"})
+        f.UltraToolbarsManager1.Tools("file1").SharedProps.Caption = "&1   " & dir & "\bridge.qjx"
+        Click("file1")
+        Assert.Equal({5.0!, 6.0!, 7.0!, 8.0!}, {1, 2, 3, 4}.Select(Function(j) ALTAVEL.mainprog.STCS(1, j)))
+    End Sub
+
     ' With the deck elements shown, 初始网格 turns the mesh on and 细分网格 then clears both
     ' meshes; 截面 opens the section pane, which draws section 1; 截面1, 结构平面 and 目录 close
     ' and reopen their panes.
