@@ -539,6 +539,21 @@ Public Class ModelElementsLoadsTests
         Assert.Equal({0.0!, 0.1!, 0.0!, 10.0!}, {CSng(ALTAVEL.mainprog.SXZ(2, 1)), CSng(ALTAVEL.mainprog.SXZ(2, 3)), CSng(ALTAVEL.mainprog.SXZ(2, 4)), CSng(ALTAVEL.mainprog.SXZ(2, 5))})
     End Sub
 
+    ' Back on the deck screen, the deck under the paving is cut into four 2.5 m elements (保存):
+    ' the paving element, moved behind them, still runs from the deck's first node to its last.
+    <Fact>
+    Public Sub RecutDeckKeepsThePavingOnTheDeckEnds()
+        Pave()
+        Dim q = f.MdiChildren.OfType(Of ALTAVEL.qiaomianxi)().Single()
+        ModelFileViewTests.Activate(q)
+        q.Text1.Text = "4"
+        q.danyuanxinxi.Rows(0).Cells(7).Value = "2.5"
+        Press(q.Command3)
+        Assert.Equal({"当前页面数据已经保存 !"}, Said())
+        Assert.Equal(4, ALTAVEL.mainprog.JED)
+        Assert.Equal({1, 5}, {ALTAVEL.mainprog.JEOR(5, 1), ALTAVEL.mainprog.JEOR(5, 2)})
+    End Sub
+
     ' The plan (PicturePM) with 节点编号: the paving element on nodes 1 and 2 has no plan
     ' coordinates, so the node numbers stand as they stand with it taken out of the shown stage.
     <Fact>

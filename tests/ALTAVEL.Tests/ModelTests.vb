@@ -42,4 +42,16 @@ Public Class ModelTests
             IO.File.Delete(file)
         End Try
     End Sub
+
+    ' The highway seismic spectrum (chnHW89, the curve DefSpectral stores) with its 60 default
+    ' points: periods rise by 0.05 s up to 1 s, then by 0.1 s; past the characteristic period
+    ' the value decays to its floor of 0.3 (times the factor) and stays there.
+    <Fact>
+    Public Sub SpectrumPeriodsRiseEvenlyAndDecayToTheFloor()
+        Dim s As New ALTAVEL.chnHW89
+        Dim t = s.GetTimes()
+        Assert.Equal({1.0!, 1.1!, 1.2!}, {t(21), t(22), t(23)})
+        Assert.Equal(4.9!, t(60), 3)
+        Assert.Equal(0.3! * s.Fac(), s.GetVals()(60), 4)
+    End Sub
 End Class
