@@ -92,6 +92,20 @@ Public Class ModelElementsLoadsTests
         Assert.Equal(10.0!, CSng(ALTAVEL.mainprog.SXZ(4, 5)))
     End Sub
 
+    ' An edit on the deck screen with a count of 0 elements, then closed and saved (Yes): the save
+    ' refuses the count, so the screen stays open on the edit and the deck is kept.
+    <Fact>
+    Public Sub RefusedSaveOnCloseKeepsTheDeckScreenOpen()
+        NewProject()
+        Dim q = Open(Of ALTAVEL.qiaomianxi)("桥面系单元")
+        Key(q.danyuanxinxi, Keys.D2)
+        q.Text1.Text = "0"
+        q.Close()
+        Assert.Equal({"是否保存桥面系信息当前所做的修改?", "桥面系单元数 0 不得超出系统容许值范围 1 ～ 2000，请调整 ！"}, Said())
+        Assert.False(q.IsDisposed)
+        Assert.Equal(1, ALTAVEL.mainprog.JED)
+    End Sub
+
     ' 定义工况 (GkDef): one case, the moment at the j end of deck element 1, typed into the grid;
     ' 保存 takes the case into the model.
     Private Sub DefineCase()
