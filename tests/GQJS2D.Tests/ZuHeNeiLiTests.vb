@@ -102,6 +102,37 @@ Public Class ZuHeNeiLiTests
     End Sub
 
     <Fact>
+    Public Sub AnElementThatCannotBeCheckedGetsNoResistingMoment()
+        ReadProject(0)
+        ReDim ElementXX(JE0)
+        ReDim ElementXX1(JE0)
+        ZuheJiemian(True)
+        shiyongjieduan = True
+        ReDim GJYL4(JED, 1, 1, 1)
+        ReDim JMK3(JED, 1, 1)
+        ReadGJ(DllFiles.Open(202, OUTFile, OpenMode.Input))
+        DllFiles.CloseAll()
+        Dim ratio As Boolean
+        Assert.NotEqual(0.0, STRENGTH_ELE(ratio, True, 1, 1, 1))
+        ' A bar without a tensile strength stops the check of element 2: its resisting moment is
+        ' zero, not the one left from element 1.
+        SCAA(JTCN(JMK3(2, 0, 1), 2), 9) = 0
+        Assert.Equal(0.0, STRENGTH_ELE(ratio, True, 2, 1, 1))
+    End Sub
+
+    <Fact>
+    Public Sub ShortTermCombinationCountsOnlyTheTendonsOfTheStage()
+        ReadProject(1)
+        ' The only bar group leaves the structure before the service stage.
+        JTCN(1, 8) = JST0 - 1
+        ReDim GJYL4(JED, 1, 1, 1)
+        ReDim JMK3(JED, 1, 1)
+        ReadGJ(DllFiles.Open(202, OUTFile, OpenMode.Input))
+        DllFiles.CloseAll()
+        Assert.Equal(0, JMK3(2, 1, 0))
+    End Sub
+
+    <Fact>
     Public Sub WritesCombinedStressesWithTheConcreteLimits()
         ReadProject(3, True)
         ReDim ElementXX(JE0)
