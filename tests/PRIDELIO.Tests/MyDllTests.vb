@@ -82,6 +82,22 @@ Public Class MyDllTests
                                                                             f.JZLCSI(2, 0), f.JZLCSI(2, 1), f.JZLCSI(2, 2), f.JZLCSI(3, 0), f.JZLCSI(3, 1), f.JZLCSI(3, 2)})
     End Sub
 
+    <Fact>
+    Public Sub ALoadOnTheSolidDeckGoesToTheNodeUnderIt()
+        ' The same 100 at stake 5 lands on a corner of the solid top face, which lies on the edges
+        ' searched by their distance to the load.
+        Dim m = Model("SOLID.BLT", True)
+        Dim dll As New MyDll
+        Dim loadP As Object = Nothing, loadF As Object = Nothing
+        Assert.True(dll.GetLoadS(loadP))
+        Assert.True(dll.GetNode_ForceS(m, loadP, loadF))
+        Dim f As mainprog.Node_Force = loadF
+        Assert.Equal(0, f.JZLZS)
+        Assert.Equal({3, -100000}, {f.JZLCSI(0, 1), f.JZLCSI(0, 2)})
+        Dim n = f.JZLCSI(0, 0)
+        Assert.Equal({5.0, 0.0, 10.0}, {m.X(n), m.Y(n), m.Z(n)})
+    End Sub
+
     ''' <summary>The element data that ElementWebS puts back, as the callers' backup holds it.</summary>
     Private Class EleSt
         Public JED = mainprog.JED, FJED = mainprog.FJED, JE0 = mainprog.JE0, JE1 = mainprog.JE1, JSCB = mainprog.JSCB
