@@ -259,6 +259,22 @@ Public Class ModelElementsLoadsTests
         Assert.Equal({6.0!, 3.0!}, {ALTAVEL.Assistance.JZZLXXD00(8, 0, 1), ALTAVEL.Assistance.JZZLXXD00(8, 1, 1)})
     End Sub
 
+    ' 整体偏移 (→) on the distributed-load table (ww 305): the lateral columns 3 and 4 move by
+    ' the offset, and the load keeps its positions along the bridge (columns 1 and 2).
+    <Fact>
+    Public Sub WholeOffsetMovesDistributedLoadsAcross()
+        Dim h = PlaceVehicle()
+        ALTAVEL.Assistance.JBHZZS(1) = 1
+        Dim d = ALTAVEL.Assistance.JBHZXXD
+        d(1, 0, 1) = 5.0! : d(1, 1, 1) = 2.0! : d(1, 2, 1) = 8.0! : d(1, 3, 1) = -1.0! : d(1, 4, 1) = 1.0!
+        ALTAVEL.mainprog.ww = 305
+        h.PYFS.Text = "整体偏移"
+        h.Text6.Text = "0.5"
+        Press(h.Button7)
+        Assert.Empty(Said())
+        Assert.Equal({2.0!, 8.0!, -0.5!, 1.5!}, {d(1, 1, 1), d(1, 2, 1), d(1, 3, 1), d(1, 4, 1)})
+    End Sub
+
     ' 还原 on the layout (Button1): on a Yes the page goes back to the one last saved, without
     ' the copied vehicle.
     <Fact>
@@ -394,6 +410,26 @@ Public Class ModelElementsLoadsTests
         Assert.Equal({2, 3}, {ALTAVEL.mainprog.JEOR(2, 1), ALTAVEL.mainprog.JEOR(2, 2)})
         Assert.Equal({10.0!, 20.0!}, {CSng(ALTAVEL.mainprog.SXZ(2, 1)), CSng(ALTAVEL.mainprog.SXZ(2, 5))})
         Assert.Equal("2", q.Text1.Text)
+    End Sub
+
+    ' 复制 inside the deck: of four 2.5 m elements, element 1 is copied after itself moved by
+    ' 2.5 m; elements 2 to 4 move along by 2.5 m, the last one (now element 5) included.
+    <Fact>
+    Public Sub ElementCopyInsideTheDeckMovesEveryLaterElement()
+        NewProject()
+        Dim q = CutDeck("4", "2.5")
+        drv.Messages.Clear()
+        drv.Answer(Of ALTAVEL.Fuzhi)(
+            Sub(z)
+                z.Text1.Text = "1" : z.Text2.Text = "1" : z.Text3.Text = "1" : z.Text4.Text = "2.5"
+                z.Command1.PerformClick()
+            End Sub)
+        Press(q.Command9)
+        Assert.True(drv.Done)
+        Assert.Empty(Said())
+        Assert.Equal(5, ALTAVEL.mainprog.JED)
+        Assert.Equal({2.5!, 5.0!}, {CSng(ALTAVEL.mainprog.SXZ(2, 1)), CSng(ALTAVEL.mainprog.SXZ(2, 5))})
+        Assert.Equal({10.0!, 12.5!}, {CSng(ALTAVEL.mainprog.SXZ(5, 1)), CSng(ALTAVEL.mainprog.SXZ(5, 5))})
     End Sub
 
     ' 合并 on the deck screen (Hbdy): of the deck cut into four 2.5 m elements, elements 1 and
