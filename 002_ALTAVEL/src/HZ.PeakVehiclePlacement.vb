@@ -326,19 +326,13 @@ a1:         For i = 1 To mainprog.QCLXZS '循环次数
                                     End If
                                     af = j
                                 End If
-                                If af = 20 Then
-                                    If k Mod Assistance.QCLS(mainprog.HZGK) = 0 Then
-                                        af = Int(k / Assistance.QCLS(mainprog.HZGK)) + 1
-                                    Else
-                                        af = Int(k / Assistance.QCLS(mainprog.HZGK)) + 2
-                                    End If
-                                End If
                                 If k Mod Assistance.QCLS(mainprog.HZGK) = 0 Then
                                     ' YZZZX is the number of occupied rows, k/QCLS rounded up.
                                     YZZZX = k / Assistance.QCLS(mainprog.HZGK)
                                 Else
                                     YZZZX = Int(k / Assistance.QCLS(mainprog.HZGK)) + 1
                                 End If
+                                If af = 20 Then af = YZZZX + 1
                                 ' cj becomes the highest occupied row whose ZWSX lies strictly on
                                 ' the CXDY side of BMJSDZX. If no row qualifies, cj is not
                                 ' assigned in this loop.

@@ -434,14 +434,6 @@ LA20:       '进入穷举法求解载重
                                             AAA = I1
                                         End If
 
-                                        If AAA = 20 Then
-                                            If CXZ Mod QCLS(mainprog.HZGK) = 0 Then
-                                                AAA = Int(CXZ / QCLS(mainprog.HZGK)) + 1
-                                            Else
-                                                AAA = Int(CXZ / QCLS(mainprog.HZGK)) + 2
-                                            End If
-                                        End If
-
                                         ' M is the number of rows in use, ceil(CXZ / QCLS); for
                                         ' QCLS 4 and CXZ 6, M = 2.
                                         If CXZ Mod QCLS(mainprog.HZGK) = 0 Then
@@ -449,6 +441,7 @@ LA20:       '进入穷举法求解载重
                                         Else
                                             M = Int(CXZ / QCLS(mainprog.HZGK)) + 1
                                         End If
+                                        If AAA = 20 Then AAA = M + 1
 
                                         ' ZHEN becomes the last row up to M whose ZWSX lies on the
                                         ' side of ZX opposite the AAA search. It is assigned only
@@ -918,18 +911,12 @@ LA20:       '进入穷举法求解载重
 
                                             AAA = I1
                                         End If
-                                        If AAA = 20 Then
-                                            If CXZ Mod QCLS(mainprog.HZGK) = 0 Then
-                                                AAA = Int(CXZ / QCLS(mainprog.HZGK)) + 1
-                                            Else
-                                                AAA = Int(CXZ / QCLS(mainprog.HZGK)) + 2
-                                            End If
-                                        End If
                                         If CXZ Mod QCLS(mainprog.HZGK) = 0 Then
                                             M = CXZ / QCLS(mainprog.HZGK)
                                         Else
                                             M = Int(CXZ / QCLS(mainprog.HZGK)) + 1
                                         End If
+                                        If AAA = 20 Then AAA = M + 1
                                         For I1 = 1 To M
                                             If CXDY >= ZX Then
                                                 If ZWSX(I1) > ZX Then
