@@ -395,8 +395,9 @@ Public Class ModelFileViewTests
         Assert.Equal(200000.0!, ALTAVEL.mainprog.SCAA(1, 3))
     End Sub
 
-    ' CopyGJ (key F in yuyingli): rebar group 1 (two guide points) copied as group 2 shifted by
-    ' 5 m along the bridge.
+    ' CopyGJ (key F in yuyingli): a shift that is no number is refused with a message and copies
+    ' nothing; then rebar group 1 (two guide points) is copied as group 2 shifted by 5 m along
+    ' the bridge.
     <Fact>
     Public Sub RebarGroupIsCopiedWithShift()
         NewProject("bridge")
@@ -412,6 +413,11 @@ Public Class ModelFileViewTests
         Raise(y, "OnKeyDown", New KeyEventArgs(Keys.F))
         Dim c = ALTAVEL.My.MyProject.Forms.CopyGJ
         c.Text6.Text = "2"
+        c.Text2.Text = "五"
+        messages.Clear()
+        Raise(c.Command1, "OnClick")
+        Assert.Equal({"输入数据错！"}, messages)
+        Assert.Equal({1, 2}, {ALTAVEL.mainprog.JC0, ALTAVEL.mainprog.JSIP})
         c.Text2.Text = "5"
         Raise(c.Command1, "OnClick")
         Assert.Equal(2, ALTAVEL.mainprog.JC0)
@@ -445,29 +451,6 @@ Public Class ModelFileViewTests
         f.UltraToolbarsManager1.Tools("file1").SharedProps.Caption = "&1   " & dir & "\bridge.qjx"
         Click("file1")
         Assert.Equal({5.0!, 6.0!, 7.0!, 8.0!}, {1, 2, 3, 4}.Select(Function(j) ALTAVEL.mainprog.STCS(1, j)))
-    End Sub
-
-    ' CopyGJ with a shift that is no number: the copy is refused with a message, and group 1
-    ' stays the only group.
-    <Fact>
-    Public Sub RebarGroupCopyRefusesAShiftThatIsNoNumber()
-        NewProject("bridge")
-        ALTAVEL.mainprog.JC0 = 1 : ALTAVEL.mainprog.JSIP = 2
-        ReDim ALTAVEL.mainprog.JTCN(1, 4), ALTAVEL.mainprog.JNC0(1), ALTAVEL.mainprog.yylSTR(1),
-              ALTAVEL.mainprog.yylpmcsR(1, 2), ALTAVEL.mainprog.JYYL(2), ALTAVEL.mainprog.SCIP(2, 4)
-        ALTAVEL.mainprog.JNC0(1) = 2 : ALTAVEL.mainprog.SCIP(2, 1) = 9.0!
-        Click("钢筋信息")
-        Dim y = ALTAVEL.My.MyProject.Forms.yuyingli
-        Activate(y)
-        Raise(y, "OnKeyDown", New KeyEventArgs(Keys.F))
-        Dim c = ALTAVEL.My.MyProject.Forms.CopyGJ
-        c.Text6.Text = "2"
-        c.Text2.Text = "五"
-        messages.Clear()
-        Raise(c.Command1, "OnClick")
-        c.Close()
-        Assert.Equal({"输入数据错！"}, messages)
-        Assert.Equal({1, 2}, {ALTAVEL.mainprog.JC0, ALTAVEL.mainprog.JSIP})
     End Sub
 
     ' With the deck elements shown, 初始网格 turns the mesh on and 细分网格 then clears both
