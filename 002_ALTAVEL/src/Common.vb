@@ -116,9 +116,11 @@ Partial Module Common
         Else
             ' This branch always plots the shear column scaled by Qmax, and it starts from point 1
             ' rather than point 0.
-            If Qmax > 0 Then Aline(weiyiduan(1, 0), weiyiduan(1, 2) / Qmax * BL, weiyiduan(1, 0), 0, "影响线")
-            If Qmax > 0 Then Aline(weiyiduan(JED + 1, 0), weiyiduan(JED + 1, 2) / Qmax * BL, weiyiduan(JED + 1, 0), 0, "影响线")
-            If Qmax > 0 Then Aline(weiyiduan(Qi, 0), weiyiduan(Qi, 2) / Qmax * BL, weiyiduan(Qi, 0), 0, "影响线")
+            If Qmax > 0 Then
+                Aline(weiyiduan(1, 0), weiyiduan(1, 2) / Qmax * BL, weiyiduan(1, 0), 0, "影响线")
+                Aline(weiyiduan(JED + 1, 0), weiyiduan(JED + 1, 2) / Qmax * BL, weiyiduan(JED + 1, 0), 0, "影响线")
+                Aline(weiyiduan(Qi, 0), weiyiduan(Qi, 2) / Qmax * BL, weiyiduan(Qi, 0), 0, "影响线")
+            End If
             X1 = weiyiduan(Qi, 0) - 2 * DYCD : Y1 = 0.5 * DXY
             YX = Format(weiyiduan(Qi, 0), "0.00")
             AText(X1, Y1, DXY, KX, YX, 0, "影响线")
