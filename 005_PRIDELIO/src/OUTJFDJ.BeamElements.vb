@@ -142,7 +142,10 @@ XiaTiao:
         x = -0.5 * (mainprog.QMXHXFDSHU - 1) * mainprog.QMXHXFDJU '第1个平面纵梁格的X轴坐标
         For DXG = 0 To mainprog.QMXHXFDSHU - 1
             XYZ_Ele.BeamGN = XYZ_Ele.BeamGN + 1
-            XYZ_Ele.BeamGroup(XYZ_Ele.BeamGN) = mainprog.JED
+            XYZ_Ele.BeamGroup(XYZ_Ele.BeamGN) = 0
+            For TIAO = 1 To mainprog.JED
+                If mainprog.JEOR(TIAO, 6) > 0 Then XYZ_Ele.BeamGroup(XYZ_Ele.BeamGN) = XYZ_Ele.BeamGroup(XYZ_Ele.BeamGN) + 1
+            Next TIAO
             XYZ_Ele.BeamGroupS(XYZ_Ele.BeamGN) = CStr(DXG) & "组线性梁单元组桥面系单元数：" & CStr(XYZ_Ele.BeamGroup(XYZ_Ele.BeamGN))
             For TIAO = 1 To mainprog.JED
                 y = mainprog.SXZ(TIAO, 1)
@@ -324,9 +327,9 @@ XiaTiao:
                             End If
                         End If
                         QT = Angle_p1_p2(mainprog.SXZ(TIAO, 1), mainprog.SXZ(TIAO, 3), mainprog.SXZ(TIAO, 5), mainprog.SXZ(TIAO, 7))
-                        ' The orientation node is offset back by H*sin(QT) and up by section 1's
+                        ' The orientation node is offset back by H*sin(QT) and up by the section's
                         ' Y*cos(QT), where QT is the element angle.
-                        y = y - XYZ_Ele.BeamCJ(LineNumber(TIAO)).H * Math.Sin(QT) : QY2 = QY2 + XYZ_Ele.BeamCJ(1).Y * Math.Cos(QT)
+                        y = y - XYZ_Ele.BeamCJ(LineNumber(TIAO)).H * Math.Sin(QT) : QY2 = QY2 + XYZ_Ele.BeamCJ(LineNumber(TIAO)).Y * Math.Cos(QT)
                         Call XYZLXKJZBPYJS(y, x, Qx1, Qy1, ZZ1, QT)
                         mainprog.NodeNumber = mainprog.NodeNumber + 1
                         mainprog.Xyz(mainprog.NodeNumber, 0) = Qx1 : mainprog.Xyz(mainprog.NodeNumber, 1) = Qy1 : mainprog.Xyz(mainprog.NodeNumber, 2) = ZZ1 + QY2 '终点

@@ -237,7 +237,10 @@ line1:
         syj = -0.5 * (QMXHXFDSHU - 1) * QMXHXFDJU
         For j = 0 To QMXHXFDSHU - 1
             XYZ_Ele.BeamGN = XYZ_Ele.BeamGN + 1
-            XYZ_Ele.BeamGroup(XYZ_Ele.BeamGN) = JED
+            XYZ_Ele.BeamGroup(XYZ_Ele.BeamGN) = 0
+            For i = 1 To JED
+                If JEOR(i, 10) <= JEND And JEOR(i, 11) > JEND And JEOR(i, 0) > 0 Then XYZ_Ele.BeamGroup(XYZ_Ele.BeamGN) = XYZ_Ele.BeamGroup(XYZ_Ele.BeamGN) + 1
+            Next
             XYZ_Ele.BeamGroupS(XYZ_Ele.BeamGN) = "第" & XYZ_Ele.BeamGN & "组梁单元(桥面系纵梁" & j + 1 & ")单元数：" & XYZ_Ele.BeamGroup(XYZ_Ele.BeamGN)
             For i = 1 To JED
                 '生成与形成拓扑关系的节点
@@ -257,7 +260,7 @@ line1:
                     XYZ_Ele.BeamN3(XYZ_Ele.Beam, 0) = XYZ_Ele.Node
                     If TRUEYUESHU(i, 1) = True Then XYZ_Ele.Restrict(XYZ_Ele.Node) = -1
                     If i > 1 Then
-                        If TRUEYUESHU(i, 2) = True Then XYZ_Ele.Restrict(XYZ_Ele.Node) = -1
+                        If TRUEYUESHU(i - 1, 2) = True Then XYZ_Ele.Restrict(XYZ_Ele.Node) = -1
                         If XYZ_Ele.Beam > 0 Then
                             If JEOR(i - 1, 10) <= JEND And JEOR(i - 1, 11) > JEND And JEOR(i - 1, 0) > 0 Then
                                 ' A beam's end node is set only when the next element's start
@@ -475,7 +478,7 @@ line1:
                         ' inclination DTR, so it does not lie on the beam.
                         DTR = Angle_p1_p2(SXZ(i, 1), SXZ(i, 3), SXZ(i, 5), SXZ(i, 7))
                         jdds = jdds - XYZ_Ele.BeamCJ(ADJ4(i)).H * Math.Sin(DTR)
-                        syj2 = syj2 + XYZ_Ele.BeamCJ(1).Y * Math.Cos(DTR)
+                        syj2 = syj2 + XYZ_Ele.BeamCJ(ADJ4(i)).Y * Math.Cos(DTR)
                         XYZLXKJZBPYJS(jdds, syj, jdy1, Jdy2, JDY3, DTR)
                         AdddNode3D(XYZ_Ele)
                         XYZ_Ele.X(XYZ_Ele.Node) = jdy1
