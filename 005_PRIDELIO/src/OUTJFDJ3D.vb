@@ -261,7 +261,7 @@ Partial Module OUTJFDJ3D
             Case 25
                 N3(0) = 0
                 N3(1) = 4
-                N3(2) = 7
+                N3(2) = 3
             Case 26
                 N3(0) = 4
                 N3(1) = 3
@@ -345,7 +345,7 @@ Partial Module OUTJFDJ3D
             Case 24
                 SBXD_1 = 0
             Case 25
-                SBXD_1 = 3
+                SBXD_1 = 7
             Case 26
                 SBXD_1 = 0
             Case 27
