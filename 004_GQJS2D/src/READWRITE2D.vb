@@ -14,7 +14,7 @@ Partial Module READWRITE2D
         ' Read order must match the file: name, description, then design data.
         filename = LineInput(filenumber)
         DESCRIB = LineInput(filenumber)
-        READGQJS10FILE(filenumber)
+        If Not READGQJS10FILE(filenumber) Then GoTo Cantfind
 
         FileClose(filenumber)
         Return True

@@ -11,7 +11,7 @@ Module READWRITE
         STR1 = ALTAVEL_Path & "\Data\BLTSAVEBAK.BLT"
         FileOpen(F, STR1, OpenMode.Input)
         filename = LineInput(F)
-        READDATAFILE(F)
+        If Not READDATAFILE(F) Then GoTo LineOpenError
         FileClose(F)
         For J1 = 1 To Len(filename)
             If Mid(filename, J1, 1) = "\" Then N = J1
@@ -22,6 +22,7 @@ Module READWRITE
         Exit Function
 LineOpenError:
         '出错处理
+        FileClose(F)
     End Function
     Public Function READDATAFILE(ByRef F As Integer) As Boolean
         Dim Line1 As String
