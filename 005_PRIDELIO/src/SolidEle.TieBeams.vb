@@ -267,9 +267,9 @@ Partial Module SolidEle
                 Next
             Next
             If mainprog.ZBJIEMIANYN = True Then
-                ' huizhi is the highest corner index per section row: 1 for shell rows (2 points)
-                ' and 3 for solid rows (4 points).
-                huizhi = 1
+                ' huizhi is the highest corner index per section row. The rows built here by
+                ' SectionWeb2 have 4 points, so it is 3 for shell rows as for solid rows.
+                huizhi = 3
                 XYZ_Ele.ShellGN = XYZ_Ele.ShellGN + 1
                 XYZ_Ele.ShellGroup(XYZ_Ele.ShellGN) = ZDMDY
                 ' For example, SEG value 34.5 gives E = 34500 and SE = 13800.
