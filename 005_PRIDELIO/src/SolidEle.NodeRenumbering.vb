@@ -395,8 +395,8 @@ L1:
         If kj > ki Then
             kj = kj - 1
         End If
-        ' NodeQMX counts the placed nodes, so it drops only when a node below it is removed.
-        If ki < NodeQMX Then
+        ' NodeQMX counts the placed nodes, so it drops only when a node at or below it is removed.
+        If ki <= NodeQMX Then
             NodeQMX = NodeQMX - 1
         End If
         NodeNumber = NodeNumber - 1
