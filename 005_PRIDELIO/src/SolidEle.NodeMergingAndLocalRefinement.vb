@@ -114,6 +114,7 @@ Partial Module SolidEle
                         Exit Sub
                     End If
                 Next k2
+                k2 = JD(2, 0) : k = JD(2, 1) + 1
                 ' Two edges whose angles sum to within 0.2 rad of pi are treated as one straight
                 ' line and merged first. k1 then records the section left over.
                 If Math.Abs(ANGLE(1) + ANGLE(0) - pi) < 0.2 Then
@@ -342,7 +343,7 @@ Partial Module SolidEle
                         b0 = 0.5 * b1 / s0 : b1 = b1 / s0 : YNH = True
                     ElseIf b1 < s0 + 0.009 Then
                         LL = LL - 1
-                        b0 = 0.5 : YNH = True
+                        b0 = 0.5 : b1 = b1 / s0 : YNH = True
                     Else
                         MsgBox(CStr(NE) & "单元左端有系梁，系梁底宽大于本单元长度不合理！请检调整输入数据。", 0, "控制参数转换有限元模型模块")
                     End If
