@@ -490,7 +490,7 @@ ill20:
                 Diff = NodeNumber
                 ' Merging is tried only when an end of the edge is an earlier node. An edge
                 ' between two new nodes always gets a new midpoint.
-                If XYZ_Ele.SolidN8(Li, Lj) < NodeStructure Or XYZ_Ele.SolidN8(Li, Lj + 4) < NodeStructure Then
+                If XYZ_Ele.SolidN8(Li, Lj) <= NodeStructure Or XYZ_Ele.SolidN8(Li, Lj + 4) <= NodeStructure Then
                     Ltmp = NODECLOSE3D(NodeNumber, 1, NodeStructure, Kclose)
                     If Ltmp < 0.009 Then
                         NodeNumber = NodeNumber - 1
