@@ -179,7 +179,7 @@ Partial Module SolidEle
 			For j = 0 To zbsz - 2 Step 2
 				zhb = zhb + c
 				b(0) = b(0) + a
-				b(1) = (zhb - mainprog.SXZB(1, jdsz - 1, 1)) / (mainprog.SXZB(1, jdsz - 1 + zbsz, 3) - mainprog.SXZB(1, jdsz, 1))
+				b(1) = (zhb - mainprog.SXZB(1, jdsz - 1, 1)) / (mainprog.SXZB(1, jdsz - 1 + zbsz, 3) - mainprog.SXZB(1, jdsz - 1, 1))
 				d = (b(0) - mainprog.SXZB(1, jdsz, 7)) / (mainprog.SXZB(1, jdsz + zbsz, 5) - mainprog.SXZB(1, jdsz, 7))
 				For i = - 1 To 0
 					If i = - 1 Then
