@@ -24,10 +24,11 @@ Partial Module SolidEle
         Dim f1(10) As Double, f2 As Double, f1_1(10) As Double
         Dim k2 As Boolean
 
-        ' With On Error Resume Next a statement that raises is skipped and execution goes on, for
-        ' example an index past x(500), f1(10) or m(10). Overflowing input therefore gives a
-        ' partial outline instead of an exception. x takes two entries per section line, so more
+        ' With On Error Resume Next a statement that raises is skipped and execution goes on.
+        ' Input that would index past x(500), f1(10) or m(10) raises an exception instead of
+        ' giving a partial outline. x takes two entries per section line, so more
         ' than 250 lines exceed it, and each vertical line at one position adds two values to f1.
+        If 2 * XIANSHU > UBound(x) Then Throw New System.IndexOutOfRangeException()
         On Error Resume Next
         ' ReDim without Preserve discards the previous contents of adjugN.
         ReDim adjugN(XIANSHU)
@@ -74,6 +75,10 @@ Partial Module SolidEle
                     f1(md2) = JiemianTX(j, 2) + (x(i) - JiemianTX(j, 1)) / (JiemianTX(j, 3) - JiemianTX(j, 1)) * (JiemianTX(j, 4) - JiemianTX(j, 2))
                 End If
             Next
+            If md2 > UBound(f1) Or md > UBound(m) Then
+                On Error GoTo 0
+                Throw New System.IndexOutOfRangeException()
+            End If
             ' Only f1(1)..f1(md2) belong to this position. f1 is never cleared, so higher entries
             ' keep values from earlier positions, and f1_1 likewise keeps stale entries past the
             ' previous md2.

@@ -24,9 +24,10 @@ Partial Module SolidEle3D
         Dim yq1(10) As Single
         ' A run-time error, such as an index past zd3(10), xh(10) or zd1(500), or zd3(xian -
         ' 1) when no segment meets a station, is skipped and execution goes on with the next
-        ' statement. Bad input therefore gives a partial table, not an exception. The function
-        ' name is never assigned, so it always returns False; results are only in SXZB and
-        ' JMK.
+        ' statement. Input that would index past zd1(500), zd3(10) or xh(10) raises an exception
+        ' instead of giving a partial table. The function name is never assigned, so it always
+        ' returns False; results are only in SXZB and JMK.
+        If 2 * XIANSHU > UBound(zd1) Then Throw New System.IndexOutOfRangeException()
         On Error Resume Next
         ReDim adjugN(XIANSHU)
         '取有关x值，按大小排序，消除重复点
@@ -77,6 +78,10 @@ Partial Module SolidEle3D
                     End If
                 End If
             Next i
+            If xian > UBound(zd3) Or kong12 > UBound(xh) Then
+                On Error GoTo 0
+                Throw New System.IndexOutOfRangeException()
+            End If
             ' Everything below reads zd3(1) as the highest point, walking down, and reads xian
             ' as the count of heights left after this call.
             paixu_d(0.005, xian, zd3)
