@@ -532,10 +532,10 @@ Partial Module Common2D
                                 GoTo 120
                             End If
                             If GongXian3D1(JiemianTX(isw, 3 - k2), JiemianTX(isw, 4 - k2), JiemianTX(isw, 1 + k2), JiemianTX(isw, 2 + k2), JiemianTX(jsw, 3 - k1), JiemianTX(jsw, 4 - k1)) Then
-                                ' The far ends lie on opposite sides of the shared point in x or
+                                ' The far ends lie on opposite sides of the shared point in x and
                                 ' in y. The two lines become one from far end to far end instead
                                 ' of overlapping.
-                                If ((JiemianTX(isw, 3 - k2) - JiemianTX(isw, 1 + k2)) * (JiemianTX(jsw, 3 - k1) - JiemianTX(isw, 1 + k2)) < WUCHA100) Or ((JiemianTX(isw, 4 - k2) - JiemianTX(isw, 2 + k2)) * (JiemianTX(jsw, 4 - k1) - JiemianTX(isw, 2 + k2)) < WUCHA100) Then
+                                If ((JiemianTX(isw, 3 - k2) - JiemianTX(isw, 1 + k2)) * (JiemianTX(jsw, 3 - k1) - JiemianTX(isw, 1 + k2)) < WUCHA100) And ((JiemianTX(isw, 4 - k2) - JiemianTX(isw, 2 + k2)) * (JiemianTX(jsw, 4 - k1) - JiemianTX(isw, 2 + k2)) < WUCHA100) Then
                                     XIANSHU = XIANSHU + 1
                                     JiemianTX(XIANSHU, 1) = JiemianTX(isw, 3 - k2)
                                     JiemianTX(XIANSHU, 2) = JiemianTX(isw, 4 - k2)
@@ -571,7 +571,7 @@ Partial Module Common2D
             If df < WUCHA100 Then
                 SA = 0 : dff(1) = 0 : dff(2) = 0
                 For jsw = 1 To n2
-                    If adjugN(jsw) Then GoTo 170
+                    If adjugN(jsw) Or jsw = isw Then GoTo 170
                     For k2 = 0 To 2 Step 2
                         For k1 = 0 To 2 Step 2
                             If Math.Abs(JiemianTX(jsw, 1 + k1) - JiemianTX(isw, 1 + k2)) < WUCHA100 And Math.Abs(JiemianTX(isw, 2 + k2) - JiemianTX(jsw, 2 + k1)) < WUCHA100 Then

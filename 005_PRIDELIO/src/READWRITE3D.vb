@@ -2063,7 +2063,7 @@ Module READWRITE3D
             If SL < wucha Then
                 j0 = 0 : SJ(1) = 0 : SJ(2) = 0
                 For k0 = 1 To L0
-                    If adjugN(k0) = False Then
+                    If adjugN(k0) = False And k0 <> k Then
                         For i = 0 To 2 Step 2
                             For j = 0 To 2 Step 2
                                 If Math.Abs(JiemianTX(k0, 1 + j) - JiemianTX(k, 1 + i)) < wucha And Math.Abs(JiemianTX(k, 2 + i) - JiemianTX(k0, 2 + j)) < wucha Then

@@ -59,7 +59,7 @@ Partial Module SolidEle
                         End If
                     Else
                         If Math.Abs(SXZB(ij, JJ2, 2) - SXZB(ij, JJ1 - 1, 4)) < Math.Abs(SXZB(ij, JJ2, 2) - SXZB(ij, JJ1 - 1, 6)) Then
-                            SXZB(ij, JJ1 - 1, 6) = SXZB(ij, JJ2, 2) : SXZB(ij, JJ1, 4) = SXZB(ij, JJ2, 2)
+                            SXZB(ij, JJ1 - 1, 4) = SXZB(ij, JJ2, 2) : SXZB(ij, JJ1, 6) = SXZB(ij, JJ2, 2)
                         Else
                             SXZB(ij, JJ1 - 1, 6) = SXZB(ij, JJ2, 2) : SXZB(ij, JJ1, 4) = SXZB(ij, JJ2, 2)
                         End If
@@ -137,7 +137,7 @@ L1:
                                             ' shared x = 0 with far ends at -2 and 3 gives -6, so
                                             ' the pair becomes one segment from -2 to 3.
                                             If (JiemianTX(i, 3 - j2) - JiemianTX(i, 1 + j2)) * (JiemianTX(j, 3 - k2) - JiemianTX(i, 1 + j2)) < 0.009 _
-                                                Or (JiemianTX(i, 4 - j2) - JiemianTX(i, 2 + j2)) * (JiemianTX(j, 4 - k2) - JiemianTX(i, 2 + j2)) < 0.009 Then
+                                                And (JiemianTX(i, 4 - j2) - JiemianTX(i, 2 + j2)) * (JiemianTX(j, 4 - k2) - JiemianTX(i, 2 + j2)) < 0.009 Then
                                                 XIANSHU += 1
                                                 JiemianTX(XIANSHU, 1) = JiemianTX(i, 3 - j2) : JiemianTX(XIANSHU, 2) = JiemianTX(i, 4 - j2)
                                                 JiemianTX(XIANSHU, 3) = JiemianTX(j, 3 - k2) : JiemianTX(XIANSHU, 4) = JiemianTX(j, 4 - k2)
@@ -167,7 +167,7 @@ L2:
             If H < 0.009 Then
                 k = 0 : G2(1) = 0.0# : G2(2) = 0.0#
                 For j = 1 To k1
-                    If Not adjugN(j) Then
+                    If Not adjugN(j) And j <> i Then
                         For j2 = 0 To 2 Step 2
                             For k2 = 0 To 2 Step 2
                                 If Math.Abs(JiemianTX(j, 1 + k2) - JiemianTX(i, 1 + j2)) < 0.009 _
@@ -261,13 +261,13 @@ L3:
     ''' </summary>
     Function CheckJM_YALING() As Boolean
         Dim k3, i, j, k1 As Integer, ZZ1(), ZZ2(), k() As Double
-        ReDim ZZ1(XIANSHU), ZZ2(XIANSHU), k(XIANSHU) : CheckJM_YALING = False
+        ReDim ZZ1(XIANSHU), ZZ2(2 * XIANSHU), k(2 * XIANSHU) : CheckJM_YALING = False
         For i = 1 To XIANSHU
             For j = 0 To 1
-                ZZ2(i) = JiemianTX(i, j * 2 + 2)
+                ZZ2(2 * i - 1 + j) = JiemianTX(i, j * 2 + 2)
             Next
         Next
-        k3 = XIANSHU : paixu(0.009, k3, ZZ2)
+        k3 = 2 * XIANSHU : paixu(0.009, k3, ZZ2)
         ZZ2(0) = -1000.0# : ZZ1(0) = 1000.0#
         For j = 1 To k3
             k1 = 0
@@ -302,14 +302,14 @@ L3:
     Function CheckJMDDBan(ByRef k3 As Integer, ByRef YFB() As Double) As Boolean
         Dim k1, i, i1, j, i3, k() As Integer, ZZ1(), ZZ2() As Double
         Dim k2, k2x As Double
-        ReDim k(80), ZZ1(XIANSHU), ZZ2(XIANSHU)
+        ReDim k(80), ZZ1(2 * XIANSHU), ZZ2(XIANSHU)
         CheckJMDDBan = False : k3 = 0
         For i = 1 To XIANSHU
             For j = 1 To 3 Step 2
-                ZZ1(i) = JiemianTX(i, j)
+                ZZ1(2 * (i - 1) + (j + 1) \ 2) = JiemianTX(i, j)
             Next
         Next
-        i = XIANSHU : paixu(0.009, i, ZZ1) : k2 = ZZ1(1) : k2x = ZZ1(i)
+        i = 2 * XIANSHU : paixu(0.009, i, ZZ1) : k2 = ZZ1(1) : k2x = ZZ1(i)
         For i1 = 2 To i - 1
             k1 = 0
             For j = 1 To XIANSHU

@@ -80,16 +80,16 @@ Partial Module SolidEle3D
     ''' more than two crossings on one cut, it returns False.
     ''' </summary>
     Function CheckJM_YALING() As Boolean
-        Dim xt(XIANSHU) As Single, ZM(XIANSHU) As Single, LEN(XIANSHU) As Single, i As Integer
+        Dim xt(2 * XIANSHU) As Single, ZM(XIANSHU) As Single, LEN(2 * XIANSHU) As Single, i As Integer
         Dim j As Integer, k As Integer, Num1 As Integer
         CheckJM_YALING = False
         '赋值
         For j = 1 To XIANSHU
             For k = 0 To 1
-                xt(j) = JiemianTX(j, k * 2 + 2)
+                xt(2 * j - 1 + k) = JiemianTX(j, k * 2 + 2)
             Next k
         Next j
-        Num1 = XIANSHU : paixu(0.005, Num1, xt)
+        Num1 = 2 * XIANSHU : paixu(0.005, Num1, xt)
         xt(0) = -1.0E+08 : ZM(0) = 1.0E+08
         For j = 1 To Num1
             i = 0
@@ -120,16 +120,16 @@ Partial Module SolidEle3D
     End Function
 
     Function CheckJMDDBan(ByRef k3 As Integer, ByRef YFB() As Single) As Boolean
-        Dim xt(XIANSHU) As Single, ZM(XIANSHU) As Single, i As Integer, k As Integer, k1 As Integer
+        Dim xt(2 * XIANSHU) As Single, ZM(XIANSHU) As Single, i As Integer, k As Integer, k1 As Integer
         Dim umax As Single, umin As Single, kpd(80) As Integer
         Dim j As Integer, k2 As Integer, g1 As Integer, j2 As Integer
         CheckJMDDBan = False : k3 = 0
         For k = 1 To XIANSHU
             For j = 1 To 3 Step 2
-                xt(k) = JiemianTX(k, j)
+                xt(2 * (k - 1) + (j + 1) \ 2) = JiemianTX(k, j)
             Next j
         Next k
-        g1 = XIANSHU : paixu(0.005, g1, xt)
+        g1 = 2 * XIANSHU : paixu(0.005, g1, xt)
         umin = xt(1) : umax = xt(g1)
         For k = 2 To g1 - 1
             k1 = 0

@@ -1482,7 +1482,7 @@ ERR1:
                             '线段一的第二点与线段二是否构成直线
                             If (GongXian3D1(JiemianTX(I, 3 - J), JiemianTX(I, 4 - J), JiemianTX(I, 1 + J), JiemianTX(I, 2 + J), JiemianTX(K, 3 - l), JiemianTX(K, 4 - l)) = True) Then
                                 '是直线，判断是否有重叠部份
-                                If (((JiemianTX(I, 3 - J) - JiemianTX(I, 1 + J)) * (JiemianTX(K, 3 - l) - JiemianTX(I, 1 + J)) < WUCHA100) Or ((JiemianTX(I, 4 - J) - JiemianTX(I, 2 + J)) * (JiemianTX(K, 4 - l) - JiemianTX(I, 2 + J)) < WUCHA100)) Then
+                                If (((JiemianTX(I, 3 - J) - JiemianTX(I, 1 + J)) * (JiemianTX(K, 3 - l) - JiemianTX(I, 1 + J)) < WUCHA100) And ((JiemianTX(I, 4 - J) - JiemianTX(I, 2 + J)) * (JiemianTX(K, 4 - l) - JiemianTX(I, 2 + J)) < WUCHA100)) Then
                                     '重叠
                                     XIANSHU = XIANSHU + 1
                                     JiemianTX(XIANSHU, 1) = JiemianTX(I, 3 - J)
@@ -1522,7 +1522,7 @@ ERR1:
                 M = 0 : ts(1) = 0 : ts(2) = 0
 
                 For K = 1 To Js1 '寻找相邻的线段
-                    If (adjugN(K) = False) Then
+                    If (adjugN(K) = False) And K <> I Then
                         For J = 0 To 2 Step 2
                             For l = 0 To 2 Step 2
                                 If (Math.Abs(JiemianTX(K, 1 + l) - JiemianTX(I, 1 + J)) < WUCHA100) And _
