@@ -446,6 +446,7 @@ yyp1:
                             JiemianTX(XIANSHU, 4) = ZFB(j)
                             Fbz(i) = True
                             Fbz(j) = True
+                            Exit For
                         End If
                     End If
                 Next j
@@ -580,7 +581,7 @@ yyp1:
         XIANSHU = XIANSHU + 1
         JiemianTX(XIANSHU, 3) = JiemianTX(k2, kj - 1)
         JiemianTX(XIANSHU, 4) = JiemianTX(k2, kj)
-        JiemianTX(XIANSHU, 1) = JiemianTX(k2, 1) + (JiemianTX(k2, 3) - JiemianTX(k2, 1)) * (JiemianTX(k1, kj) - JiemianTX(k1, 2)) / (JiemianTX(k2, 4) - JiemianTX(k2, 2))
+        JiemianTX(XIANSHU, 1) = JiemianTX(k2, 1) + (JiemianTX(k2, 3) - JiemianTX(k2, 1)) * (JiemianTX(k1, kj) - JiemianTX(k2, 2)) / (JiemianTX(k2, 4) - JiemianTX(k2, 2))
         JiemianTX(XIANSHU, 2) = JiemianTX(k1, kj)
         JiemianTX(k2, kj - 1) = JiemianTX(XIANSHU, 1)
         JiemianTX(k2, kj) = JiemianTX(XIANSHU, 2)
