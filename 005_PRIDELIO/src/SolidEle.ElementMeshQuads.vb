@@ -3,14 +3,13 @@ Imports System.Math
 Partial Module SolidEle
     '根据截面数据形成单元网格截面，输入的第一个截面数据,等于中性轴线
     Public Function ElementWeb(ByRef NE As Integer) As Boolean
-        ' Rows 1 to 10 list one merge cluster. Column 0 is the cell, and column 1 is the end (0
+        ' Rows from 1 list one merge cluster. Column 0 is the cell, and column 1 is the end (0
         ' start, 1 end).
         Dim ibc(10, 1) As Integer
         Dim nDiv() As Integer
         Dim dlen As Double
-        ' Failing statements are skipped, so True is returned whenever no explicit exit is
-        ' reached.
-        On Error Resume Next
+        ' A failing statement ends the function, which then returns False.
+        On Error GoTo ElementWebErr
         ElementWeb = False
         ReDim nDiv(mainprog.JVS(mainprog.row1))
         '按照截面数据形成单元网格截面
@@ -138,6 +137,7 @@ Partial Module SolidEle
             End If
             '把网格截面3楞形变为平楞形,ag截面序号
             mainprog.SXZB(0, 0, 0) = mainprog.SXZB(0, 0, 0) / jm '网格的当量截面积精神圆=当量圆的半径
+            ReDim ibc(2 * kn, 1)
             For ag = 0 To 1
                 ' Declared inside the loop, so the visited flags start cleared for each end.
                 Dim bol(kn, 1) As Boolean
@@ -233,17 +233,17 @@ Partial Module SolidEle
                     Else
                         '有多各剖面的板柱
                         aj = 0
-                        Dp = -Px * (mainprog.col1 - 1) / 2
-                        For ah = 1 To mainprog.col1
+                        Dp = Px * (mainprog.col1 - 1) / 2
+                        For ah = mainprog.col1 To 1 Step -1
                             For ai = 1 To kn
-                                aj = aj + 1
+                                aj = (ah - 1) * kn + ai
                                 mainprog.SXZB(ag, aj, 1) = mainprog.SXZB(ag, ai, 1) + Dp
                                 mainprog.SXZB(ag, aj, 3) = mainprog.SXZB(ag, ai, 3) + Dp
                                 mainprog.SXZB(ag, aj, 2) = mainprog.SXZB(ag, ai, 2)
                                 mainprog.SXZB(ag, aj, 4) = mainprog.SXZB(ag, ai, 4)
                                 mainprog.SXZB(ag, aj, 0) = mainprog.SXZB(ag, ai, 0) 'A.SXZB(ag,,0)用于存放上 下表皮点之间的距离
                             Next
-                            Dp = Dp + Px
+                            Dp = Dp - Px
                         Next
                     End If
                 Next
@@ -276,6 +276,9 @@ Partial Module SolidEle
             Exit Function
         End If
         ElementWeb = True
+        Exit Function
+ElementWebErr:
+        ElementWeb = False
     End Function
     ''' <summary>
     ''' Splits cell J1 of Sxzb(i,,) in two. The cut runs from (xi,yi), which must lie within 0.009

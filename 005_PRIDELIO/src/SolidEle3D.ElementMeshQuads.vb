@@ -127,7 +127,7 @@ Partial Module SolidEle3D
         ElementWeb0 = True
     End Function
     Function ElementWeb(ByRef NE As Integer) As Boolean
-        On Error Resume Next
+        On Error GoTo ElementWebErr
         Dim tt() As Integer
         Dim DYXX1, Ksm, DYCC2, Sbst, i, j As Integer
         Dim TL0, TL1 As Single
@@ -190,6 +190,9 @@ Partial Module SolidEle3D
             SXZB(0, 0, 0) = SXZB(0, 0, 0) / JMK(0) / 2
         End If
         ElementWeb = True
+        Exit Function
+ElementWebErr:
+        ElementWeb = False
     End Function
     ''' <summary>
     ''' For each corner of quad J1 within DAOJIAOCC of (dx, dy), this looks for a quad that shares
