@@ -14,7 +14,7 @@ Partial Module SolidEle
                 L = Distance2D(SXZ(i, 1), SXZ(i, 3), SXZ(i, 5), SXZ(i, 7))
                 If L < 1 / 1000 Then
                     MsgBox(CStr(i) & "单元长度小于1mm错！请检查输入数据。", , "控制参数转换有限元模型模块")    '在对话框中显示数据
-                    Exit For
+                    Exit Function
                 End If
                 If JEOR(i, 1) = JEOR(i, 2) And i > JED Then      '横隔板腹板赋网格组号
                     SetHenggebanWeb(i, JE0 - JSCB)
@@ -54,6 +54,7 @@ Partial Module SolidEle
                 ' Under three segments next to a cross beam whose SSC(3,…) exceeds -9, the count
                 ' is raised to 3.
                 If j < 3 Then
+                    jk = 0
                     If i <= JED Then
                         jk = Math.Abs(QMXHLJM(i, 0))
                         If jk > 0 Then
