@@ -94,7 +94,7 @@ Partial Module SolidEle
                             Next
                         Next
 
-                        ReDim JiemianTX(JMK(J - 1), 4)
+                        ReDim JiemianTX(2 * (JMK(J - 1) + XIANSHU), 4)
                         ReDim Li(XIANSHU)
                         jp = 0
                         Ywfhlz = 0.018
@@ -169,7 +169,7 @@ Partial Module SolidEle
                                         Next
                                     Next
                                 End If
-                                If ii > XIANSHU Then
+                                If ii > 0 Then
                                     jp = jp + 1
                                     JiemianTX(jp, 1) = JiemianTX(L2, L + 1)
                                     JiemianTX(jp, 2) = JiemianTX(L2, L + 2)
@@ -181,6 +181,7 @@ Partial Module SolidEle
 100:
                             Next
                         Next
+                        XIANSHU = jp
 
                         '3、画图、找出x轴方向的横隔板  
                         ReDim SXZB(1, 18 * XIANSHU, 8)
