@@ -9,7 +9,7 @@ Partial Module SolidEle
         ' Any runtime error shows the message at Err2 and returns False. Every early Exit Function
         ' also returns False.
         On Error GoTo Err2
-        Dim AngleA, HengGeBanPoM, L1, L2, dx, ZidingyiX, ZidingyiY As Double
+        Dim AngleA, HengGeBanPoM, L1, L2, L3, dx, ZidingyiX, ZidingyiY As Double
         Dim Qx, Qy, QW, x1, y1, dy5, ACZJ, WZY, dlta1, dlta2, DXRL As Double
         Dim Linear_Number, M, JMC, JieDo1, JSDYJDSL, NODLJ0, BX As Integer
         Dim JKD, JKD2, JMS, EleNo, NODLJ, NSLJ, NDQ, NodeNumber1 As Integer
@@ -54,11 +54,10 @@ Partial Module SolidEle
         For Linear_Number = 1 To JKD
             If JEOR(Linear_Number, 6) > 0 And JEOR(Linear_Number, 6) < 5 Then
                 dlta1 = Distance2D(SXZ(Linear_Number, 1), SXZ(Linear_Number, 3), SXZ(Linear_Number, 5), SXZ(Linear_Number, 7))
-                ' A member shorter than 0.001 stops the member loop, but the merge and tie-beam
-                ' passes still run on the members already built.
+                ' A member shorter than 0.001 ends the conversion, and False is returned.
                 If dlta1 < 0.001 Then
                     MsgBox(Linear_Number & "单元长度小于1mm错！请检查输入数据。", MsgBoxStyle.OkOnly, "控制参数转换有限元模型模块")
-                    Exit For
+                    Exit Function
                 End If
 
                 ' Same section columns and type as the previous member, plus a length that agrees
@@ -229,9 +228,9 @@ SkipNew1:
                             End If
                             AngleA = Set_Alpha(HengGeBanPoM, ZidingyiX, ZidingyiY, JMLED, QMXDY, Linear_Number, J - 1, QMXLJR)
                         End If
-                        L1 = 0.85 * Distance2D(SXZ(Linear_Number, 1), SXZ(Linear_Number, 3), SXZ(Linear_Number, 2), SXZ(Linear_Number, 4))
+                        L3 = 0.85 * Distance2D(SXZ(Linear_Number, 1), SXZ(Linear_Number, 3), SXZ(Linear_Number, 2), SXZ(Linear_Number, 4))
                         L2 = 0.85 * Distance2D(SXZ(Linear_Number, 5), SXZ(Linear_Number, 7), SXZ(Linear_Number, 6), SXZ(Linear_Number, 8)) - 0.009
-                        If J = 1 And JEOR(Linear_Number, 1) = JEOR(Linear_Number - 1, 2) And NDQ = JMK(0) And JEOR(Linear_Number, 3) = JEOR(Linear_Number - 1, 4) And Abs(SXZ(Linear_Number, 1) - SXZ(Linear_Number - 1, 5)) < 0.009 And Abs(SXZ(Linear_Number, 3) - SXZ(Linear_Number - 1, 7)) < 0.009 And JEOR(Linear_Number - 1, 6) > 0 And L1 > L2 Then
+                        If J = 1 And JEOR(Linear_Number, 1) = JEOR(Linear_Number - 1, 2) And NDQ = JMK(0) And JEOR(Linear_Number, 3) = JEOR(Linear_Number - 1, 4) And Abs(SXZ(Linear_Number, 1) - SXZ(Linear_Number - 1, 5)) < 0.009 And Abs(SXZ(Linear_Number, 3) - SXZ(Linear_Number - 1, 7)) < 0.009 And JEOR(Linear_Number - 1, 6) > 0 And L3 > L2 Then
                             For I = 1 To JieDo1
                                 JLBZY(I) = NODLJ - NSLJ + I
                                 If JLBRB(JLBZY(I)) = -4 Then JLBRB(NODLJ + I) = -4
@@ -481,7 +480,7 @@ SkipNew2:
                     If SXZ(I, (J - 1) * 4 + 3) > SXZ(I, (J - 1) * 4 + 4) Then
                         dy5 = SXZ(I, (J - 1) * 4 + 3)
                     Else
-                        dy5 = SXZ(I, (J - 1) * 4 + 3)
+                        dy5 = SXZ(I, (J - 1) * 4 + 4)
                     End If
                     dy5 = dy5 - LiMianZuoBiao_Z(LXJH, x1)
                     If FQMXDYXXI(I - JED, 1) = 2 Then
