@@ -47,8 +47,8 @@ Partial Module SolidEle
         Dim bz As Boolean
         On Error Resume Next
         bz = False
-        ReDim dx(0 To JED + 2 * JNC0(h))
-        ReDim dy(0 To JED + 2 * JNC0(h))
+        ReDim dx(0 To JED + 2 * JNC0(ig))
+        ReDim dy(0 To JED + 2 * JNC0(ig))
         Dim ss As Integer = Drawpicture.LeiJi(ig, JNC0)
         k = 1
         X(k) = SCIP(ss + 1, 1)
@@ -72,9 +72,10 @@ Partial Module SolidEle
                 End If
                 Return bz
             End If
-            ' Below 0.009 the corner is not rounded and the control point is written at k without
-            ' advancing it.
+            ' Below 0.009 the corner is not rounded and the control point is appended at the next
+            ' k.
             If gj < 9 / 1000 Then
+                k = k + 1
                 X(k) = SCIP(h, 1)
                 Y(k) = Drawpicture.LiMianZuoBiao_Z(LXJH, X(k)) - GetSCIP(h)
                 z(k) = SCIP(h, 2)
