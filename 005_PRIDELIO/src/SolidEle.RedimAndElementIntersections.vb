@@ -372,7 +372,7 @@ Partial Module SolidEle
                         Next i1
                     Next i
                 Next j
-                Alpha(0) = Angle_p1_p2(xx(0), yy(0), xx(1), yy(1))
+                Alpha(0) = Angle_p1_p2(xx(1), yy(1), xx(0), yy(0))
                 ' Angle is the change from the incoming angle, which is then overwritten with the
                 ' new one.
                 Angle = Alpha(0) - Set_Alpha : Set_Alpha = Alpha(0)
@@ -392,7 +392,7 @@ Partial Module SolidEle
         ' Xs,Ys and xx(0),yy(0) become where the cut line crosses this element's two long edges.
         JiaoDian2Line(Xs, Ys, SXZ(ki(0), 1), SXZ(ki(0), 3), SXZ(ki(0), 5), SXZ(ki(0), 7), (xx(4)), (yy(4)), (xx(3)), (yy(3)))
         JiaoDian2Line(xx(0), yy(0), SXZ(ki(0), 2), SXZ(ki(0), 4), SXZ(ki(0), 6), SXZ(ki(0), 8), (xx(4)), (yy(4)), (xx(3)), (yy(3)))
-        Alpha(0) = Angle_p1_p2(Xs, Ys, xx(0), yy(0))
+        Alpha(0) = Angle_p1_p2(xx(0), yy(0), Xs, Ys)
         Angle = Alpha(0) - Set_Alpha : Set_Alpha = Alpha(0) : Exit Sub
 200:    MsgBox("计算多个单元相交时出错！请检查输入数据。", , "控制参数转换有限元模型模块")     '在对话框中显示数据
     End Sub

@@ -399,7 +399,7 @@ Partial Module SolidEle3D
         YC(4) = YC(3) + Math.Sin(Asi(3))
 150:    Call JiaoDian2Line(Xs, Ys, SXZ(ki(0), 1), SXZ(ki(0), 3), SXZ(ki(0), 5), SXZ(ki(0), 7), XC(4), YC(4), XC(3), YC(3))
         Call JiaoDian2Line(XC(0), YC(0), SXZ(ki(0), 2), SXZ(ki(0), 4), SXZ(ki(0), 6), SXZ(ki(0), 8), XC(4), YC(4), XC(3), YC(3))
-        Asi(0) = Angle_p1_p2(Xs, Ys, XC(0), YC(0))
+        Asi(0) = Angle_p1_p2(XC(0), YC(0), Xs, Ys)
         ' Unlike in Set_Alpha, Angle here is signed, and Set_Alpha is overwritten with the new
         ' face angle.
         Angle = Asi(0) - Set_Alpha
