@@ -123,12 +123,11 @@ Line11:     '  先看j1面和j+1面,若节点的i,j坐标完全相同,其腹板�
         Dim DJ As Single
         Dim XP, YP As Single
         Dim JB As Integer
-        Dim PJ(0 To 1000, 0 To 4) As Single
         Dim SX(0 To 1000) As Boolean
         Dim SXZB1(0 To 1000, 0 To 4) As Single
         Dim SXZC(,) As Single
         Dim CXB(,) As Boolean
-        ' Any runtime error, including a row index past 1000 in PJ, SX or SXZB1, ends in the
+        ' Any runtime error, including a row index past 1000 in SX or SXZB1, ends in the
         ' message at Line2.
         On Error GoTo Line2
         JE = NE : JS = NJ - 1
@@ -150,9 +149,9 @@ Line11:     '  先看j1面和j+1面,若节点的i,j坐标完全相同,其腹板�
             '**************************************************************
             ReDim SXZC(0 To JMK(JS), 0 To 8)
             For j = 1 To JMK(0)
-                For JE = 0 To 8
-                    SXZC(j, JE) = SXZB(JS, j, JE)
-                Next JE
+                For m = 0 To 8
+                    SXZC(j, m) = SXZB(JS, j, m)
+                Next m
             Next j
             '**************************************************************
             SectionXLZB(JE, JMK(JS), SXZC, -DS, -DC)      '计算桥梁横截面的局部坐标
@@ -170,9 +169,10 @@ Line11:     '  先看j1面和j+1面,若节点的i,j坐标完全相同,其腹板�
         DC = -100000000
         For j = 1 To XIANSHU
             For JE = 1 To 4
-                SXZB1(j, JE) = PJ(j, JE)
+                SXZB1(j, JE) = JiemianTX(j, JE)
             Next JE
         Next j
+        ReDim JiemianTX(2 * (JMK(JS) + XIANSHU), 4)
         NW = 0
         '最多能输出1000个腹板，NW为输出腹板数目
         For j = 1 To JMK(JS)   '循环控制第I号腹板（区分腹板）
@@ -199,7 +199,7 @@ Line11:     '  先看j1面和j+1面,若节点的i,j坐标完全相同,其腹板�
                         '目的是判断点是否在小单元线段中
                         NW = NW + 1
                         For NP = 1 To 4
-                            PJ(NW, NP) = SXZB(JS - 1, j, JE + NP)
+                            JiemianTX(NW, NP) = SXZB(JS - 1, j, JE + NP)
                         Next NP
                         SX(m) = True
                         ' Jumping to the next web stops one web from being added more than once.
@@ -213,11 +213,11 @@ Line11:     '  先看j1面和j+1面,若节点的i,j坐标完全相同,其腹板�
         '*************************************************************
         For j = 1 To XIANSHU
             ' Segments that no web landed on are appended after the matched webs, so matched webs
-            ' always come first in PJ.
+            ' always come first in JiemianTX.
             If SX(j) = False Then
                 NW = NW + 1
                 For NP = 1 To 4
-                    PJ(NW, NP) = SXZB1(j, NP)
+                    JiemianTX(NW, NP) = SXZB1(j, NP)
                 Next NP
             End If
         Next j
@@ -234,12 +234,12 @@ Line88: '合并坐标相同的点：将横系梁的非共线节点耦合起来
                 For j = 1 To XIANSHU
                     For JE = 0 To 2 Step 2
                         If m <> j And (CXB(j, JE \ 2) = False) Then
-                            x1 = Distance2D(PJ(m, p + 1), PJ(m, p + 2), PJ(j, JE + 1), PJ(j, JE + 2))
+                            x1 = Distance2D(JiemianTX(m, p + 1), JiemianTX(m, p + 2), JiemianTX(j, JE + 1), JiemianTX(j, JE + 2))
                             ' Ends within 0.01 are snapped to identical coordinates so they meet
                             ' at one point.
                             If x1 <= 0.01F Then
-                                PJ(j, JE + 1) = PJ(m, p + 1)
-                                PJ(j, JE + 2) = PJ(m, p + 2)
+                                JiemianTX(j, JE + 1) = JiemianTX(m, p + 1)
+                                JiemianTX(j, JE + 2) = JiemianTX(m, p + 2)
                                 CXB(j, JE \ 2) = True
                                 CXB(m, p \ 2) = True
                                 GoTo Line77
@@ -251,17 +251,18 @@ Line88: '合并坐标相同的点：将横系梁的非共线节点耦合起来
                         End If
                     Next JE
                 Next j
-                If JB > XIANSHU Then
+                If JB > 0 Then
                     NW = NW + 1
-                    PJ(NW, 1) = PJ(m, p + 1)
-                    PJ(NW, 2) = PJ(m, p + 2)
-                    PJ(NW, 3) = PJ(JB, NP + 1)
-                    PJ(NW, 4) = PJ(JB, NP + 2)
+                    JiemianTX(NW, 1) = JiemianTX(m, p + 1)
+                    JiemianTX(NW, 2) = JiemianTX(m, p + 2)
+                    JiemianTX(NW, 3) = JiemianTX(JB, NP + 1)
+                    JiemianTX(NW, 4) = JiemianTX(JB, NP + 2)
                     CXB(JB, NP \ 2) = True
                     CXB(m, p \ 2) = True
                 End If
 Line77:     Next p
         Next m
+        XIANSHU = NW
         Call SectionWebFXL(0)
         ' If this check fails, the sub returns without copying section 0 into section 1 and leaves
         ' ZBJIEMIANYN as it was.
