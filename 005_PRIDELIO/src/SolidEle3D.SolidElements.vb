@@ -255,7 +255,7 @@ Partial Module SolidEle3D
                     ALFA = Angle_p1_p2(SXZ(I, 1), SXZ(I, 3), SXZ(I, 5), SXZ(I, 7)) + pi_2
                     For ALM = 1 To NODeS
                         X0 = 0.5 * (SXZ(I, 1) + SXZ(I, 5)) + N4JW2(0, ALM) * Cos(ALFA)
-                        Z0 = SXZ(I, 3) + N4JW2(0, ALM) * Sin(ALFA) - LiMianZuoBiao_Z(X0)
+                        Z0 = 0.5 * (SXZ(I, 3) + SXZ(I, 7)) + N4JW2(0, ALM) * Sin(ALFA) - LiMianZuoBiao_Z(X0)
                         Y0 = N4JW(0, ALM)
                         XYZLXKJZBPYJS(X0, Y0, X_Read, Y_Read, Z_Read, BHD)
                         AdddNode3D(XYZ_Ele)
