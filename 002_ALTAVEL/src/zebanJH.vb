@@ -134,6 +134,7 @@ line2:
                 kk0 = JiaYinDian(i3, 0)
                 kkd = 1 - JiaYinDian(i3, 1)
                 kk1 = 0
+                i3 = 0
                 For i1 = 0 To k
                     If ZBYN(i1) = False And i1 <> kk0 Then
                         tmpLLL = Distance2D(ZBXYH(i1, 0, 0), ZBXYH(i1, 0, 1), ZBXYH(i1, 1, 0), ZBXYH(i1, 1, 1))

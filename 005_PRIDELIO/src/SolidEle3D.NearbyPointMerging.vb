@@ -74,6 +74,7 @@ Partial Module SolidEle3D
                 N0 = ZBBH(IE, 0)
                 ND = 1 - ZBBH(IE, 1)
                 n = 0
+                IE = 0
                 For I = 0 To k
                     If Not ZBYN(I) And I <> N0 Then
                         For j = 0 To 1
