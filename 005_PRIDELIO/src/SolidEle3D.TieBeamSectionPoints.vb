@@ -285,7 +285,7 @@ QQQQQ:
                 Next i
             Else
                 NS2 = 1
-                For i = IPD - 1 To 2
+                For i = IPD - 1 To 2 Step -1
                     S1 = Angle_p1_p2(QYSChi(i - 1), ChaJian(i - 1), QYSChi(i), ChaJian(i))
                     If Abs(S1 - S2) > Ymin Then NS2 = i : Exit For
                 Next i
@@ -304,14 +304,14 @@ QQQQQ:
                 For i = 1 To NK1
                     Sxlbn(i) = JIAOSX1(i) : Sxlbn2(i) = JIAOSX2(i)
                 Next i
-                IK3 = 1
+                IK3 = 0
                 For i = NS2 To 2 Step -1    '按坐标值从大到小排列 下翼缘板
-                    JIAOSX3(IK3) = QYSChi(i) : JIAOSX4(IK3) = ChaJian(i)
+                    IK3 = IK3 + 1 : JIAOSX3(IK3) = QYSChi(i) : JIAOSX4(IK3) = ChaJian(i)
                 Next i
                 For i = 1 To NK0
                     IK3 = IK3 + 1 : JIAOSX3(IK3) = SeXiangYZB(i) : JIAOSX4(IK3) = NowLst2(i)
                 Next i
-                NK0 = NS2 '点数
+                NK0 = IK3 '点数
                 For i = 1 To NK0
                     SeXiangYZB(i) = JIAOSX3(i) : NowLst2(i) = JIAOSX4(i)
                 Next i
@@ -333,7 +333,7 @@ QQQQQ:
         If JIAOSX5(1) > JIAOSX5(IK1) Then
             CSXYZ = JIAOSX5(1)
         Else
-            CSXYZ = JIAOSX5(IK3)
+            CSXYZ = JIAOSX5(IK1)
         End If
         iMAx = 0.5 * (JIAOSX6(1) + JIAOSX6(IK1)) : S1 = 0.5 * (JIAOSX6(1) - JIAOSX6(IK1))
         ANG = CSXYZ
