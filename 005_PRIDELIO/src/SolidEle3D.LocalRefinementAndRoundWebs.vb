@@ -527,7 +527,7 @@ ERR_HAND:
         Next N
 
         For N = JJ To XYZ_Ele.Shell
-            For I = 0 To 1
+            For I = 1 To 2
                 DB0 = Distance3D(XYZ_Ele.X(XYZ_Ele.ShellN4(N, 0 + I)), XYZ_Ele.Y(XYZ_Ele.ShellN4(N, 0 + I)), XYZ_Ele.Z(XYZ_Ele.ShellN4(N, 0 + I)), XYZ_Ele.X(XYZ_Ele.ShellN4(N, 1 + I)), XYZ_Ele.Y(XYZ_Ele.ShellN4(N, 1 + I)), XYZ_Ele.Z(XYZ_Ele.ShellN4(N, 1 + I)))
                 If DB0 < EleMin Then EleMin = DB0
             Next I
