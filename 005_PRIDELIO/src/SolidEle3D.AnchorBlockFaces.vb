@@ -216,7 +216,6 @@ NextJsh:
                 ' is passed on as n.
                 If KD = 0 Then '是否插入收缩段
                     KD = -1
-                    Exit Sub
                 Else
                     JT = True  ' 表示齿板与收敛段相交
                 End If
@@ -231,6 +230,7 @@ NextJsh:
                 JiemianTX(i, j) = JiemianTX0(i, j)
             Next
         Next
+        If KD < 0 Then Exit Sub
         yy = 100000000
         iks = 0
         For jsh = 1 To XIANSHU
@@ -254,6 +254,7 @@ NextJsh:
                 End If
             End If
         Next i
+        If kqjs = 0 Then GoTo err_1
         ' Tie-break: another line whose crossing is within 0.005 of the same distance wins if its
         ' midpoint z is nearer zz. Only JT0(i) is read, so overwriting JT0(0) and JT0(1) here does
         ' not disturb later checks.
