@@ -57,7 +57,7 @@ Partial Module SolidEle3D
                 If Jk <> k1 And JiemianTX(Jk, 2) > Ymin + 0.005! And JiemianTX(Jk, 4) > Ymin + 0.005! _
                     And JiemianTX(Jk, 2) < -0.005! And JiemianTX(Jk, 4) < -0.005! Then
                     For I = 1 To 3 Step 2
-                        If Math.Abs(JiemianTX(Jk, I) - JDX(1)) < 0.005! And JiemianTX(Jk, I + 1) - JDY(1) < 0.005! Then
+                        If Math.Abs(JiemianTX(Jk, I) - JDX(1)) < 0.005! And Math.Abs(JiemianTX(Jk, I + 1) - JDY(1)) < 0.005! Then
                             X1(0) = Math.Abs((JiemianTX(Jk, 2) - JiemianTX(Jk, 4)) / (JiemianTX(Jk, 1) - JiemianTX(Jk, 3)))
                             ' When the neighbour at the first point is flatter, it replaces k1 for
                             ' the rest of the call and goes back to the caller through the ByRef.
