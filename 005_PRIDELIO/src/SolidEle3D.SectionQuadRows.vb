@@ -616,9 +616,9 @@ Partial Module SolidEle3D
                                                 SZXB_XYT(zd1, zd3, ij, n24, 3, 5, j, 2)
                                             Else
                                                 SXZB(ij, n24, 3) = zd1(j)
-                                                SXZB(ij, n24, 4) = zd3(1)
+                                                SXZB(ij, n24, 4) = zd3(3)
                                                 SXZB(ij, n24, 5) = zd1(j)
-                                                SXZB(ij, n24, 6) = zd3(1)
+                                                SXZB(ij, n24, 6) = zd3(3)
                                             End If
                                         End If
 
