@@ -57,7 +57,7 @@ Partial Module SolidEle3D
                         End If
                     Else
                         If Abs(SXZB(ij, jtm1, 2) - SXZB(ij, jtm2 - 1, 4)) < Abs(SXZB(ij, jtm1, 2) - SXZB(ij, jtm2 - 1, 6)) Then
-                            SXZB(ij, jtm2 - 1, 6) = SXZB(ij, jtm1, 2) : SXZB(ij, jtm2, 4) = SXZB(ij, jtm1, 2)
+                            SXZB(ij, jtm2 - 1, 4) = SXZB(ij, jtm1, 2) : SXZB(ij, jtm2, 6) = SXZB(ij, jtm1, 2)
                         Else
                             SXZB(ij, jtm2 - 1, 6) = SXZB(ij, jtm1, 2) : SXZB(ij, jtm2, 4) = SXZB(ij, jtm1, 2)
                         End If
@@ -227,10 +227,9 @@ Partial Module SolidEle3D
             Next k
             If jt = False Then
                 kz = kz + 1 : kbj(kz) = yue
-                ' Either answer returns here, before the closing bound is appended.
-                If kz > 100 Then
+                ' Answering no returns here, before the closing bound is appended.
+                If kz = 101 Then
                     If MsgBox("截面横向分块大于 100 无法正常将截面转换为四边形区域，是否继续？", MsgBoxStyle.YesNo, "桥梁结构检测分析系统——QLJC") = MsgBoxResult.No Then Exit Sub
-                    Exit Sub
                 End If
             End If
         Next j
