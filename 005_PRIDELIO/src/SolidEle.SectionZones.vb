@@ -401,7 +401,7 @@ yyp3:
         Exit Sub
 ' There is no Resume, so the sub ends after the message.
 pp:
-        MsgBox("截面横向四边形分区有误？", MsgBoxStyle.AbortRetryIgnore + MsgBoxStyle.YesNo, "控制参数转换有限元模型模块")
+        MsgBox("截面横向四边形分区有误？", MsgBoxStyle.Exclamation, "控制参数转换有限元模型模块")
     End Sub
     ''' <summary>
     ''' A free end is an endpoint that no other line shares within 0.009 in both coordinates. Free

@@ -406,7 +406,7 @@ Partial Module SolidEle3D
         Exit Function
 
 ' SectionWeb0 stays False when a runtime error reaches here.
-err_:   MsgBox("截面四边形区域划分有误？", vbAbortRetryIgnore + vbYesNo, "桥梁参数有限元3D建模模块")
+err_:   MsgBox("截面四边形区域划分有误？", vbExclamation, "桥梁参数有限元3D建模模块")
     End Function
 
     ''' <summary>
@@ -447,6 +447,7 @@ err_:   MsgBox("截面四边形区域划分有误？", vbAbortRetryIgnore + vbYe
                             JiemianTX(XIANSHU, 4) = y2(k)
                             bz(k1) = True
                             bz(k) = True
+                            Exit For
                         End If
                     End If
                 Next
