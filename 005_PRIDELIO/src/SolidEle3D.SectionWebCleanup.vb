@@ -49,9 +49,9 @@ Partial Module SolidEle3D
         Dim n, m As Integer
 
 10:     For i = 2 To L
-            ' Example: a gap from 0 to 1.0 with SHITIDYCC = 0.3 gives CInt(3.33) + 1 = 4. So k = 3
+            ' Example: a gap from 0 to 1.0 with SHITIDYCC = 0.3 gives Int(3.33) + 1 = 4. So k = 3
             ' points are inserted, at 0.25, 0.5 and 0.75.
-            k = CInt((XB(i) - XB(i - 1)) / SHITIDYCC) + 1
+            k = Int((XB(i) - XB(i - 1)) / SHITIDYCC) + 1
             If k > 1 Then
                 k = k - 1
                 ' Shifting from the top down keeps values from being overwritten before they are
@@ -168,11 +168,11 @@ N_PED:
                     Next p
                     ElementWeb0(m)
                     drawHDM(Nmax, row1, col1)
-                    If Not SectionWeb0(0) Then Exit Function
-                    If Not SectionWeb_SJX(0, NE) Then Exit Function
+                    If Not SectionWeb0(0) Then GoTo 30
+                    If Not SectionWeb_SJX(0, NE) Then GoTo 30
                     drawHDM(Qmax, row2, col2)
-                    If Not SectionWeb0(1) Then Exit Function
-                    If Not SectionWeb_SJX(1, NE) Then Exit Function
+                    If Not SectionWeb0(1) Then GoTo 30
+                    If Not SectionWeb_SJX(1, NE) Then GoTo 30
 
                     SectionWeb2J(m)
                     ' Case 1 splits NE's saved quads vertically at the x positions of deck mesh
@@ -314,7 +314,7 @@ N_PED:
                         Next i
                         GoTo 40
                     End If
-                    For i = 0 To 1
+30:                 For i = 0 To 1
                         For nn = 1 To jk
                             For mm = 1 To 8
                                 SXZB(i, nn, mm) = SXZBT(i, nn, mm)
@@ -347,6 +347,7 @@ N_PED:
         End If
         Exit Function
 100:    MsgBox(NE & " 单元截面四边形细网格划分非桥面系单元与桥面系单元交接处理时出错，请检查截面数据 !", , "桥梁参数有限元3D建模模块")
+        SectionWeb2_FQM = False
     End Function
 
     Public Sub SectionWeb_SBX(ByVal NE As Integer)
