@@ -304,10 +304,10 @@ L30:    L = 0 '先记录下被打开的网格数
                                     '                  项点(X1,Y1)必是上过程找到的顶点
                                     I2 = 0
                                     If GongXian3D1(0.005, X1, Y1, SXZB(ij, i, i4), SXZB(ij, i, i4 + 1), SXZB(ij, i, I1), SXZB(ij, i, I1 + 1)) Then '      新的相交点在第一个边上
-                                        If TriQUYU(SXZB(ij, i, ZY), SXZB(ij, i, ZY), X1, Y1, SXZB(ij, i, I3), SXZB(ij, i, I3 + 1), SXZB(ij, i, I1), SXZB(ij, i, I1 + 1)) Then GoTo L40
+                                        If TriQUYU(SXZB(ij, i, ZY), SXZB(ij, i, ZY + 1), X1, Y1, SXZB(ij, i, I3), SXZB(ij, i, I3 + 1), SXZB(ij, i, I1), SXZB(ij, i, I1 + 1)) Then GoTo L40
                                         I2 = i4
                                     ElseIf GongXian3D1(0.005, X1, Y1, SXZB(ij, i, I3), SXZB(ij, i, I3 + 1), SXZB(ij, i, ZY), SXZB(ij, i, ZY + 1)) Then '  新的相交点在第二个边上
-                                        If TriQUYU(SXZB(ij, i, I1), SXZB(ij, i, I1), X1, Y1, SXZB(ij, i, i4), SXZB(ij, i, i4 + 1), SXZB(ij, i, ZY), SXZB(ij, i, ZY + 1)) Then GoTo L40
+                                        If TriQUYU(SXZB(ij, i, I1), SXZB(ij, i, I1 + 1), X1, Y1, SXZB(ij, i, i4), SXZB(ij, i, i4 + 1), SXZB(ij, i, ZY), SXZB(ij, i, ZY + 1)) Then GoTo L40
                                         I2 = I3
                                     Else
                                         GoTo L50
