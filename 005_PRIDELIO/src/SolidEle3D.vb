@@ -112,7 +112,7 @@ L1:     MsgBox("生成齿板实体单元时出错！请检查输入数据。", M
         On Error GoTo L1
         Dim N As Integer, X0, SIN_S, COS_S, XD, YD, XN, XY_JXN, ZD, ZDN(1) As Single
         Dim JIE(1), JD, JK As Integer, XYD(1) As Single, ZPX(1) As Single
-        Dim XY_M As Integer
+        Dim XY_M As Integer, HFN As Integer
         Dim XYS_JXN(500), ZDBJ(5000), ZS(5000), XNBJ(5000), XCB(100, 4) As Single, SHEN, N_SBX2 As Integer
         ' Each face holds up to 100 elements, with an edge marker in slot 0 and four corner X,Y
         ' pairs in slots 1-8.
@@ -128,6 +128,7 @@ L1:     MsgBox("生成齿板实体单元时出错！请检查输入数据。", M
                     For j1 = 1 To JNC0(i)
                         XYS_JXN(j1) = SCIP(N + j1, 1)
                     Next
+                    HFN = JNC0(i)
                 End If
                 If PCMType(JTCN(i, 2)) > 1 Then
                     SIN_S = yylpmcsR(i, 0) : COS_S = 0.001 * PCMType(JTCN(i, 2)) : XY_JXN = 0
@@ -162,7 +163,10 @@ L1:     MsgBox("生成齿板实体单元时出错！请检查输入数据。", M
                                     If j2 = 0 Then drawHDM(Nmax, row1, col1) Else drawHDM(Qmax, row2, col2)
                                     ' ZBJIEMIANYN ends extraction at once, skipping the final
                                     ' count check.
-                                    If ZBJIEMIANYN Then Exit Sub
+                                    If ZBJIEMIANYN Then
+                                        For j3 As Integer = 1 To HFN : SCIP(N + j3, 1) = XYS_JXN(j3) : Next
+                                        Exit Sub
+                                    End If
                                     If JTCN(i, 3) = 1 Then
                                         ' CInt rounds halves to even, so JTCN(i,4) = 5 and 3 both
                                         ' give XY_M = 2. XN is negated after the first call so the
@@ -177,7 +181,7 @@ L1:     MsgBox("生成齿板实体单元时出错！请检查输入数据。", M
                                 ChiBanSbx2(JTCN(i, 3), JIE, JMKS, SXZBS)
                             End If
                         Next
-                        XY_JXN += yylpmcsR(i, 2)
+                        If JTCN(i, 0) = 1 Then XY_JXN += yylpmcsR(i, 2)
                         If JTCN(i, 0) > 1 Then
                             For j1 = 1 To JNC0(i)
                                 SCIP(N + j1, 1) += yylpmcsR(i, 2)
@@ -186,13 +190,16 @@ L1:     MsgBox("生成齿板实体单元时出错！请检查输入数据。", M
                     Next
                 End If
             End If
-LN2:        N += JNC0(i)
+LN2:        For j3 As Integer = 1 To HFN : SCIP(N + j3, 1) = XYS_JXN(j3) : Next
+            N += JNC0(i) : HFN = 0
         Next
         ' Both faces must end with equal element counts. Otherwise both are zeroed and no block is
         ' built for this segment.
         If JMKS(0) <> JMKS(1) Then JMKS(0) = 0 : JMKS(1) = 0 : Exit Sub
         Exit Sub
 L1:     MsgBox("提取钢筋齿板数据时出错！请与开发着联系？", MsgBoxStyle.OkCancel, "桥梁参数有限元3D建模模块")
+        For j3 As Integer = 1 To HFN : SCIP(N + j3, 1) = XYS_JXN(j3) : Next
+        JMKS(0) = 0 : JMKS(1) = 0
     End Sub
     Sub ChiBanSbx2(ByVal n As Integer, ByRef JMB() As Integer, ByRef JMKS() As Integer, ByRef SXZBS(,,) As Single)
         On Error GoTo L1
@@ -217,7 +224,7 @@ L1:     MsgBox("提取钢筋齿板数据时出错！请与开发着联系？", M
                         For j2 = 0 To 1 : SXZB(0, j1, 1 + j2) = SXZBS(j, JMB(j) + j1, 7 + j2) : SXZB(0, j1, 3 + j2) = SXZBS(j, JMB(j) + j1, 5 + j2)
                             SXZB(0, j1, 5 + j2) = SXZBS(j, JMB(j) + j1, 3 + j2) : SXZB(0, j1, 7 + j2) = SXZBS(j, JMB(j) + j1, 1 + j2) : Next
                     End If
-                    SXZBS(j, j1, 0) = 0 : Next j1
+                    SXZBS(j, JMB(j) + j1, 0) = 0 : Next j1
                 ' JD is the number of pieces each new element on face j is cut into. If the other
                 ' face gained 6 and n is 1, JD is 6: two halves across and three strips along,
                 ' with inner lines at 2/6 and 4/6.
