@@ -173,8 +173,8 @@ Partial Module mainprog3D
         DianXianJu2 = Distance2D(X, Y, x0, y0)
     End Function
 
-    Public Sub exchange3(ByVal a1 As Single, ByVal a2 As Single, ByVal a3 As Single, ByVal b1 As Single _
-   , ByVal b2 As Single, ByVal b3 As Single)
+    Public Sub exchange3(ByRef a1 As Single, ByRef a2 As Single, ByRef a3 As Single, ByRef b1 As Single _
+   , ByRef b2 As Single, ByRef b3 As Single)
         Dim c1, c2, c3 As Single
         c1 = b1 : c2 = b2 : c3 = b3
         b1 = a1 : b2 = a2 : b3 = a3
@@ -351,7 +351,7 @@ Public Sub FQMXYC()
             SXZ(ajddian, 4 + j) = midnodeP(i, 4 + j)
         Next
 
-        JEOR(ajddian, 0) = JEONR1(begin(i, 0), 0)
+        JEOR(ajddian, 0) = JEONR1(begin(i, 2), 0)
         ' The old node number is read before it is replaced further down.
         JEOR(ajddian, 1) = JEOR(begin(i, 2), begin(i, 3) + 1)
         JEOR(ajddian, 2) = JL0
