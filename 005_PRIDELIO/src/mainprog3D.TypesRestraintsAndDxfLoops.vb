@@ -632,6 +632,7 @@ Partial Module mainprog3D
             Exit Sub
 
 LINE300:
+            ZNSLJ = 0
         End If
 
         '相交判断
