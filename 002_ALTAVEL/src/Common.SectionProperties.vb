@@ -356,7 +356,7 @@ errorhere:
         ' Set True only after the last point is appended. Runtime errors are passed over by On
         ' Error Resume Next and do not show in this result.
         yylzbjs3D = False
-        ReDim cc(JED + 2 * JNC0(JC)), dd(JED + 2 * JNC0(JC))
+        ReDim cc(JED + 2 * JNC0(ig)), dd(JED + 2 * JNC0(ig))
         EL = LeiJi(ig, JNC0)
         ' Each Y is the LiMianZuoBiao_Z elevation at X minus the point's GetSCIP value.
         k = 1 : X(k) = SCIP(EL + 1, 1) : Y(k) = LiMianZuoBiao_Z(LXJH, X(k)) - GetSCIP(EL + 1) : z(k) = SCIP(EL + 1, 2) : yyl(k) = SCIP(EL + 1, 0)

@@ -6,10 +6,10 @@ Partial Module mainprog3D
     '
     Public Function yylzbjs3D(ig As Integer, ByRef k As Integer, ByRef X() As Single, ByRef Y() As Single, ByRef Z() As Single) As Boolean
         Dim idx As Integer, jy As Integer, bj As Single, rip As Integer, lg As Integer, jd As Single, ya1() As Single, yd1() As Single, bchang As Single, ix As Integer, yb(3) As Single, dist As Single, ia As Integer, yd(3) As Single, yz(3) As Single
-        ' Any run-time error, including an index outside X, Y, Z, ya1 or SCIP, is skipped
-        ' silently, so True is still returned after a failed step.
-        On Error Resume Next
-        yylzbjs3D = False : ReDim ya1(JED + 2 * JNC0(idx)) : ReDim yd1(JED + 2 * JNC0(idx)) : bj = 0.5 : jy = LeiJi(ig, JNC0)
+        ' Any run-time error, including an index outside X, Y, Z, ya1 or SCIP, ends the
+        ' function at once, so False is returned after a failed step.
+        On Error GoTo 199
+        yylzbjs3D = False : ReDim ya1(JED + 2 * JNC0(ig)) : ReDim yd1(JED + 2 * JNC0(ig)) : bj = 0.5 : jy = LeiJi(ig, JNC0)
         ' The first point sits WUCHA100 before the first station and the last point WUCHA100 after
         ' the final one, so both end stations fall inside the chain's X range.
         k = 1 : X(k) = SCIP(jy + 1, 1) - WUCHA100 : Y(k) = LiMianZuoBiao_Z(X(k)) - GetSCIP(jy + 1) : Z(k) = SCIP(jy + 1, 2) : ldqx(ig, rip, ya1, yd1)
@@ -17,7 +17,7 @@ Partial Module mainprog3D
             ' bchang is tan(jd) times SCIP(lg, 4); for jd = 30° and SCIP(lg, 4) = 10 it is about
             ' 5.77. Below WUCHA100 no rounding points are made for this vertex.
             jd = 0.5 * Tow_line3D_angle(lg) : bchang = Abs(Tan(jd) * SCIP(lg, 4)) : dist = Distance3D(SCIP(lg, 1), SCIP(lg, 2), GetSCIP(lg), SCIP(lg - 1, 1), SCIP(lg - 1, 2), GetSCIP(lg - 1))
-            If bchang < WUCHA100 Then X(k) = SCIP(lg, 1) : Y(k) = LiMianZuoBiao_Z(X(k)) - GetSCIP(lg) : Z(k) = SCIP(lg, 2) : GoTo 102
+            If bchang < WUCHA100 Then k = k + 1 : X(k) = SCIP(lg, 1) : Y(k) = LiMianZuoBiao_Z(X(k)) - GetSCIP(lg) : Z(k) = SCIP(lg, 2) : GoTo 102
             k = k + 1 : X(k) = SCIP(lg, 1) + bchang / dist * (SCIP(lg - 1, 1) - SCIP(lg, 1))
             Y(k) = LiMianZuoBiao_Z(X(k)) - (GetSCIP(lg) + bchang / dist * (GetSCIP(lg - 1) - GetSCIP(lg)))
             Z(k) = SCIP(lg, 2) + bchang / dist * (SCIP(lg - 1, 2) - SCIP(lg, 2))
@@ -67,6 +67,8 @@ Partial Module mainprog3D
             Next
         End If
         yylzbjs3D = True
+        Exit Function
+199:    yylzbjs3D = False
     End Function
     '
     Public Sub ldqx(ico As Integer, ByRef id As Integer, ByRef dx() As Single, ByRef dy() As Single)
