@@ -131,7 +131,7 @@ Partial Module CreateSBAStructure
             '节点编号从1开始计算
             ReDim JiaJingLiang.strNoLength(ZhuLanDiaoGan.rightLan.danyuanhuafen)
             For c = 1 To ZhuLanDiaoGan.rightLan.danyuanhuafen
-                JiaJingLiang.strNoLength(c) = ZongTi.takuachangdu(1) / ZhuLanDiaoGan.rightLan.danyuanhuafen
+                JiaJingLiang.strNoLength(c) = ZongTi.takuachangdu(ZongTi.takuachangdu.Length - 3) / ZhuLanDiaoGan.rightLan.danyuanhuafen
             Next c
         End If
 

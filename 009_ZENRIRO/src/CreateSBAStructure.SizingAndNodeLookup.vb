@@ -13,10 +13,8 @@ Partial Module CreateSBAStructure
         Dim Zhichengshu As Integer
         Dim JiaJinghca As Double
         Dim i, j As Integer
-        ' From here on, any runtime error is skipped and execution resumes at the next statement.
-        ' A failed Convert.ToInt32 leaves danyuanshu at its previous value, and the function can
-        ' still return True.
-        On Error Resume Next
+        ' During counting, a runtime error ends the function, which then returns False.
+        On Error GoTo CountFailed
         zhichengcount = 0
         For i = 1 To ZongTi.taCount
             Select Case TaDunData.arrTa(i).typeTaDun
@@ -85,6 +83,8 @@ Partial Module CreateSBAStructure
             ' AFJED starts at 0 as an Integer local and accumulates over all towers.
             AFJED = AFJED + tadingjieduan
         Next
+        ' From here on, any runtime error is skipped and execution resumes at the next statement.
+        On Error Resume Next
         If ZongTi.typeMaoGu = 1 Then
             ' typeMaoGu 1 adds two nodes to the tower total.
             AFJED = AFJED + 2
@@ -218,6 +218,8 @@ Partial Module CreateSBAStructure
         '吊杆存储及信息的存储
         ReDim READWRITE.JLBR(READWRITE.JLB, 7)
         Return True
+CountFailed:
+        Return False
     End Function
     ''' <summary>
     ''' The comparison is an exact Double match, so zuobiao must be the very value stored in
@@ -370,6 +372,10 @@ Partial Module CreateSBAStructure
             ZuoMaoGuZhuangHao = 0
         End If
 
+        BanJin = 0
+        For k = 0 To ZongTi.takuachangdu.Length - 1
+            BanJin = BanJin + ZongTi.takuachangdu(k)
+        Next
         dPa1 = ZongTi.arrMaoGuDian(0, 0) + BanJin - ZongTi.takuachangdu(ZongTi.takuachangdu.Length - 2) - ZongTi.takuachangdu(ZongTi.takuachangdu.Length - 3) + ZhuLanDiaoGan.rightLan.b
         dPa2 = Drawpicture.LiMianZuoBiao_Z(READWRITE.LXJH, dPa1) + ZhuLanDiaoGan.rightLan.h2
         dPa3 = ZongTi.arrMaoGuDian(0, 0) + BanJin - ZongTi.takuachangdu(ZongTi.takuachangdu.Length - 2)
@@ -383,7 +389,7 @@ Partial Module CreateSBAStructure
             Call UnitContrInfo.ParabolicEquation(dPa1, dPa2, dPa3, dPb2, dPb3, dQ)
             ReDim JiaJingLiang.strNoLength(ZhuLanDiaoGan.rightLan.danyuanhuafen)
             For i = 1 To ZhuLanDiaoGan.rightLan.danyuanhuafen
-                JiaJingLiang.strNoLength(i) = ZongTi.takuachangdu(1) / ZhuLanDiaoGan.rightLan.danyuanhuafen
+                JiaJingLiang.strNoLength(i) = ZongTi.takuachangdu(ZongTi.takuachangdu.Length - 3) / ZhuLanDiaoGan.rightLan.danyuanhuafen
             Next
         End If
 
