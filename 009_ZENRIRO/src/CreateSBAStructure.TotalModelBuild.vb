@@ -706,7 +706,7 @@ Partial Module CreateSBAStructure
             FQMXDYXXI(kk + AFJED, 1) = 2
             FQMXDYXXI(kk + AFJED, 2) = 0
             FQMXDYXXI(kk + AFJED, 3) = 0
-            FQMXDYXXD(kk + AFJED, 1) = cailiao.ComputerJieMianDiBuKuan(JEOR(JEOR(AJED - 1, 1), 4))
+            FQMXDYXXD(kk + AFJED, 1) = cailiao.ComputerJieMianDiBuKuan(If(kk = 1, JEOR(1, 3), JEOR(If(kk = ZhiZuoCount, AJED, ChaZhiZuoLiangJieDian(ZhiChengDianX(kk)) - 1), 4)))
             FQMXDYXXD(kk + AFJED, 2) = FQMXDYXXD(kk + AFJED, 1)
 
         Next
@@ -837,8 +837,8 @@ Partial Module CreateSBAStructure
             FQMXDYXXI(1 + AFJED, 2) = 0
             FQMXDYXXI(1 + AFJED, 3) = 0
 
-            FQMXDYXXD(1 + AFJED, 1) = ZongTi.arrMaoGuDian(0, 2)
-            FQMXDYXXD(1 + AFJED, 2) = ZongTi.arrMaoGuDian(0, 2)
+            FQMXDYXXD(1 + AFJED, 1) = ZongTi.arrMaoGuDian(1, 2)
+            FQMXDYXXD(1 + AFJED, 2) = ZongTi.arrMaoGuDian(1, 2)
 
             AFJED += 1
 
@@ -1192,16 +1192,6 @@ Partial Module CreateSBAStructure
                         LSDYXXD(kk + 1 + JSCB, 1) = LSDYXXD(kk + JSCB, 2)
                     End If
 
-                    If kk = strNoLength.Length - 2 Then
-
-                        LSDYXXD(kk + 1 + JSCB, 1) = ZhuLanDiaoGan.arrMidLan(k).d2
-
-                    Else
-
-                        LSDYXXD(kk + 1 + JSCB, 1) = LSDYXXD(kk + JSCB, 2)
-
-                    End If
-
 
                     ' The exact-equality case applies only when a start point falls exactly on
                     ' ParaX2. Otherwise the end value moves by half the fraction zongy / zongruhan
@@ -1279,7 +1269,7 @@ Partial Module CreateSBAStructure
             ReDim strNoLength(ZhuLanDiaoGan.rightLan.danyuanhuafen)
 
             For kk = 1 To ZhuLanDiaoGan.rightLan.danyuanhuafen
-                strNoLength(kk) = ZongTi.takuachangdu(1) / ZhuLanDiaoGan.rightLan.danyuanhuafen
+                strNoLength(kk) = ZongTi.takuachangdu(ZongTi.takuachangdu.Length - 3) / ZhuLanDiaoGan.rightLan.danyuanhuafen
             Next
 
         End If
@@ -1398,6 +1388,8 @@ Partial Module CreateSBAStructure
             LSDYXXD(kk + 1 + JSCB, 4) = 0.0
 
         Next
+
+        Dim youLanJky As Double = (linshiy(strNoLength.Length - 2) - linshiy(strNoLength.Length - 1)) / (LinshiX(strNoLength.Length - 1) - LinshiX(strNoLength.Length - 2))
 
         JSCB = JSCB + strNoLength.Length - 1
         wulabshu = wulabshu + strNoLength.Length - 1
@@ -1603,15 +1595,16 @@ Partial Module CreateSBAStructure
                 Next
 
                 JieMianDyXXI = JieMianData.ZhuLanJieMian(ZhuLanDiaoGan.arrMidLan(kk).diaoganbanjing)
+                Dim kaikouJuLi As Double = Double.MaxValue
 
                 For ii = 0 To strNoLength.Length - 3
 
                     JEOR(AJED + AFJED + ii + 1 + JSCB, 1) = lasuozhongjduanbianhao(kk, ii)
 
-                    ' This needs an exact floating-point match with ParaX2. If no point matches,
-                    ' kaikoujiedian keeps whatever it already held.
-                    If ParaX2 = LinshiX(ii + 1) Then
+                    ' The point whose x lies nearest ParaX2 gives kaikoujiedian.
+                    If Math.Abs(ParaX2 - LinshiX(ii + 1)) < kaikouJuLi Then
 
+                        kaikouJuLi = Math.Abs(ParaX2 - LinshiX(ii + 1))
                         kaikoujiedian = JEOR(AJED + AFJED + ii + 1 + JSCB, 1)
 
                     End If
@@ -1998,7 +1991,7 @@ Partial Module CreateSBAStructure
 
         If ZongTi.typeMaoGu = 1 Then
 
-            Jky = (linshiy(strNoLength.Length - 2) - linshiy(strNoLength.Length - 1)) / (LinshiX(strNoLength.Length - 1) - LinshiX(strNoLength.Length - 2))
+            Jky = youLanJky
 
             Jita = Math.Atan(Jky)
 
@@ -2007,8 +2000,7 @@ Partial Module CreateSBAStructure
             Jicita1 = (Math.PI / 2) - Jicita1
 
             ' Same form as the left side: Jicita = (θ + Jita) / 2. θ is the right back-stay angle,
-            ' and Jita comes from the last two points of linshiy and LinshiX as the preceding
-            ' blocks left them.
+            ' and Jita comes from the last two points of the right cable.
             Jicita = (Jicita1 + (Math.PI / 2) + Jita) / 2 - Jicita1
 
             Jicitax = Math.Cos(Jicita)
