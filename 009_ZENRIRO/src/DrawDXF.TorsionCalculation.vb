@@ -34,6 +34,7 @@ Partial Module DrawDXF
             Exit Function
         End If
         BackupEle_ST()
+        Dim bak As Boolean = True
         LISANFA = 1
         SolidGJ = 0
         SHITIDYCC = cc
@@ -89,6 +90,7 @@ Partial Module DrawDXF
         If JEOR(NE, 3) <> JEOR(NE, 4) Then
             If JVS(JEOR(NE, 3)) <> JVS(JEOR(NE, 4)) Then
                 MsgBox(NE & " 单元两端号截面不相似无法计算抗扭惯矩！请检查数据!")
+                RestoreEle_ST()
                 Exit Function
             End If
             i = LeiJi(JEOR(NE, 3), JVS)
@@ -153,11 +155,13 @@ Partial Module DrawDXF
         End If
         ' Puts the original model back before the result is recorded.
         RestoreEle_ST()
+        bak = False
         KNJ_n = KNJ_n + 1
         ' KNJ_n increases on every call, so the key is always new.
         JD_cal.Add(KNJ_n, KangNiuJiSuan)
         If KangNiuJiSuan <> 0 Then Exit Function
 200:
+        If bak Then RestoreEle_ST()
         MsgBox(JDID & "号桥面系节段扭惯矩计算有误！", , TileName)
     End Function
     ''' <summary>
@@ -169,6 +173,7 @@ Partial Module DrawDXF
         IsGetData = False
         initialize()
         BackupEle_ST()
+        Dim bak As Boolean = True
         KangNiuJiSuan = 0.0#
         On Error GoTo 200
         Dim sn As Double = dl, h As Double
@@ -196,6 +201,7 @@ Partial Module DrawDXF
         If JEOR(NE, 3) <> JEOR(NE, 4) Then
             If JVS(JEOR(NE, 3)) <> JVS(JEOR(NE, 4)) Then
                 MsgBox(NE & " 单元两端号截面不相似无法计算抗扭惯矩！请检查数据!")
+                RestoreEle_ST()
                 Exit Function
             End If
             i = LeiJi(JEOR(NE, 3), JVS)
@@ -256,11 +262,13 @@ Partial Module DrawDXF
             tudw.ShowDialog()
         End If
         RestoreEle_ST()
+        bak = False
         ' Runs after RestoreEle_ST, so it reads the original table. Dictionary.Add throws on a
         ' repeated section number, and that error goes to label 200.
         JM_cal.Add(JEOR(NE, 3), KangNiuJiSuan)
         If KangNiuJiSuan <> 0 Then Exit Function
 200:
+        If bak Then RestoreEle_ST()
         MsgBox(JDID & "号桥面系节段扭惯矩计算有误！", , TileName)
     End Function
     ''' <summary>
