@@ -614,8 +614,8 @@ Partial Module Common
                 If max < JiemianTX(i, 2 + j) Then max = JiemianTX(i, 2 + j)
             Next j
         Next i
-        Xmin = 1000
-        Xmax = -1000
+        Xmin = Single.MaxValue
+        Xmax = Single.MinValue
         If m = 0 Then  '全截面
             For i = 1 To XIANSHU
                 For j = 0 To 2 Step 2
@@ -643,6 +643,7 @@ Partial Module Common
             Next i
         End If
         ' If no endpoint qualifies, the result is -1000 - 1000 = -2000.
+        If Xmin > Xmax Then Xmin = 1000 : Xmax = -1000
         BB = Xmax - Xmin
         JieMianKuanDuL = BB
     End Function

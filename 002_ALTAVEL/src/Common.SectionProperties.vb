@@ -25,9 +25,9 @@ Partial Module Common
             End If '画内力包络图
         Else
             If ij = 1 Then
-                Call lgxHDM(row1, col1, hxfdbh, Nmax, 1)
+                Call lgxHDM(row1, col1, hxfdbh, Nmax, Mi)
             Else   '剪力
-                Call lgxHDM(row2, col2, hxfdbh, Qmax, 1)
+                Call lgxHDM(row2, col2, hxfdbh, Qmax, Mi)
             End If
         End If
         ss1 = 1000 : ss2 = -1000
@@ -37,7 +37,7 @@ Partial Module Common
                 If ss2 < JiemianTX(j, 2 + k) Then ss2 = JiemianTX(j, 2 + k)
             Next
         Next
-        ss3 = 1000 : Xmax = -1000
+        ss3 = Single.MaxValue : Xmax = Single.MinValue
         ' With ZBJIEMIANYN set, only every fourth line is scanned for x.
         If ZBJIEMIANYN Then
             j = 4
@@ -71,7 +71,8 @@ Partial Module Common
                 Next
             Next
         End If
-        ' If no endpoint qualifies, the starting values remain and the width is -2000.
+        ' If no endpoint qualifies, the width is -1000 - 1000 = -2000.
+        If ss3 > Xmax Then ss3 = 1000 : Xmax = -1000
         JieMianKuanDu = Xmax - ss3
     End Function
     Sub SectionCoordinate(ByRef Jmhao As Integer, ByRef Hxfds As Integer)

@@ -282,9 +282,9 @@ lb1:
             ADDFQMX(NE, ij)
         Else
             If ij = 1 Then
-                lgxHDM(row1, col1, hxfdbh, Nmax, 1)
+                lgxHDM(row1, col1, hxfdbh, Nmax, Mi)
             Else
-                lgxHDM(row2, col2, hxfdbh, Qmax, 1)
+                lgxHDM(row2, col2, hxfdbh, Qmax, Mi)
             End If
         End If
         ymax = -1000.0#
@@ -301,8 +301,8 @@ lb1:
                 fd = fd + 2
             Loop
         Next nn
-        X = 1000.0#
-        Xmax = -1000.0#
+        X = Double.MaxValue
+        Xmax = Double.MinValue
         If ZBJIEMIANYN Then fd = 4 Else fd = 1
         If m = 0 Then
             ' The Step value is read once when the loop starts. Reusing fd inside the loop as the
@@ -353,6 +353,10 @@ lb1:
             End If
         End If
         ' When no point qualifies, the result is -1000 - 1000 = -2000.
+        If X > Xmax Then
+            X = 1000.0#
+            Xmax = -1000.0#
+        End If
         JieMianKuanDu = Xmax - X
     End Function
     '//////////////////////////////////////////////////////////////////////////////////////////////////

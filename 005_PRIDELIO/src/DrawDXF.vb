@@ -553,8 +553,8 @@ Module DrawDXF
                 If ymax < JiemianTX(i, 2 + j) Then ymax = JiemianTX(i, 2 + j)
             Next
         Next i
-        Xmin = 1000.0#
-        Xmax = -1000.0#
+        Xmin = Double.MaxValue
+        Xmax = Double.MinValue
 
         If m = 0 Then
             For i = 1 To XIANSHU
@@ -587,6 +587,7 @@ Module DrawDXF
         End If
         ' If no end point falls in the band, the width is -1000 - 1000 = -2000. Xmax is also
         ' returned to the caller.
+        If Xmin > Xmax Then Xmin = 1000.0# : Xmax = -1000.0#
         JieMianKuanDuL = Xmax - Xmin
     End Function
     Public Sub JiaoDian2Line(ByRef X As Double, ByRef Y As Double, x1 As Double, y1 As Double, x2 As Double, Y2 As Double,

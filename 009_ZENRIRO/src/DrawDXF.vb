@@ -379,9 +379,9 @@ NextLine:
             End If
         Else
             If ij = 1 Then
-                lgxHDM(Drawpicture.row1, Drawpicture.col1, hxfdbh, Drawpicture.Nmax, 1)
+                lgxHDM(Drawpicture.row1, Drawpicture.col1, hxfdbh, Drawpicture.Nmax, Drawpicture.Mi)
             Else
-                lgxHDM(Drawpicture.row2, Drawpicture.col2, hxfdbh, Drawpicture.Qmax, 1)
+                lgxHDM(Drawpicture.row2, Drawpicture.col2, hxfdbh, Drawpicture.Qmax, Drawpicture.Mi)
             End If
         End If
         Dim i, c As Integer
@@ -399,8 +399,8 @@ NextLine:
                 End If
             Next
         Next
-        xmin = 1000
-        Xmax = -1000
+        xmin = Double.MaxValue
+        Xmax = Double.MinValue
         If m = 0 Then
             For i = 1 To Drawpicture.XIANSHU
                 For c = 0 To 2 Step 2
@@ -440,6 +440,10 @@ NextLine:
             Next
         End If
         ' If no point passes the height filter, the result is -1000 - 1000 = -2000.
+        If xmin > Xmax Then
+            xmin = 1000
+            Xmax = -1000
+        End If
         JieMianKuanDu = Xmax - xmin
     End Function
 
@@ -469,6 +473,11 @@ NextLine:
         Dim k1 As Double = (x2 - x1) / (Y2 - y1)
         Dim k2 As Double = (y4 - y3) / (x4 - x3)
         kk = k1 * k2
+        If Math.Abs(1 - kk) < 0.000001 Then
+            X = -999
+            Y = -999
+            Exit Sub
+        End If
         Y = (y3 + (x1 - x3) * k2 - y1 * kk) / (1 - kk)
         X = x1 + (Y - y1) * k1
     End Sub
