@@ -119,7 +119,7 @@ Public Class Dxf
 
         ' This sets the dimension offset and marker size at 2% of the view's x span. For example,
         ' a span of 12 gives 0.24.
-        delta = 0.02 * (XmaxA(1) - XminA(1))
+        delta = 0.02 * (XmaxA(2) - XminA(2))
         dim3(1) = xx4 - xx1
         DrawDIM(2, p, e, 1, xx1, yy4 + delta, dim3, 0)
         dim3(1) = xx2 - xx3
@@ -338,7 +338,7 @@ L1:     MsgBox("输入数据有误 !", 0, TileName)
             delta = CDbl(Text3.Text)
 
             JieMianShow = CInt(Text5.Text)
-            If JieMianShow < 0 Or JieMianShow > JS0 Then
+            If JieMianShow < 1 Or JieMianShow > JS0 Then
                 MsgBox("截面号" & JieMianShow & "不在有效范围(1～" & JS0 & ")", 0, TileName) : Exit Sub
             End If
             ReDim JiemianTX(XIANSHU, 4)
@@ -395,6 +395,7 @@ L1:     MsgBox("输入数据有误 !", 0, TileName)
                                 JieMianLineTZ()
                                 Dim MyDll5 As PRIDELIO.MyDll = New PRIDELIO.MyDll
                                 MyDll5.CHANGEDXF2(dxfsign, JieMianShow, XIANSHU, JS0, JBV0, JVS, SSC, JiemianTX)
+                                Exit For
                             End If
                             If ans = MsgBoxResult.No Then
                                 Exit Sub
@@ -433,6 +434,7 @@ L1:     MsgBox("输入数据有误 !", 0, TileName)
         ' This buffer holds 2000 segments in all. Each circle adds 12 and each arc 6, and going
         ' past the limit raises an error handled at L0.
         Dim JiemianTX3(2000, 6) As Double
+        Dim xs0 As Integer = XIANSHU
 
         f = FreeFile()
         FileOpen(f, FileStr, OpenMode.Input)
@@ -562,7 +564,8 @@ L1:     MsgBox("输入数据有误 !", 0, TileName)
         For i = 1 To XIANSHU : For k = 1 To 4 : JiemianTX(i, k) = JiemianTX3(i, k) : Next : Next
 
         Exit Sub
-L0:     MsgBox("DXF文件数据有误 ！ 换一个文件再试 ！", 0, TileName)
+L0:     FileClose(f) : XIANSHU = xs0
+        MsgBox("DXF文件数据有误 ！ 换一个文件再试 ！", 0, TileName)
     End Sub
     Private Sub JIEMIANBIAN_CellClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles JIEMIANBIAN.CellClick
         ' col2 holds the 1-based grid row, matching JiemianTX row numbering.
