@@ -655,6 +655,7 @@ Public Class Gangliangjieduan
         GLtbDiB.Text = "T,10,0.3,0.2,0.04,0.05,0"
         GLtbWDB.Text = "I,10,0.3,0.05,1"
         GLtbWFB.Text = "U,2,0.3,0.3,0.4,0.02,0.03,1"
+        GLtbZFB.Text = "U,3,0.3,0.3,0.4,0.02,0.03,1"
     End Sub
 
     ''' <summary>
