@@ -28,8 +28,8 @@ Module JieMianData
     Public AJS0 As Integer, AJBV0 As Integer, ASSC(,) As Double, ATSSC(,) As Double, AJVS() As Double, XB() As Double, YB() As Double
     Public Issave As Boolean = False
     ''' <summary>
-    ''' HeBingJieMian sets this to the kept section that a later section duplicated, or 0 when
-    ''' nothing was merged. The add functions return it instead of the new section number.
+    ''' HeBingJieMian sets this to the kept section that the last section duplicated, or 0 when
+    ''' the last section was kept. The add functions return it instead of the new section number.
     ''' </summary>
     Public HBJMBL As Integer '合并截面时使用
     ''' <summary>复制截面</summary>
@@ -134,13 +134,13 @@ Module JieMianData
                             Next
 
                         Next
-                        ' HBJMBL ends as the last kept section found with a duplicate during this
-                        ' pass.
-                        HBJMBL = JieMianHao
+                        ' HBJMBL ends as the packed number of the kept section that the last
+                        ' section duplicates.
+                        If j = JS0 Then HBJMBL = JiaoDu
                         adjug2(j) = True                                   'adjug2(j)=True表示此截面号为重复截面号
                     End If
-                Next
 end1:
+                Next
                 ' SSCB is a separate array, and Dot2, the sum of kept counts so far, never exceeds
                 ' iP1. The kept outlines therefore pack toward the front in their original order.
                 If Dot2 <= iP1 Then													   'SSCB()、JVSB()用于存放不重复的截面信息
@@ -771,7 +771,7 @@ end1:
         For i = 1 To BB2
             SS = 0
             For Dot = 1 To i
-                SS = SS + ponits2(i)
+                SS = SS + ponits2(Dot)
             Next
             XB(6 + (i - 1) * 4) = XB(4)
             YB(6 + (i - 1) * 4) = f - W1 / 2 - b - SS
@@ -797,7 +797,7 @@ end1:
         For i = 1 To BB1
             S = 0
             For Dot = 1 To i
-                S = S + points(i)
+                S = S + points(Dot)
             Next
             XB(16 + (BB2 - 1) * 4 + (i - 1) * 4) = -h / 2 + e + S
             YB(16 + (BB2 - 1) * 4 + (i - 1) * 4) = 0
@@ -815,7 +815,7 @@ end1:
         For i = 1 To BB1
             S = 0
             For Dot = 1 To i
-                S = S + points(i)
+                S = S + points(Dot)
             Next
             XB(2 * (6 + 2 * BB2 + 2 * BB1) + 2 + (i - 1) * 4) = -(h / 2 - e - S)
             YB(2 * (6 + 2 * BB2 + 2 * BB1) + 2 + (i - 1) * 4) = YB(1)
@@ -841,7 +841,7 @@ end1:
         For i = 1 To BB2
             SS = 0
             For Dot = 1 To i
-                SS = SS + ponits2(i)
+                SS = SS + ponits2(Dot)
             Next
             XB(2 * (6 + 2 * BB2 + 2 * BB1) + 11 + (BB1 - 1) * 4 + i * 4 - 3) = h / 2 - W2 / 2
             YB(2 * (6 + 2 * BB2 + 2 * BB1) + 11 + (BB1 - 1) * 4 + i * 4 - 3) = f - W1 / 2 - b - SS
@@ -1202,7 +1202,7 @@ aa:
                 Next
                 Yz1 = SSC(2, Dot + 1) - SSC(2, Dot + 28)
                 z = SSC(1, Dot + 1) - SSC(1, Dot + 28)
-                If z + b > -1.0E-07 And Yz1 - b < 0.000001 Then
+                If Math.Abs(z + b) < 0.0000001 And Math.Abs(Yz1 - b) < 0.000001 Then
                     Return JS1
                 End If
             End If
