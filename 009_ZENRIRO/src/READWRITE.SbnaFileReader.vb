@@ -343,7 +343,7 @@ Partial Module READWRITE
             L = Len(STR)
             KJLGJM = Mid(STR, L - 4, 5)
             STR = LineInput(F) : STR = LineInput(F)
-            ReDim KJLGXXSTR(KJLGJM), KJLGXXI(KJLGJM, 2), KJLGXXD(JED + FJED, 11)
+            ReDim KJLGXXSTR(KJLGJM), KJLGXXI(KJLGJM, 2), KJLGXXD(Math.Max(KJLGJM, JED + FJED), 11)
             For I = 1 To KJLGJM
                 Input(F, L) '14
                 Input(F, KJLGXXI(I, 0))
