@@ -401,9 +401,8 @@ L1000:      While InStr(STR1, "空间支撑杆件总数") = 0
                 KJLGJM = CInt(Mid(STR1, ND - 4, 5))
                 STR1 = LineInput(F)
                 STR1 = LineInput(F)
-                ' KJLGXXD is sized by element count but filled by group number, so KJLGJM above
-                ' JED+FJED fails.
-                ReDim KJLGXXSTR(KJLGJM), KJLGXXI(KJLGJM, 2), KJLGXXD(JED + FJED, 11)
+                ' KJLGXXD is filled by group number, so it holds at least KJLGJM rows.
+                ReDim KJLGXXSTR(KJLGJM), KJLGXXI(KJLGJM, 2), KJLGXXD(Math.Max(KJLGJM, JED + FJED), 11)
                 For I = 1 To KJLGJM
                     Input(F, ND)
                     Input(F, KJLGXXI(I, 0))

@@ -997,7 +997,7 @@ Partial Module READWRITE2D
             STR = LineInput(F)
             ReDim KJLGXXSTR(KJLGJM)
             ReDim KJLGXXI(KJLGJM, 2)
-            ReDim KJLGXXD(JED + FJED, 11)
+            ReDim KJLGXXD(Math.Max(KJLGJM, JED + FJED), 11)
             For I = 1 To KJLGJM
                 Input(F, K)
                 Input(F, KJLGXXI(I, 0))

@@ -259,8 +259,8 @@ LineOpenError:
             Line1 = LineInput(F) : N = Len(Line1) : KJLGJM = CInt(Mid(Line1, N - 4, 5))
             Line1 = LineInput(F) : Line1 = LineInput(F)
             ReDim KJLGXXSTR(KJLGJM), KJLGXXI(KJLGJM, 2)
-            ' Rows are indexed up to KJLGJM, so KJLGJM must not exceed JED + FJED.
-            ReDim KJLGXXD(JED + FJED, 11)
+            ' Rows are indexed up to KJLGJM, so the table holds at least KJLGJM rows.
+            ReDim KJLGXXD(Math.Max(KJLGJM, JED + FJED), 11)
             For J1 = 1 To KJLGJM
                 Input(F, N) : Input(F, KJLGXXI(J1, 0)) : Input(F, KJLGXXI(J1, 1)) : Input(F, KJLGXXI(J1, 2))
                 For I = 0 To 11

@@ -370,9 +370,9 @@ Partial Module READWRITE
             s = LineInput(F)
             ReDim KJLGXXSTR(KJLGJM)
             ReDim KJLGXXI(KJLGJM, 2)
-            ' Rows are filled up to KJLGJM, so KJLGJM greater than JED + FJED raises an error.
+            ' Rows are filled up to KJLGJM, and each table here is sized to that count.
             ' Each row carries twelve reals in columns 0 to 11.
-            ReDim KJLGXXD(JED + FJED, 11)
+            ReDim KJLGXXD(KJLGJM, 11)
             For i = 1 To KJLGJM
                 Input(F, k)
                 Input(F, KJLGXXI(i, 0))
