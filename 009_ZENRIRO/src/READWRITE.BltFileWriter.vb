@@ -369,7 +369,7 @@ Partial Module READWRITE
                 PrintLine(F, " ")
                 PrintLine(F, " 序号        桩号        支距      桥面距        量值 方向(1:顺桥；2:横桥；3:竖桥；)")
                 For I = 1 To JZZLS(K)
-                    PrintLine(F, FORMATI(K, 5) & FORMATR(JZZLXXD(I, 0, K), 12, 4) & FORMATR(JZZLXXD(I, 1, K), 12, 4) & _
+                    PrintLine(F, FORMATI(I, 5) & FORMATR(JZZLXXD(I, 0, K), 12, 4) & FORMATR(JZZLXXD(I, 1, K), 12, 4) & _
                               FORMATR(JZZLXXD(I, 2, K), 12, 4) & FORMATR(JZZLXXD(I, 3, K), 12, 3) & _
                               FORMATI(JZZLXXI(I, K), 5))
                 Next I
