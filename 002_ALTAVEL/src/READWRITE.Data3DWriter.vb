@@ -22,11 +22,10 @@ Partial Module READWRITE
             If Mid$(DESCRIB, I, 1) = "v" Or Mid$(DESCRIB, I, 1) = "V" Then Exit For
         Next I
 
-        ' Truncation happens only when the match lies before Len - 3. A match exactly at Len - 3,
-        ' no match, or a title shorter than 4 characters leaves it whole. Example: "ABC V12345"
-        ' (length 10) has V at 5, and 5 < 7, so the title becomes "ABC ". This changes the shared
-        ' DESCRIB itself.
-        If I < Len(DESCRIB) - 3 Then DESCRIB = Mid$(DESCRIB, 1, I - 1)
+        ' Truncation happens only when a match was found, up to Len - 3. No match, or a title
+        ' shorter than 4 characters leaves it whole. Example: "ABC V12345" (length 10) has V at 5,
+        ' so the title becomes "ABC ". This changes the shared DESCRIB itself.
+        If I <= Len(DESCRIB) - 3 Then DESCRIB = Mid$(DESCRIB, 1, I - 1)
         ' Caps the stored title at 70 characters, again in DESCRIB itself.
         DESCRIB = Mid$(DESCRIB, 1, 70)
         PrintLine(IF0, "                   # 标题(ALTAVEL) #  " + Vision)

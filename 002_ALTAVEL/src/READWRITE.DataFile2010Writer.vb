@@ -32,10 +32,10 @@ Partial Module READWRITE
                 Exit For
             End If
         Next I1
-        ' Truncates only when the letter sits before position Len-3. "Bridge v2 test data" (19
-        ' chars) finds "v" at 8 and keeps "Bridge ". "Overpass" finds "v" at 2 and keeps only "O".
-        ' A leading "v" leaves an empty description.
-        If I1 < Len(DESCRIB) - 3 Then
+        ' Truncates only when the letter sits at or before position Len-3. "Bridge v2 test data"
+        ' (19 chars) finds "v" at 8 and keeps "Bridge ". "Overpass" finds "v" at 2 and keeps only
+        ' "O". A leading "v" leaves an empty description.
+        If I1 <= Len(DESCRIB) - 3 Then
             DESCRIB = Mid(DESCRIB, 1, I1 - 1)
         End If
         ' DESCRIB is the shared value, so the truncation and the 70-character cap stay after

@@ -16,9 +16,8 @@ Partial Module READWRITE
             If Mid(DESCRIB, I, 1) = "v" Or Mid(DESCRIB, I, 1) = "V" Then Exit For
         Next I
         ' Cut the description just before that letter. This changes DESCRIB itself, not only the
-        ' saved text. A match at exactly Len - 3 is not cut, and a match at position 1 leaves it
-        ' empty.
-        If I < Len(DESCRIB) - 3 Then DESCRIB = Mid(DESCRIB, 1, I - 1)
+        ' saved text. A match at position 1 leaves it empty.
+        If I <= Len(DESCRIB) - 3 Then DESCRIB = Mid(DESCRIB, 1, I - 1)
         ' Keep at most 70 characters. Shorter text passes unchanged.
         DESCRIB = Mid(DESCRIB, 1, 70)
         PrintLine(F, "                   # 标题(ALTAVEL) #" & version)

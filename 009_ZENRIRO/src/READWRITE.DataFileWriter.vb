@@ -15,7 +15,7 @@ Partial Module READWRITE
         For K = j1 To Len(DESCRIB) - 3
             If Mid(DESCRIB, K, 1) = "v" Or Mid(DESCRIB, K, 1) = "V" Then Exit For
         Next K
-        If K < Len(DESCRIB) - 3 Then
+        If K <= Len(DESCRIB) - 3 Then
             DESCRIB = Mid(DESCRIB, 1, K - 1)
         End If
         DESCRIB = Mid(DESCRIB, 1, 70)
@@ -382,7 +382,7 @@ Partial Module READWRITE
                 PrintLine(F, " ")
                 PrintLine(F, " 序号        桩号        支距      桥面距        量值 方向(1:顺桥；2:横桥；3:竖桥；)")
                 For I = 1 To JZZLS(K)
-                    PrintLine(F, FORMATI(K, 5) & FORMATR(JZZLXXD(I, 0, K), 12, 4) & FORMATR(JZZLXXD(I, 1, K), 12, 4) & FORMATR(JZZLXXD(I, 2, K), 12, 4) & FORMATR(JZZLXXD(I, 3, K), 12, 3) & FORMATI(JZZLXXI(I, K), 5))
+                    PrintLine(F, FORMATI(I, 5) & FORMATR(JZZLXXD(I, 0, K), 12, 4) & FORMATR(JZZLXXD(I, 1, K), 12, 4) & FORMATR(JZZLXXD(I, 2, K), 12, 4) & FORMATR(JZZLXXD(I, 3, K), 12, 3) & FORMATI(JZZLXXI(I, K), 5))
                 Next I
             End If
             If QCHZS(K) > 0 Then
