@@ -262,8 +262,8 @@ Module KNJS
         End If
 
         If ELE_ST.SSCL IsNot Nothing Then
-            ReDim SSCL(SSCL.Length - 1)
-            For i As Integer = 0 To SSCL.Length - 1
+            ReDim SSCL(ELE_ST.SSCL.Length - 1)
+            For i As Integer = 0 To ELE_ST.SSCL.Length - 1
                 SSCL(i) = ELE_ST.SSCL(i)
             Next
         End If

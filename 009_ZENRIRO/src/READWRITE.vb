@@ -260,12 +260,11 @@ Partial Module READWRITE
         End If
 
         If Not ELE_ST.QMXHLCL Is Nothing Then
-            ' Nothing is restored unless the live QMXHLCL exists. Its length, not the backup's,
-            ' sets how many entries are copied back, so a shorter backup makes the loop throw
-            ' IndexOutOfRangeException.
-            If Not QMXHLCL Is Nothing Then
-                ReDim QMXHLCL(QMXHLCL.Length - 1)
-                For i = 0 To QMXHLCL.Length - 1
+            ' The backup's length sets how many entries are copied back, whatever the iterative
+            ' run left in the live QMXHLCL.
+            If Not ELE_ST.QMXHLCL Is Nothing Then
+                ReDim QMXHLCL(ELE_ST.QMXHLCL.Length - 1)
+                For i = 0 To ELE_ST.QMXHLCL.Length - 1
                     QMXHLCL(i) = ELE_ST.QMXHLCL(i)
                 Next
             End If
@@ -280,10 +279,10 @@ Partial Module READWRITE
             Next
         End If
         If Not ELE_ST.QMXHLZH Is Nothing Then
-            ' The length comes from the live QMXHLZH, so it must exist and be no longer than the
-            ' backup; SSCL below follows the same rule.
-            ReDim QMXHLZH(QMXHLZH.Length - 1)
-            For i = 0 To QMXHLZH.Length - 1
+            ' The length comes from the backup, so the live QMXHLZH returns to its saved size;
+            ' SSCL below follows the same rule.
+            ReDim QMXHLZH(ELE_ST.QMXHLZH.Length - 1)
+            For i = 0 To ELE_ST.QMXHLZH.Length - 1
                 QMXHLZH(i) = ELE_ST.QMXHLZH(i)
             Next
         End If
@@ -308,8 +307,8 @@ Partial Module READWRITE
         End If
         '2014-9-13
         If Not ELE_ST.SSCL Is Nothing Then
-            ReDim SSCL(SSCL.Length - 1)
-            For i = 0 To SSCL.Length - 1
+            ReDim SSCL(ELE_ST.SSCL.Length - 1)
+            For i = 0 To ELE_ST.SSCL.Length - 1
                 SSCL(i) = ELE_ST.SSCL(i)
             Next
         End If
