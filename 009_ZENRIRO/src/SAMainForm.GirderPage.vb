@@ -23,7 +23,9 @@ Partial Public Class SAMainForm
 
 
         ' Fields are written one by one before later checks run, so a failed save can leave some
-        ' of them changed. Only the mark set at the end records the segment as complete.
+        ' of them changed. Only the mark, cleared here and set again at the end, records the
+        ' segment as complete.
+        arrRecordGangxiangID(CInt(JJLcbBianhao.Text)) = 0
         GangXiangLiangData.arrGangxiangID(CInt(JJLcbBianhao.Text)).cailiaoid = JJLcbCailiaohao.Text
 
         If JJLtbName.Text = "" Then
@@ -48,7 +50,7 @@ Partial Public Class SAMainForm
 
         If JJLckjiemian.Checked = True Then
             GangXiangLiangData.arrGangxiangID(CInt(JJLcbBianhao.Text)).b_introtype = True
-            If JieMianData.JiSuanJieMianNeiYuan(Convert.ToInt32(JJLcbjiemianhao.Text)) <> 1 Then
+            If JJLcbjiemianhao.Text = "" OrElse JieMianData.JiSuanJieMianNeiYuan(Convert.ToInt32(JJLcbjiemianhao.Text)) <> 1 Then
                 MsgBox("梁截面不符合要求，请更改!", vbOKOnly, drawpicture.TileName)
                 Exit Sub
             End If
@@ -117,7 +119,7 @@ Partial Public Class SAMainForm
 
             ' The diaphragm section must fail the same test the girder section had to pass, which
             ' is the opposite condition.
-            If JieMianData.JiSuanJieMianNeiYuan(Convert.ToInt32(JJLHGBjiemianhao.Text)) = 1 Then
+            If JJLHGBjiemianhao.Text = "" OrElse JieMianData.JiSuanJieMianNeiYuan(Convert.ToInt32(JJLHGBjiemianhao.Text)) = 1 Then
                 MsgBox("横隔板截面不符合要求，请更改!", vbOKOnly, drawpicture.TileName)
                 Exit Sub
             End If
@@ -401,13 +403,13 @@ Partial Public Class SAMainForm
             For js = 1 To READWRITE.JS0
                 JJLcbjiemianhao.Items.Add(js)
             Next
-            JJLcbjiemianhao.SelectedIndex = tjiemian
+            If tjiemian < JJLcbjiemianhao.Items.Count Then JJLcbjiemianhao.SelectedIndex = tjiemian
 
             JJLHGBjiemianhao.Items.Clear()
             For jHGBjiemian = 1 To READWRITE.JS0
                 JJLHGBjiemianhao.Items.Add(jHGBjiemian)
             Next
-            JJLHGBjiemianhao.SelectedIndex = tHGBjiemian
+            If tHGBjiemian < JJLHGBjiemianhao.Items.Count Then JJLHGBjiemianhao.SelectedIndex = tHGBjiemian
 
         Else
             MsgBox("没有截面号!", vbOKOnly, drawpicture.TileName)

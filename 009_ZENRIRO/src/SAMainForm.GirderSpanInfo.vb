@@ -3,6 +3,7 @@ Partial Public Class SAMainForm
 
     Public Sub saveJJLInfo()
         saveerr2 = False    '保存过，则不能删除表格
+        arrRecordKua(CInt(JJLcbKuashu.Text)) = 0
         If JJLcbYouliang.SelectedIndex = 0 Then '跨有梁
             arrKua(CInt(JJLcbKuashu.Text)).youLiang = True
         Else

@@ -119,7 +119,8 @@ Partial Public Class SAMainForm
 
     ''' <summary>
     ''' Reverse of showTadun: stores the tower tab into TaDunData.arrTa and marks the tower as
-    ''' entered. saveerr stays False when a value is missing or not a number.
+    ''' entered; the mark is cleared first, so a failed save leaves the tower unmarked. saveerr
+    ''' stays False when a value is missing or not a number.
     ''' </summary>
     Private Sub saveTadun()
         Dim t As Integer, k As Integer, i As Integer
@@ -127,6 +128,7 @@ Partial Public Class SAMainForm
         saveerr = False
         Try
             t = Convert.ToInt32(TDcbTabianhao.Text)
+            arrRecordTa(t) = 0
             If TDrbtnM1.Checked Then arrTa(t).typeTaDun = 1 : tbB = {tbM1b1, tbM1b2, tbM1b3} : tbH = {tbM1h1, tbM1h2}
             If TDrbtnM2.Checked Then arrTa(t).typeTaDun = 2 : tbB = {tbM2b1, tbM2b2, tbM2b3, tbM2b4} : tbH = {tbM2h1, tbM2h2}
             If TDrbtnM3.Checked Then arrTa(t).typeTaDun = 3 : tbB = {tbM3b1, tbM3b2, tbM3b3, tbM3b4, tbM3b5} : tbH = {tbM3h1, tbM3h2}
