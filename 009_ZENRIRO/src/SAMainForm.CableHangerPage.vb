@@ -366,7 +366,7 @@ Partial Public Class SAMainForm
 			If Len(OUTPath) > 2 Then
 				If PictureNew = True Then
 					Call SRSIZE(XminA(0), YminA(0), XmaxA(0), YmaxA(0))
-					Call AdjustSIZE(TDpic1, XminA(0), YminA(0), XmaxA(0), YmaxA(0))
+					Call AdjustSIZE(sender, XminA(0), YminA(0), XmaxA(0), YmaxA(0))
 					PictureNew = False
 				End If
 				If key_code = 1 And is_mouse_move Then

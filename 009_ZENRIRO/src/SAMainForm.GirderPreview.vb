@@ -117,7 +117,7 @@ Partial Public Class SAMainForm
             If Microsoft.VisualBasic.Len(OUTPath) > 2 Then
                 If PictureNew = True Then
                     SRSIZE(XminA(0), YminA(0), XmaxA(0), YmaxA(0))
-                    AdjustSIZE(TDpic1, XminA(0), YminA(0), XmaxA(0), YmaxA(0))
+                    AdjustSIZE(sender, XminA(0), YminA(0), XmaxA(0), YmaxA(0))
                     PictureNew = False
                 End If
                 If key_code = 1 And is_mouse_move = True Then
