@@ -154,7 +154,7 @@ Partial Public Class SAMainForm
                 ZLDGtbm2koubanjing.Text = ZLDGtbm1koubanjing.Text
                 ZLDGtbm2koubanjing.Enabled = False
             End If
-        ElseIf ZLDGtabc.SelectedTab.Name = "ZLDGtbpgmid3" Or ZLDGtabc.SelectedTab.Name = "ZLDGtbpgmid1" Then
+        ElseIf ZLDGtabc.SelectedTab.Name = "ZLDGtbpgmid3" Then
             If ZongTi.taCount = 4 Then
                 ZLDGtbm3b1.Text = ZLDGtbm1b1.Text
                 ZLDGtbm3b1.Enabled = False
@@ -456,10 +456,11 @@ Partial Public Class SAMainForm
             For i = 1 To READWRITE.JS0
                 JJLHGBjiemianhao.Items.Add(i)
             Next i
-            ' The earlier position is restored. A saved -1 leaves nothing selected. The saved
-            ' index has to be below JS0, otherwise the assignment raises
-            ' ArgumentOutOfRangeException.
-            JJLHGBjiemianhao.SelectedIndex = sele
+            ' The earlier position is restored. A saved -1 leaves nothing selected. A saved
+            ' index at or above JS0 is not restored, so nothing is selected then.
+            If sele < READWRITE.JS0 Then
+                JJLHGBjiemianhao.SelectedIndex = sele
+            End If
         Else
             MsgBox("没有截面号!", , Drawpicture.TileName)
         End If

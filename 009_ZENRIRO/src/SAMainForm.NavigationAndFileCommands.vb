@@ -418,13 +418,14 @@ error1:
         Dim ii As Integer
         ii = JJLcbjiemianhao.SelectedIndex
         ' The list is rebuilt with section numbers 1 to JS0 on every press, and the previous index
-        ' is restored afterward. An index of -1 keeps the list with no selection.
+        ' is restored afterward when it is still below JS0. An index of -1 keeps the list with no
+        ' selection.
         If JS0 > 0 Then
             JJLcbjiemianhao.Items.Clear()
             For i As Integer = 1 To JS0
                 JJLcbjiemianhao.Items.Add(i)
             Next
-            JJLcbjiemianhao.SelectedIndex = ii
+            If ii < JS0 Then JJLcbjiemianhao.SelectedIndex = ii
         Else
             MsgBox("没有截面号!", , TileName)
         End If
