@@ -44,8 +44,10 @@ Partial Public Class SAMainForm
             End If
             ' The same file number is used again; this is possible only because the settings file
             ' was closed first.
+            Err.Clear()
             FileOpen(filenum, filename, OpenMode.Input)
-            READDATAFILE(filenum)    'ÒªÇó¶ÁÈë¹¤³ÌÊý¾ÝÎÄ¼þ
+            If Err.Number <> 0 Then MsgBox("数据文件打不开：" & filename, MsgBoxStyle.OkOnly, TileName) : Exit Sub
+            If Not READDATAFILE(filenum) Then MsgBox("数据文件错：" & filename, MsgBoxStyle.OkOnly, TileName) 'ÒªÇó¶ÁÈë¹¤³ÌÊý¾ÝÎÄ¼þ
             FileClose(filenum)
         End If
     End Sub
@@ -71,8 +73,9 @@ Partial Public Class SAMainForm
     End Sub
     Private Sub CmsPasteDo()
         Dim CLPBoardData As String = Clipboard.GetText()
-        ' Rows are split on carriage return only; cells within a row are split on tab below.
-        Dim RowData() As String = CLPBoardData.Split(ControlChars.Cr)
+        ' Rows are split on carriage return plus line feed or on a lone carriage return; cells are split on tab below.
+        If CLPBoardData.EndsWith(ControlChars.CrLf) Then CLPBoardData = CLPBoardData.Substring(0, CLPBoardData.Length - 2)
+        Dim RowData() As String = CLPBoardData.Split(New String() {ControlChars.CrLf, ControlChars.Cr}, StringSplitOptions.None)
         Dim SourceData As Object = ""
         Dim i As Integer, j As Integer
         On Error Resume Next
