@@ -179,7 +179,8 @@ Partial Public Class SAMainForm
 
     Private Sub ZTbtnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ZTbtnSave.Click
         ' The summed spans are added to this row 0 cell 0 value further down.
-        Dim totalKuaJing As Double = ZTdgv1.Rows(0).Cells(0).Value
+        Dim totalKuaJing As Double = 0
+        Double.TryParse(Convert.ToString(ZTdgv1.Rows(0).Cells(0).Value), totalKuaJing)
         Dim totalKuaBuZhi As Double = 0
 
         ' This list and kuaBuZhi are refilled before any check, so they change even when the input
@@ -290,7 +291,9 @@ Partial Public Class SAMainForm
         Else
             typeMaoGu = 2
             JJLtbPianyijuli.Enabled = True
-            LanGanChang = Convert.ToDouble(LianGanChangTBX.Text)
+            Dim lanGanChangValue As Double = 0
+            Double.TryParse(LianGanChangTBX.Text, lanGanChangValue)
+            LanGanChang = lanGanChangValue
             If LanGanChang <= 0 Then
                 MsgBox("散索鞍长度不能<=0!", , TileName)
                 Exit Sub
