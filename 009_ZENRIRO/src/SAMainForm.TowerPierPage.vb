@@ -170,8 +170,8 @@ Partial Public Class SAMainForm
             ' Only piers at or below taCount / 2 are mirrored. With 5 piers, the middle pier 3 is
             ' neither copied nor locked and is edited on its own.
             If ZongTi.taCount > 1 And Convert.ToInt32(TDcbTabianhao.Text) <= ZongTi.taCount / 2 Then
-                ' Pier n is copied to pier taCount + 1 - n, so pier 2 of 6 goes to pier 5. Only
-                ' piers 1 to 3 have a case, so pier 4 of 8 is not copied.
+                ' Pier n is copied to pier taCount + 1 - n, so pier 2 of 6 goes to pier 5. Piers
+                ' past 3 take the general case, so pier 4 of 8 goes to pier 5.
                 Select Case Convert.ToInt32(TDcbTabianhao.Text)
                     Case 1
                         CopyTaDun(Convert.ToInt32(TDcbTabianhao.Text), ZongTi.taCount)
@@ -179,6 +179,8 @@ Partial Public Class SAMainForm
                         CopyTaDun(Convert.ToInt32(TDcbTabianhao.Text), ZongTi.taCount - 1)
                     Case 3
                         CopyTaDun(Convert.ToInt32(TDcbTabianhao.Text), ZongTi.taCount - 2)
+                    Case Else
+                        CopyTaDun(Convert.ToInt32(TDcbTabianhao.Text), ZongTi.taCount + 1 - Convert.ToInt32(TDcbTabianhao.Text))
                 End Select
             End If
         End If
