@@ -380,19 +380,21 @@ Partial Public Class SAMainForm
                 ' DrawRectangle needs a positive width and height, so the corner and size are
                 ' built from whichever of the press and current points is smaller on each axis.
                 If key_code = 1 And is_mouse_move Then
+                    Using zoomPen As New Pen(Color.FromArgb(0, 255, 255))
                     If curEx - preEx > 0 Then
                         If curEy - preEy > 0 Then
-                            e.Graphics.DrawRectangle(New Pen(Color.FromArgb(0, 255, 255)), preEx, preEy, curEx - preEx, curEy - preEy)
+                            e.Graphics.DrawRectangle(zoomPen, preEx, preEy, curEx - preEx, curEy - preEy)
                         Else
-                            e.Graphics.DrawRectangle(New Pen(Color.FromArgb(0, 255, 255)), preEx, curEy, curEx - preEx, preEy - curEy)
+                            e.Graphics.DrawRectangle(zoomPen, preEx, curEy, curEx - preEx, preEy - curEy)
                         End If
                     Else
                         If curEy - preEy < 0 Then
-                            e.Graphics.DrawRectangle(New Pen(Color.FromArgb(0, 255, 255)), curEx, curEy, preEx - curEx, preEy - curEy)
+                            e.Graphics.DrawRectangle(zoomPen, curEx, curEy, preEx - curEx, preEy - curEy)
                         Else
-                            e.Graphics.DrawRectangle(New Pen(Color.FromArgb(0, 255, 255)), curEx, preEy, preEx - curEx, curEy - preEy)
+                            e.Graphics.DrawRectangle(zoomPen, curEx, preEy, preEx - curEx, curEy - preEy)
                         End If
                     End If
+                    End Using
                 End If
                 DrawPM(sender, e)
             End If
@@ -404,19 +406,21 @@ Partial Public Class SAMainForm
                     PictureNew = False
                 End If
                 If key_code = 1 And is_mouse_move Then
+                    Using zoomPen As New Pen(Color.FromArgb(0, 255, 255))
                     If curEx - preEx > 0 Then
                         If curEy - preEy > 0 Then
-                            e.Graphics.DrawRectangle(New Pen(Color.FromArgb(0, 255, 255)), preEx, preEy, curEx - preEx, curEy - preEy)
+                            e.Graphics.DrawRectangle(zoomPen, preEx, preEy, curEx - preEx, curEy - preEy)
                         Else
-                            e.Graphics.DrawRectangle(New Pen(Color.FromArgb(0, 255, 255)), preEx, curEy, curEx - preEx, preEy - curEy)
+                            e.Graphics.DrawRectangle(zoomPen, preEx, curEy, curEx - preEx, preEy - curEy)
                         End If
                     Else
                         If curEy - preEy < 0 Then
-                            e.Graphics.DrawRectangle(New Pen(Color.FromArgb(0, 255, 255)), curEx, curEy, preEx - curEx, preEy - curEy)
+                            e.Graphics.DrawRectangle(zoomPen, curEx, curEy, preEx - curEx, preEy - curEy)
                         Else
-                            e.Graphics.DrawRectangle(New Pen(Color.FromArgb(0, 255, 255)), curEx, preEy, preEx - curEx, curEy - preEy)
+                            e.Graphics.DrawRectangle(zoomPen, curEx, preEy, preEx - curEx, curEy - preEy)
                         End If
                     End If
+                    End Using
                 End If
                 DRAW(sender, e, DanYuanShow, ZhiDianShow, GangJinShow, CaiLiaoShow, JieMianShow)
             End If
