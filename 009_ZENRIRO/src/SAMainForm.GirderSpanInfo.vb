@@ -13,7 +13,11 @@ Partial Public Class SAMainForm
             GoTo 103
         End If
 
-        arrKua(CInt(JJLcbKuashu.Text)).pianyijuli = Convert.ToDouble(JJLtbPianyijuli.Text)
+        Try
+            arrKua(CInt(JJLcbKuashu.Text)).pianyijuli = Convert.ToDouble(JJLtbPianyijuli.Text)
+        Catch ex As Exception
+            MsgBox("偏移距离只能输入整数或小数!", vbOKOnly, Drawpicture.TileName) : Exit Sub
+        End Try
         arrKua(CInt(JJLcbKuashu.Text)).liangType = JJLcbType.SelectedIndex  'SelectedIndex=0  混凝土类型梁
         Select Case JJLcbType.SelectedIndex
             Case 0  '混凝土梁
@@ -274,6 +278,7 @@ outt:
     ''' </summary>
     Private Sub JJLcbKuashu_MouseDown(sender As Object, e As MouseEventArgs) Handles JJLcbKuashu.MouseDown
         saveJJLInfo()
+        If saveerr2 = False Then Exit Sub
 
         arrOldKua = arrKua.Clone
 
