@@ -790,7 +790,7 @@ Module UnitContrInfo
                                 If J = 1 Then
                                     hengbangazhengjieguanxiang.Stx = totalunitlen(k) + totallen3
                                     hengbangazhengjieguanxiang.Endx = totalunitlen(k) + hengbangazhengjieguanxiang.L * caifengangliang(I).num + totallen3
-                                    totallen3 = hengbangazhengjieguanxiang.L * caifengangliang(I).num
+                                    totallen3 = totallen3 + hengbangazhengjieguanxiang.L * caifengangliang(I).num
                                     DrawDXF.ZJDSZ.Add(hengbangazhengjieguanxiang)
                                     controlint = controlint + 1
                                 End If
@@ -867,10 +867,10 @@ Module UnitContrInfo
             ReDim tmp2(6)
             If I = UBound(zjiedian) - 1 Then
                 ' The last element takes section and material from the original element at its
-                ' start station. Every other element uses its end station.
+                ' start station. Every other element uses its midpoint station.
                 ChaZhaoDuiYingLiangInfo(zjiedian(I - 1), tmp2)
             Else
-                ChaZhaoDuiYingLiangInfo(zjiedian(I), tmp2)
+                ChaZhaoDuiYingLiangInfo((zjiedian(I - 1) + zjiedian(I)) / 2, tmp2)
             End If
             HLoc(I, 1) = I
             HLoc(I, 2) = I + 1
@@ -1012,11 +1012,12 @@ Module UnitContrInfo
         A = New DrawDXF.ZJDXX
         A.ID = currentsaveitemnum
         Start1 = 1 + READWRITE.JED
-        Start2 = 1 + READWRITE.JED
+        ' The first row opens the first group; the pass one past the last row closes the last group.
+        Start2 = 2 + READWRITE.JED
         End2 = READWRITE.JED + READWRITE.FJED + 1
         For j1 = Start2 To End2
             matched = False
-            For I2 = Start1 To j1
+            For I2 = Start1 To If(j1 < End2, j1 - 1, 0)
                 ' A pair matches in either order, (a, b) against (a, b) or (b, a). And binds
                 ' tighter than Or, so the halves group as written.
                 If (READWRITE.JEOR(j1, 3) = READWRITE.JEOR(I2, 3)) And (READWRITE.JEOR(j1, 4) = READWRITE.JEOR(I2, 4)) Or _
@@ -1024,12 +1025,11 @@ Module UnitContrInfo
                     matched = True
                     Exit For
                 End If
-                Start1 = I2
             Next
             If Not matched Then
                 A.ID = A.ID + 1
-                A.JMI = READWRITE.JEOR(I2, 3)
-                A.JMJ = READWRITE.JEOR(I2, 4)
+                A.JMI = READWRITE.JEOR(Start1, 3)
+                A.JMJ = READWRITE.JEOR(Start1, 4)
                 A.StNe = Start1
                 A.EdNe = j1 - 1
                 Start1 = j1
