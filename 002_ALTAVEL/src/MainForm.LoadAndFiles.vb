@@ -138,7 +138,7 @@ Partial Public Class MainForm
                 Picture1.Invalidate()
             End If
             If Picture_No = 1 Then
-                SectSize(XIANSHU, JiemianTX, XminA(1), YminA(1), XmaxA(1), YmaxA(1))
+                SectSize(XIANSHU1, JiemianTX1, XminA(1), YminA(1), XmaxA(1), YmaxA(1))
                 AdjustSIZE(section1, XminA(1), YminA(1), XmaxA(1), YmaxA(1))
                 section1.Invalidate()
             End If

@@ -719,16 +719,16 @@ L0:     FileClose(f) : XIANSHU = xs0
             If key_code = 1 And is_mouse_move = True Then
                 If curEx - preEx > 0 Then
                     If curEy - preEy > 0 Then
-                        e.Graphics.DrawRectangle(New Pen(Color.FromArgb(0, 255, 255)), preEx, preEy, (curEx - preEx), (curEy - preEy))
+                        e.Graphics.DrawRectangle(Pens.Cyan, preEx, preEy, (curEx - preEx), (curEy - preEy))
                     Else
-                        e.Graphics.DrawRectangle(New Pen(Color.FromArgb(0, 255, 255)), preEx, curEy, (curEx - preEx), (preEy - curEy))
+                        e.Graphics.DrawRectangle(Pens.Cyan, preEx, curEy, (curEx - preEx), (preEy - curEy))
                     End If
 
                 Else
                     If curEy - preEy < 0 Then
-                        e.Graphics.DrawRectangle(New Pen(Color.FromArgb(0, 255, 255)), curEx, curEy, (preEx - curEx), (preEy - curEy))
+                        e.Graphics.DrawRectangle(Pens.Cyan, curEx, curEy, (preEx - curEx), (preEy - curEy))
                     Else
-                        e.Graphics.DrawRectangle(New Pen(Color.FromArgb(0, 255, 255)), curEx, preEy, (preEx - curEx), (curEy - preEy))
+                        e.Graphics.DrawRectangle(Pens.Cyan, curEx, preEy, (preEx - curEx), (curEy - preEy))
                     End If
 
                 End If

@@ -1283,7 +1283,7 @@ On Error Resume Next
             If DRAWPicture.PictureNewS1 Then
                 DRAWPicture.SectSize(DRAWPicture.XIANSHU1, DRAWPicture.JiemianTX1, DRAWPicture.XminA(1), DRAWPicture.YminA(1), DRAWPicture.XmaxA(1), DRAWPicture.YmaxA(1))
                 DRAWPicture.AdjustSIZE(section1, DRAWPicture.XminA(1), DRAWPicture.YminA(1), DRAWPicture.XmaxA(1), DRAWPicture.YmaxA(1))
-                DRAWPicture.PictureNewS2 = False
+                DRAWPicture.PictureNewS1 = False
             End If
 
 
@@ -1291,16 +1291,16 @@ On Error Resume Next
             ' mouse was dragged.
             If DRAWPicture.curEx - DRAWPicture.preEx > 0 Then
                 If DRAWPicture.curEy - DRAWPicture.preEy > 0 Then
-                    e.Graphics.DrawRectangle(New Pen(Color.FromArgb(0, 255, 255)), DRAWPicture.preEx, DRAWPicture.preEy, DRAWPicture.curEx - DRAWPicture.preEx, DRAWPicture.curEy - DRAWPicture.preEy)
+                    e.Graphics.DrawRectangle(Pens.Cyan, DRAWPicture.preEx, DRAWPicture.preEy, DRAWPicture.curEx - DRAWPicture.preEx, DRAWPicture.curEy - DRAWPicture.preEy)
                 Else
-                    e.Graphics.DrawRectangle(New Pen(Color.FromArgb(0, 255, 255)), DRAWPicture.preEx, DRAWPicture.curEy, DRAWPicture.curEx - DRAWPicture.preEx, DRAWPicture.preEy - DRAWPicture.curEy)
+                    e.Graphics.DrawRectangle(Pens.Cyan, DRAWPicture.preEx, DRAWPicture.curEy, DRAWPicture.curEx - DRAWPicture.preEx, DRAWPicture.preEy - DRAWPicture.curEy)
 
                 End If
             Else
                 If DRAWPicture.curEy - DRAWPicture.preEy < 0 Then
-                    e.Graphics.DrawRectangle(New Pen(Color.FromArgb(0, 255, 255)), DRAWPicture.curEx, DRAWPicture.curEy, DRAWPicture.preEx - DRAWPicture.curEx, DRAWPicture.preEy - DRAWPicture.curEy)
+                    e.Graphics.DrawRectangle(Pens.Cyan, DRAWPicture.curEx, DRAWPicture.curEy, DRAWPicture.preEx - DRAWPicture.curEx, DRAWPicture.preEy - DRAWPicture.curEy)
                 Else
-                    e.Graphics.DrawRectangle(New Pen(Color.FromArgb(0, 255, 255)), DRAWPicture.curEx, DRAWPicture.preEy, DRAWPicture.preEx - DRAWPicture.curEx, DRAWPicture.curEy - DRAWPicture.preEy)
+                    e.Graphics.DrawRectangle(Pens.Cyan, DRAWPicture.curEx, DRAWPicture.preEy, DRAWPicture.preEx - DRAWPicture.curEx, DRAWPicture.curEy - DRAWPicture.preEy)
 
                 End If
 
@@ -1370,7 +1370,7 @@ On Error Resume Next
         '
         If e.Control = True And e.KeyCode = Keys.R Then
             If DRAWPicture.Picture_No = 1 Then
-                DRAWPicture.SectSize(DRAWPicture.XIANSHU, DRAWPicture.JiemianTX, DRAWPicture.XminA(1), DRAWPicture.YminA(1), DRAWPicture.XmaxA(1), DRAWPicture.YmaxA(1))
+                DRAWPicture.SectSize(DRAWPicture.XIANSHU1, DRAWPicture.JiemianTX1, DRAWPicture.XminA(1), DRAWPicture.YminA(1), DRAWPicture.XmaxA(1), DRAWPicture.YmaxA(1))
                 DRAWPicture.AdjustSIZE(section1, DRAWPicture.XminA(1), DRAWPicture.YminA(1), DRAWPicture.XmaxA(1), DRAWPicture.YmaxA(1))
                 section1.Invalidate()
             End If

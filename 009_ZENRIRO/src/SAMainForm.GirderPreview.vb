@@ -101,14 +101,14 @@ Partial Public Class SAMainForm
                     ' cur=(20,30) give a 30x50 box at (20,30).
                     If (curEx - preEx) > 0 Then
                         If (curEy - preEy) > 0 Then
-                            e.Graphics.DrawRectangle(New Pen(Color.FromArgb(0, 255, 255)), preEx, preEy, curEx - preEx, curEy - preEy)
+                            e.Graphics.DrawRectangle(Pens.Cyan, preEx, preEy, curEx - preEx, curEy - preEy)
                         Else
-                            e.Graphics.DrawRectangle(New Pen(Color.FromArgb(0, 255, 255)), preEx, curEy, curEx - preEx, preEy - curEy)
+                            e.Graphics.DrawRectangle(Pens.Cyan, preEx, curEy, curEx - preEx, preEy - curEy)
                         End If
                     ElseIf (curEy - preEy) < 0 Then
-                        e.Graphics.DrawRectangle(New Pen(Color.FromArgb(0, 255, 255)), curEx, curEy, preEx - curEx, preEy - curEy)
+                        e.Graphics.DrawRectangle(Pens.Cyan, curEx, curEy, preEx - curEx, preEy - curEy)
                     Else
-                        e.Graphics.DrawRectangle(New Pen(Color.FromArgb(0, 255, 255)), curEx, preEy, preEx - curEx, curEy - preEy)
+                        e.Graphics.DrawRectangle(Pens.Cyan, curEx, preEy, preEx - curEx, curEy - preEy)
                     End If
                 End If
                 DrawPM(sender, e)
@@ -123,14 +123,14 @@ Partial Public Class SAMainForm
                 If key_code = 1 And is_mouse_move = True Then
                     If (curEx - preEx) > 0 Then
                         If (curEy - preEy) > 0 Then
-                            e.Graphics.DrawRectangle(New Pen(Color.FromArgb(0, 255, 255)), preEx, preEy, curEx - preEx, curEy - preEy)
+                            e.Graphics.DrawRectangle(Pens.Cyan, preEx, preEy, curEx - preEx, curEy - preEy)
                         Else
-                            e.Graphics.DrawRectangle(New Pen(Color.FromArgb(0, 255, 255)), preEx, curEy, curEx - preEx, preEy - curEy)
+                            e.Graphics.DrawRectangle(Pens.Cyan, preEx, curEy, curEx - preEx, preEy - curEy)
                         End If
                     ElseIf (curEy - preEy) < 0 Then
-                        e.Graphics.DrawRectangle(New Pen(Color.FromArgb(0, 255, 255)), curEx, curEy, preEx - curEx, preEy - curEy)
+                        e.Graphics.DrawRectangle(Pens.Cyan, curEx, curEy, preEx - curEx, preEy - curEy)
                     Else
-                        e.Graphics.DrawRectangle(New Pen(Color.FromArgb(0, 255, 255)), curEx, preEy, preEx - curEx, curEy - preEy)
+                        e.Graphics.DrawRectangle(Pens.Cyan, curEx, preEy, preEx - curEx, curEy - preEy)
                     End If
                 End If
                 DRAW(sender, e, DanYuanShow, ZhiDianShow, GangJinShow, CaiLiaoShow, JieMianShow)

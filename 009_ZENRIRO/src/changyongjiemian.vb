@@ -812,23 +812,25 @@ Public Class changyongjiemian
             If PictureNewS1 Then
                 SectSize(XIANSHU1, JiemianTX1, XminA(1), YminA(1), XmaxA(1), YmaxA(1))
                 AdjustSIZE(pic1, XminA(1), YminA(1), XmaxA(1), YmaxA(1))
-                PictureNewS2 = False
+                PictureNewS1 = False
             End If
             ' The four branches choose the top-left corner so that the width and height given to
             ' DrawRectangle are positive, whichever way the drag goes.
-            If curEx - preEx > 0 Then
-                If curEy - preEy > 0 Then
-                    e.Graphics.DrawRectangle(New Pen(Color.FromArgb(0, 255, 255)), preEx, preEy, curEx - preEx, curEy - preEy)
+            Using rbPen As New Pen(Color.FromArgb(0, 255, 255))
+                If curEx - preEx > 0 Then
+                    If curEy - preEy > 0 Then
+                        e.Graphics.DrawRectangle(rbPen, preEx, preEy, curEx - preEx, curEy - preEy)
+                    Else
+                        e.Graphics.DrawRectangle(rbPen, preEx, curEy, curEx - preEx, preEy - curEy)
+                    End If
                 Else
-                    e.Graphics.DrawRectangle(New Pen(Color.FromArgb(0, 255, 255)), preEx, curEy, curEx - preEx, preEy - curEy)
+                    If curEy - preEy < 0 Then
+                        e.Graphics.DrawRectangle(rbPen, curEx, curEy, preEx - curEx, preEy - curEy)
+                    Else
+                        e.Graphics.DrawRectangle(rbPen, curEx, preEy, preEx - curEx, curEy - preEy)
+                    End If
                 End If
-            Else
-                If curEy - preEy < 0 Then
-                    e.Graphics.DrawRectangle(New Pen(Color.FromArgb(0, 255, 255)), curEx, curEy, preEx - curEx, preEy - curEy)
-                Else
-                    e.Graphics.DrawRectangle(New Pen(Color.FromArgb(0, 255, 255)), curEx, preEy, preEx - curEx, curEy - preEy)
-                End If
-            End If
+            End Using
         End If
         DrawSection1(pic1, e)
     End Sub
@@ -866,6 +868,7 @@ Public Class changyongjiemian
         Else
             ' Records how many sections this save appends, for Load to subtract.
             JieMianData.ACJS0 = TZJMS
+            JieMianData.ACJBV0 = 0
             ' Rolling back to the baseline first means a second save rebuilds the appended
             ' sections from the same start instead of adding them twice.
             READWRITE.JS0 = JieMianData.CSJSO
@@ -957,7 +960,7 @@ Public Class changyongjiemian
                 pic1.Invalidate()
             End If
             If Picture_No = 1 Then
-                SectSize(XIANSHU, JiemianTX, XminA(1), YminA(1), XmaxA(1), YmaxA(1))
+                SectSize(XIANSHU1, JiemianTX1, XminA(1), YminA(1), XmaxA(1), YmaxA(1))
                 AdjustSIZE(pic1, XminA(1), YminA(1), XmaxA(1), YmaxA(1))
                 pic1.Invalidate()
             End If
