@@ -254,13 +254,13 @@ errorhandle1:
         End If
     End Sub
     ''' <summary>
-    ''' Closing is never cancelled here. If the apply fails validation, the form closes with the
-    ''' edits unapplied.
+    ''' If the apply fails validation, the close is cancelled so the edits stay on screen.
     ''' </summary>
     Private Sub qiaomianquxian_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         If is_Change_Data Then
             If MsgBox("是否保存桥面曲线信息当前所做的修改?", MsgBoxStyle.YesNo, "桥梁荷载试验分析系统——BLT") = MsgBoxResult.Yes Then
                 HotKey(Asc("E"))
+                If is_Change_Data Then e.Cancel = True
             End If
         End If
 

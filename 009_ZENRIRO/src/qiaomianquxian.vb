@@ -111,7 +111,7 @@ Partial Public Class qiaomianquxian
             LXJH.zgc(jj) = GetFloat(shuqvxian, jj, 2)
             LXJH.rbj(jj) = GetFloat(shuqvxian, jj, 3)
 
-            If jj > 2 And LXJH.xzh(jj) <= LXJH.xzh(jj - 1) Then
+            If jj > 1 And LXJH.xzh(jj) <= LXJH.xzh(jj - 1) Then
                 MsgBox("竖曲线导线点" & CStr(jj) & "处坐标Xi<=Xi-1错，请调整 ！", MsgBoxStyle.OkOnly, TileName)
                 GoTo Err1
             End If
@@ -148,6 +148,7 @@ Partial Public Class qiaomianquxian
         ' profile heights is added. Example: old profile 12.300, new 12.450 at a station, stored
         ' elevation 15.000 becomes 15.150. Columns 1, 2, 5, 6 hold the stations for elevation
         ' columns 3, 4, 7, 8.
+        Dim SXZ0 As Object = If(SXZ Is Nothing, Nothing, SXZ.Clone())
         For jj = 1 To JE0 + JLB
             SXZ(jj, 3) = SXZ(jj, 3) + LiMianZuoBiao_Z(LXJH, SXZ(jj, 1)) - LiMianZuoBiao_Z(LXJH0, SXZ(jj, 1))
             SXZ(jj, 4) = SXZ(jj, 4) + LiMianZuoBiao_Z(LXJH, SXZ(jj, 2)) - LiMianZuoBiao_Z(LXJH0, SXZ(jj, 2))
@@ -156,7 +157,10 @@ Partial Public Class qiaomianquxian
         Next
 
         If daoxiandian_err Then
-            If MsgBox("桥面竖曲线数据有误，是否修改 ？", MsgBoxStyle.YesNo, TileName) = MsgBoxResult.Yes Then GoTo Err1
+            If MsgBox("桥面竖曲线数据有误，是否修改 ？", MsgBoxStyle.YesNo, TileName) = MsgBoxResult.Yes Then
+                SXZ = SXZ0
+                GoTo Err1
+            End If
         End If
         PictureNew = True
         ' The saved profile becomes the baseline that the next save's elevation shift is measured
@@ -166,9 +170,10 @@ Partial Public Class qiaomianquxian
         Enterexit = True
         SAVEBAK()
         Exit Function
-' A failed CInt or CDbl conversion lands here and returns False without restoring LXJH.
+' A failed CInt or CDbl conversion lands here and returns False after restoring LXJH.
 ErrorHandler:
         MsgBox("输入数据有误 !", MsgBoxStyle.OkOnly, TileName)
+        LXJH = LXJH0
         Exit Function
 Err1:
         ' LXJH fields are written before validation finishes, so every failure after that point
@@ -253,7 +258,10 @@ Err1:
     Private Sub qiaomianquxian_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         If is_Change_Data Then
             If MsgBox("是否保存桥面曲线信息当前所做的修改?", MsgBoxStyle.YesNo, TileName) = MsgBoxResult.Yes Then
-                HotKey(Keys.E)
+                If Not Enterexit() Then
+                    e.Cancel = True
+                    is_Change_Data = True
+                End If
             End If
         End If
 
@@ -353,8 +361,8 @@ ErrorHandler:
         Dim BeginColumn As Integer
         Dim EndRow As Integer
         Dim EndColumn As Integer
-        ' Rows are split on CR and cells on tab.
-        Dim Rows() As String = Data.Split(vbCr)
+        ' Rows are split on line ends and cells on tab.
+        Dim Rows() As String = Data.TrimEnd(ControlChars.Cr, ControlChars.Lf).Split(New String() {vbCrLf, vbCr, vbLf}, StringSplitOptions.None)
         Dim Columns() As String
         If WW = 2 Then DataObj = shuqvxian Else DataObj = Pingqvxian
 
