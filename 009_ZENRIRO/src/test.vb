@@ -18,6 +18,7 @@ Public Class test
         FileOpen(proFile, "d:\123.inp", OpenMode.Output, OpenAccess.Write)
         ' Each pass handles one instance block. The loop stops only when a read past end of file
         ' raises an error.
+        Try
         Do
             temp = LineInput(nameFile)
             PrintLine(proFile, temp)
@@ -61,6 +62,10 @@ Public Class test
             PrintLine(proFile, temp)
             CJb = CJb + 1
         Loop
+        Catch ex As System.IO.EndOfStreamException
+        Finally
+            FileClose(nameFile, proFile)
+        End Try
     End Sub
 
 
