@@ -466,11 +466,9 @@ Module Drawpicture
                 For i2 = ii To i1 - 1
                     xy(i2, 0) = xy(i2 + 1, 0)
                     xy(i2, 1) = xy(i2 + 1, 1)
-                    If i2 + 1 < i1 - 1 Then
-                        R(i2) = R(i2 + 1)
-                        A1(i2) = A1(i2 + 1)
-                        A2(i2) = A2(i2 + 1)
-                    End If
+                    R(i2) = R(i2 + 1)
+                    A1(i2) = A1(i2 + 1)
+                    A2(i2) = A2(i2 + 1)
                 Next i2
                 i1 = i1 - 1
             End If

@@ -155,6 +155,7 @@ Partial Module READWRITE
                             Input(FW1, XYZ_Ele.TrussN2(i))
                         Next
 
+                        k = 0
                         For i = 0 To XYZ_Ele.TrussGN
                             Input(FW1, XYZ_Ele.TrussGroup(i))
                             Input(FW1, XYZ_Ele.TrussGroupE(i))
@@ -165,7 +166,7 @@ Partial Module READWRITE
                             ' Each truss group record carries TrussGroup(i) extra values before
                             ' its label. A value of 0 means none are read.
                             For j = 0 To XYZ_Ele.TrussGroup(i) - 1
-                                Input(FW1, XYZ_Ele.TrussST(j))
+                                Input(FW1, XYZ_Ele.TrussST(k)) : k = k + 1
                             Next
                             XYZ_Ele.TrussGroupS(i) = LineInput(FW1)
                         Next

@@ -13,7 +13,7 @@ Partial Module READWRITE
     Public Sub Write3DM(ByRef XYZ_Ele As Object, ByVal T0 As Integer)
         Dim FileNum As Integer
         Dim N3D As String
-        Dim I, J As Integer
+        Dim I, J, K As Integer
         Try
             ' Drops the last four characters, assuming a dot and a three-letter extension:
             ' "bridge.txt" becomes "bridge.3DM". A name shorter than four characters throws here.
@@ -90,6 +90,7 @@ Partial Module READWRITE
                     PrintLine(FileNum, XYZ_Ele.TrussN1(I))
                     PrintLine(FileNum, XYZ_Ele.TrussN2(I))
                 Next
+                K = 0
                 For I = 0 To CInt(XYZ_Ele.TrussGN)
                     PrintLine(FileNum, XYZ_Ele.TrussGroup(I))
                     PrintLine(FileNum, XYZ_Ele.TrussGroupE(I))
@@ -99,7 +100,7 @@ Partial Module READWRITE
                     ' TrussGroup(I) serves as a member count, so zero or a negative value writes
                     ' no lines.
                     For J = 0 To XYZ_Ele.TrussGroup(I) - 1
-                        PrintLine(FileNum, XYZ_Ele.TrussST(J))
+                        PrintLine(FileNum, XYZ_Ele.TrussST(K)) : K = K + 1
                     Next
                     PrintLine(FileNum, XYZ_Ele.TrussGroupS(I))
                 Next

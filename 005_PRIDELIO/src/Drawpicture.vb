@@ -261,11 +261,9 @@ Module Drawpicture
         For TJL = i To INTY - 1
           JX(TJL, 0) = JX(TJL + 1, 0)
           JX(TJL, 1) = JX(TJL + 1, 1)
-          If TJL + 1 < INTY - 1 Then
-            XX(TJL) = XX(TJL + 1)
-            a11(TJL) = a11(TJL + 1)
-            A22(TJL) = A22(TJL + 1)
-          End If
+          XX(TJL) = XX(TJL + 1)
+          a11(TJL) = a11(TJL + 1)
+          A22(TJL) = A22(TJL + 1)
         Next TJL
         INTY = INTY - 1
 

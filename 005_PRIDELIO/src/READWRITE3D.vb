@@ -91,11 +91,12 @@ Module READWRITE3D
             For i = 0 To XYZ_Ele.Truss
                 Input(F3D, XYZ_Ele.TrussN1(i)) : Input(F3D, XYZ_Ele.TrussN2(i))
             Next i
+            m = 0
             For i = 0 To XYZ_Ele.TrussGN
                 Input(F3D, XYZ_Ele.TrussGroup(i)) : Input(F3D, XYZ_Ele.TrussGroupE(i)) : Input(F3D, XYZ_Ele.TrussGroupD(i)) : Input(F3D, XYZ_Ele.TrussGroupTE(i))
                 Input(F3D, XYZ_Ele.TrussGroupA(i))
                 For k = 0 To XYZ_Ele.TrussGroup(i) - 1
-                    Input(F3D, XYZ_Ele.TrussST(k))
+                    Input(F3D, XYZ_Ele.TrussST(m)) : m = m + 1
                 Next k
                 XYZ_Ele.TrussGroupS(i) = LineInput(F3D)
             Next i
@@ -900,7 +901,7 @@ Module READWRITE3D
                 MsgBox("警告：第" & k + 1 & "个平曲线交点处路线偏角等于0度，被去掉！", MsgBoxStyle.OkOnly, "桥梁参数有限元3D建模模块")
                 For m1 As Integer = k To m - 1
                     xx(m1, 0) = xx(m1 + 1, 0) : xx(m1, 1) = xx(m1 + 1, 1)
-                    If m1 + 1 < m - 1 Then RR(m1) = RR(m1 + 1) : A1(m1) = A1(m1 + 1) : A2(m1) = A2(m1 + 1)
+                    RR(m1) = RR(m1 + 1) : A1(m1) = A1(m1 + 1) : A2(m1) = A2(m1 + 1)
                 Next m1
                 m = m - 1
             End If
@@ -1653,11 +1654,13 @@ Module READWRITE3D
         '判断大小，
         XX = Math.Abs(y1)
         If XX < Math.Abs(Y2) Then XX = Math.Abs(Y2)
-        If XX < Math.Abs(y3) Then XX = Math.Abs(y3) : If XX < Math.Abs(y4) Then XX = Math.Abs(y4)
+        If XX < Math.Abs(y3) Then XX = Math.Abs(y3)
+        If XX < Math.Abs(y4) Then XX = Math.Abs(y4)
         If XX * 1000 < Math.Abs(Y) Then X = -99999 : Y = -99999 : Exit Sub
         XX = Math.Abs(x1)
         If XX < Math.Abs(x2) Then XX = Math.Abs(x2)
-        If XX < Math.Abs(x3) Then XX = Math.Abs(x3) : If XX < Math.Abs(x4) Then XX = Math.Abs(x4)
+        If XX < Math.Abs(x3) Then XX = Math.Abs(x3)
+        If XX < Math.Abs(x4) Then XX = Math.Abs(x4)
         If XX * 1000 < Math.Abs(X) Then X = -99999 : Y = -99999 : Exit Sub
     End Sub
     ''' <summary>
@@ -2090,8 +2093,8 @@ Module READWRITE3D
             For i = 1 To 4 : JiemianTX(XIANSHU, i) = JiemianTX(k, i) : Next i
 150:    Next k
         '合并相近的
-        For k = 1 To L0
-            For k0 = k To L0
+        For k = 1 To XIANSHU
+            For k0 = k To XIANSHU
                 For i = 0 To 2 Step 2
                     For j = 0 To 2 Step 2
                         If Math.Abs(JiemianTX(k0, 1 + j) - JiemianTX(k, 1 + i)) < wucha And Math.Abs(JiemianTX(k, 2 + i) - JiemianTX(k0, 2 + j)) < wucha Then

@@ -927,8 +927,7 @@ ERR1:
                 MsgBox(bb, MsgBoxStyle.OkOnly, TileName)
                 For J = I To N1 - 1
                     xy(J, 0) = xy(J + 1, 0) : xy(J, 1) = xy(J + 1, 1)
-                    If J + 1 < N1 - 1 Then : R(J) = R(J + 1) : A(J) = A(J + 1) : A2(J) = A2(J + 1)
-                    End If
+                    R(J) = R(J + 1) : A(J) = A(J + 1) : A2(J) = A2(J + 1)
                 Next J
                 N1 = N1 - 1
             End If
