@@ -1310,6 +1310,7 @@ L0:
             End If
             j3 = j3 + JNC0(i)
         Next
+        JC0 = j1
     End Sub
     ''' <summary>
     ''' Bounding-box test with the ends included. It equals an on-segment test only for points

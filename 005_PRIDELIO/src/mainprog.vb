@@ -469,6 +469,7 @@ Module mainprog
             End If
             JCOLD = JCOLD + JNC0(i)
         Next
+        JC0 = K
 
     End Sub
 
