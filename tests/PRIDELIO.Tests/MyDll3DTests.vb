@@ -53,12 +53,15 @@ Public Class MyDll3DTests
             "1,0,0,0,0,0,0,9.5", "1,0,0,0,0,20,0,9.5",
             "0,0", "0,0", "1 deck",
             "3.45E7,1.38E7,26,0.2,1E-5,1,0.5,1,1,0.5,0.5,1,0.0833,0.0833,0.1406",
-            "0,1,1,0", "-1", "-1", "-1", ""))
+            "0,1,1,0", "1", "1", "0,1", "1,0",
+            "1,2E8,78.5,1.2E-5,0.01,5 g1", "1,2E8,78.5,1.2E-5,0.01,7 g2", "-1", "-1", ""))
         Dim m As New mainprog3D.XYZ_Element
         Assert.True(READWRITE3D.Read3DM(m))
         Assert.Equal({0, 1, 1, 0}, {m.BeamN3(0, 0), m.BeamN3(0, 1), m.BeamN3(0, 2), m.BeamN3(0, 3)})
         Assert.Equal(20.0F, m.X(1))
         Assert.Equal(34500000.0F, m.BeamCJ(0).E)
+        ' Each truss group keeps its own member values.
+        Assert.Equal({5.0F, 7.0F}, m.TrussST)
         ' A cache written for another model is refused.
         mainprog3D.JE0 = 3
         Assert.False(READWRITE3D.Read3DM(m))
