@@ -65,6 +65,11 @@ Public Class MyDllTests
             rows(i - 1) = ssc(1, i) & "," & ssc(2, i) & "," & ssc(3, i)
         Next
         Assert.Equal({"4,0,0", "4,0.5,0", "2,0.5,2", "2,1.5,2", "4,1.5,0", "4,2,0"}, rows)
+        ' Two lines from (0, 0) that both run to +x overlap, so they stay two lines.
+        Dim overlap(,) As Double = {{0, 0, 0, 0, 0}, {0, 0, 0, 4, 0}, {0, 0, 0, 2, 0}}
+        Dim lines = 2
+        SolidEle.HeBingGongXian(lines, overlap)
+        Assert.Equal(2, lines)
     End Sub
 
     <Fact>
