@@ -156,4 +156,15 @@ Public Class MyDllTests
         Assert.Equal({0.0, 0.0}, {zb(0, 2, 0), zb(1, 2, 0)})
         Assert.DoesNotContain(True, used)
     End Sub
+
+    <Fact>
+    Public Sub AddJiemianTXSplitsALineAtTheOtherLinesEnd()
+        ' Line 2 runs from (0, 1) to (4, 3); line 1 ends at height 2, reached halfway along it.
+        Dim tx(,) As Double = {{0, 0, 0, 0, 0}, {0, 5, 0, 6, 2}, {0, 0, 1, 4, 3}, {0, 0, 0, 0, 0}}
+        Dim xianshu = 2
+        SolidEle.AddJiemianTX(4, 1, 2, xianshu, tx)
+        Assert.Equal(3, xianshu)
+        Assert.Equal({0.0, 1.0, 2.0, 2.0}, {tx(2, 1), tx(2, 2), tx(2, 3), tx(2, 4)})
+        Assert.Equal({2.0, 2.0, 4.0, 3.0}, {tx(3, 1), tx(3, 2), tx(3, 3), tx(3, 4)})
+    End Sub
 End Class
