@@ -142,4 +142,17 @@ Public Class MyDll3DTests
         For j = 0 To 9 : row(j) = m.NodeFunction(1, j) : Next
         Assert.Equal({3, 1, 2, 0, 0, 750, 250, 0, 0, 2}, row)
     End Sub
+
+    <Fact>
+    Public Sub JiaJinLeiFollowsALongChainOfShortSegments()
+        ' Segments 2 to 25 run end to end along y = -1 from x = 2 to 26; chords 0 and 1 lie apart.
+        Dim zb(25, 1, 1) As Single, used(25) As Boolean
+        zb(0, 0, 0) = -10 : zb(0, 1, 0) = -5 : zb(1, 0, 0) = 50 : zb(1, 1, 0) = 60
+        For i = 2 To 25
+            zb(i, 0, 0) = i : zb(i, 0, 1) = -1 : zb(i, 1, 0) = i + 1 : zb(i, 1, 1) = -1
+        Next
+        SolidEle3D.JiaJinLei(0.005, 2, 0, 0, 1, 25, zb, used)
+        Assert.Equal(-1, Array.IndexOf(used, False, 2))
+        Assert.False(used(0) Or used(1))
+    End Sub
 End Class
