@@ -120,6 +120,17 @@ Public Class MyDll3DTests
     End Sub
 
     <Fact>
+    Public Sub ChaFenXBSplitsAGapOnceIntoPiecesBelowTheElementSize()
+        ' A 1.0 gap with element size 0.3 gets 4 pieces of 0.25, which are not split again.
+        Dim size = mainprog3D.SHITIDYCC, xb(20) As Single, l = 2
+        mainprog3D.SHITIDYCC = 0.3F : xb(2) = 1
+        SolidEle3D.ChaFenXB(l, xb)
+        mainprog3D.SHITIDYCC = size
+        Assert.Equal(5, l)
+        Assert.Equal({0.0F, 0.25F, 0.5F, 0.75F, 1.0F}, {xb(1), xb(2), xb(3), xb(4), xb(5)})
+    End Sub
+
+    <Fact>
     Public Sub GetJMSBXMeshesASectionOutline()
         Dim tx(,) As Single = {{0, 0, 0, 0, 0}, {0, -1, 0, 1, 0}, {0, 1, 0, 1, 1}, {0, 1, 1, -1, 1}, {0, -1, 1, -1, 0}}
         Dim cells As Integer, sxzb(,) As Single = Nothing
