@@ -80,7 +80,7 @@ Partial Module Common
         Dim KB, KB1, KB2, KB3, ss1, ss2, ss3, ss4 As Single
         Dim ks1, ks2, ks3, ks4 As Integer
         Dim xin, yin, js1, js2, Mm, ns As Integer
-        Dim Zx, Zy, ss, ax, ay, ac, Sx, Sy, ang As Single
+        Dim Zx, Zy, ss, ax, ay, ac, acx, Sx, Sy, ang As Single
         If Jmhao < 1 Or Jmhao > JS0 Then
             MsgBox("截面号" & Jmhao & "超出范围(1-" & JS0 & ")，请检查输入数据。", MsgBoxStyle.OkOnly, "桥梁荷载试验分析系统——BLT")
             Exit Sub
@@ -104,16 +104,17 @@ Partial Module Common
                         ss2 = ss2 * ac : Area(0) = Area(0) + ss2
                         Sx = Sx + ss2 * Zx : Sy = Sy + ss2 * Zy
                         ang = Angle_p1_p2(ax, ay, KB1, KB3)
-                        ac = 0.5 * ac * Math.Cos(ang)
+                        acx = 0.5 * ac * Math.Abs(Math.Sin(ang))
+                        ac = 0.5 * ac * Math.Abs(Math.Cos(ang))
                         If ss1 > ay - ac Then ss1 = ay - ac
                         If ss1 > KB3 - ac Then ss1 = KB3 - ac
                         If ss < ay + ac Then ss = ay + ac
                         If ss < KB3 + ac Then ss = KB3 + ac
                         '求x向厚度
-                        If ss3 > ax - ac Then ss3 = ax - ac
-                        If ss3 > KB1 - ac Then ss3 = KB1 - ac
-                        If ss4 < ax + ac Then ss4 = ax + ac
-                        If ss4 < KB1 + ac Then ss4 = KB1 + ac
+                        If ss3 > ax - acx Then ss3 = ax - acx
+                        If ss3 > KB1 - acx Then ss3 = KB1 - acx
+                        If ss4 < ax + acx Then ss4 = ax + acx
+                        If ss4 < KB1 + acx Then ss4 = KB1 + acx
                     End If
                 Next
                 TKZ(0) = ss - ss1 : TKY(0) = ss4 - ss3
@@ -203,7 +204,7 @@ Partial Module Common
                                     Zx = -Zx
                                 Next
                                 Zy = Zy + IYY(0) * 2 : ss1 = ss1 + Area(0) * 2
-                                ss = ss + Zy + KB
+                                ss = Zy + KB
                             End If
                             If Mm = 3 And ns > 1 Then
                                 If yin = 2 Then
@@ -214,7 +215,7 @@ Partial Module Common
                                     Zx = -0.5 * (ns - 1) * SSC(3, ks1 + 1)
                                 End If
                                 ss = ss + IXX(0) : Zy = Zy + IYY(0) : KB = KB + IZZ(0) + Area(0) * Zx * Zx : ss1 = ss1 + Area(0)
-                                ss = ss + Zy + KB
+                                ss = Zy + KB
                             End If
                         End If
                     End If

@@ -336,7 +336,7 @@ Partial Module Common2D
                         ' Half the thickness, scaled by the cosine of the strip angle, widens the
                         ' extents. A horizontal strip of thickness 0.1 adds 0.05 above and below.
                         hx = 0.5 * jg * Abs(Sin(a))
-                        jg = 0.5 * jg * Cos(a) '对Y坐标最大值的影响
+                        jg = 0.5 * jg * Abs(Cos(a)) '对Y坐标最大值的影响
                         If Ymin1 > y1 - jg Then Ymin1 = y1 - jg
                         If Ymin1 > y2 - jg Then Ymin1 = y2 - jg
                         If Ymax1 < y1 + jg Then Ymax1 = y1 + jg
@@ -450,7 +450,7 @@ Partial Module Common2D
                                 Next BBB
                                 q3 = q3 + 2 * IYY(0)
                                 q2 = q2 + 2 * Area(0)
-                                q = q + q3 + h3
+                                q = q3 + h3
                             End If
                             If mn = 3 And mx > 1 Then
                                 If I = 2 Then
@@ -464,7 +464,7 @@ Partial Module Common2D
                                 q3 = q3 + IYY(0)
                                 h3 = h3 + IZZ(0) + Area(0) * x1 * x1
                                 q2 = q2 + Area(0)
-                                q = q + q3 + h3
+                                q = q3 + h3
                             End If
                         End If
                     End If

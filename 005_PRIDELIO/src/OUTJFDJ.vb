@@ -19,7 +19,7 @@ Partial Module OUTJFDJ
         Dim j, JmA, JmB, k1, K3, CchangeD As Integer
         Dim XXX1, XXX2, YYY1, YYY2 As Double
         Dim Dtotal, Dmin, Dmax As Double
-        Dim kxi, mm1, pxi, DXXX, DYYY, zbj1, ybjS As Double
+        Dim kxi, mm1, mmx, pxi, DXXX, DYYY, zbj1, ybjS As Double
         Dim CArea, CDhao As Double
         Dim CNhao As Integer
         Dim DD1 As MyDll
@@ -50,17 +50,18 @@ Partial Module OUTJFDJ
             Dtotal = Dtotal * mm1
             Area(0) = Area(0) + Dtotal : zbj1 = zbj1 + Dtotal * CArea : ybjS = ybjS + Dtotal * CDhao
             Angle = Angle_p1_p2(kxi, DXXX, pxi, DYYY)
-            ' Half the thickness times the cosine of the segment angle widens the extents by the
-            ' wall's depth.
-            mm1 = 0.5 * mm1 * Math.Cos(Angle)
+            ' Half the thickness times |cos| of the segment angle widens the height extents, and
+            ' times |sin| the width extents.
+            mmx = 0.5 * mm1 * Math.Abs(Math.Sin(Angle))
+            mm1 = 0.5 * mm1 * Math.Abs(Math.Cos(Angle))
             If Dmin > DXXX - mm1 Then Dmin = DXXX - mm1
             If Dmin > DYYY - mm1 Then Dmin = DYYY - mm1
             If XXX2 < DXXX + mm1 Then XXX2 = DXXX + mm1
             If XXX2 < DYYY + mm1 Then XXX2 = DYYY + mm1
-            If YYY1 > kxi - mm1 Then YYY1 = kxi - mm1
-            If YYY1 > pxi - mm1 Then YYY1 = pxi - mm1
-            If YYY2 < kxi + mm1 Then YYY2 = kxi + mm1
-            If YYY2 < pxi + mm1 Then YYY2 = pxi + mm1
+            If YYY1 > kxi - mmx Then YYY1 = kxi - mmx
+            If YYY1 > pxi - mmx Then YYY1 = pxi - mmx
+            If YYY2 < kxi + mmx Then YYY2 = kxi + mmx
+            If YYY2 < pxi + mmx Then YYY2 = pxi + mmx
 l00006:
         Next k1
         TKZ(0) = XXX2 - Dmin : TKY(0) = YYY2 - YYY1
@@ -135,7 +136,7 @@ l00050:
                         For k1 = 1 To 2
                             DYYY = DYYY + IZZ(0) + Area(0) * pxi * pxi : pxi = -pxi
                         Next k1
-                        XXX2 = XXX2 + IYY(0) * 2 : DXXX = DXXX + Area(0) * 2 : XXX1 = XXX1 + XXX2 + DYYY
+                        XXX2 = XXX2 + IYY(0) * 2 : DXXX = DXXX + Area(0) * 2 : XXX1 = XXX2 + DYYY
                     End If
                     If K3 = 3 And CchangeD > 1 Then
                         If j = 2 Then
@@ -143,7 +144,7 @@ l00050:
                         Else
                             pxi = -0.5 * (CchangeD - 1) * SSC(3, JmA + 1)
                         End If
-                        XXX1 = XXX1 + IXX(0) : XXX2 = XXX2 + IYY(0) : DYYY = DYYY + IZZ(0) + Area(0) * pxi * pxi : DXXX = DXXX + Area(0) : XXX1 = XXX1 + XXX2 + DYYY
+                        XXX1 = XXX1 + IXX(0) : XXX2 = XXX2 + IYY(0) : DYYY = DYYY + IZZ(0) + Area(0) * pxi * pxi : DXXX = DXXX + Area(0) : XXX1 = XXX2 + DYYY
                     End If
                 End If
             End If

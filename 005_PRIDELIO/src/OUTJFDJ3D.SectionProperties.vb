@@ -4,7 +4,7 @@ Partial Module OUTJFDJ3D
 
     Public Sub SectionCoordinate(ByRef Jmhao As Integer, ByRef Hxfds As Integer)
         On Error Resume Next
-        Dim s1, plxxx, SS, ssJ1, ssJ2 As Single
+        Dim s1, plxxx, plyyy, SS, ssJ1, ssJ2 As Single
         Dim dx1, dy1, dx2, dy2, dx3, dy3 As Single
         Dim k, k1, i, i1, n, p, q As Integer
         Dim zmin, zmax1, zmax2, ymin, ymax1, ymax2, YN, ZN As Single
@@ -28,15 +28,15 @@ Partial Module OUTJFDJ3D
                         Area(0) = Area(0) + s1
                         YN = YN + s1 * dy3 : ZN = ZN + s1 * dx3
                         ' Half the thickness, projected by the strip angle, widens the bounds.
-                        SS = Angle_p1_p2(dy1, dx1, dy2, dx2) : plxxx = 0.5 * plxxx * Cos(SS)
+                        SS = Angle_p1_p2(dy1, dx1, dy2, dx2) : plyyy = 0.5 * plxxx * Abs(Sin(SS)) : plxxx = 0.5 * plxxx * Abs(Cos(SS))
                         If zmin > dx1 - plxxx Then zmin = dx1 - plxxx
                         If zmin > dx2 - plxxx Then zmin = dx2 - plxxx
                         If zmax1 < dx1 + plxxx Then zmax1 = dx1 + plxxx
                         If zmax1 < dx2 + plxxx Then zmax1 = dx2 + plxxx
-                        If ymax1 > dy1 - plxxx Then ymax1 = dy1 - plxxx
-                        If ymax1 > dy2 - plxxx Then ymax1 = dy2 - plxxx
-                        If ymax2 < dy1 + plxxx Then ymax2 = dy1 + plxxx
-                        If ymax2 < dy2 + plxxx Then ymax2 = dy2 + plxxx
+                        If ymax1 > dy1 - plyyy Then ymax1 = dy1 - plyyy
+                        If ymax1 > dy2 - plyyy Then ymax1 = dy2 - plyyy
+                        If ymax2 < dy1 + plyyy Then ymax2 = dy1 + plyyy
+                        If ymax2 < dy2 + plyyy Then ymax2 = dy2 + plyyy
                     End If
                 Next
                 TKZ(0) = zmax1 - zmin : TKY(0) = ymax2 - ymax1
@@ -107,14 +107,14 @@ Partial Module OUTJFDJ3D
                                     SS = SS + IZZ(0) + Area(0) * dx1 * dx1 : dx1 = -dx1
                                 Next
                                 ssJ2 = ssJ2 + IYY(0) * 2 : zmin = zmin + Area(0) * 2
-                                ssJ1 = ssJ1 + ssJ2 + SS
+                                ssJ1 = ssJ2 + SS
                             End If
                             If k1 = 3 And i1 > 1 Then
                                 ' With three sub-outlines, the second goes to the + outer position
                                 ' and the third to the − one.
                                 If k = 2 Then dx1 = 0.5 * (i1 - 1) * SSC(3, i + 1) Else dx1 = -0.5 * (i1 - 1) * SSC(3, i + 1)
                                 ssJ1 = ssJ1 + IXX(0) : ssJ2 = ssJ2 + IYY(0) : SS = SS + IZZ(0) + Area(0) * dx1 * dx1 : zmin = zmin + Area(0)
-                                ssJ1 = ssJ1 + ssJ2 + SS
+                                ssJ1 = ssJ2 + SS
                             End If
                         End If
                     End If

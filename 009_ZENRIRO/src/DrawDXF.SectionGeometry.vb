@@ -15,7 +15,7 @@ Partial Module DrawDXF
         Dim alpha, area1, area2, area3, area4, thetaz As Double
         Dim i, j, k, m, n, shust, shusp, shutg, shulk, ius As Integer
         Dim sumX, sumY, xMin, xMax, yMin, yMax, xc, yc As Double
-        Dim x1, y1, x2, y2, xm, ym, thick, segLen, angle, iLong, iShort As Double
+        Dim x1, y1, x2, y2, xm, ym, thick, segLen, angle, iLong, iShort, thickX As Double
         If Jmhao < 1 Or Jmhao > JS0 Then
             MsgBox("截面号" & Jmhao & "超出范围(1-" & JS0 & ")，请检查输入数据。", MsgBoxStyle.OkOnly, TileName)
             Exit Sub
@@ -30,7 +30,7 @@ Partial Module DrawDXF
                 '薄壁截面：每两点为一段，SSC(3)为壁厚
                 sumX = 0 : sumY = 0
                 Area(0) = 0 : IXX(0) = 0 : IYY(0) = 0 : IZZ(0) = 0
-                yMax = -1000 : yMin = 1000 : yc = -1000 : xc = 1000
+                yMax = -1000 : yMin = 1000 : yc = -1000 : xc = 1000 : xMax = -1000 : xMin = 1000
                 For m = shutg To shust
                     ' Points are taken in pairs (first, second), (third, fourth) and so on, with
                     ' SSC(3) of the first point of a pair as wall thickness. With an odd count the
@@ -49,17 +49,18 @@ Partial Module DrawDXF
                         sumX = sumX + segLen * xm
                         sumY = sumY + segLen * ym
                         angle = Angle_p1_p2(x1, y1, x2, y2)
-                        ' The half thickness is scaled by cos(angle) of the wall before widening
-                        ' the extents on every side.
-                        thick = 0.5 * thick * Cos(angle)
+                        ' The half thickness is scaled by |cos(angle)| of the wall for the y extents
+                        ' and by |sin(angle)| for the x extents.
+                        thickX = 0.5 * thick * Abs(Sin(angle))
+                        thick = 0.5 * thick * Abs(Cos(angle))
                         If yMin > y1 - thick Then yMin = y1 - thick
                         If yMin > y2 - thick Then yMin = y2 - thick
                         If yMax < y1 + thick Then yMax = y1 + thick
                         If yMax < y2 + thick Then yMax = y2 + thick
-                        If xMin > x1 - thick Then xMin = x1 - thick
-                        If xMin > x2 - thick Then xMin = x2 - thick
-                        If xMax < x1 + thick Then xMax = x1 + thick
-                        If xMax < x2 + thick Then xMax = x2 + thick
+                        If xMin > x1 - thickX Then xMin = x1 - thickX
+                        If xMin > x2 - thickX Then xMin = x2 - thickX
+                        If xMax < x1 + thickX Then xMax = x1 + thickX
+                        If xMax < x2 + thickX Then xMax = x2 + thickX
                     End If
                 Next m
                 TKZ(0) = yMax - yMin
@@ -153,7 +154,7 @@ Partial Module DrawDXF
                                 Next
                                 area2 = area2 + IYY(0) * 2
                                 area4 = area4 + Area(0) * 2
-                                area1 = area1 + area2 + area3
+                                area1 = area2 + area3
                             End If
                             If shulk = 3 And shusp > 1 Then
                                 If n = 2 Then
@@ -165,7 +166,7 @@ Partial Module DrawDXF
                                 area2 = area2 + IYY(0)
                                 area3 = area3 + IZZ(0) + Area(0) * thetaz * thetaz
                                 area4 = area4 + Area(0)
-                                area1 = area1 + area2 + area3
+                                area1 = area2 + area3
                             End If
                         End If
                     End If
