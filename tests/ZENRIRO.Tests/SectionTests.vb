@@ -23,6 +23,14 @@ Public Class SectionTests
                     Assert.Contains("截面几何特性计算结果", File.ReadAllText(Path.Combine(dir, "QLJC_JM.str")))
                     Assert.Contains("面积", f.TextBox.Text)
                 End Using
+                ' a thin-walled section (code below -10): one upright wall 0.1 thick at x = 1, 2 high
+                ReDim Preserve READWRITE.JVS(3) : ReDim Preserve READWRITE.SSC(3, READWRITE.JBV0 + 2)
+                READWRITE.SSC(1, READWRITE.JBV0 + 1) = 1 : READWRITE.SSC(2, READWRITE.JBV0 + 1) = 0 : READWRITE.SSC(3, READWRITE.JBV0 + 1) = 0.1
+                READWRITE.SSC(1, READWRITE.JBV0 + 2) = 1 : READWRITE.SSC(2, READWRITE.JBV0 + 2) = 2 : READWRITE.SSC(3, READWRITE.JBV0 + 2) = -11
+                READWRITE.JVS(3) = 2 : READWRITE.JBV0 += 2 : READWRITE.JS0 = 3
+                DrawDXF.SectionCoordinate(3, 1)
+                Assert.Equal(0.1, Drawpicture.TKY(0), 6)
+                Assert.Equal(2.0, Drawpicture.TKZ(0), 6)
                 Directory.Delete(dir, True)
             End Sub)
     End Sub
