@@ -31,6 +31,10 @@ Public Class SectionTests
                 DrawDXF.SectionCoordinate(3, 1)
                 Assert.Equal(0.1, Drawpicture.TKY(0), 6)
                 Assert.Equal(2.0, Drawpicture.TKZ(0), 6)
+                ' a cable circle of radius 1, then of radius 2: the larger one is a new section
+                Assert.Equal(4, JieMianData.ZhuLanJieMian(1))
+                Assert.Equal(5, JieMianData.ZhuLanJieMian(2))
+                Assert.Equal(4, JieMianData.ZhuLanJieMian(1))
                 Directory.Delete(dir, True)
             End Sub)
     End Sub
