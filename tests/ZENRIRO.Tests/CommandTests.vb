@@ -30,6 +30,12 @@ Public Class CommandTests
                     f.ContextMenuStrip1.Items(1).PerformClick()
                     Assert.Equal("1600", CStr(f.ZTdgv1.Rows(0).Cells(1).Value))
                     Assert.Equal("5", CStr(f.ZTdgv1.Rows(1).Cells(0).Value))
+                    ' rows copied from a spreadsheet end in CR LF, the last one too
+                    f.ZTdgv1.Rows(2).Cells(0).Value = "3"
+                    Clipboard.SetText("7" & vbTab & "8" & vbCrLf & "9" & vbTab & "10" & vbCrLf)
+                    f.ContextMenuStrip1.Items(1).PerformClick()
+                    Assert.Equal("9", CStr(f.ZTdgv1.Rows(1).Cells(0).Value))
+                    Assert.Equal("3", CStr(f.ZTdgv1.Rows(2).Cells(0).Value))
                 End Using
             End Sub)
     End Sub
