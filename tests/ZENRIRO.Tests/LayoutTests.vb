@@ -47,6 +47,10 @@ Public Class LayoutTests
                     f.tbM1b1.Text = "0"
                     f.GetType().GetMethod("showTadun", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, Nothing)
                     Assert.Equal("60", f.tbM1b1.Text)
+                    ' a failed save takes back the mark of a tower saved before
+                    f.TDtbBiaogao.Text = "x"
+                    f.GetType().GetMethod("saveTadun", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, Nothing)
+                    Assert.NotEqual("1", CType(Field(f, "arrRecordTa"), String())(1))
                 End Using
             End Sub)
     End Sub
