@@ -383,10 +383,10 @@ namespace BRD
                 colCrossbeamSet.Add(OrganizeComponent.GetValueFromStr(dgvcc.arrangeStr));
                 crossbeamMaterial.Add(dgvcc.Material);
             }
-            List<DetailOneColumn> doas1 = ma.GetDetailColumns(dgvColumnInfos, colCrossbeamSet, crossbeamMaterial, columnMaxUL);
-            foreach (DetailOneColumn doa in doas1)
+            List<DetailOneColumn> doCs = ma.GetDetailColumns(dgvColumnInfos, colCrossbeamSet, crossbeamMaterial, columnMaxUL);
+            foreach (DetailOneColumn doC in doCs)
             {
-                basicElements.Add(doa);
+                basicElements.Add(doC);
             }
             List<DetailOnePier> doPs = ma.GetDetailPiers(dgvPierInfos, pierHoriCount, pierHoriDis);
             foreach (DetailOnePier doP in doPs)
