@@ -66,34 +66,34 @@ namespace BRD
 
             // Outline points start at the bottom-left corner, with the bottom edge centred on x =
             // 0 at y = 0.
-            Point3D temple0  = new Point3D(-_x1 / 2, 0, 0);
-            Point3D temple1  = temple0 + new Point3D(_x1, 0, 0);
-            Point3D temple2  = temple1 + new Point3D(0, _y2, 0);
-            Point3D temple3  = temple2 + new Point3D(-_x4, _y4, 0);
+            Point3D corner0  = new Point3D(-_x1 / 2, 0, 0);
+            Point3D corner1  = corner0 + new Point3D(_x1, 0, 0);
+            Point3D corner2  = corner1 + new Point3D(0, _y2, 0);
+            Point3D corner3  = corner2 + new Point3D(-_x4, _y4, 0);
             // This step rises through the remaining height H − H1 − b − d, so the top lands at y =
             // H.
-            Point3D temple4  = temple3 + new Point3D((_x2 + 2 * _x3 - (_x1 - 2 * _x4)) / 2, _y1 - _y2 - _y3 - _y4, 0);
-            Point3D temple5  = temple4 + new Point3D(-_x3, _y3, 0);
-            Point3D temple6  = temple5 + new Point3D(-_x2 / 2, 0, 0);
-            Point3D temple7  = temple6 + new Point3D(-_x2 / 2, 0, 0);
-            Point3D temple8  = temple7 + new Point3D(-_x3, -_y3, 0);
+            Point3D corner4  = corner3 + new Point3D((_x2 + 2 * _x3 - (_x1 - 2 * _x4)) / 2, _y1 - _y2 - _y3 - _y4, 0);
+            Point3D corner5  = corner4 + new Point3D(-_x3, _y3, 0);
+            Point3D corner6  = corner5 + new Point3D(-_x2 / 2, 0, 0);
+            Point3D corner7  = corner6 + new Point3D(-_x2 / 2, 0, 0);
+            Point3D corner8  = corner7 + new Point3D(-_x3, -_y3, 0);
             // With the defaults, BW − 2a − TW = 1.6 − 0.2 − 1.2 = 0.2, so the leg moves by c − 0.1
             // = 0.2.
-            Point3D temple9  = temple8 + new Point3D(_x4 - (_x1 - 2 * _x3 - _x2) / 2, -(_y1 - _y2 - _y3 - _y4), 0);
-            Point3D temple10 = temple9 + new Point3D(-_x4, -_y4, 0);
+            Point3D corner9  = corner8 + new Point3D(_x4 - (_x1 - 2 * _x3 - _x2) / 2, -(_y1 - _y2 - _y3 - _y4), 0);
+            Point3D corner10 = corner9 + new Point3D(-_x4, -_y4, 0);
 
-            // The outline list begins at the top centre, temple6, which is also ptTopCenter.
-            ringPtList[0].Add(temple6);
-            ringPtList[0].Add(temple7);
-            ringPtList[0].Add(temple8);
-            ringPtList[0].Add(temple9);
-            ringPtList[0].Add(temple10);
-            ringPtList[0].Add(temple0);
-            ringPtList[0].Add(temple1);
-            ringPtList[0].Add(temple2);
-            ringPtList[0].Add(temple3);
-            ringPtList[0].Add(temple4);
-            ringPtList[0].Add(temple5);
+            // The outline list begins at the top centre, corner6, which is also ptTopCenter.
+            ringPtList[0].Add(corner6);
+            ringPtList[0].Add(corner7);
+            ringPtList[0].Add(corner8);
+            ringPtList[0].Add(corner9);
+            ringPtList[0].Add(corner10);
+            ringPtList[0].Add(corner0);
+            ringPtList[0].Add(corner1);
+            ringPtList[0].Add(corner2);
+            ringPtList[0].Add(corner3);
+            ringPtList[0].Add(corner4);
+            ringPtList[0].Add(corner5);
 
             ringPtList.Add(new List<Point3D>());
             // The hole is built only when the point count is even; otherwise ring 1 stays empty.
@@ -126,13 +126,13 @@ namespace BRD
                 }
             }
 
-            ptTopCenter = temple6;
-            ptBottomCenter = Point3D.CenterPt(temple0, temple1);
-            // The top width is measured between the outer corners temple4 and temple8, not the
+            ptTopCenter = corner6;
+            ptBottomCenter = Point3D.CenterPt(corner0, corner1);
+            // The top width is measured between the outer corners corner4 and corner8, not the
             // chamfered top edge.
-            topMaxWidth = temple4.x - temple8.x;
-            // This is temple1.x − temple0.x, the width of the lowest edge before its chamfers.
-            bottomMaxWidth = temple1.x - temple0.x;
+            topMaxWidth = corner4.x - corner8.x;
+            // This is corner1.x − corner0.x, the width of the lowest edge before its chamfers.
+            bottomMaxWidth = corner1.x - corner0.x;
         }
 
         #region 属性
