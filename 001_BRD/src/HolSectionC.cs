@@ -69,30 +69,30 @@ namespace BRD
 
             // This outline is not mirrored: it starts at the top centre (0, H) and only goes
             // leftwards and down, so it is a half-section.
-            Point3D temple0 = new Point3D(_x1 / 2 - _x2, _y1, 0);
-            Point3D temple1 = temple0 + new Point3D(-_x3, -_y3, 0);
+            Point3D corner0 = new Point3D(_x1 / 2 - _x2, _y1, 0);
+            Point3D corner1 = corner0 + new Point3D(-_x3, -_y3, 0);
             // The horizontal step keeps the bottom edge from x = −BW/2 to BW/2; with the defaults
             // the step is 1.145 + 0.05 − 0.9 + 0.1 = 0.395.
-            Point3D temple2 = temple1 + new Point3D(_x2 + _x3 - _x1 + _x4, -(_y1 - _y2 - _y3 - _y4), 0);
-            Point3D temple3 = temple2 + new Point3D(-_x4, -_y4, 0);
-            Point3D temple4 = temple3 + new Point3D(0, -_y2, 0);
-            Point3D temple5 = temple4 + new Point3D(_x1, 0, 0);
+            Point3D corner2 = corner1 + new Point3D(_x2 + _x3 - _x1 + _x4, -(_y1 - _y2 - _y3 - _y4), 0);
+            Point3D corner3 = corner2 + new Point3D(-_x4, -_y4, 0);
+            Point3D corner4 = corner3 + new Point3D(0, -_y2, 0);
+            Point3D corner5 = corner4 + new Point3D(_x1, 0, 0);
             // The right side rises to H − H2 − f, then steps out by e over f, then rises H2 back
             // to height H.
-            Point3D temple6 = temple5 + new Point3D(0, _y1 - _y6 - _y7, 0);
-            Point3D temple7 = temple6 + new Point3D(_x6, _y7, 0);
-            Point3D temple8 = temple7 + new Point3D(0, _y6, 0);
+            Point3D corner6 = corner5 + new Point3D(0, _y1 - _y6 - _y7, 0);
+            Point3D corner7 = corner6 + new Point3D(_x6, _y7, 0);
+            Point3D corner8 = corner7 + new Point3D(0, _y6, 0);
 
             ringPtList[0].Add(new Point3D(0, _y1, 0));
-            ringPtList[0].Add(temple0);
-            ringPtList[0].Add(temple1);
-            ringPtList[0].Add(temple2);
-            ringPtList[0].Add(temple3);
-            ringPtList[0].Add(temple4);
-            ringPtList[0].Add(temple5);
-            ringPtList[0].Add(temple6);
-            ringPtList[0].Add(temple7);
-            ringPtList[0].Add(temple8);
+            ringPtList[0].Add(corner0);
+            ringPtList[0].Add(corner1);
+            ringPtList[0].Add(corner2);
+            ringPtList[0].Add(corner3);
+            ringPtList[0].Add(corner4);
+            ringPtList[0].Add(corner5);
+            ringPtList[0].Add(corner6);
+            ringPtList[0].Add(corner7);
+            ringPtList[0].Add(corner8);
 
             ringPtList.Add(new List<Point3D>());
             for (int i = 0; i < circlePoints; i++)
@@ -106,11 +106,11 @@ namespace BRD
             }
 
             ptTopCenter = new Point3D(0, _y1, 0);
-            ptBottomCenter = Point3D.CenterPt(temple5, temple4);
+            ptBottomCenter = Point3D.CenterPt(corner5, corner4);
 
-            // The top width runs from temple0 to the outer tip temple8, including the overhang e.
-            topMaxWidth = temple8.x - temple0.x;
-            bottomMaxWidth = temple5.x - temple4.x;
+            // The top width runs from corner0 to the outer tip corner8, including the overhang e.
+            topMaxWidth = corner8.x - corner0.x;
+            bottomMaxWidth = corner5.x - corner4.x;
         }
 
         #region 属性
