@@ -46,9 +46,9 @@ namespace BRD
 
             // Both circles use 12 points; ptBottomCenter below relies on index 6 being the bottom
             // of the outer circle.
-            int temple = 12;
-            circle_points1 = temple;
-            circle_points2 = temple;
+            int pointsPerCircle = 12;
+            circle_points1 = pointsPerCircle;
+            circle_points2 = pointsPerCircle;
             pt1 = new Point3D[circle_points1];
             pt2 = new Point3D[circle_points2];
             ringPtList.Add(new List<Point3D>());
