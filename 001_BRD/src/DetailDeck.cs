@@ -154,10 +154,10 @@ namespace BRD
             // copingLength follows the key lists in turn, so each width is sorted with its position.
             List<float> keys = _keyLengthLists[0].Concat(_keyLengthLists[1]).ToList();
             List<int> order = Enumerable.Range(0, keys.Count).OrderBy(i => keys[i]).ToList();
-            List<float> tmp = order.Select(i => keys[i]).ToList();
+            List<float> sortedKeys = order.Select(i => keys[i]).ToList();
             copingLength = order.Select(i => copingLength[i]).ToList();
 
-            List<float> lengthList = AntiConvertList(tmp);
+            List<float> lengthList = AntiConvertList(sortedKeys);
             List<float> newList = new List<float>();
 
             copingLength.Insert(0, 0);
@@ -171,7 +171,7 @@ namespace BRD
                 newList.Add(result);
                 newList.Add(copingLength[i]);
             }
-            float last = _length - tmp[tmp.Count - 1] - copingLength[copingLength.Count - 1] / 2;
+            float last = _length - sortedKeys[sortedKeys.Count - 1] - copingLength[copingLength.Count - 1] / 2;
             if (last < MiniPrecision)
                 throw new Exception("盖梁宽度不合理！");
 
