@@ -37,21 +37,21 @@ namespace BRD
             // give a split at 5 + 100 + 10 = 115.
             for (int i = 0; i < dgvArchInfos.Count; i++)
             {
-                float temp = 0;
+                float pieceLength = 0;
                 if (i == dgvArchInfos.Count - 1)
                 {
-                    temp = dgvArchInfos[i].Offset / 2;
-                    temp += archsSet[i];
-                    deckDivide.Add(temp);
+                    pieceLength = dgvArchInfos[i].Offset / 2;
+                    pieceLength += archsSet[i];
+                    deckDivide.Add(pieceLength);
                     deckLength += dgvArchInfos[i].Offset;
                     deckLength += archsSet[i];
                     break;
                 }
 
-                temp = dgvArchInfos[i].Offset / 2;
-                temp += archsSet[i];
-                temp += dgvArchInfos[i + 1].Offset / 2;
-                deckDivide.Add(temp);
+                pieceLength = dgvArchInfos[i].Offset / 2;
+                pieceLength += archsSet[i];
+                pieceLength += dgvArchInfos[i + 1].Offset / 2;
+                deckDivide.Add(pieceLength);
                 deckLength += dgvArchInfos[i].Offset;
                 deckLength += archsSet[i];
             }
