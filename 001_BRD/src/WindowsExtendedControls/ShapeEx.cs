@@ -34,7 +34,7 @@ namespace WindowsExtendedControls
 		/// Drag mode: -1 idle, 0 move, 1..8 handles clockwise from top-left (1 top-left, 2 top, 3
 		/// top-right, 4 right, 5 bottom-right, 6 bottom, 7 bottom-left, 8 left).
 		/// </summary>
-		private int _SelectSelctedIndex ;
+		private int _DragMode ;
 
 		/// <summary>
 		/// The handle rectangles are only filled in by DrawSelector, so hit-testing in MouseDown
@@ -330,7 +330,7 @@ namespace WindowsExtendedControls
 			this._BorderColor=Color.Black;
 			this._BackColor=Color.FromName("Control");
 			this._ReSizeble=false;
-			this._SelectSelctedIndex = -1;
+			this._DragMode = -1;
 		}
 		#endregion
 		#region Events
@@ -368,49 +368,49 @@ namespace WindowsExtendedControls
 					if (this._rectLeftTopSelector.Contains(e.X,e.Y))
 					{
 						this.Cursor = Cursors.SizeNWSE;
-						this._SelectSelctedIndex =1;
+						this._DragMode =1;
 					}
 					if (this._rectTopSelector.Contains(e.X,e.Y))
 					{
 						this.Cursor = Cursors.SizeNS;
-						this._SelectSelctedIndex=2;
+						this._DragMode=2;
 					}
 					if (this._rectRightTopSelector.Contains(e.X,e.Y))
 					{
 						this.Cursor = Cursors.SizeNESW;
-						this._SelectSelctedIndex =3;
+						this._DragMode =3;
 					}
 					if (this._rectRightSelector.Contains(e.X,e.Y))
 					{
 						this.Cursor = Cursors.SizeWE;
-						this._SelectSelctedIndex =4;
+						this._DragMode =4;
 					}
 					if (this._rectRightBottomSelector.Contains(e.X,e.Y))
 					{
 						this.Cursor = Cursors.SizeNWSE;
-						this._SelectSelctedIndex =5;
+						this._DragMode =5;
 					}
 					if (this._rectBottomSelector.Contains(e.X,e.Y))
 					{
 						this.Cursor = Cursors.SizeNS;
-						this._SelectSelctedIndex=6;
+						this._DragMode=6;
 					}
 					if (this._rectLeftBottomSelector.Contains(e.X,e.Y))
 					{
 						this.Cursor = Cursors.SizeNESW;
-						this._SelectSelctedIndex =7;
+						this._DragMode =7;
 					}
 					if (this._rectLeftSelector.Contains(e.X,e.Y))
 					{
 						this.Cursor = Cursors.SizeWE;
-						this._SelectSelctedIndex=8;
+						this._DragMode=8;
 					}
 				}
 				else
 				{
 					// A click anywhere off the handles starts a move rather than a resize.
 					this.Cursor=Cursors.SizeAll;
-					this._SelectSelctedIndex=0;
+					this._DragMode=0;
 				}
 				this._SelfLocation.X=this.Location.X;
 				this._SelfLocation.Y=this.Location.Y;
@@ -432,7 +432,7 @@ namespace WindowsExtendedControls
 		{
 			// With index -1 (no button pressed, or after MouseUp/MouseLeave) no case matches, so
 			// plain hovering does nothing.
-			switch(this._SelectSelctedIndex)
+			switch(this._DragMode)
 			{
                     //移动
 				case 0:
@@ -495,7 +495,7 @@ namespace WindowsExtendedControls
 			this.Cursor=Cursors.Default;
 			// Leaving the control ends any drag, so a fast pointer that escapes the control stops
 			// resizing until the next mouse-down.
-			this._SelectSelctedIndex=-1;
+			this._DragMode=-1;
 		}
 		/// <summary>
 		/// 鼠标抬起
@@ -505,7 +505,7 @@ namespace WindowsExtendedControls
 		private void ShapeEx_MouseUp(object sender, System.Windows.Forms.MouseEventArgs e)
 		{
 			this.Cursor=Cursors.Default;
-			this._SelectSelctedIndex=-1;
+			this._DragMode=-1;
 		}
 		#endregion
 	}
