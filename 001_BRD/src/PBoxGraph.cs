@@ -124,8 +124,7 @@ namespace BRD
             Point3D pt1 = new Point3D(p1.X, p1.Y, 0);
             Point3D pt2 = new Point3D(p2.X, p2.Y, 0);
 
-            Edge edg = new Edge(pt1, pt2);
-            return edg;
+            return new Edge(pt1, pt2);
         }
 
         /// <summary>
