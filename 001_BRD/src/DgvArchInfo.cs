@@ -18,8 +18,7 @@ namespace BRD
             string secName = this.Section == null ? "" : this.Section.GetID_Name();
             string materialName = this.Material == null ? "" : this.Material.GetID_Name();
             // The column order must match the arch grid: ID, axis type, offset, material, section.
-            string[] array = new string[]{ID.ToString(), this.AxisType.ToString(),  this.Offset.ToString(), materialName, secName};
-            return array;
+            return new string[]{ID.ToString(), this.AxisType.ToString(),  this.Offset.ToString(), materialName, secName};
         }
 
     }
