@@ -29,8 +29,7 @@ namespace BRD
             string secName0 = Sections[0] == null ? "" : Sections[0].GetSectionType();
 
             // Only the first section is shown in the row; H1 and H2 come before the material.
-            string[] array = new string[] { ID.ToString(), H1.ToString(), H2.ToString(),mName, secName0 };
-            return array;
+            return new string[] { ID.ToString(), H1.ToString(), H2.ToString(),mName, secName0 };
         }
 
     }
