@@ -80,8 +80,7 @@ namespace BRD
             string materialID = Material == null ? "" : Material.GetID_Name();
             string sectionID = Section == null ? "" : Section.GetID_Name();
             // Builds one row in column order: ID, length, material, section.
-            string[] preRow = new string[]{ID.ToString(), length.ToString(), materialID, sectionID};
-            return preRow;
+            return new string[]{ID.ToString(), length.ToString(), materialID, sectionID};
         }
     }
 
