@@ -25,9 +25,8 @@ namespace BRD
         {
             string materialID = Material == null ? "" : Material.GetID_Name();
             string sectionID = Section == null ? "" : Section.GetID_Name();
-            string[] preRow = new string[]{ID.ToString(),  arrangeStr,
+            return new string[]{ID.ToString(),  arrangeStr,
                 materialID, sectionID };
-            return preRow;
         }
     }
 
