@@ -50,9 +50,8 @@ namespace BRD
         {
             string materialID = Material == null ? "" : Material.GetID_Name();
             string sectionID = Section == null ? "" : Section.GetID_Name();
-            string[] preRow = new string[]{ID.ToString(),HorizontalCount.ToString(),
+            return new string[]{ID.ToString(),HorizontalCount.ToString(),
                 HorizontalDis.ToString(),DisToDeck.ToString(), materialID, sectionID };
-            return preRow;
         }
 
         public int HorizontalCount = 0;
