@@ -293,8 +293,7 @@ namespace WindowsExtendedControls
 			PointF pt2=new PointF(x+Width,y);
 			PointF pt3=new PointF(x+Width,y+Height);
 			PointF pt4=new PointF(x,y+Height);
-			PointF[] array ={pt1,pt2,pt3,pt4};
-			return array;
+			return new PointF[] {pt1,pt2,pt3,pt4};
 		}
 		#endregion
 
