@@ -399,11 +399,11 @@ namespace BRD
             Edge edgDeck = new Edge(pt1, pt2);
             for (int j = 0; j < archEdges.Count; j++)
             {
-                foreach (Edge item3 in (List<Edge>)archEdges[j])
+                foreach (Edge archEdge in (List<Edge>)archEdges[j])
                 {
-                    if (new Edge().SegmentIntersect(item3.beginPoint, item3.endPoint, edgDeck.beginPoint, edgDeck.endPoint))
+                    if (new Edge().SegmentIntersect(archEdge.beginPoint, archEdge.endPoint, edgDeck.beginPoint, edgDeck.endPoint))
                     {
-                        Point3D pt = Edge.GetIntersectedPt(item3, edgDeck);
+                        Point3D pt = Edge.GetIntersectedPt(archEdge, edgDeck);
                         ptArrage.Add(pt);
                     }
                 }
