@@ -560,20 +560,20 @@ namespace BRD
                 //画出盖梁和横系梁位置
                 #region
                 List<DgvCopingInfo> infos = GetDgvCopingInfo();
-                float tem = 0;
+                float copingPos = 0;
                 int i = 0;
                 foreach (DgvCopingInfo tempInfo in infos)
                 {
                     // One coping row exists per lassoSet entry because both grids are sized from
-                    // lassoSet.Count, so lassoSet[i] stays in range while they match. tem is the
+                    // lassoSet.Count, so lassoSet[i] stays in range while they match. copingPos is the
                     // running sum of spacings. For example {16,16,16} puts markers at 16, 32 and
                     // 48 from the bridge start.
-                    tem += lassoSet[i];
+                    copingPos += lassoSet[i];
                     if (tempInfo.length != 0)
                     {
-                        // brdStartPos cancels, so the marker x is the offset tem from the start. A
+                        // brdStartPos cancels, so the marker x is the offset copingPos from the start. A
                         // row whose width cell was blank keeps length 0 and gets no marker.
-                        wndGraph.DrawSpecialRectangle(g, new Point3D(tem + brdStartPos - brdStartPos, wndGraph.yMin, 0), Color.Green);
+                        wndGraph.DrawSpecialRectangle(g, new Point3D(copingPos + brdStartPos - brdStartPos, wndGraph.yMin, 0), Color.Green);
                     }
                     ++i;
                 }
@@ -1048,14 +1048,14 @@ namespace BRD
                 }
 
                 List<DgvCopingInfo> infos = GetDgvCopingInfo();
-                float tem = 0;
+                float copingPos = 0;
                 int q = 0;
                 foreach (DgvCopingInfo tempInfo in infos)
                 {
-                    tem += lassoSet[q];
+                    copingPos += lassoSet[q];
                     if (tempInfo.length != 0)
                     {
-                        wndGraph.DrawSpecialRectangle(g, new Point3D(tem + brdStartPos - brdStartPos, wndGraph.yMin, 0), Color.Green);
+                        wndGraph.DrawSpecialRectangle(g, new Point3D(copingPos + brdStartPos - brdStartPos, wndGraph.yMin, 0), Color.Green);
                     }
                     ++q;
                 }
