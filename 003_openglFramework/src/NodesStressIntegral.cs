@@ -112,7 +112,7 @@ namespace openglFramework
             // empty list returns the default point.
             while (i < profileNodes.Count)
             {
-                center += profileNodes[i].PosOrigin / (double)profileNodes.Count;
+                center += profileNodes[i].PosOrigin / profileNodes.Count;
                 i++;
             }
             return center;

@@ -268,7 +268,7 @@ namespace openglFramework
 			PixelFormatDescriptor pfd = new PixelFormatDescriptor();
 			// Renders into the GDI bitmap through a separate context. OpenGLSetup is rerun because
 			// the new context holds none of the control's state or textures.
-			pfd.dwFlags = (int)(PFD.PFD_DRAW_TO_BITMAP | PFD.PFD_SUPPORT_OPENGL);
+			pfd.dwFlags = PFD.PFD_DRAW_TO_BITMAP | PFD.PFD_SUPPORT_OPENGL;
 			pfd.PixelType = 0; // PFD_TYPE_RGBA
 			pfd.ColorBits = 32;
 			pfd.DepthBits = 16;

@@ -59,7 +59,7 @@ namespace openglFramework
                 data.Gcenter = Gcenter;
                 // Dividing by the count on each step makes the running sum end as the average of
                 // all centroids, e.g. centroids (0,0,0) and (2,0,0) give (1,0,0).
-                PlaneCenterPt += data.Gcenter / (double)trianglelist.Count;
+                PlaneCenterPt += data.Gcenter / trianglelist.Count;
                 //求平面断面中心应力
                 StressVector stressVector = new StressVector();
                 // Only the first node is checked for the step. If it lacks the step, the loop
