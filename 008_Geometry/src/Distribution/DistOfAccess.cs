@@ -144,8 +144,8 @@ namespace Distribution
                 for (int i = 1; i <= numberOfItems; ++i)
                 {
                     if (CurrentDist == "Zipfian")
-                        DistValues.Add(Math.Pow((double)i, -(1.0 - ZipfianMean)) /
-                            Math.Pow((double)numberOfItems, -(1.0 - ZipfianMean)));
+                        DistValues.Add(Math.Pow(i, -(1.0 - ZipfianMean)) /
+                            Math.Pow(numberOfItems, -(1.0 - ZipfianMean)));
                     else
                         DistValues.Add(10.0);
 

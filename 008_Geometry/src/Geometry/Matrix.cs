@@ -62,7 +62,7 @@ namespace Geometry
 
         public static bool operator ==(Fraction a, int b)
         {
-            return a.num == (long)b * a.den;
+            return a.num == b * a.den;
         }
 
         public static bool operator !=(Fraction a, int b)
