@@ -1511,26 +1511,22 @@ namespace openglFramework
                 return true;
             if (ReferenceEquals(a, null) || ReferenceEquals(b, null))
                 return false;
-            bool ret = a.PosOrigin == b.PosOrigin;
-            return ret;
+            return a.PosOrigin == b.PosOrigin;
         }
 
         public static bool operator !=(Node a, Node b)
         {
-            bool ret = !(a == b);
-            return ret;
+            return !(a == b);
         }
         public override bool Equals(object obj)
         {
             // Equals and GetHashCode stay reference based. Dictionaries and HashSet therefore do
             // not treat nodes at the same position as equal, unlike ==.
-            bool ret = base.Equals(obj);
-            return ret;
+            return base.Equals(obj);
         }
         public override int GetHashCode()
         {
-            int ret = base.GetHashCode();
-            return ret;
+            return base.GetHashCode();
         }
         #endregion
     }
