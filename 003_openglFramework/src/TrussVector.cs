@@ -113,8 +113,7 @@ namespace openglFramework
         /// </summary>
         public static TrussVector operator *(int n, TrussVector t)
         {
-            TrussVector temp = new TrussVector(n * t.Force, n * t.Stress, n * t.Strain);
-            return temp;
+            return new TrussVector(n * t.Force, n * t.Stress, n * t.Strain);
         }
 
         /// <summary>
@@ -122,8 +121,7 @@ namespace openglFramework
         /// </summary>
         public static double operator *(TrussVector s, TrussVector v)
         {
-            double temp = s.Force * v.Force + s.Stress * v.Stress + s.Strain * v.Strain;
-            return temp;
+            return s.Force * v.Force + s.Stress * v.Stress + s.Strain * v.Strain;
         }
 
     }
