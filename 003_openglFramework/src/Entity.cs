@@ -797,8 +797,7 @@ namespace openglFramework
 				s.z = item[2];
 				l.Add(s);
 			}
-            EntityStandard rst = new LineLoop(l, color, width, visible);
-			return rst;
+            return new LineLoop(l, color, width, visible);
 		}
 
         public override void ProjectVerticesOnScreen()
@@ -814,8 +813,7 @@ namespace openglFramework
 
 		public override igesEntity GetIgesEntity()	//获取线环
 		{
-			igesEntity ige = new igesLine(vertices[0],vertices[1],8);
-			return ige;
+			return new igesLine(vertices[0],vertices[1],8);
 		}
 
         /// <summary>
