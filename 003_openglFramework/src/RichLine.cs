@@ -67,8 +67,7 @@ namespace openglFramework
                 vertex.CopyTo(ver[count], 0);
                 count++;
             }
-            EntityStandard res = new RichLine(ver[0], ver[1], color, weight, pattern,visible);
-            return res;
+            return new RichLine(ver[0], ver[1], color, weight, pattern,visible);
         }
 
     }
