@@ -109,7 +109,6 @@ namespace openglFramework
         /// <returns></returns>
         public Point3D GetZhongxing(TriangularFace Tri, int step)
         {
-            Point3D Gcenter;
             Vector normal = Vector.GetNormal(Tri._n1.PosOrigin, Tri._n2.PosOrigin, Tri._n3.PosOrigin);
             normal.Normalize();
             // Normal stresses are evaluated at each corner, not averaged, so the stress centre can
@@ -118,8 +117,7 @@ namespace openglFramework
             float N2 = (float)Sgmn(Tri._n2.Stresses[step], normal);
             float N3 = (float)Sgmn(Tri._n3.Stresses[step], normal);
             Point3D stressCenter = GetStressCenter(N1, N2, N3, Tri._n1.PosOrigin, Tri._n2.PosOrigin, Tri._n3.PosOrigin);
-            Gcenter = stressCenter;
-            return Gcenter;
+            return stressCenter;
         }
         /// <summary>
         /// 求两条直线的交点
