@@ -718,9 +718,9 @@ namespace openglFramework
             Geometry.Vector vec = new Geometry.Vector(ptEnd.x - ptBg.x, ptEnd.y - ptBg.y, ptEnd.z - ptBg.z);
             face = Geometry.Face.GetRotatedFace(new Geometry.Vector(0f, 0f, 1f), vec, face);
             face = face.PingYi(face, ptBg);
-            Geometry.Volume bb = new Geometry.Volume().Strench(face, vec);
-            bb.VolumeID = VolumeID;
-            return bb;
+            Geometry.Volume beam = new Geometry.Volume().Strench(face, vec);
+            beam.VolumeID = VolumeID;
+            return beam;
         }
         /// <summary>
         /// Builds a trapezoid section in the XZ plane. The top edge has width W and sits at H − Y.
@@ -748,9 +748,9 @@ namespace openglFramework
             face = Geometry.Face.GetRotatedFace(new Geometry.Vector(0f, 1f, 0f), new Geometry.Vector(1,0,0), face);
             face = Geometry.Face.GetRotatedFace(new Geometry.Vector(1, 0, 0), vec, face);
             face = face.PingYi(face, ptBg);
-            Geometry.Volume bb = new Geometry.Volume().Strench(face, vec);
-            bb.VolumeID = VolumeID;
-            return bb;
+            Geometry.Volume beam = new Geometry.Volume().Strench(face, vec);
+            beam.VolumeID = VolumeID;
+            return beam;
         }
         /// <summary>
         /// Builds a W × H rectangle centred on the axis and extruded from ptBg to ptEnd. Unlike the
@@ -775,9 +775,9 @@ namespace openglFramework
             Geometry.Vector vec = new Geometry.Vector(ptEnd.x - ptBg.x, ptEnd.y - ptBg.y, ptEnd.z - ptBg.z);
             face = Geometry.Face.GetRotatedFace(new Geometry.Vector(0f, 0f, 1f), vec, face);
             face = face.PingYi(face, ptBg);
-            Geometry.Volume bb = new Geometry.Volume().Strench(face, vec);
+            Geometry.Volume beam = new Geometry.Volume().Strench(face, vec);
             
-            return bb;
+            return beam;
         }
 
         #endregion
