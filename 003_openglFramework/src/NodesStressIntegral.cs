@@ -72,13 +72,13 @@ namespace openglFramework
             // which in float arithmetic is NaN.
             foreach (TriangularFace tri in Trianglelist)
             {
-                float SSS = GetTreArea(tri);
+                float triArea = GetTreArea(tri);
                 Point3D CenterPt = TriangleCenter(tri);
 
-                count1 += CenterPt.x * SSS;
-                count2 += CenterPt.y * SSS;
-                count3 += CenterPt.z * SSS;
-                Sum += SSS;
+                count1 += CenterPt.x * triArea;
+                count2 += CenterPt.y * triArea;
+                count3 += CenterPt.z * triArea;
+                Sum += triArea;
             }
             center = new Point3D(count1 / Sum, count2 / Sum, count3 / Sum);
             return center;
@@ -746,12 +746,12 @@ namespace openglFramework
             // (L×w)×L equals w|L|² − L(L·w), which is the part of w perpendicular to the line,
             // scaled. After normalizing, its dot product with w is the perpendicular distance, so
             // the result is never negative. For example, L = (1, 0, 0) and w = (2, 3, 0) give 3.
-            Vector ou1 = LineVector;
-            Vector ou2 = new Vector(Linept, pt);
-            Vector cross_lve = Vector.Cross(ou1, ou2);
-            Vector disp = Vector.Cross(cross_lve, ou1);
+            Vector lineDir = LineVector;
+            Vector toPt = new Vector(Linept, pt);
+            Vector cross_lve = Vector.Cross(lineDir, toPt);
+            Vector disp = Vector.Cross(cross_lve, lineDir);
             disp.Normalize();
-            float disp_value = Vector.Dot(disp, ou2);
+            float disp_value = Vector.Dot(disp, toPt);
             return disp_value;
         }
         /// <summary>
