@@ -81,29 +81,29 @@ namespace Geometry
             Vector B = new Vector(a.beginPoint, b.endPoint);    //从a.beginPoint到b.endPoint
             Vector N = Vector.Copy(a.normal);
             float len = N.Length();
-            float temp1 = Vector.Dot(N, A);
-            float temp2 = Vector.Dot(N, B);
+            float beginSide = Vector.Dot(N, A);
+            float endSide = Vector.Dot(N, B);
             // Dot products are divided by the normal length so the 0.00001 tolerance is a true
             // distance. An endpoint within it counts as on the plane, so touching edges are not
             // split into a zero-length piece.
-            if (Math.Abs(temp1 / len) < 0.00001)
-                temp1 = 0f;
-            if (Math.Abs(temp2 / len) < 0.00001)
-                temp2 = 0f;
-            if (temp2 * temp1 < 0)
+            if (Math.Abs(beginSide / len) < 0.00001)
+                beginSide = 0f;
+            if (Math.Abs(endSide / len) < 0.00001)
+                endSide = 0f;
+            if (endSide * beginSide < 0)
             {
-                // The signs differ, so off lies strictly between 0 and 1. For example, temp1 = 2
-                // and temp2 = -6 give off = 0.25, a quarter of the way from b's start.
-                float off = temp1 / (temp1 - temp2);
+                // The signs differ, so off lies strictly between 0 and 1. For example, beginSide = 2
+                // and endSide = -6 give off = 0.25, a quarter of the way from b's start.
+                float off = beginSide / (beginSide - endSide);
                 float x = b.x1 + off * (b.x2 - b.x1);
                 float y = b.y1 + off * (b.y2 - b.y1);
                 float z = b.z1 + off * (b.z2 - b.z1);
                 Point3D p1=new Point3D(b.x1,b.y1,b.z1);
                 Point3D p2 = new Point3D(b.x2, b.y2, b.z2);
                 Point3D p = new Point3D(x, y, z);
-                // The piece on the side where temp1 is negative goes to Subneg. Each half keeps
+                // The piece on the side where beginSide is negative goes to Subneg. Each half keeps
                 // b's direction from x1 to x2.
-                if(temp1<0)
+                if(beginSide<0)
                 {
                     Subneg = new Edge(p1, p);
                     Subpos = new Edge(p, p2);
@@ -114,17 +114,17 @@ namespace Geometry
                 }
                 return 0;  //边和平面相交了
             }
-            else if ((temp1 > 0 && temp2 >= 0))   //边在平面前
+            else if ((beginSide > 0 && endSide >= 0))   //边在平面前
             {
                 return 1;
             }
-            else if ((temp1 >= 0 && temp2 > 0))
+            else if ((beginSide >= 0 && endSide > 0))
                 return 1;
-            else if ((temp1 <= 0 && temp2 < 0))  //边在平面后 
+            else if ((beginSide <= 0 && endSide < 0))  //边在平面后 
             {
                 return 2;
             }
-            else if ((temp1 < 0 && temp2 <= 0))
+            else if ((beginSide < 0 && endSide <= 0))
                 return 2; 
             else                                 //边与平面重合
             {
@@ -163,8 +163,8 @@ namespace Geometry
                     // compared to its own piece.
                     if (IntersectionList.Count - Count == 1)
                     {
-                        float temp1 = Vector.Dot(new Vector(IntersectionList[IntersectionList.Count - 1].beginPoint, IntersectionList[IntersectionList.Count - 1].endPoint), new Vector(T.NodeData[i].beginPoint,T.NodeData[i].endPoint));
-                        if (temp1 > 0)
+                        float directionDot = Vector.Dot(new Vector(IntersectionList[IntersectionList.Count - 1].beginPoint, IntersectionList[IntersectionList.Count - 1].endPoint), new Vector(T.NodeData[i].beginPoint,T.NodeData[i].endPoint));
+                        if (directionDot > 0)
                             CoSame.Add(IntersectionList[IntersectionList.Count - 1]);
                         else
                             CoDiff.Add(IntersectionList[IntersectionList.Count - 1]);
@@ -265,23 +265,23 @@ namespace Geometry
             {
                 float len = Convert.ToSingle(Math.Sqrt((E.x2 - E.x1) * (E.x2 - E.x1) + (E.y2 - E.y1) * (E.y2 - E.y1) + (E.z2 - E.z1) * (E.z2 - E.z1)));
                 List<Edge> result = new List<Edge>();
-                List<float> aalist = new List<float>();
+                List<float> distances = new List<float>();
                 List<Point3D> Point = new List<Point3D>();
                 for (int i = 0; i < A.Count; i++)
                 {
-                    float temp1 = Convert.ToSingle(Math.Sqrt((A[i].x1 - E.x1) * (A[i].x1 - E.x1) + (A[i].y1 - E.y1) * (A[i].y1 - E.y1) + (A[i].z1 - E.z1) * (A[i].z1 - E.z1)));
-                    aalist.Add(temp1);
-                    float temp2 = Convert.ToSingle(Math.Sqrt((A[i].x2 - E.x1) * (A[i].x2 - E.x1) + (A[i].y2 - E.y1) * (A[i].y2 - E.y1) + (A[i].z2 - E.z1) * (A[i].z2 - E.z1)));
-                    aalist.Add(temp2);
+                    float beginDistance = Convert.ToSingle(Math.Sqrt((A[i].x1 - E.x1) * (A[i].x1 - E.x1) + (A[i].y1 - E.y1) * (A[i].y1 - E.y1) + (A[i].z1 - E.z1) * (A[i].z1 - E.z1)));
+                    distances.Add(beginDistance);
+                    float endDistance = Convert.ToSingle(Math.Sqrt((A[i].x2 - E.x1) * (A[i].x2 - E.x1) + (A[i].y2 - E.y1) * (A[i].y2 - E.y1) + (A[i].z2 - E.z1) * (A[i].z2 - E.z1)));
+                    distances.Add(endDistance);
                 }
                 // Sorting the distances from E's start turns overlap ends into ordered cut points.
                 // With begin and end added, the pairs (0,1), (2,3) and so on are the gaps between
                 // overlaps. This relies on the overlaps not overlapping each other.
-                swap(ref aalist);
+                swap(ref distances);
                 Point.Add(E.beginPoint);
-                for (int i = 0; i < aalist.Count; i++)
+                for (int i = 0; i < distances.Count; i++)
                 {
-                    Point3D temp = new Point3D((E.x1 + aalist[i] * (E.x2 - E.x1) / len), (E.y1 + aalist[i] * (E.y2 - E.y1) / len), (E.z1 + aalist[i] * (E.z2 - E.z1) / len));
+                    Point3D temp = new Point3D((E.x1 + distances[i] * (E.x2 - E.x1) / len), (E.y1 + distances[i] * (E.y2 - E.y1) / len), (E.z1 + distances[i] * (E.z2 - E.z1) / len));
                     Point.Add(temp);
                 }
                 Point.Add(E.endPoint);
