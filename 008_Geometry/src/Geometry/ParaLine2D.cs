@@ -78,16 +78,16 @@ namespace Geometry {
 		//1代表相交，0代表平行，2代表共线
 		public static int FindLineIntersection(ParaLine2D l1, ParaLine2D l2) {
 			Vector2D vp = new Vector2D(l2.P, l1.P);
-			float temp = Vector2D.Kross(l1.d, l2.d);
-			float temp2 = temp * temp;
-			float temp3 = l1.d.Length;
-			float temp4 = l2.d.Length;
-			if (temp2 > miniError * temp3 * temp3 * temp4 * temp4)					//相交
+			float kross = Vector2D.Kross(l1.d, l2.d);
+			float sqrKross = kross * kross;
+			float len1 = l1.d.Length;
+			float len2 = l2.d.Length;
+			if (sqrKross > miniError * len1 * len1 * len2 * len2)					//相交
 				return 1;
-			float temp5 = vp.Length;
-			temp = Vector2D.Kross(vp, l1.d);
-			temp2 = temp * temp;
-			if (temp2 > miniError * temp3 * temp3 * temp5 * temp5)					//平行
+			float vpLength = vp.Length;
+			kross = Vector2D.Kross(vp, l1.d);
+			sqrKross = kross * kross;
+			if (sqrKross > miniError * len1 * len1 * vpLength * vpLength)					//平行
 				return 0;
 			else														//共线
 				return 2;
@@ -101,23 +101,23 @@ namespace Geometry {
 			Vector2D d2 = pl2.d;
 
 			Point2D p = p2 - p1;					//from edge1.pt1 to edge2.pt1
-			float temp = d1.x * d2.y - d1.y * d2.x;		//edge1.x*edge2.y-edge1.y*edge2.x,里面有1x2
-			float temp2 = temp * temp;						//45度判定用2是叉积模的平方(小于某误差是)
-			float temp3 = (d1.x * d1.x + d1.y * d1.y);			//edge1是直线1上的某直线的方向向量
-			float temp4 = (d2.x * d2.x + d2.y * d2.y);			//edge2是直线2上的某直线的方向向量
+			float kross = d1.x * d2.y - d1.y * d2.x;		//edge1.x*edge2.y-edge1.y*edge2.x,里面有1x2
+			float sqrKross = kross * kross;						//45度判定用2是叉积模的平方(小于某误差是)
+			float sqrLen1 = (d1.x * d1.x + d1.y * d1.y);			//edge1是直线1上的某直线的方向向量
+			float sqrLen2 = (d2.x * d2.x + d2.y * d2.y);			//edge2是直线2上的某直线的方向向量
 
 			// Because the right side uses squared lengths, this tests whether sin² of the angle
 			// between the directions exceeds 1e-12.
-			if (temp2 > miniError * temp3 * temp4)				//不平行，用初等几何中比值相等法
+			if (sqrKross > miniError * sqrLen1 * sqrLen2)				//不平行，用初等几何中比值相等法
 			{
 				//p.x to edge1.x
-				float s = (p.x * d2.y - p.y * d2.x) / temp; //s为在edge1中比例
+				float s = (p.x * d2.y - p.y * d2.x) / kross; //s为在edge1中比例
 
 				if (s < 0 || s > 1) {
 					return 0;
 					//没有相交
 				}
-				float s2 = (p.x * d1.y - p.y * d1.x) / temp; //s为在edge2中比例
+				float s2 = (p.x * d1.y - p.y * d1.x) / kross; //s为在edge2中比例
 
 				if (s2 < 0 || s2 > 1) {
 					return 0;
@@ -141,20 +141,20 @@ namespace Geometry {
 				/////如果2条线段平行但不共线则不能求，要先判断共线
 				///判断是否共线,用面积法判断
 				float p2LengthSqrt = p.x * p.x + p.y * p.y;
-				temp = p.x * d1.y - p.y * d1.x;
-				temp2 = temp * temp;
+				kross = p.x * d1.y - p.y * d1.x;
+				sqrKross = kross * kross;
 
 				// In the collinear case, the second segment's ends are projected onto the first as
 				// parameters t0 and t1, then overlapped with [0, 1].
-				if (temp2 > miniError * temp3 * p2LengthSqrt) //不共线
+				if (sqrKross > miniError * sqrLen1 * p2LengthSqrt) //不共线
 				{
 					return 0;
 				}
 
 				//2.判断是否在线段内
 
-				float t0 = Vector2D.Dot(d1, p) / temp3; //edge2 在edge1所表示直线方程中的参数,从this.pt1开始
-				float t1 = t0 + Vector2D.Dot(d1, d2) / temp3;
+				float t0 = Vector2D.Dot(d1, p) / sqrLen1; //edge2 在edge1所表示直线方程中的参数,从this.pt1开始
+				float t1 = t0 + Vector2D.Dot(d1, d2) / sqrLen1;
 				float twmin = t0;
 				float twmax = t1;
 
