@@ -152,21 +152,21 @@ public sealed class RegistryHelper
 		reg.SetValue("",StrFileTypeDescKeyName);
 		reg.Close();
 
-		RegistryKey reg2=Registry.ClassesRoot.CreateSubKey(StrFileTypeDescKeyName);
-		reg2.SetValue("","桥梁测评");
+		RegistryKey typeKey=Registry.ClassesRoot.CreateSubKey(StrFileTypeDescKeyName);
+		typeKey.SetValue("","桥梁测评");
 		#region 注册图标及程序关联
 
-		RegistryKey Sub=reg2.CreateSubKey("DefaultIcon");
+		RegistryKey iconKey=typeKey.CreateSubKey("DefaultIcon");
 		// The icon is expected next to the executable.
-		Sub.SetValue("",System.Windows.Forms.Application.StartupPath+"\\FileIcon.ico");
-		RegistryKey Sub1=reg2.CreateSubKey("Shell");
-		RegistryKey Sub2=Sub1.CreateSubKey("Open");
-		RegistryKey Sub3=Sub2.CreateSubKey("Command");
+		iconKey.SetValue("",System.Windows.Forms.Application.StartupPath+"\\FileIcon.ico");
+		RegistryKey shellKey=typeKey.CreateSubKey("Shell");
+		RegistryKey openKey=shellKey.CreateSubKey("Open");
+		RegistryKey commandKey=openKey.CreateSubKey("Command");
 		// Quoting the exe path and %1 keeps paths with spaces as single arguments.
-		Sub3.SetValue("","\""+System.Windows.Forms.Application.ExecutablePath+"\" \"%1\"");
+		commandKey.SetValue("","\""+System.Windows.Forms.Application.ExecutablePath+"\" \"%1\"");
 
 		#endregion
-		reg2.Close();
+		typeKey.Close();
 	}
 	
 	#endregion
