@@ -54,7 +54,7 @@ ErrEnd:
         Dim str1 As String
         Dim seconds1%, seconds2%, seconds%
         Dim k1%, k2%, k3%, k4%, ii%, jj%, j4%, kk%
-        Dim ddd As Double, kxint As Boolean, kxint1 As Boolean
+        Dim loadFactor As Double, kxint As Boolean, kxint1 As Boolean
 
         ReDim ElementXX(JE0)
         ReDim ElementXX1(JE0)
@@ -185,13 +185,13 @@ ErrBack2:
                 ' non-zero. Vehicle cases use QCHZXS and crowd cases use RQHZXS. Cases 1 and 2
                 ' keep their values.
                 If Abs(JPQ(jj + 1)) > 0 And (jj = 0 Or jj > 2) Then
-                    If jj = 0 Then ddd = QCHZXS
-                    If jj > 2 Then ddd = RQHZXS
+                    If jj = 0 Then loadFactor = QCHZXS
+                    If jj > 2 Then loadFactor = RQHZXS
                     For iii = 1 To JE1
                         For kk = 0 To 1
                             For j4 = 0 To 5
                                 For ii = 0 To 2
-                                    XYHZNEILI(iii, kk, jj, j4, ii) = ddd * XYHZNEILI(iii, kk, jj, j4, ii)
+                                    XYHZNEILI(iii, kk, jj, j4, ii) = loadFactor * XYHZNEILI(iii, kk, jj, j4, ii)
                                 Next ii
                             Next j4
                         Next kk
