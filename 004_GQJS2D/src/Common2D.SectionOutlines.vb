@@ -441,7 +441,7 @@ Partial Module Common2D
     Public Sub ADDFQMX(ByRef NEQMX As Integer, ByRef ij As Integer)
         '预处理最大内力点所在截面，使其截面边缘线过最大内力点。
         '采用后一组平截面过剪力自由面内一点的平行线偏移方法获得
-        Dim k1 As Integer, k111 As Integer
+        Dim k1 As Integer, lineCoord As Integer
         Dim k11 As Integer
         Dim nxs As Integer
         ' JT0 rows 1 to 1000 hold the original lines plus one copy per matching element, so the
@@ -475,9 +475,9 @@ Partial Module Common2D
                         End If
                         For k11 = 1 To XIANSHU
                             nxs = nxs + 1
-                            For k111 = 1 To 4
-                                JT0(nxs, k111) = JiemianTX(k11, k111)
-                            Next k111
+                            For lineCoord = 1 To 4
+                                JT0(nxs, lineCoord) = JiemianTX(k11, lineCoord)
+                            Next lineCoord
                             JT0(nxs, 2) = JT0(nxs, 2) - SXZ(NEQMX, 3) + SXZ(k1, 3)
                             JT0(nxs, 4) = JT0(nxs, 4) - SXZ(NEQMX, 3) + SXZ(k1, 3)
                         Next k11
