@@ -29,7 +29,7 @@ Partial Module READWRITE2D
         ' point the first interval wins. For example, X = 0, 10 and Y = 2, 4 with u = 5 give 3.
         For j = 1 To n - 1
             If u >= X(j) And u <= X(j + 1) Then
-                If Math.Abs(X(j + 1) - X(j)) > 0.000001 Then
+                If Math.Abs(X(j + 1) - X(j)) > MINWUCHA Then
                     YXXCZ = Y(j) + (Y(j + 1) - Y(j)) * (u - X(j)) / (X(j + 1) - X(j))
                     Exit Function
                 Else
@@ -440,7 +440,7 @@ Partial Module READWRITE2D
                 ' Compares the new row with each stored row over all 12 columns, within 0.000001.
                 ' On a match that row is reused and JGSY stays the same, so the row at JGSY+1 is
                 ' only scratch.
-                If Math.Abs(SCAA(I1, j0) - SCAA(I, j0)) > 0.000001 Then GoTo 100
+                If Math.Abs(SCAA(I1, j0) - SCAA(I, j0)) > MINWUCHA Then GoTo 100
             Next j0
             ' From here on, JTCN(k, 2) holds an SCAA row number instead of the 1-3 type code. This
             ' must therefore run after addGJCL0 and addGJCL1, and only once per k.

@@ -411,7 +411,7 @@ L89:                    If Len(s) < 3 Or Left(Trim(s), 2) = "**" Or Left(Trim(s)
                                                 ' s0, or Ka is below 2, CENT_Z4 keeps its old value.
                                                 ss1(0) = ss1(i1) / ss1(Ka)
                                                 ss2(0) = ss1(i1 + 1) / ss1(Ka)
-                                                If (s0 - ss1(0)) * (s0 - ss2(0)) <= 0 And Math.Abs(ss2(0) - ss1(0)) > 0.000001 Then
+                                                If (s0 - ss1(0)) * (s0 - ss2(0)) <= 0 And Math.Abs(ss2(0) - ss1(0)) > MINWUCHA Then
                                                     CENT_Z4(NQ, i, J, YY) = ss2(i1) + (ss2(i1 + 1) - ss2(i1)) * (s0 - ss1(0)) / (ss2(0) - ss1(0))
                                                 End If
                                             Next i1

@@ -199,7 +199,7 @@ Partial Module READWRITE2D
                             ' of the same sign give a ratio of 0.4, so cs = 1.03 * 1.4 = 1.442 and
                             ' dead load takes 1.2.
                             If ki = 0 Then
-                                If System.Math.Abs(xs2 + NQMXY(M, k)) < 0.000001 Then
+                                If System.Math.Abs(xs2 + NQMXY(M, k)) < MINWUCHA Then
                                     cs = 1
                                 Else
                                     cs = xs2 / (xs2 + NQMXY(M, k))
@@ -242,7 +242,7 @@ Partial Module READWRITE2D
                         If xs2 * NQMXY(M, k) >= 0 Then
                             ' With the sum near zero, cs is set to 0.1, which lands in the lowest
                             ' band and gives 1.
-                            If System.Math.Abs(xs2 + NQMXY(M, k)) < 0.000001 Then
+                            If System.Math.Abs(xs2 + NQMXY(M, k)) < MINWUCHA Then
                                 cs = 0.1
                             Else
                                 cs = xs2 / (xs2 + NQMXY(M, k))
