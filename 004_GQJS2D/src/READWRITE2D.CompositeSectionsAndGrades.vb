@@ -16,7 +16,7 @@ Partial Module READWRITE2D
                         ' A later element takes over a base record only if the node order is the
                         ' same and columns 3 and 7 agree within 0.005.
                         If JEOR(LL, 11) > JST0 And JEOR(LL, 1) = JEOR(JJ, 1) And JEOR(LL, 2) = JEOR(JJ, 2) Then
-                            If Math.Abs(SXZ(LL, 3) - SXZ(JJ, 3)) < 0.005 And Math.Abs(SXZ(LL, 7) - SXZ(JJ, 7)) < 0.005 Then
+                            If Math.Abs(SXZ(LL, 3) - SXZ(JJ, 3)) < WUCHA100 And Math.Abs(SXZ(LL, 7) - SXZ(JJ, 7)) < WUCHA100 Then
                                 ' The base element's own column 11 is saved before being
                                 ' overwritten and handed to LL. CYDY logs each swap as base, saved
                                 ' value and source.

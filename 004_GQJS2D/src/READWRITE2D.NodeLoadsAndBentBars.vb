@@ -113,12 +113,12 @@ Partial Module READWRITE2D
                             JEOR(i, 12) = YdglXXI2(k, k2 + 1)
                             '落在节点上的荷载序号计算
                             JTPQ(i9, 1) = JTPQ(i9, 1) + 1
-                            If Math.Abs(XZBM - SXZ(i2, 1)) < 0.005 Then
+                            If Math.Abs(XZBM - SXZ(i2, 1)) < WUCHA100 Then
                                 ' In STP1B column 1, a negative value is a node and a positive one
                                 ' is an element, with the offset from its start in column 2.
                                 ' Points within 0.005 of an end snap to that end's node.
                                 STP1B(k1, 1) = -JEOR(i2, 1)
-                            ElseIf Math.Abs(XZBM - SXZ(i2, 5)) < 0.005 Then
+                            ElseIf Math.Abs(XZBM - SXZ(i2, 5)) < WUCHA100 Then
                                 STP1B(k1, 1) = -JEOR(i2, 2)
                             Else
                                 STP1B(k1, 1) = i2
@@ -178,10 +178,10 @@ Partial Module READWRITE2D
                     k1 = k1 + 1
                     JTPQ(i, 1) = JTPQ(i, 1) + 1
 
-                    If Math.Abs(XZBM - SXZ(i2, 1)) < 0.005 Then
+                    If Math.Abs(XZBM - SXZ(i2, 1)) < WUCHA100 Then
                         ' A main element i2 is taken to span nodes i2 and i2+1.
                         STP1B(k1, 1) = -i2
-                    ElseIf Math.Abs(XZBM - SXZ(i2, 5)) < 0.005 Then
+                    ElseIf Math.Abs(XZBM - SXZ(i2, 5)) < WUCHA100 Then
                         STP1B(k1, 1) = -(i2 + 1)
                     Else
                         STP1B(k1, 1) = i2
@@ -236,9 +236,9 @@ Partial Module READWRITE2D
             If (x1 - SXZ(j, 1)) * (x1 - SXZ(j, 5)) <= 0 Then
                 k1 = k1 + 1
                 JTPQ(i, 1) = JTPQ(i, 1) + 1
-                If Math.Abs(x1 - SXZ(j, 1)) < 0.005 Then
+                If Math.Abs(x1 - SXZ(j, 1)) < WUCHA100 Then
                     STP1B(k1, 1) = -j
-                ElseIf Math.Abs(x1 - SXZ(j, 5)) < 0.005 Then
+                ElseIf Math.Abs(x1 - SXZ(j, 5)) < WUCHA100 Then
                     STP1B(k1, 1) = -(j + 1)
 
                 Else
@@ -268,7 +268,7 @@ Partial Module READWRITE2D
             For j = 1 To JED
                 ' Each bar end snaps to a main element within 0.005. The loop does not exit, so
                 ' the last matching element wins.
-                If (XZ(j3) - SXZ(j, 1) + 0.005) * (XZ(j3) - SXZ(j, 5) - 0.005) <= 0 Then
+                If (XZ(j3) - SXZ(j, 1) + WUCHA100) * (XZ(j3) - SXZ(j, 5) - WUCHA100) <= 0 Then
                     j2 = j
                     ' Column 1 (start) is used if that element's start lies between the bar ends,
                     ' otherwise column 5 (end). Column 5 is then mapped to end-node column 2.

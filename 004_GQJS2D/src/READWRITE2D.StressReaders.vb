@@ -529,7 +529,7 @@ Partial Module READWRITE2D
                                         ' with SXZ columns 3 and 7 within 0.005.
                                         If i > JED And JOUT(21) = 1 And HBFQMXDY Then
                                             '钢束合并输出
-                                            If JEOR(i, 1) = JEOR(ElementXX1(j), 1) And JEOR(i, 2) = JEOR(ElementXX1(j), 2) And Math.Abs(SXZ(i, 3) - SXZ(ElementXX1(j), 3)) < 0.005 And Math.Abs(SXZ(ElementXX1(j), 7) - SXZ(i, 7)) < 0.005 Then
+                                            If JEOR(i, 1) = JEOR(ElementXX1(j), 1) And JEOR(i, 2) = JEOR(ElementXX1(j), 2) And Math.Abs(SXZ(i, 3) - SXZ(ElementXX1(j), 3)) < WUCHA100 And Math.Abs(SXZ(ElementXX1(j), 7) - SXZ(i, 7)) < WUCHA100 Then
                                                 Exit For
                                             End If
                                         End If

@@ -47,7 +47,7 @@ Partial Module READWRITE2D
             For k = 1 To xbjs
                 ' A tendon whose first and last guide points share coordinate 1 (within 0.005) is
                 ' treated as vertical. It goes to SXYYLI/SXYYLD instead of the longitudinal list.
-                If Math.Abs(SCIP(ij + 1, 1) - SCIP(ij + JNC0(k), 1)) > 0.005 Then
+                If Math.Abs(SCIP(ij + 1, 1) - SCIP(ij + JNC0(k), 1)) > WUCHA100 Then
                     JC0 = JC0 + 1
                     yylSTR(JC0) = yylSTR(k)
                     JNC0(JC0) = JNC0(k)
@@ -314,7 +314,7 @@ Partial Module READWRITE2D
         ReDim icgb(JE0)
         For k = 1 To FJED
             For i = 1 To JED
-                If JEOR(JED + k, 1) = JEOR(i, 1) And JEOR(JED + k, 2) = JEOR(i, 2) Or JEOR(JED + k, 1) = JEOR(i, 2) And JEOR(JED + k, 2) = JEOR(i, 1) Or Math.Abs(SXZ(JED + k, 1) - SXZ(i, 1)) < 0.005 And Math.Abs(SXZ(JED + k, 5) - SXZ(i, 5)) < 0.005 Or Math.Abs(SXZ(JED + k, 1) - SXZ(i, 5)) < 0.005 And Math.Abs(SXZ(JED + k, 5) - SXZ(i, 1)) < 0.005 Then icgb(JED + k) = True : icgb(i) = True
+                If JEOR(JED + k, 1) = JEOR(i, 1) And JEOR(JED + k, 2) = JEOR(i, 2) Or JEOR(JED + k, 1) = JEOR(i, 2) And JEOR(JED + k, 2) = JEOR(i, 1) Or Math.Abs(SXZ(JED + k, 1) - SXZ(i, 1)) < WUCHA100 And Math.Abs(SXZ(JED + k, 5) - SXZ(i, 5)) < WUCHA100 Or Math.Abs(SXZ(JED + k, 1) - SXZ(i, 5)) < WUCHA100 And Math.Abs(SXZ(JED + k, 5) - SXZ(i, 1)) < WUCHA100 Then icgb(JED + k) = True : icgb(i) = True
             Next
         Next
         For k = 1 To JST0 - 1
