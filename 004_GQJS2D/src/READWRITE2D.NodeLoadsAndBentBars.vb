@@ -458,7 +458,7 @@ Partial Module READWRITE2D
         For i = 1 To Xianshu
             If i > 1 Then
                 'xbj1,ybj1上一坐标与本坐标应不相同
-                If (Math.Abs(xbj1(i2) - xbj1(i - 1)) < 0.001 And Math.Abs(ybj1(i2) - ybj1(i - 1)) < 0.001) And i > i2 + 1 Then
+                If (Math.Abs(xbj1(i2) - xbj1(i - 1)) < ABS_3 And Math.Abs(ybj1(i2) - ybj1(i - 1)) < ABS_3) And i > i2 + 1 Then
                     ' When the previous point closes back onto the ring start i2, the counter
                     ' jumps ahead so the link to the next ring is not added to the perimeter. i2
                     ' then marks the new ring start.
