@@ -81,10 +81,10 @@ Partial Module READWRITE2D
         Loop
         ReDim JEOR(JE0 + 1 + 1, 18)
 
-        If (JE0 + JED) > 2000 Then
+        If (JE0 + JED) > MAXDANYUAN Then
             K = JE0 + JED
         Else
-            K = 2000
+            K = MAXDANYUAN
         End If
         ' SXZ gets at least 2000 rows. Support members are stored after the main elements, from
         ' row JE0 + 1, further down.
