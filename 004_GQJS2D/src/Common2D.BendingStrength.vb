@@ -686,48 +686,48 @@ L1:
     ''' </summary>
     Public Sub EleDel()
         '实现各种被"杀死"单元的存放和干扰体的汇总
-        Dim i As Integer, J As Integer, JJ0 As Integer
+        Dim i As Integer, J As Integer, writeRow As Integer
         Dim kL As Integer, js As Integer, JT As Integer
-        JJ0 = 0
+        writeRow = 0
         JEDB = JED : FJEDB = FJED : JSCBB = JSCB : JE0B = JE0
-        ' The write row JJ0 never passes the read row i, so no unread row is overwritten.
+        ' writeRow never passes the read row i, so no unread row is overwritten.
         For i = 1 To JE0
             If JEOR(i, 10) <= JST0D And JEOR(i, 11) > JST0D Then
-                JJ0 = JJ0 + 1
+                writeRow = writeRow + 1
                 For J = 1 To 5
-                    JEOR(JJ0, J) = JEOR(i, J)
+                    JEOR(writeRow, J) = JEOR(i, J)
                 Next J
-                JEOR(JJ0, 6) = 1
+                JEOR(writeRow, 6) = 1
                 For J = 1 To 8
-                    SXZ(JJ0, J) = SXZ(i, J)
+                    SXZ(writeRow, J) = SXZ(i, J)
                 Next J
                 ' Steel contents are indexed after the first JED+FJED rows, both before and after
                 ' compaction.
-                If i > JEDB + FJEDB Then SSCL(JJ0 - JED - FJED) = SSCL(i - JEDB - FJEDB) '带钢筋的单元材料含量 
+                If i > JEDB + FJEDB Then SSCL(writeRow - JED - FJED) = SSCL(i - JEDB - FJEDB) '带钢筋的单元材料含量 
             Else
                 ' Inactive elements among the first JEDB still keep a slot, flagged 0 in column 6.
                 If i <= JEDB Then
-                    JJ0 = JJ0 + 1
-                    JEOR(JJ0, 6) = 0
+                    writeRow = writeRow + 1
+                    JEOR(writeRow, 6) = 0
                 End If
                 If i > JEDB And i <= JEDB + FJEDB Then FJED = FJED - 1
                 If i > JEDB + FJEDB Then JSCB = JSCB - 1    '带钢筋的控制单元
             End If
         Next i
         '直梁-压杆改变后的计算单元数
-        kL = JJ0 : js = JLB
-        JJ0 = 0 : JSIP = 0
+        kL = writeRow : js = JLB
+        writeRow = 0 : JSIP = 0
         For i = 1 To JLB
             '改变后23、05版存储资料时，现仍然用1999年的数据定义，JEOR(I,10),JEOR(I,11)
             If JLBR(i, 5) <= JST0D And JLBR(i, 6) > JST0D Then
-                JJ0 = JJ0 + 1
+                writeRow = writeRow + 1
                 For J = 1 To 4
-                    JLBR(JJ0, J) = JLBR(i, J)
+                    JLBR(writeRow, J) = JLBR(i, J)
                 Next J
                 For J = 1 To 8
                     ' Bar rows sit after the element rows in SXZ. This copy must read the old JE0,
                     ' so it comes before JE0 is reset.
-                    SXZ(kL + JJ0, J) = SXZ(JE0 + i, J)   '杆件-梁元体的线性边界信息
+                    SXZ(kL + writeRow, J) = SXZ(JE0 + i, J)   '杆件-梁元体的线性边界信息
                 Next J
             Else
                 js = js - 1    '计算单元记录数
@@ -736,18 +736,18 @@ L1:
         JLB = js  '直梁单元数
         JE0 = kL  '实际单元数
         '直梁-压杆改变后的计算单元数,实现.EC2杆件其它力的干扰体节点、单元及其输出信息的汇总
-        JJ0 = 0 : JT = 0 : JSIP = 0
+        writeRow = 0 : JT = 0 : JSIP = 0
         For i = 1 To JC0
             If JTCN(i, 7) <= JST0D And JTCN(i, 8) > JST0D Then
-                JJ0 = JJ0 + 1
-                JNC0(JJ0) = JNC0(i)
+                writeRow = writeRow + 1
+                JNC0(writeRow) = JNC0(i)
                 For J = 1 To 8
-                    JTCN(JJ0, J) = JTCN(i, J)
+                    JTCN(writeRow, J) = JTCN(i, J)
                 Next J
                 For J = 1 To 2
-                    yylpmcsR(JJ0, J) = yylpmcsR(i, J)
+                    yylpmcsR(writeRow, J) = yylpmcsR(i, J)
                 Next J
-                For J = 1 To JNC0(JJ0)    '杆截-杆梁元体的节点位置
+                For J = 1 To JNC0(writeRow)    '杆截-杆梁元体的节点位置
                     JSIP = JSIP + 1
                     For kL = 1 To 5
                         SCIP(JSIP, kL) = SCIP(JT + J, kL)
@@ -758,7 +758,7 @@ L1:
             ' original order.
             JT = JT + JNC0(i)
         Next i
-        JC0 = JJ0
+        JC0 = writeRow
     End Sub
     ''' <summary>
     ''' Returns the trimmed text with every space and asterisk removed. For example, " *A B* " gives
