@@ -161,7 +161,7 @@ Partial Module READWRITE2D
         Dim i2, i3, j3 As Integer
         Dim XZBM, YZBM As Double
 
-        Dim JD, dd1 As Double
+        Dim JD, dist As Double
         ' The passed i is replaced by the element's stored stage. Because i is ByVal, the caller's
         ' value is unaffected.
         i = JEOR(k2, 12)
@@ -205,9 +205,9 @@ Partial Module READWRITE2D
                 For i3 = 0 To 1
                     m2 = XZBM - 0.5 * (SXZ(i2, i3 * 4 + 1) + SXZ(i2, i3 * 4 + 2))
                     m3 = YZBM - 0.5 * (SXZ(i2, i3 * 4 + 3) + SXZ(i2, i3 * 4 + 4))
-                    dd1 = Math.Sqrt(m2 * m2 + m3 * m3)
-                    If dd1 < JD Then
-                        JD = dd1
+                    dist = Math.Sqrt(m2 * m2 + m3 * m3)
+                    If dist < JD Then
+                        JD = dist
                         j3 = JEOR(i2, 1 + i3)
                     End If
                 Next
@@ -216,9 +216,9 @@ Partial Module READWRITE2D
         '最小
         m2 = SXZ(k2, 1) - SXZ(k2, 5)
         m3 = SXZ(k2, 3) - SXZ(k2, 7)
-        dd1 = Math.Sqrt(m2 * m2 + m3 * m3)
+        dist = Math.Sqrt(m2 * m2 + m3 * m3)
         ' The nearest end midpoint is used only if it is closer than the element's own length.
-        If JD < dd1 Then
+        If JD < dist Then
             k1 = k1 + 1
             JTPQ(i, 1) = JTPQ(i, 1) + 1
             STP1B(k1, 1) = -j3
