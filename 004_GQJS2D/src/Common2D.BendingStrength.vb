@@ -315,7 +315,7 @@ line1:
             Next i
             ' When the steel gives no net tension, the moment is taken from the tension steel
             ' about the opposite edge, with the full depth as h0 and HX = 0.
-            If P0 > -0.000001 Then
+            If P0 > -MINWUCHA Then
                 GZ = 0.0# : P0 = 0.0# : MYr = 0.0# : MZ = 0.0#
                 For i = 1 To strd.no
                     Zi = strd.yg(i)
