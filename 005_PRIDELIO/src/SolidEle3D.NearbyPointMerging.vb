@@ -150,7 +150,7 @@ Line4:
                         '与另一个主折线的端部连在一起
                         LN1 = Distance2D(ZBXYH(I, 0, 0), ZBXYH(I, 0, 1), ZBXYH(I, 1, 0), ZBXYH(I, 1, 1))
                         If LN1 < BHWUCHA Or _
-                                GongXian3D1(0.017453292F, ZBXYH(I, j, 0), ZBXYH(I, j, 1), ZBXYH(I, 1 - j, 0),
+                                GongXian3D1(JIAODU_HUDU, ZBXYH(I, j, 0), ZBXYH(I, j, 1), ZBXYH(I, 1 - j, 0),
                                 ZBXYH(I, 1 - j, 1), ZBXYH(ZBBH(0, 0), 1 - ZBBH(0, 1), 0), ZBXYH(ZBBH(0, 0), 1 - ZBBH(0, 1), 1)) Then
                             ZBYN(ZBBH(0, 0)) = True
                             '将另一点(I,j)节点号也改为(ZBBH(0,0),1-ZBBH(0,1))
