@@ -150,7 +150,7 @@ Partial Module mainprog3D
         Dim JD(,) As Integer, A() As Single, Sjd(,,) As Single, ANGLE() As Single
         Dim min As Integer, max As Integer, L1 As Boolean, L2 As Boolean, id As Integer, SBX(4) As Integer, ss As Integer
         Dim S_I As List(Of Integer), S_J As List(Of Integer), X As Single, Y As Single, Z As Single, b As Single
-        Dim L As Single, kdx As Single, sd1 As Integer, sd2 As Integer, nbb As Integer, mbb As Integer, qbb As Integer, rbb As Integer, a1 As Integer, a2 As Integer, b1 As Integer, b2 As Integer, Wucha As Single, temp As Single
+        Dim L As Single, kdx As Single, sd1 As Integer, sd2 As Integer, nbb As Integer, mbb As Integer, qbb As Integer, rbb As Integer, a1 As Integer, a2 As Integer, b1 As Integer, b2 As Integer, endStation As Single, zOffset As Single
         Dim x1 As Single, y1 As Single, z1 As Single, m1 As Integer, m2 As Integer, m3 As Integer, m4 As Integer
         '在程序中断的行遇Runtime error时，程序将自动跳转到以行标号或行标签指明的那一行并在那里继续执行
         ReDim JD(1, 1)
@@ -169,24 +169,24 @@ Partial Module mainprog3D
             For jd2 = 0 To 1
                 ' Each member end gets four corner points. Rows 0 and 1 lie at +L and -L at the
                 ' first position, and rows 2 and 3 at the second. The position comes from column
-                ' end+1, then end+5 (2 and 6 for end 1). temp is the offset of the stored Z from
+                ' end+1, then end+5 (2 and 6 for end 1). zOffset is the offset of the stored Z from
                 ' LiMianZuoBiao_Z at that position, and it is added back to each corner.
-                Wucha = SXZ(JD(jd1, 0), 4 * jd2 + JD(jd1, 1) + 1)
-                temp = SXZ(JD(jd1, 0), 4 * jd2 + JD(jd1, 1) + 3) - LiMianZuoBiao_Z(Wucha)
+                endStation = SXZ(JD(jd1, 0), 4 * jd2 + JD(jd1, 1) + 1)
+                zOffset = SXZ(JD(jd1, 0), 4 * jd2 + JD(jd1, 1) + 3) - LiMianZuoBiao_Z(endStation)
 
                 ' The section is taken from JEOR column 3 for jd2 = 0 and column 4 for jd2 = 1. L
                 ' is half of the value that JieMianKuanDuL returns.
                 Call drawHDM(0, JEOR(JD(jd1, 0), jd2 + 3), 0)
                 L = 0.5 * JieMianKuanDuL(1, b)
-                Call XYZLXKJZBPYJS(Wucha, L, X, Y, Z, b)
+                Call XYZLXKJZBPYJS(endStation, L, X, Y, Z, b)
 
                 Sjd(jd1, 2 * jd2, 0) = X
                 Sjd(jd1, 2 * jd2, 1) = Y
-                Sjd(jd1, 2 * jd2, 2) = Z + temp
-                Call XYZLXKJZBPYJS(Wucha, -L, X, Y, Z, b)
+                Sjd(jd1, 2 * jd2, 2) = Z + zOffset
+                Call XYZLXKJZBPYJS(endStation, -L, X, Y, Z, b)
                 Sjd(jd1, 2 * jd2 + 1, 0) = X
                 Sjd(jd1, 2 * jd2 + 1, 1) = Y
-                Sjd(jd1, 2 * jd2 + 1, 2) = Z + temp
+                Sjd(jd1, 2 * jd2 + 1, 2) = Z + zOffset
             Next
         Next
 
