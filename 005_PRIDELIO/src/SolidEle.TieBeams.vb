@@ -41,7 +41,7 @@ Partial Module SolidEle
         Dim D1(), D2() As Double, Nwdjd As Integer, IJ As Integer
         Dim LSX() As Integer
         Dim RR, LSDLR, Rtzc, Crcc As Double
-        Dim ASD, RN, LSBC As Double
+        Dim elementStake, RN, LSBC As Double
         Dim Nfd As Integer
         If mainprog.QMXHLJM(i, 0) < 0 Then
             DrawDXF.drawHDM(0.0, mainprog.JEOR(i, 3), 0)
@@ -323,15 +323,15 @@ Partial Module SolidEle
             RR = 0.4 * mainprog.SXZB(0, 0, 0)
             ' The merge radius passed to DellNodeK is 40% of SXZB(0, 0, 0), but never below 0.02.
             If RR < 0.02 Then RR = 0.02
-            ASD = mainprog.SXZ(i, 1)
-            ' There are three stations along the axis at ASD - dmzj, ASD and ASD + dmzj. Shells
+            elementStake = mainprog.SXZ(i, 1)
+            ' There are three stations along the axis at elementStake - dmzj, elementStake and elementStake + dmzj. Shells
             ' use only the middle one. For solids, station 1 fills slots 0-3, station 3 fills
             ' slots 4-7 and station 2 fills slots 8-11.
             For j = 1 To 3
                 Nb1 = mainprog.NodeNumber
                 If mainprog.ZBJIEMIANYN And j <> 2 Then GoTo 10
                 For k = 1 To Nbdyzb
-                    Drawpicture.XYZLXKJZBPYJS(ASD + (j - 2) * dmzj, D1(k), LSDLR, Rtzc, Crcc, SNMSGJE)
+                    Drawpicture.XYZLXKJZBPYJS(elementStake + (j - 2) * dmzj, D1(k), LSDLR, Rtzc, Crcc, SNMSGJE)
                     mainprog.NodeNumber = mainprog.NodeNumber + 1
                     mainprog.Xyz(mainprog.NodeNumber, 0) = LSDLR
                     mainprog.Xyz(mainprog.NodeNumber, 1) = Rtzc
@@ -427,7 +427,7 @@ Partial Module SolidEle
             JMK(1) = JMK(0)
             DIAMTDX = 0.0
             DIAMDJ = -0.001 * mainprog.QMXHLJM(i, 1)
-            ASD = mainprog.SXZ(i, 1)
+            elementStake = mainprog.SXZ(i, 1)
             LiangHD = DrawDXF.JieMianKuanDuY(i, 1, DIAMDJ, 1, DIAMTDX)
             JMKSXD = mainprog.SXZ(i, 3) - mainprog.SXZ(i, 4)
             ' This is the number of segments per bay. For example, spacing 3.0, LiangHD 1.0 and
@@ -517,7 +517,7 @@ Partial Module SolidEle
                                 ' proportion to point height D2, by DIAMTDX.
                                 If j = 1 And k = 1 Then Rtzc = RN - D2(ii) * DIAMTDX
                                 If j = 3 And k = ZDMXDY Then Rtzc = RN + D2(ii) * DIAMTDX
-                                Drawpicture.XYZLXKJZBPYJS(ASD - D1(ii), Rtzc, LSDLR, Rtzc, Crcc, SNMSGJE)
+                                Drawpicture.XYZLXKJZBPYJS(elementStake - D1(ii), Rtzc, LSDLR, Rtzc, Crcc, SNMSGJE)
                                 mainprog.NodeNumber = mainprog.NodeNumber + 1
                                 mainprog.Xyz(mainprog.NodeNumber, 0) = LSDLR
                                 mainprog.Xyz(mainprog.NodeNumber, 1) = Rtzc
