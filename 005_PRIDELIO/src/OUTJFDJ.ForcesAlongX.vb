@@ -234,7 +234,7 @@ G0:
                             If H1 > PI / 4.0 Then
                                 For K = 0 To 1
                                     For I3 = 1 To Ks
-                                        If XYZ_Ele.BeamN3(k2, K) = k4(I3) AndAlso Array.IndexOf(k4, CInt(XYZ_Ele.BeamN3(k2, 1 - K)), 0, Ks + 1) < 0 Then
+                                        If XYZ_Ele.BeamN3(k2, K) = k4(I3) AndAlso Array.IndexOf(k4, XYZ_Ele.BeamN3(k2, 1 - K), 0, Ks + 1) < 0 Then
                                             H1 = Distance3D(xx, yy, zz, XYZ_Ele.X(XYZ_Ele.BeamN3(k2, 1 - K)), XYZ_Ele.Y(XYZ_Ele.BeamN3(k2, 1 - K)), XYZ_Ele.Z(XYZ_Ele.BeamN3(k2, 1 - K)))
                                             If DD > H1 Then
                                                 k4(Ks + 1) = XYZ_Ele.BeamN3(k2, 1 - K)
@@ -517,7 +517,7 @@ G0:
                             If H1 > PI / 4.0 Then
                                 For K = 0 To 1
                                     For I3 = 1 To Ks
-                                        If XYZ_Ele.BeamN3(k2, K) = k4(I3) AndAlso Array.IndexOf(k4, CInt(XYZ_Ele.BeamN3(k2, 1 - K)), 0, Ks + 1) < 0 Then
+                                        If XYZ_Ele.BeamN3(k2, K) = k4(I3) AndAlso Array.IndexOf(k4, XYZ_Ele.BeamN3(k2, 1 - K), 0, Ks + 1) < 0 Then
                                             H1 = Distance3D(xx, yy, zz, XYZ_Ele.X(XYZ_Ele.BeamN3(k2, 1 - K)), XYZ_Ele.Y(XYZ_Ele.BeamN3(k2, 1 - K)), XYZ_Ele.Z(XYZ_Ele.BeamN3(k2, 1 - K)))
                                             If DD > H1 Then
                                                 k4(Ks + 1) = XYZ_Ele.BeamN3(k2, 1 - K)
