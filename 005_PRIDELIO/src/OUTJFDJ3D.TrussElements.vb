@@ -23,7 +23,7 @@ Partial Module OUTJFDJ3D
 
         Dim LLs As Integer
 
-        On Error GoTo HHHH
+        On Error GoTo TrussSetError
         L = JED + FJED
         Istruct = False
         ' -1 means none yet. Each counter is incremented before use, so the first item gets index
@@ -489,7 +489,7 @@ Partial Module OUTJFDJ3D
         Exit Function
 ' Any runtime error here, or in a called routine without its own handler, ends here with a message
 ' and a False result.
-HHHH:
+TrussSetError:
         MsgBox("索杆单元坐标计算有误！请检查输入数据。", MsgBoxStyle.OkOnly, "桥梁参数有限元3D建模模块")
     End Function
 
