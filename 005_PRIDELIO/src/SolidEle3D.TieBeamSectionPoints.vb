@@ -222,12 +222,12 @@ IPDL:
                         End If
                         If AngOut < Ymin Then
                             For IPD = 1 To NK1
-                                If Abs(Sxlbn(IPD) - SXZBZ(i, j)) < Ymin Then GoTo QQQQQ
+                                If Abs(Sxlbn(IPD) - SXZBZ(i, j)) < Ymin Then GoTo PointAlreadyListed
                             Next IPD
                             NK1 = NK1 + 1
                             Sxlbn(NK1) = SXZBZ(i, j)
                             Sxlbn2(NK1) = SXZBZ(i, j + 1)
-QQQQQ:
+PointAlreadyListed:
 200:
                         End If
                     Next j
