@@ -13,7 +13,7 @@ Partial Module OUTJFDJ3D
         Dim Total As Single
         ReDim TJD(4), JLS(3)
         ReDim bf(3), BBB(4)
-        On Error GoTo jfxxx
+        On Error GoTo NodeFunctionError
         SetNodeFunction = False
         XYZ_Ele.NodeFunctionNo = 0
         NoNF = 0
@@ -109,7 +109,7 @@ Partial Module OUTJFDJ3D
         XYZ_Ele.NodeFunctionNo = NoNF
         SetNodeFunction = True
         Exit Function
-jfxxx:
+NodeFunctionError:
         ' Returns False with NodeFunctionNo still 0, but Restrict entries already freed stay 0.
         MsgBox("建立实体单元位移协调方程时出错！请检查输入数据。", MsgBoxStyle.OkOnly, "桥梁参数有限元3D建模模块")
     End Function
