@@ -215,7 +215,7 @@ Partial Module mainprog3D
     Function ADDQMXELE(ByVal ki As Integer, ByVal X As Single, ByVal XD As Single) As Boolean
 
         Dim JE, K, K0, K1 As Integer, JEORB(0 To JE0, 0 To 17) As Integer
-        Dim SXZB(0 To JE1, 0 To 8) As Single, XXX As Single, SBCB(,) As Single
+        Dim SXZB(0 To JE1, 0 To 8) As Single, yColumnOffset As Single, SBCB(,) As Single
 
         ADDQMXELE = False
 
@@ -309,15 +309,15 @@ Partial Module mainprog3D
         ' sides.
         If JEOR(ki, 3) = JEOR(ki, 4) Then ' 同一宽度分成两块
             JEOR(ki + 1, 4) = JEOR(ki, 4) : JEOR(ki + 1, 3) = JEOR(ki, 3)
-            XXX = SXZ(ki, 3) - SXZ(ki, 4)
+            yColumnOffset = SXZ(ki, 3) - SXZ(ki, 4)
         Else  '多于两块
             If Math.Abs(SXZ(ki, 1) - XD) < Math.Abs(SXZ(ki, 5) - XD) Then
                 JEOR(ki + 1, 3) = JEOR(ki, 3) : JEOR(ki + 1, 4) = JEOR(ki, 3)
                 JEOR(ki, 4) = JEOR(ki, 3)
-                XXX = SXZ(ki, 3) - SXZ(ki, 4)
+                yColumnOffset = SXZ(ki, 3) - SXZ(ki, 4)
             Else
                 JEOR(ki + 1, 3) = JEOR(ki, 4) : JEOR(ki + 1, 4) = JEOR(ki, 4)
-                XXX = SXZ(ki, 7) - SXZ(ki, 8)
+                yColumnOffset = SXZ(ki, 7) - SXZ(ki, 8)
             End If
         End If
 
@@ -334,7 +334,7 @@ Partial Module mainprog3D
         SXZ(ki, 7) = SXZ(ki, 3) + (SXZ(ki, 7) - SXZ(ki, 3)) * (X - SXZ(ki, 1)) / (SXZ(ki + 1, 5) - SXZ(ki, 1))
         ' Keeps the offset between the two y columns that was taken at the start or end in the
         ' branch above.
-        SXZ(ki, 8) = SXZ(ki, 7) - XXX
+        SXZ(ki, 8) = SXZ(ki, 7) - yColumnOffset
         ' The new segment starts where the shortened one now ends, so both share the split point.
         For K = 5 To 8
             SXZ(ki + 1, K - 4) = SXZ(ki, K)
