@@ -282,7 +282,7 @@ Partial Module mainprog3D
         Dim JMLS As Integer
         Dim ZNS, ZNSY, ZNSLJ, ZBA, ZBB As Integer
         Dim NG, DM, CC0, DS, DC, MJ As Single
-        Dim PR(,,) As Single, XXX(,) As Single, JJH As Integer, LSBBH(100) As Integer
+        Dim PR(,,) As Single, lineBuffer(,) As Single, JJH As Integer, LSBBH(100) As Integer
         Dim SSC0(,) As Single
         Dim SBX1(1) As Single
         Dim SBX1Y(1) As Single
@@ -320,18 +320,18 @@ Partial Module mainprog3D
                 GoTo LINE300
             End If
             ' Twice the segment count leaves room for the rows added by boundary splits.
-            ReDim XXX(2 * XIANSHU, 4)
+            ReDim lineBuffer(2 * XIANSHU, 4)
             For I = 1 To XIANSHU
                 For J = 0 To 4
-                    XXX(I, J) = JiemianTX(I, J)
+                    lineBuffer(I, J) = JiemianTX(I, J)
                 Next
             Next
 10:         For J = 1 To JMFQS - 1
                 DM = 0.5 * (JMZHC(J) + JMZHC(J + 1))  '当前分段与下段的界面坐标值
                 For I = 1 To XIANSHU
-                    If (XXX(I, 1) - DM) * (XXX(I, 3) - DM) < 0! Then
-                        NG = XXX(I, 2) + (DM - XXX(I, 1)) / (XXX(I, 3) - XXX(I, 1)) * (XXX(I, 4) - XXX(I, 2))
-                        If ChaiFenJiemianTX(I, DM, NG, XIANSHU, XXX) Then
+                    If (lineBuffer(I, 1) - DM) * (lineBuffer(I, 3) - DM) < 0! Then
+                        NG = lineBuffer(I, 2) + (DM - lineBuffer(I, 1)) / (lineBuffer(I, 3) - lineBuffer(I, 1)) * (lineBuffer(I, 4) - lineBuffer(I, 2))
+                        If ChaiFenJiemianTX(I, DM, NG, XIANSHU, lineBuffer) Then
                             GoTo 10
                         End If
                     End If
@@ -340,10 +340,10 @@ Partial Module mainprog3D
             ReDim JiemianTX(XIANSHU, 4)
             For I = 1 To XIANSHU
                 For J = 0 To 4
-                    JiemianTX(I, J) = XXX(I, J)
+                    JiemianTX(I, J) = lineBuffer(I, J)
                 Next
             Next
-            ReDim XXX(XIANSHU, 4), PR(2, XIANSHU, 1)
+            ReDim lineBuffer(XIANSHU, 4), PR(2, XIANSHU, 1)
             ' DM and NG bound the current zone on the first coordinate; the first zone has no
             ' lower bound and the last has no upper bound.
             DM = -100000000.0!
@@ -363,7 +363,7 @@ Partial Module mainprog3D
                         ZJ = ZJ + 1
                         '如果和平面相交，而且属性未定，则求属性
                         For K = 1 To 4
-                            XXX(ZJ, K) = JiemianTX(I, K)
+                            lineBuffer(ZJ, K) = JiemianTX(I, K)
                         Next
                         If I = LSBBH(J) Then
                             ZNSY = ZJ
@@ -371,18 +371,18 @@ Partial Module mainprog3D
                     End If
                 Next
                 ' A Dim with bounds inside the loop creates a new all-False array for each zone.
-                Dim XXXZJJ(ZJ, 3) As Boolean
+                Dim lineEndJoined(ZJ, 3) As Boolean
                 '线拓站登录否
                 For I = 1 To ZJ
                     For K = 1 To 3 Step 2
-                        If XXXZJJ(I, K) = False Then
+                        If lineEndJoined(I, K) = False Then
                             For II = 1 To ZJ
                                 If Not (II = I) Then
                                     For L = 1 To 3 Step 2
-                                        If XXXZJJ(II, L) = False Then
-                                            If Math.Abs(XXX(I, K) - XXX(II, L)) < WUCHA100 And Math.Abs(XXX(I, K + 1) - XXX(II, L + 1)) < WUCHA100 Then
-                                                XXXZJJ(I, K) = True
-                                                XXXZJJ(II, L) = True
+                                        If lineEndJoined(II, L) = False Then
+                                            If Math.Abs(lineBuffer(I, K) - lineBuffer(II, L)) < WUCHA100 And Math.Abs(lineBuffer(I, K + 1) - lineBuffer(II, L + 1)) < WUCHA100 Then
+                                                lineEndJoined(I, K) = True
+                                                lineEndJoined(II, L) = True
                                                 GoTo 149
                                             End If
                                         End If
@@ -398,13 +398,13 @@ Partial Module mainprog3D
                 ZNS = ZJ
                 For I = 1 To ZJ
                     For K = 1 To 3 Step 2
-                        If XXXZJJ(I, K) = False Then
+                        If lineEndJoined(I, K) = False Then
                             DS = ABSMAX
                             For II = 1 To ZJ
                                 If Not (II = I) Then
                                     For L = 1 To 3 Step 2
-                                        If XXXZJJ(II, L) = False Then
-                                            DC = Distance2D(XXX(I, K), XXX(I, K + 1), XXX(II, L), XXX(II, L + 1))
+                                        If lineEndJoined(II, L) = False Then
+                                            DC = Distance2D(lineBuffer(I, K), lineBuffer(I, K + 1), lineBuffer(II, L), lineBuffer(II, L + 1))
                                             If DS > DC Then
                                                 DS = DC
                                                 ZBA = II
@@ -416,19 +416,19 @@ Partial Module mainprog3D
                             Next
                             If DS < 999.0# Then
                                 ZNS = ZNS + 1
-                                XXX(ZNS, 1) = XXX(I, K)
-                                XXX(ZNS, 2) = XXX(I, K + 1)
-                                XXX(ZNS, 3) = XXX(ZBA, ZBB)
-                                XXX(ZNS, 4) = XXX(ZBA, ZBB + 1)
-                                XXXZJJ(I, K) = True
-                                XXXZJJ(ZBA, ZBB) = True
+                                lineBuffer(ZNS, 1) = lineBuffer(I, K)
+                                lineBuffer(ZNS, 2) = lineBuffer(I, K + 1)
+                                lineBuffer(ZNS, 3) = lineBuffer(ZBA, ZBB)
+                                lineBuffer(ZNS, 4) = lineBuffer(ZBA, ZBB + 1)
+                                lineEndJoined(I, K) = True
+                                lineEndJoined(ZBA, ZBB) = True
                             End If
                         End If
                     Next
                 Next
                 ' Line_ZZD turns the zone's segments into the vertex list SBX1/SBX1Y; a failure
                 ' ends with the error message.
-                If Not (Line_ZZD(JMH, ZNS, ZNSY, XXX, SBX1, SBX1Y)) Then GoTo ERR666
+                If Not (Line_ZZD(JMH, ZNS, ZNSY, lineBuffer, SBX1, SBX1Y)) Then GoTo ERR666
                 ' A zone whose vertex list matches a stored profile vertex by vertex within
                 ' WUCHA100 is not stored again.
                 If J > 1 Then
@@ -485,7 +485,7 @@ Partial Module mainprog3D
             ' vertices, and its count is recorded in JVS(JS0 + 1). Otherwise section JMH is
             ' replaced in place.
             If dxfsign Then
-                JiemianTX(0, 0) = XXX(0, 0)
+                JiemianTX(0, 0) = lineBuffer(0, 0)
                 ReDim Preserve SSC(3, JBV0 + ZNSLJ + JMFQS)
                 ReDim Preserve JVS(JS0 + 1)
                 ZNSY = JBV0
