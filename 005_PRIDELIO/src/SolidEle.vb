@@ -209,9 +209,9 @@ Partial Module SolidEle
         If NEQMX <= 0 Or NEQMX > JED Then Exit Sub
 
 
-        Dim KKK As Integer
-        Dim XXXS, ZZZZ, ZZZ As Integer
-        XXXS = XIANSHU                  '  用于重新计算连接点数
+        Dim srcLine As Integer
+        Dim lineCount, coordCol, coverEle As Integer
+        lineCount = XIANSHU                  '  用于重新计算连接点数
         ' The original rows are kept first; each matching cover element appends a copy of those
         ' same rows, since XIANSHU is not updated until the loop ends.
         For tsZZ = 1 To XIANSHU                '  将原连接单元信息读入临时数组
@@ -219,34 +219,34 @@ Partial Module SolidEle
                 TXW(tsZZ, zz) = JiemianTX(tsZZ, zz)
             Next zz
         Next tsZZ
-        For ZZZ = JED + 1 To JED + FJED     '  第2层循环，考虑单元号 
+        For coverEle = JED + 1 To JED + FJED     '  第2层循环，考虑单元号 
 
             ' Only added elements with JEOR column 6 from 1 to 99 whose SXZ columns 1 and 5 match
             ' within 0.009 receive copies.
-            If JEOR(ZZZ, 6) <= 0 Or JEOR(ZZZ, 6) >= 100 Then Continue For
-            If Math.Abs(SXZ(NEQMX, 1) - SXZ(ZZZ, 1)) >= 9 / 1000 Then Continue For        '利用横坐标寻找形心位于钢筋左边或右边的保护层单元
-            If Math.Abs(SXZ(NEQMX, 5) - SXZ(ZZZ, 5)) >= 9 / 1000 Then Continue For
-            Call ElementWeb0(ZZZ)                      ' 构造切割单元的子单元 
+            If JEOR(coverEle, 6) <= 0 Or JEOR(coverEle, 6) >= 100 Then Continue For
+            If Math.Abs(SXZ(NEQMX, 1) - SXZ(coverEle, 1)) >= 9 / 1000 Then Continue For        '利用横坐标寻找形心位于钢筋左边或右边的保护层单元
+            If Math.Abs(SXZ(NEQMX, 5) - SXZ(coverEle, 5)) >= 9 / 1000 Then Continue For
+            Call ElementWeb0(coverEle)                      ' 构造切割单元的子单元 
             If ij = 1 Then
                 Call DrawDXF.drawHDM(Nmax, row1, col1)
             Else
                 Call DrawDXF.drawHDM(Qmax, row2, col2)
             End If
             '修改钢筋有限元连接点号和坐标
-            For KKK = 1 To XIANSHU                ' 第三层循环
-                XXXS = XXXS + 1
+            For srcLine = 1 To XIANSHU                ' 第三层循环
+                lineCount = lineCount + 1
 
-                For ZZZZ = 1 To 4
-                    TXW(XXXS, ZZZZ) = JiemianTX(KKK, ZZZZ)  '连接点号和坐标有可能需要修改
-                Next ZZZZ
-                ' Only y values move, by SXZ(ZZZ,3) - SXZ(NEQMX,3): from 1.2 to 0.5 lowers each by
+                For coordCol = 1 To 4
+                    TXW(lineCount, coordCol) = JiemianTX(srcLine, coordCol)  '连接点号和坐标有可能需要修改
+                Next coordCol
+                ' Only y values move, by SXZ(coverEle,3) - SXZ(NEQMX,3): from 1.2 to 0.5 lowers each by
                 ' 0.7.
-                TXW(XXXS, 2) = TXW(XXXS, 2) - SXZ(NEQMX, 3) + SXZ(ZZZ, 3)
-                TXW(XXXS, 4) = TXW(XXXS, 4) - SXZ(NEQMX, 3) + SXZ(ZZZ, 3)
-            Next KKK
-        Next ZZZ
+                TXW(lineCount, 2) = TXW(lineCount, 2) - SXZ(NEQMX, 3) + SXZ(coverEle, 3)
+                TXW(lineCount, 4) = TXW(lineCount, 4) - SXZ(NEQMX, 3) + SXZ(coverEle, 3)
+            Next srcLine
+        Next coverEle
 
-        XIANSHU = XXXS
+        XIANSHU = lineCount
         ' ReDim clears the array, so every row is refilled from TXW; row and column 0 stay unused.
         ReDim JiemianTX(0 To XIANSHU * 2, 0 To 4)
         For tsZZ = 1 To XIANSHU
