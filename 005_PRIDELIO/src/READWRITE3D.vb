@@ -1536,9 +1536,9 @@ Module READWRITE3D
         ' hxfdbh表示横向控制点号，>0表示考虑N,等于0表示只考虑竖向分段
         'Angle是与Y的弧度值
         Dim i, J1, J2, J3 As Integer, Y1, X0, XMAX As Single
-        Dim BBB As Boolean
+        Dim savedZBJIEMIANYN As Boolean
         On Error Resume Next
-        BBB = ZBJIEMIANYN : ElementWeb0(NE)
+        savedZBJIEMIANYN = ZBJIEMIANYN : ElementWeb0(NE)
         If hxfdbh = 0 Then
             If ij = 1 Then
                 drawHDM(Nmax, row1, col1)
@@ -1571,15 +1571,15 @@ Module READWRITE3D
         XMAX = JiemianTX(J1, 1) + (JiemianTX(J1, 3) - JiemianTX(J1, 1)) / (JiemianTX(J1, 4) - JiemianTX(J1, 2)) * (Y0 - JiemianTX(J1, 2))
         JieMianKuanDuY = XMAX - X0
         If JiemianTX(J3, 4) < JiemianTX(J3, 2) Then Angle = (JiemianTX(J3, 1) - JiemianTX(J3, 3)) / (JiemianTX(J3, 2) - JiemianTX(J3, 4)) Else Angle = (JiemianTX(J3, 3) - JiemianTX(J3, 1)) / (JiemianTX(J3, 4) - JiemianTX(J3, 2))
-        ZBJIEMIANYN = BBB
+        ZBJIEMIANYN = savedZBJIEMIANYN
     End Function
     Function JieMianKuanDu(ByRef NE As Integer, ByRef ij As Integer, ByRef m As Integer, ByRef hxfdbh As Integer, ByRef Xmax As Single) As Single
         '求横向分段点号有hxfdbh控制条件下的某段截面的宽度+横向坐标的最大值和最小值:X0,Xmax的差值
         'm ,是预加应力截面，在预应力筋孔道位置求最大宽度时有用，这时m需为1或2
 
-        Dim BBB As Boolean
+        Dim savedZBJIEMIANYN As Boolean
         On Error Resume Next
-        BBB = ZBJIEMIANYN : ElementWeb0(NE)
+        savedZBJIEMIANYN = ZBJIEMIANYN : ElementWeb0(NE)
         If hxfdbh = 0 Then
             If ij = 1 Then
                 drawHDM(Nmax, row1, col1)
@@ -1594,7 +1594,7 @@ Module READWRITE3D
                 lgxHDM(row2, col2, hxfdbh, Qmax, 1)
             End If
         End If
-        JieMianKuanDu = JieMianKuanDuL(m, Xmax) : ZBJIEMIANYN = BBB
+        JieMianKuanDu = JieMianKuanDuL(m, Xmax) : ZBJIEMIANYN = savedZBJIEMIANYN
     End Function
     ''' <summary>
     ''' m = 0 gives the full width. m = 1 counts only points below 0.7*min + 0.3*max, the lower 30%
