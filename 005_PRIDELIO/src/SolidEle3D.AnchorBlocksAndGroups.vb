@@ -62,12 +62,12 @@ Partial Module SolidEle3D
                             ' When the neighbour at the first point is flatter, it replaces k1 for
                             ' the rest of the call and goes back to the caller through the ByRef.
                             If X1(0) < X1(1) Then L = k1 : k1 = Jk Else L = Jk
-                            GoTo GGG9
+                            GoTo NeighbourChecked
                         End If
                     Next I
                 End If
             Next Jk
-GGG9:
+NeighbourChecked:
             For I = 1 To 3 Step 2
                 If (JiemianTX(k1, 1) - ChibanXD(1, I)) * (JiemianTX(k1, 3) - ChibanXD(1, I)) < 0 Then
                     j = j + 1 : JDX(j) = ChibanXD(1, I) : Exit For
