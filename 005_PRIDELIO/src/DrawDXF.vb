@@ -165,7 +165,7 @@ Module DrawDXF
 
     Public Sub lgxHDM(ByVal jmbh As Integer, ByVal hxfds As Integer, ByVal hxfdbh As Integer, ByVal hxjj As Double,
                       ByVal QMXLF As Integer)
-        Dim lh As Integer, lll As Integer, l3 As Integer, l4 As Integer
+        Dim lh As Integer, lineNo As Integer, l3 As Integer, l4 As Integer
         Dim i As Integer
         Dim d3 As Double, d4 As Double
         Dim x0 As Double
@@ -440,19 +440,19 @@ Module DrawDXF
         ' Y is shifted so the highest point sits at 0. Because the search starts at -1000, an
         ' outline lying wholly below -1000 is not lifted to 0.
         d4 = -1000.0#
-        For lll = 1 To XIANSHU
-            If d4 < JiemianTX(lll, 2) Then
-                d4 = JiemianTX(lll, 2)
+        For lineNo = 1 To XIANSHU
+            If d4 < JiemianTX(lineNo, 2) Then
+                d4 = JiemianTX(lineNo, 2)
             End If
 
-            If d4 < JiemianTX(lll, 4) Then
-                d4 = JiemianTX(lll, 4)
+            If d4 < JiemianTX(lineNo, 4) Then
+                d4 = JiemianTX(lineNo, 4)
             End If
-        Next lll
-        For lll = 1 To XIANSHU
-            JiemianTX(lll, 2) = JiemianTX(lll, 2) - d4
-            JiemianTX(lll, 4) = JiemianTX(lll, 4) - d4
-        Next lll
+        Next lineNo
+        For lineNo = 1 To XIANSHU
+            JiemianTX(lineNo, 2) = JiemianTX(lineNo, 2) - d4
+            JiemianTX(lineNo, 4) = JiemianTX(lineNo, 4) - d4
+        Next lineNo
 
     End Sub
     '===========================================计算截面宽度=============================================
