@@ -133,7 +133,7 @@ LineOpenError:
             ' A row needs its index plus at least six numbers. The "#" line yields index 0 and is
             ' skipped.
             If J1 > 0 And J1 <= JE0 And N > 6 Then
-                For I = 1 To 6 : JEOR(J1, I) = CInt(KM(I + 1)) : Next
+                For I = 1 To 6 : JEOR(J1, I) = KM(I + 1) : Next
                 If JEOR(J1, 1) > JL0 Then JL0 = JEOR(J1, 1)
                 If JEOR(J1, 2) > JL0 Then JL0 = JEOR(J1, 2)
             End If
