@@ -140,7 +140,7 @@ Partial Module OUTJFDJ3D
         Dim l As Single, T As Single, j As Integer, TY As Single, TX As Single
         Dim Cu As Single
         ' Sentinel distance; if no node has Restrict 0, it is returned and k keeps its old value.
-        T = 100000000.0!
+        T = ABSMAX
         Call PingMianZuoBiao_X_Y(TX, TY, l, stake, offset)
         For j = 1 To NodeStructure
             If XYZ_Ele.Restrict(j) = 0 Then
@@ -155,7 +155,7 @@ Partial Module OUTJFDJ3D
     Public Function NODECLOSE3D(ByRef XYZ_Ele As XYZ_Element, ByRef K0 As Integer, ByRef k1 As Integer, ByRef k2 As Integer, ByRef kJ As Integer) As Single
         On Error Resume Next
         Dim k As Integer, T As Single
-        T = 100000000.0!
+        T = ABSMAX
         ' A start below 1 is raised to 1; K0 itself is skipped, and nodes with Restrict 0 or -1
         ' qualify.
         If k1 < 1 Then k1 = 1
@@ -176,7 +176,7 @@ Partial Module OUTJFDJ3D
             ' A negative second node marks a hook member; its magnitude names a node to avoid, and
             ' the nearest free end of a beam after KB touching neither row node replaces it.
             If KFJ(KK, 1) < 0 Then '是否直接是槽钢子梁1--节点
-                TG = 100000000.0! : KSS = 0
+                TG = ABSMAX : KSS = 0
                 For j = KB + 1 To XYZ_Ele.Beam
                     For m1 = 0 To 1
                         If XYZ_Ele.BeamN3(j, m1) <> -KFJ(KK, 1) And XYZ_Ele.BeamN3(j, m1) <> KFJ(KK, 0) _
