@@ -411,8 +411,8 @@ L1:     MsgBox("输入数据有误 !", 0, TileName)
         End If
         If KeyCode = Asc("Q") Then ReadDXF() : JieMianData.flag = True
         If KeyCode = Keys.F1 Then
-            Dim uu As String = System.IO.Path.GetDirectoryName(Windows.Forms.Application.ExecutablePath) & "\SBNA.chm"
-            Help.ShowHelp(Me.Command2, uu, HelpNavigator.KeywordIndex, "读DXF文件中的截面几何信息")
+            Dim helpFilePath As String = System.IO.Path.GetDirectoryName(Windows.Forms.Application.ExecutablePath) & "\SBNA.chm"
+            Help.ShowHelp(Me.Command2, helpFilePath, HelpNavigator.KeywordIndex, "读DXF文件中的截面几何信息")
         End If
 
     End Sub
