@@ -821,7 +821,7 @@ On Error Resume Next
     ''' </summary>
     Private Sub HotKey(ByRef KeyCode As Integer)
         Dim iii As Integer
-        Dim ppag As String
+        Dim helpFilePath As String
         Dim i, j, rw As Integer
 
         On Error Resume Next
@@ -884,8 +884,8 @@ On Error Resume Next
             Exit Sub
         End If
         If KeyCode = System.Windows.Forms.Keys.F1 Then '帮助
-            ppag = System.IO.Path.GetDirectoryName(Application.ExecutablePath) & "\ZENRIRO.chm"
-            Help.ShowHelp(Command7, ppag, HelpNavigator.KeywordIndex, "截面几何类型信息")
+            helpFilePath = System.IO.Path.GetDirectoryName(Application.ExecutablePath) & "\ZENRIRO.chm"
+            Help.ShowHelp(Command7, helpFilePath, HelpNavigator.KeywordIndex, "截面几何类型信息")
             Exit Sub
         End If
         If KeyCode = System.Windows.Forms.Keys.E Then '确定
