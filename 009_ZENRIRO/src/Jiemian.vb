@@ -820,7 +820,7 @@ On Error Resume Next
     ''' common-section dialog.
     ''' </summary>
     Private Sub HotKey(ByRef KeyCode As Integer)
-        Dim iii As Integer
+        Dim sectionNumber As Integer
         Dim helpFilePath As String
         Dim i, j, rw As Integer
 
@@ -835,8 +835,8 @@ On Error Resume Next
             Dim frm As New changyongjiemian
             frm.ShowDialog()
             Call Refreshjieman()
-            iii = jieman.CurrentRow.Index + 1
-            DRAWPicture.JieMianShow = iii
+            sectionNumber = jieman.CurrentRow.Index + 1
+            DRAWPicture.JieMianShow = sectionNumber
             DRAWPicture.row1 = DRAWPicture.JieMianShow
             Call DRAWPicture.SectionIni1(section1, 0, 1)
             Call ReDraw()
