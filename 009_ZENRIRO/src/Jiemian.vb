@@ -1340,11 +1340,11 @@ On Error Resume Next
 
         ' Modifier flags are summed: Shift 1, Ctrl 2, Alt 4. Ctrl+Shift, for example, gives 3.
         ' KeyUp recomputes the value so it clears on release.
-        Dim kcde1 As Integer = If(e.Shift = True, 1, 0)
-        Dim kcde2 As Integer = If(e.Alt = True, 4, 0)
-        Dim kcde3 As Integer = If(e.Control = True, 2, 0)
+        Dim shiftFlag As Integer = If(e.Shift = True, 1, 0)
+        Dim altFlag As Integer = If(e.Alt = True, 4, 0)
+        Dim ctrlFlag As Integer = If(e.Control = True, 2, 0)
 
-        DRAWPicture.key_code = kcde1 + kcde2 + kcde3
+        DRAWPicture.key_code = shiftFlag + altFlag + ctrlFlag
         If e.Control And e.KeyCode = Keys.V Then CmsPasteDo()
 
         If e.KeyCode = Keys.B Then
@@ -1381,11 +1381,11 @@ On Error Resume Next
 
     Private Sub Jiemian_KeyUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyUp
 
-        Dim kcde1 As Integer = If(e.Shift = True, 1, 0)
-        Dim kcde2 As Integer = If(e.Alt = True, 4, 0)
-        Dim kcde3 As Integer = If(e.Control = True, 2, 0)
+        Dim shiftFlag As Integer = If(e.Shift = True, 1, 0)
+        Dim altFlag As Integer = If(e.Alt = True, 4, 0)
+        Dim ctrlFlag As Integer = If(e.Control = True, 2, 0)
 
-        DRAWPicture.key_code = kcde1 + kcde2 + kcde3
+        DRAWPicture.key_code = shiftFlag + altFlag + ctrlFlag
 
     End Sub
 
