@@ -185,16 +185,16 @@ Partial Public Class SAMainForm
     Private Sub MainForm_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         '控制按键, 加速视图;各种按键为 0,1,2,4,5,6这6位组成
         On Error Resume Next
-        Dim both1 As Integer
-        Dim both2 As Integer
-        Dim both3 As Integer
+        Dim shiftFlag As Integer
+        Dim altFlag As Integer
+        Dim ctrlFlag As Integer
 
         ' Shift, Ctrl and Alt add 1, 2 and 4, so each combination gives its own sum, e.g.
         ' Ctrl+Shift gives 3.
-        both1 = IIf(e.Shift, 1, 0)
-        both2 = IIf(e.Alt, 4, 0)
-        both3 = IIf(e.Control, 2, 0)
-        key_code = both1 + both2 + both3
+        shiftFlag = IIf(e.Shift, 1, 0)
+        altFlag = IIf(e.Alt, 4, 0)
+        ctrlFlag = IIf(e.Control, 2, 0)
+        key_code = shiftFlag + altFlag + ctrlFlag
         '按下'Ctrl + R'时恢复初始大小
         If e.Control And e.KeyCode = Keys.R Then
             ' Each drawing number uses its own extents slot in XminA, YminA, XmaxA and YmaxA.
