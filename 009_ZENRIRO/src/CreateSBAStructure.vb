@@ -44,9 +44,9 @@ Partial Module CreateSBAStructure
         Dim tempdoubles() As String
         Dim tempi As Integer
         Dim temptempstrings() As String ' 声明结构为动态数组。
-        Dim temptempi, i As Integer
+        Dim repeatIndex, i As Integer
         Dim tempstring As String
-        Dim tempoubfun As Double = 0
+        Dim sumOfValues As Double = 0
         tempi = 0
         On Error Resume Next
         temptempstrings = str.Split(",")
@@ -54,7 +54,7 @@ Partial Module CreateSBAStructure
         For tempi = 0 To temptempstrings.Length - 1
             If temptempstrings(tempi).Contains("@") Then
                 tempdoubles = temptempstrings(tempi).Split("@")
-                For temptempi = 0 To Convert.ToInt32((tempdoubles(0))) - 1
+                For repeatIndex = 0 To Convert.ToInt32((tempdoubles(0))) - 1
                     tempstring = tempstring & "," & tempdoubles(1)
                 Next
             Else
@@ -65,9 +65,9 @@ Partial Module CreateSBAStructure
         tempdoubles = tempstring.Split(",")
         For i = 1 To tempdoubles.Length - 1
             ' Under Resume Next an entry that fails conversion is left out of the sum.
-            tempoubfun += Convert.ToDouble(tempdoubles(i))
+            sumOfValues += Convert.ToDouble(tempdoubles(i))
         Next
-        Return tempoubfun
+        Return sumOfValues
 
     End Function
 
