@@ -621,9 +621,9 @@ Module TaDunData
         PY(1) = hundun * (arrTa(tabh).H(1) / (arrTa(tabh).H(0) + arrTa(tabh).H(1)))
         PY(0) = hundun - PY(1)
 
-        Dim aaa As Double = zongchang / (0.5 * arrTa(tabh).B(3))
-        Angle2 = aaa / Math.Sqrt(1 + Math.Pow(aaa, 2))
-        Beta = 1 / Math.Sqrt(1 + Math.Pow(aaa, 2))
+        Dim lengthToHalfWidth As Double = zongchang / (0.5 * arrTa(tabh).B(3))
+        Angle2 = lengthToHalfWidth / Math.Sqrt(1 + Math.Pow(lengthToHalfWidth, 2))
+        Beta = 1 / Math.Sqrt(1 + Math.Pow(lengthToHalfWidth, 2))
 
         Dim alp As Double = (arrTa(tabh).H(0) + arrTa(tabh).H(1)) / zongchang
         Angle1 = Math.Sqrt(1 - Math.Pow(alp, 2))
@@ -659,7 +659,7 @@ Module TaDunData
                 ' dianB here is TKY(0) of section 1's start section. Twice it is taken off the tie
                 ' length further down.
                 zengcdianB = 2 * dianB
-                zengcdianA = ((sbX + 0.01 - dianC) / 2) * aaa
+                zengcdianA = ((sbX + 0.01 - dianC) / 2) * lengthToHalfWidth
                 taBiaoGao(1) = taBiaoGao(1) - (zengcdianA / Angle2)
                 If 2 * sbX + 0.01 >= arrTa(tabh).B(4) Or taBiaoGao(1) <= 0 Then
                     MsgBox("参数B5值过小，与选取截面" & arrTa(tabh).arrJieDuan(idiao, 1) & "不协调！")
