@@ -114,44 +114,44 @@ Module cailiao
     ''' <summary>
     ''' Returns the largest SSC row-1 value minus the smallest, taken over the points of section
     ''' JieMianHao whose row-2 value is exactly 0. Values -1.5, 0 and 2.0 give 3.5. With no such
-    ''' point, ssg(1) is out of range.
+    ''' point, bottomPointX(1) is out of range.
     ''' </summary>
     Public Function ComputerJieMianDiBuKuan(ByVal JieMianHao As Integer) As Double
         Dim ii, KuDianShu, ss As Integer
-        Dim jj, ss1 As Double
-        Dim ssg() As Double
-        Dim ssss(,) As Double
+        Dim minX, maxX As Double
+        Dim bottomPointX() As Double
+        Dim sectionPoints(,) As Double
         ss = 0
         ' Sections sit back to back in SSC, so the offset is the sum of JVS over all earlier
         ' sections.
         For ii = 1 To JieMianHao - 1
             ss = ss + JVS(ii)
         Next
-        ReDim ssss(JVS(JieMianHao), 2)
+        ReDim sectionPoints(JVS(JieMianHao), 2)
         For ii = 1 To JVS(JieMianHao)
-            ssss(ii, 1) = SSC(1, ss + ii)
-            ssss(ii, 2) = SSC(2, ss + ii)
+            sectionPoints(ii, 1) = SSC(1, ss + ii)
+            sectionPoints(ii, 2) = SSC(2, ss + ii)
         Next
         For ii = 1 To JVS(JieMianHao)
-            If ssss(ii, 2) = 0 Then
+            If sectionPoints(ii, 2) = 0 Then
                 KuDianShu = KuDianShu + 1
             End If
         Next
-        ReDim ssg(KuDianShu)
+        ReDim bottomPointX(KuDianShu)
         KuDianShu = 0
         For ii = 1 To JVS(JieMianHao)
-            If ssss(ii, 2) = 0 Then
+            If sectionPoints(ii, 2) = 0 Then
                 KuDianShu = KuDianShu + 1
-                ssg(KuDianShu) = ssss(ii, 1)
+                bottomPointX(KuDianShu) = sectionPoints(ii, 1)
             End If
         Next
-        jj = ssg(1)
-        ss1 = ssg(1)
+        minX = bottomPointX(1)
+        maxX = bottomPointX(1)
         For ii = 1 To KuDianShu
-            If jj > ssg(ii) Then jj = ssg(ii)
-            If ss1 < ssg(ii) Then ss1 = ssg(ii)
+            If minX > bottomPointX(ii) Then minX = bottomPointX(ii)
+            If maxX < bottomPointX(ii) Then maxX = bottomPointX(ii)
         Next
-        Return ss1 - jj
+        Return maxX - minX
     End Function
 
     ''' <summary>
