@@ -254,7 +254,7 @@ Partial Public Class Jiemian
     Private Sub CopyJM()
 
         '
-        Dim biankuan2, i, jvs0, j As Integer, ter As Integer, ssch(,) As Double
+        Dim biankuan2, i, jvs0, j As Integer, pointCountDiff As Integer, ssch(,) As Double
         '
 On Error Resume Next
         DRAWPicture.row2 = Text2.Text
@@ -274,13 +274,13 @@ On Error Resume Next
         ISTART = DRAWPicture.LeiJi(DRAWPicture.JieMianShow, READWRITE.JVS)
 
         If biankuan2 > READWRITE.JVS(DRAWPicture.JieMianShow) Then
-            ter = biankuan2 - READWRITE.JVS(DRAWPicture.JieMianShow)
-            READWRITE.JBV0 = READWRITE.JBV0 + ter
+            pointCountDiff = biankuan2 - READWRITE.JVS(DRAWPicture.JieMianShow)
+            READWRITE.JBV0 = READWRITE.JBV0 + pointCountDiff
             ReDim Preserve READWRITE.SSC(3, READWRITE.JBV0)
             For j = READWRITE.JBV0 To ISTART + biankuan2 + 1 Step -1
-                READWRITE.SSC(1, j) = READWRITE.SSC(1, j - ter)
-                READWRITE.SSC(2, j) = READWRITE.SSC(2, j - ter)
-                READWRITE.SSC(3, j) = READWRITE.SSC(3, j - ter)
+                READWRITE.SSC(1, j) = READWRITE.SSC(1, j - pointCountDiff)
+                READWRITE.SSC(2, j) = READWRITE.SSC(2, j - pointCountDiff)
+                READWRITE.SSC(3, j) = READWRITE.SSC(3, j - pointCountDiff)
             Next
             For j = 1 To biankuan2
                 READWRITE.SSC(1, ISTART + j) = READWRITE.GetFloat(biankuan, j, 1)
@@ -289,8 +289,8 @@ On Error Resume Next
             Next
             READWRITE.JVS(DRAWPicture.JieMianShow) = biankuan2
         Else
-            ter = READWRITE.JVS(DRAWPicture.JieMianShow) - biankuan2
-            READWRITE.JBV0 = READWRITE.JBV0 - ter
+            pointCountDiff = READWRITE.JVS(DRAWPicture.JieMianShow) - biankuan2
+            READWRITE.JBV0 = READWRITE.JBV0 - pointCountDiff
             For j = 1 To biankuan2
                 READWRITE.SSC(1, ISTART + j) = READWRITE.GetFloat(biankuan, j, 1)
                 READWRITE.SSC(2, ISTART + j) = READWRITE.GetFloat(biankuan, j, 2)
@@ -298,9 +298,9 @@ On Error Resume Next
             Next
 
             For j = ISTART + biankuan2 + 1 To READWRITE.JBV0
-                READWRITE.SSC(1, j) = READWRITE.SSC(1, j + ter)
-                READWRITE.SSC(2, j) = READWRITE.SSC(2, j + ter)
-                READWRITE.SSC(3, j) = READWRITE.SSC(3, j + ter)
+                READWRITE.SSC(1, j) = READWRITE.SSC(1, j + pointCountDiff)
+                READWRITE.SSC(2, j) = READWRITE.SSC(2, j + pointCountDiff)
+                READWRITE.SSC(3, j) = READWRITE.SSC(3, j + pointCountDiff)
             Next
             READWRITE.JVS(DRAWPicture.JieMianShow) = biankuan2
         End If
@@ -422,7 +422,7 @@ On Error Resume Next
     ''' (Text4), I (Text5), y (Text6) and B (Text17).
     ''' </summary>
     Private Sub Command6Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command6.Click
-        Dim i, j, jbv0, ter As Integer, ssch(3, READWRITE.JBV0) As Double
+        Dim i, j, jbv0, pointCountDiff As Integer, ssch(3, READWRITE.JBV0) As Double
         Dim jm_aihy_hxx As Double, jm_aihy_gdd As Double, jm_aihy_lyjj As Double
 
         Dim ym_jm_aihy As Integer, jm_aihy_zfsh As Double
@@ -440,11 +440,11 @@ On Error Resume Next
             Next
             ym_jm_aihy = 6 '变宽点数
             '保存原截面数据
-            ter = ym_jm_aihy - READWRITE.JVS(DRAWPicture.JieMianShow)
-            READWRITE.JBV0 = READWRITE.JBV0 + ter
+            pointCountDiff = ym_jm_aihy - READWRITE.JVS(DRAWPicture.JieMianShow)
+            READWRITE.JBV0 = READWRITE.JBV0 + pointCountDiff
             ' ReDim without Preserve clears SSC. The sections before this one are copied back from
             ' ssch, ChangeSSC fills the 6 points after jbv0, and later sections return shifted by
-            ' ter.
+            ' pointCountDiff.
             ReDim READWRITE.SSC(3, READWRITE.JBV0)
             jbv0 = DRAWPicture.LeiJi(DRAWPicture.JieMianShow, READWRITE.JVS)
             For j = 1 To jbv0
@@ -455,7 +455,7 @@ On Error Resume Next
             If DrawDXF.ChangeSSC(jbv0, jm_aihy_gdd, jm_aihy_hxx, jm_aihy_lyjj, jm_aihy_kxkd, jm_aihy_zfsh) Then
                 For j = jbv0 + ym_jm_aihy + 1 To READWRITE.JBV0
                     For i = 1 To 3
-                        READWRITE.SSC(i, j) = ssch(i, j - ter)
+                        READWRITE.SSC(i, j) = ssch(i, j - pointCountDiff)
                     Next
                 Next
                 READWRITE.JVS(DRAWPicture.JieMianShow) = ym_jm_aihy '变宽点数
@@ -568,7 +568,7 @@ On Error Resume Next
         Call HotKey(112)
     End Sub
     Private Function Enterexit(ByVal endyn As Boolean) As Boolean
-        Dim i, j, k, jk, i11, js, ter As Integer, zhi As Double, JBV0_B As Integer, ssch(,) As Double
+        Dim i, j, k, jk, i11, js, pointCountDiff As Integer, zhi As Double, JBV0_B As Integer, ssch(,) As Double
         Dim istt, jsk1, jsk2, i2, j2, k2 As Integer
         On Error GoTo 1000
         Enterexit = False
@@ -600,16 +600,16 @@ On Error Resume Next
         ' array so that later sections keep their order. Example: with counts 4,6,5 (JBV0 15),
         ' growing section 2 to 8 makes JBV0 17 and moves section 3 from 11..15 to 13..17.
         If jk > READWRITE.JVS(DRAWPicture.JieMianShow) Then
-            ter = jk - READWRITE.JVS(DRAWPicture.JieMianShow)
-            READWRITE.JBV0 = READWRITE.JBV0 + ter
+            pointCountDiff = jk - READWRITE.JVS(DRAWPicture.JieMianShow)
+            READWRITE.JBV0 = READWRITE.JBV0 + pointCountDiff
             ReDim Preserve READWRITE.SSC(3, READWRITE.JBV0)
-            ' When growing, the tail is shifted up by ter, walking down from the new end. Each
-            ' source slot j - ter is therefore read before anything is written over it; walking
+            ' When growing, the tail is shifted up by pointCountDiff, walking down from the new end. Each
+            ' source slot j - pointCountDiff is therefore read before anything is written over it; walking
             ' upward would copy values that have already moved.
             For j = READWRITE.JBV0 To ISTART + jk + 1 Step -1
-                READWRITE.SSC(1, j) = READWRITE.SSC(1, j - ter)
-                READWRITE.SSC(2, j) = READWRITE.SSC(2, j - ter)
-                READWRITE.SSC(3, j) = READWRITE.SSC(3, j - ter)
+                READWRITE.SSC(1, j) = READWRITE.SSC(1, j - pointCountDiff)
+                READWRITE.SSC(2, j) = READWRITE.SSC(2, j - pointCountDiff)
+                READWRITE.SSC(3, j) = READWRITE.SSC(3, j - pointCountDiff)
             Next
             For j = 1 To jk
                 READWRITE.SSC(1, ISTART + j) = READWRITE.GetFloat(biankuan, j, 1)
@@ -618,8 +618,8 @@ On Error Resume Next
             Next
             READWRITE.JVS(DRAWPicture.JieMianShow) = jk
         Else
-            ter = READWRITE.JVS(DRAWPicture.JieMianShow) - jk
-            READWRITE.JBV0 = READWRITE.JBV0 - ter
+            pointCountDiff = READWRITE.JVS(DRAWPicture.JieMianShow) - jk
+            READWRITE.JBV0 = READWRITE.JBV0 - pointCountDiff
             If jieman.Rows(DRAWPicture.JieMianShow - 1).Cells(1).Value <> 1 Then '1:jieman,2:lunkuan
                 For j = 1 To jk
                     READWRITE.SSC(1, ISTART + j) = READWRITE.GetFloat(biankuan, j, 1)
@@ -627,12 +627,12 @@ On Error Resume Next
                     READWRITE.SSC(3, ISTART + j) = READWRITE.GetFloat(biankuan, j, 3)
                 Next
                 ' When shrinking, the grid rows are written first. Then the tail slides down by
-                ' ter, walking upward, which is the safe direction for a downward move. SSC keeps
+                ' pointCountDiff, walking upward, which is the safe direction for a downward move. SSC keeps
                 ' its old upper bound, and slots past the new JBV0 are left as they were.
                 For j = ISTART + jk + 1 To READWRITE.JBV0
-                    READWRITE.SSC(1, j) = READWRITE.SSC(1, j + ter)
-                    READWRITE.SSC(2, j) = READWRITE.SSC(2, j + ter)
-                    READWRITE.SSC(3, j) = READWRITE.SSC(3, j + ter)
+                    READWRITE.SSC(1, j) = READWRITE.SSC(1, j + pointCountDiff)
+                    READWRITE.SSC(2, j) = READWRITE.SSC(2, j + pointCountDiff)
+                    READWRITE.SSC(3, j) = READWRITE.SSC(3, j + pointCountDiff)
                 Next
                 READWRITE.JVS(DRAWPicture.JieMianShow) = jk
             End If
@@ -922,7 +922,7 @@ On Error Resume Next
     ''' drawing.
     ''' </summary>
     Public Sub DrawDxfJM()
-        Dim ter, i, j, k As Integer
+        Dim sectionOffset, i, j, k As Integer
         On Error GoTo 100
 
         If CInt(jieman.Rows(DRAWPicture.JieMianShow - 1).Cells(1).Value) = 1 Then JieMianData.ACJS0 = JieMianData.ACJS0 - 1
@@ -931,11 +931,11 @@ On Error Resume Next
         biankuan.RowCount = READWRITE.JVS(DRAWPicture.JieMianShow)
         Text7.Text = READWRITE.JVS(DRAWPicture.JieMianShow)
         Label2.Text = DRAWPicture.JieMianShow & " 号截面点数"
-        ter = DRAWPicture.LeiJi(DRAWPicture.JieMianShow, READWRITE.JVS)
-        For i = ter + 1 To ter + READWRITE.JVS(DRAWPicture.JieMianShow)
-            Call READWRITE.SetText(biankuan, i - ter, 0, DRAWPicture.FORMATI(i - ter, 5))
+        sectionOffset = DRAWPicture.LeiJi(DRAWPicture.JieMianShow, READWRITE.JVS)
+        For i = sectionOffset + 1 To sectionOffset + READWRITE.JVS(DRAWPicture.JieMianShow)
+            Call READWRITE.SetText(biankuan, i - sectionOffset, 0, DRAWPicture.FORMATI(i - sectionOffset, 5))
             For j = 1 To 3
-                Call READWRITE.SetText(biankuan, i - ter, j, Format(READWRITE.SSC(j, i), "0.0000"))
+                Call READWRITE.SetText(biankuan, i - sectionOffset, j, Format(READWRITE.SSC(j, i), "0.0000"))
             Next
         Next
         If READWRITE.SSC(3, ISTART + READWRITE.JVS(DRAWPicture.JieMianShow)) < 0 Then
@@ -1039,7 +1039,7 @@ On Error Resume Next
     ''' row.
     ''' </summary>
     Private Sub JiemanChange(ByVal row As Integer)
-        Dim j, biankuan2, i, jvs0, ter As Integer
+        Dim j, biankuan2, i, jvs0, pointCountDiff As Integer
 
         On Error Resume Next
         DRAWPicture.currentrowindex = 0
@@ -1065,13 +1065,13 @@ On Error Resume Next
                 biankuan2 = biankuan.RowCount
             End If
             If biankuan2 > READWRITE.JVS(DRAWPicture.JieMianShow) Then
-                ter = biankuan2 - READWRITE.JVS(DRAWPicture.JieMianShow)
-                READWRITE.JBV0 = READWRITE.JBV0 + ter
+                pointCountDiff = biankuan2 - READWRITE.JVS(DRAWPicture.JieMianShow)
+                READWRITE.JBV0 = READWRITE.JBV0 + pointCountDiff
                 ReDim Preserve READWRITE.SSC(3, READWRITE.JBV0)
                 For j = READWRITE.JBV0 To ISTART + biankuan2 + 1 Step -1
-                    READWRITE.SSC(1, j) = READWRITE.SSC(1, j - ter)
-                    READWRITE.SSC(2, j) = READWRITE.SSC(2, j - ter)
-                    READWRITE.SSC(3, j) = READWRITE.SSC(3, j - ter)
+                    READWRITE.SSC(1, j) = READWRITE.SSC(1, j - pointCountDiff)
+                    READWRITE.SSC(2, j) = READWRITE.SSC(2, j - pointCountDiff)
+                    READWRITE.SSC(3, j) = READWRITE.SSC(3, j - pointCountDiff)
                 Next
                 For j = 1 To biankuan2
                     READWRITE.SSC(1, ISTART + j) = READWRITE.GetFloat(biankuan, j, 1)
@@ -1080,8 +1080,8 @@ On Error Resume Next
                 Next
                 READWRITE.JVS(DRAWPicture.JieMianShow) = biankuan2
             Else
-                ter = READWRITE.JVS(DRAWPicture.JieMianShow) - biankuan2
-                READWRITE.JBV0 = READWRITE.JBV0 - ter
+                pointCountDiff = READWRITE.JVS(DRAWPicture.JieMianShow) - biankuan2
+                READWRITE.JBV0 = READWRITE.JBV0 - pointCountDiff
                 If jieman.Rows(DRAWPicture.JieMianShow - 1).Cells(1).Value <> 1 Then '1:jieman,2:lunkuan
                     For j = 1 To biankuan2
                         READWRITE.SSC(1, ISTART + j) = READWRITE.GetFloat(biankuan, j, 1)
@@ -1089,9 +1089,9 @@ On Error Resume Next
                         READWRITE.SSC(3, ISTART + j) = READWRITE.GetFloat(biankuan, j, 3)
                     Next
                     For j = ISTART + biankuan2 + 1 To READWRITE.JBV0
-                        READWRITE.SSC(1, j) = READWRITE.SSC(1, j + ter)
-                        READWRITE.SSC(2, j) = READWRITE.SSC(2, j + ter)
-                        READWRITE.SSC(3, j) = READWRITE.SSC(3, j + ter)
+                        READWRITE.SSC(1, j) = READWRITE.SSC(1, j + pointCountDiff)
+                        READWRITE.SSC(2, j) = READWRITE.SSC(2, j + pointCountDiff)
+                        READWRITE.SSC(3, j) = READWRITE.SSC(3, j + pointCountDiff)
                     Next
                     READWRITE.JVS(DRAWPicture.JieMianShow) = biankuan2
                 End If
