@@ -163,7 +163,7 @@ Partial Public Class SAMainForm
                     ' The arrow direction follows the opposite sign of the load value. A load of
                     ' zero gives Sign = 0, so the arrow collapses onto the point. The shaft is
                     ' 3·dt long and the barbs are dt long.
-                    rtz = -CInt(Sign(JZZLXXD(i, 3, HZGK))) * dt
+                    rtz = -Sign(JZZLXXD(i, 3, HZGK)) * dt
                     If JZZLXXI(i, HZGK) = 2 Then   '平行路面
                         ' Type 2 turns the arrow by −90°.
                         ang1 = ang1 - pi_2
