@@ -1135,7 +1135,7 @@ On Error Resume Next
         Dim i, j, k As Integer
         On Error Resume Next
         is_Change_Data = True
-        If e.KeyCode = 13 Then
+        If e.KeyCode = Keys.Enter Then
             If Text7.Text = "" Then
                 MsgBox("点数错，请调整 ！", , DRAWPicture.TileName)
                 Text7.Focus()
