@@ -449,19 +449,19 @@ NextLine:
 
     Public Sub JiaoDiao2Line(ByRef X As Double, ByRef Y As Double, ByVal x1 As Double, ByVal y1 As Double, ByVal x2 As Double, ByVal Y2 As Double, ByVal x3 As Double, ByVal y3 As Double, ByVal x4 As Double, ByVal y4 As Double)
         On Error Resume Next
-        If Math.Abs(Y2 - y1) < 0.000001 And Math.Abs(y4 - y3) > 0.000001 Then
+        If Math.Abs(Y2 - y1) < MINWUCHA And Math.Abs(y4 - y3) > MINWUCHA Then
             Y = y1
             X = x3 + (Y - y3) / (y4 - y3) * (x4 - x3)
             Exit Sub
         End If
-        If Math.Abs(x4 - x3) < 0.000001 And Math.Abs(x2 - x1) > 0.000001 Then
+        If Math.Abs(x4 - x3) < MINWUCHA And Math.Abs(x2 - x1) > MINWUCHA Then
             X = x3
             Y = y1 + (X - x1) / (x2 - x1) * (Y2 - y1)
             Exit Sub
         End If
         ' Two parallel horizontal lines, or two parallel vertical lines, return -999 for both
         ' coordinates.
-        If Math.Abs(Y2 - y1) < 0.000001 And Math.Abs(y4 - y3) < 0.000001 Or Math.Abs(x4 - x3) < 0.000001 And Math.Abs(x2 - x1) < 0.000001 Then
+        If Math.Abs(Y2 - y1) < MINWUCHA And Math.Abs(y4 - y3) < MINWUCHA Or Math.Abs(x4 - x3) < MINWUCHA And Math.Abs(x2 - x1) < MINWUCHA Then
             X = -999
             Y = -999
             Exit Sub
@@ -473,7 +473,7 @@ NextLine:
         Dim k1 As Double = (x2 - x1) / (Y2 - y1)
         Dim k2 As Double = (y4 - y3) / (x4 - x3)
         kk = k1 * k2
-        If Math.Abs(1 - kk) < 0.000001 Then
+        If Math.Abs(1 - kk) < MINWUCHA Then
             X = -999
             Y = -999
             Exit Sub
