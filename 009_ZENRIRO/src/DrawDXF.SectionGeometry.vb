@@ -301,7 +301,7 @@ Partial Module DrawDXF
             delta = (WULIY * dxi - WULIX * dyi) / 2
             ' Triangles with almost no area are skipped. Their centroid would add nothing, and
             ' this keeps the running centroid division stable.
-            If Abs(delta) > 0.000001 Then
+            If Abs(delta) > MINWUCHA Then
                 'these 5 formula are defined in the Hand_write book
                 xd = (dxi + dyi) / 3     '->point(xmhao,ymhao) define a part
                 yd = (WULIX + WULIY) / 3   '->centroid of part
@@ -317,7 +317,7 @@ Partial Module DrawDXF
                 totaly = totaly + delta * detal2
 
                 totalt = Area(0) + delta
-                If Abs(totalt) > 0.000001 Then
+                If Abs(totalt) > MINWUCHA Then
                     zc = totali / totalt
                     yc = totaly / totalt
                     ' totalz and prevy hold the previous centroid here. Subtracting the new one
@@ -343,7 +343,7 @@ Partial Module DrawDXF
         Next ymhao
         ' When the signed area is not positive, TKZ(1) and TKY(1) keep the maximum y and x found
         ' above instead of the centroid.
-        If Area(0) > 0.000001 Then
+        If Area(0) > MINWUCHA Then
             TKZ(1) = totali / Area(0)
             TKY(1) = totaly / Area(0)
         End If
@@ -439,7 +439,7 @@ Partial Module DrawDXF
         Dim time_of_interation As Integer
         ChangeSSC = False
         ' Zero inertia goes straight to the rectangle.
-        If ii < 0.000001 Then
+        If ii < MINWUCHA Then
             '惯性矩为零时按矩形截面计算
         Else
             ' The first form needs both the centroid yy and the top width ww. yy is turned into a
@@ -524,7 +524,7 @@ Partial Module DrawDXF
                         If MsgBox("截面特征值A、I、H、y比例失调无解！是否按不考虑截面形心位置y 值情况再试？", MsgBoxStyle.YesNo, TileName) = MsgBoxResult.Yes Then GoTo 30
                         Exit Function
                     End If
-                    If Not (Abs(ycheck) > 0.000001) Then Exit Do
+                    If Not (Abs(ycheck) > MINWUCHA) Then Exit Do
                     theta = theta + 0.001
                     ro = (ii - 8 * AA * before_residual / HH - theta * (smooth_residual - before_residual)) / (smooth_level - 6 * before_residual)
                     clx = 8 * AA / HH - 6 * ro - theta
