@@ -692,15 +692,15 @@ Module UnitContrInfo
     ''' ≤ 20, so True. A missing '@' or non-numeric text throws here.
     ''' </summary>
     Public Function compare(ByVal strDYHF As String, ByVal strHGB As String) As Boolean
-        Dim arr1() As String, arr2() As String, I As Integer, tmp1 As Double = 0
-        Dim tmp2 As Double = 0
+        Dim arr1() As String, arr2() As String, I As Integer, divisionLength As Double = 0
+        Dim diaphragmSum As Double = 0
         arr1 = strDYHF.Split("@")
         arr2 = strHGB.Split(",")
-        tmp1 = CDbl(arr1(0)) * CDbl(arr1(1))
+        divisionLength = CDbl(arr1(0)) * CDbl(arr1(1))
         For I = 0 To arr2.Length - 1
-            tmp2 = tmp2 + CDbl(arr2(I).Split("#")(0))
+            diaphragmSum = diaphragmSum + CDbl(arr2(I).Split("#")(0))
         Next
-        If tmp2 > tmp1 Then Return False
+        If diaphragmSum > divisionLength Then Return False
         Return True
     End Function
     ''' <summary>
