@@ -801,8 +801,8 @@ Module UnitContrInfo
         Next
     End Sub
     Public Sub LiangDanYuanChaHengGeBan()
-        Dim I As Integer, l As Integer, tmp1(,) As Integer
-        Dim tmp2() As Integer
+        Dim I As Integer, l As Integer, diaphragmElementInfo(,) As Integer
+        Dim originalElementInfo() As Integer
         Dim zjiedian() As Double, jiedian(READWRITE.JED + 1) As Double, Hnum As Integer, zhengjieLockData() As Double
         Dim ZJ2(,) As Double, tmp3 As Double
         Dim HLoc(,) As Integer, HLoc1(,) As Double
@@ -862,20 +862,20 @@ Module UnitContrInfo
         ReDim HLoc(UBound(zjiedian) - 1, 6)
         ReDim HLoc1(UBound(zjiedian) - 1, 8)
         For I = 1 To UBound(zjiedian) - 1
-            ' tmp2 is new for every element, so a station that no original element contains leaves
+            ' originalElementInfo is new for every element, so a station that no original element contains leaves
             ' columns 3 to 6 at 0 instead of carrying the previous element's values.
-            ReDim tmp2(6)
+            ReDim originalElementInfo(6)
             If I = UBound(zjiedian) - 1 Then
                 ' The last element takes section and material from the original element at its
                 ' start station. Every other element uses its midpoint station.
-                ChaZhaoDuiYingLiangInfo(zjiedian(I - 1), tmp2)
+                ChaZhaoDuiYingLiangInfo(zjiedian(I - 1), originalElementInfo)
             Else
-                ChaZhaoDuiYingLiangInfo((zjiedian(I - 1) + zjiedian(I)) / 2, tmp2)
+                ChaZhaoDuiYingLiangInfo((zjiedian(I - 1) + zjiedian(I)) / 2, originalElementInfo)
             End If
             HLoc(I, 1) = I
             HLoc(I, 2) = I + 1
             For l = 3 To 6
-                HLoc(I, l) = tmp2(l)
+                HLoc(I, l) = originalElementInfo(l)
             Next
             ' TKZ(0) of the I-end section is read right after SectionCoordinate. The bottom
             ' coordinates of both ends, columns 4 and 8, subtract this one value.
@@ -891,7 +891,7 @@ Module UnitContrInfo
             HLoc1(I, 8) = HLoc1(I, 7) - zhongianxiabzhiliang
         Next
         ReDim ZJ2(READWRITE.FJED, 8)
-        ReDim tmp1(READWRITE.FJED, 6)
+        ReDim diaphragmElementInfo(READWRITE.FJED, 6)
         For I = 1 To READWRITE.FJED
             For l = 1 To 8
                 ZJ2(I, l) = READWRITE.SXZ(READWRITE.JED + I, l)
@@ -899,22 +899,22 @@ Module UnitContrInfo
             ' ChaZhaoDuiYingHGBJD returns the first new element whose range holds the diaphragm's
             ' J-face station, column 5. That station is a node, so the first match is the element
             ' ending there. With no match it returns 0, and row 0 of HLoc, all zeros, is used.
-            tmp1(I, 1) = HLoc(ChaZhaoDuiYingHGBJD(ZJ2(I, 5), HLoc1), 1)
+            diaphragmElementInfo(I, 1) = HLoc(ChaZhaoDuiYingHGBJD(ZJ2(I, 5), HLoc1), 1)
             ' With LiangLeiXing 1 (concrete) the diaphragm joins that node and the next one.
             ' Otherwise both ends sit on one node.
             If LiangLeiXing = 1 Then
-                tmp1(I, 2) = HLoc(ChaZhaoDuiYingHGBJD(ZJ2(I, 5), HLoc1), 1) + 1
+                diaphragmElementInfo(I, 2) = HLoc(ChaZhaoDuiYingHGBJD(ZJ2(I, 5), HLoc1), 1) + 1
             Else
-                tmp1(I, 2) = HLoc(ChaZhaoDuiYingHGBJD(ZJ2(I, 5), HLoc1), 1)
+                diaphragmElementInfo(I, 2) = HLoc(ChaZhaoDuiYingHGBJD(ZJ2(I, 5), HLoc1), 1)
             End If
-            ReDim tmp2(6)
-            ChaZhaoDuiYingLiangInfo1(ZJ2(I, 5), tmp2)
+            ReDim originalElementInfo(6)
+            ChaZhaoDuiYingLiangInfo1(ZJ2(I, 5), originalElementInfo)
             For l = 3 To 6
-                tmp1(I, l) = tmp2(l)
+                diaphragmElementInfo(I, l) = originalElementInfo(l)
             Next
         Next
         ' ReDim without Preserve drops every row, so the diaphragm rows were copied into ZJ2 and
-        ' tmp1 first. New girder elements fill rows 1 to UBound(zjiedian)-1, and the diaphragm
+        ' diaphragmElementInfo first. New girder elements fill rows 1 to UBound(zjiedian)-1, and the diaphragm
         ' rows follow them.
         ReDim JEOR(READWRITE.FJED + UBound(zjiedian) - 1, 6)
         ReDim SXZ(READWRITE.FJED + UBound(zjiedian) - 1, 8)
@@ -931,7 +931,7 @@ Module UnitContrInfo
         ReDim FQMXDYXXD(READWRITE.FJED, 2)
         For I = 1 To READWRITE.FJED
             For l = 1 To 6
-                READWRITE.JEOR(I + UBound(zjiedian) - 1, l) = tmp1(I, l)
+                READWRITE.JEOR(I + UBound(zjiedian) - 1, l) = diaphragmElementInfo(I, l)
             Next
             For l = 1 To 8
                 READWRITE.SXZ(I + UBound(zjiedian) - 1, l) = ZJ2(I, l)
