@@ -262,7 +262,7 @@ Partial Public Class SAMainForm
 
 	Private Sub ZLDGpic1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ZLDGpic1.MouseDown
 		Dim m As Integer
-		Dim dxx As Boolean
+		Dim hitsElement As Boolean
 		Dim dist, pdist, tempx, tempy As Double
 
 		If yulanflag = True Then
@@ -284,8 +284,8 @@ Partial Public Class SAMainForm
 			' is selected, and the handler returns at once.
 			For m = 1 To JE0 - JSCB
 				If JEOR(m, 6) > 0 And JEOR(m, 6) < 100 Then
-					dxx = QUYU(tempx, tempy, SXZ(m, 1), SXZ(m, 3), SXZ(m, 5), SXZ(m, 7), SXZ(m, 6), SXZ(m, 8), SXZ(m, 2), SXZ(m, 4)) And (DanYuanShow = m) = False
-					If dxx Then
+					hitsElement = QUYU(tempx, tempy, SXZ(m, 1), SXZ(m, 3), SXZ(m, 5), SXZ(m, 7), SXZ(m, 6), SXZ(m, 8), SXZ(m, 2), SXZ(m, 4)) And (DanYuanShow = m) = False
+					If hitsElement Then
 						DanYuanShow = m
 						sender.Invalidate()
 						Exit Sub
