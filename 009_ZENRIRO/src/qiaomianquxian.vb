@@ -32,7 +32,7 @@ Partial Public Class qiaomianquxian
 	
     Private Function Enterexit() As Boolean
         Dim jj As Integer
-        Dim gss As Integer
+        Dim gridRowCount As Integer
 
         Enterexit = False
 
@@ -51,8 +51,8 @@ Partial Public Class qiaomianquxian
         End If
         ' The grid is resized only when Enter is pressed in Text1, so a typed count that was never
         ' applied is rejected here.
-        gss = Pingqvxian.RowCount
-        If gss <> CInt(Text1.Text) Then
+        gridRowCount = Pingqvxian.RowCount
+        If gridRowCount <> CInt(Text1.Text) Then
             MsgBox("新导线点数未确定 ！", MsgBoxStyle.OkOnly, TileName)
             Text1.Focus()
             Exit Function
