@@ -438,12 +438,12 @@ Partial Public Class SAMainForm
         Dim tt As Integer = Convert.ToInt32(TDcbTabianhao.Text)
         Call CopySbaJiemianToAst()
         If Not AnalyticalSection() Then Exit Sub    '利用CAD自动生成截面
-        Dim ff As Integer = FreeFile()
+        Dim backupFileNumber As Integer = FreeFile()
         ' OpenMode.Output creates or truncates the backup file. It is closed on both paths below.
-        FileOpen(ff, Application.StartupPath & "\ZHUSHOUBAK.SBA", OpenMode.Output)
+        FileOpen(backupFileNumber, Application.StartupPath & "\ZHUSHOUBAK.SBA", OpenMode.Output)
         Dim lsf As Integer = LISANFA
-        If Not CurrentTadunControlUnit(tt) Then FileClose(ff) : LISANFA = lsf : Exit Sub
-        FileClose(ff)
+        If Not CurrentTadunControlUnit(tt) Then FileClose(backupFileNumber) : LISANFA = lsf : Exit Sub
+        FileClose(backupFileNumber)
 
         Dim frmDXF As Show3D_JD
         IsGetData = False
