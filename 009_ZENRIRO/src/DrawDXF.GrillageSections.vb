@@ -261,7 +261,7 @@ Partial Module DrawDXF
         Dim I, tk, temp, a(4), k(4) As Double
         ReDim KJLGXXSTR(JED + FJED), KJLGXXI(JED + FJED, 2), KJLGXXD(JED + FJED, 11)
         On Error Resume Next
-        Dim tnn(JED + FJED), ttt(JED + FJED) As Integer, tii, tjj, tkk, tff As Integer
+        Dim groupOfElement(JED + FJED), listedNumbers(JED + FJED) As Integer, tii, tjj, listedCount, charPos As Integer
         KJLGJM = 0
         For tii = 1 To JED + FJED
             For tjj = 1 To tii - 1
@@ -270,24 +270,24 @@ Partial Module DrawDXF
                     ' The element joins the group of the earlier match. Its number is appended to
                     ' that group's list, and when it follows the last listed number the tail is
                     ' rewritten with "-".
-                    tnn(tii) = tnn(tjj)
-                    Call str_IntAr(KJLGXXSTR(tnn(tii)), ttt, tkk)
-                    If tkk < 2 Then
-                        KJLGXXSTR(tnn(tii)) = KJLGXXSTR(tnn(tii)) & " " & tii
+                    groupOfElement(tii) = groupOfElement(tjj)
+                    Call str_IntAr(KJLGXXSTR(groupOfElement(tii)), listedNumbers, listedCount)
+                    If listedCount < 2 Then
+                        KJLGXXSTR(groupOfElement(tii)) = KJLGXXSTR(groupOfElement(tii)) & " " & tii
                     Else
-                        If tii = ttt(tkk) + 1 Then
-                            For tff = Len(KJLGXXSTR(tnn(tii))) To 1 Step -1
-                                If Mid(KJLGXXSTR(tnn(tii)), tff, 1) = "-" Or Mid(KJLGXXSTR(tnn(tii)), tff, 1) = " " Then
+                        If tii = listedNumbers(listedCount) + 1 Then
+                            For charPos = Len(KJLGXXSTR(groupOfElement(tii))) To 1 Step -1
+                                If Mid(KJLGXXSTR(groupOfElement(tii)), charPos, 1) = "-" Or Mid(KJLGXXSTR(groupOfElement(tii)), charPos, 1) = " " Then
                                     Exit For
                                 End If
                             Next
-                            If Mid(KJLGXXSTR(tnn(tii)), tff, 1) = " " And Not ttt(tkk - 1) + 1 = ttt(tkk) Then
-                                KJLGXXSTR(tnn(tii)) = KJLGXXSTR(tnn(tii)) & " " & tii
+                            If Mid(KJLGXXSTR(groupOfElement(tii)), charPos, 1) = " " And Not listedNumbers(listedCount - 1) + 1 = listedNumbers(listedCount) Then
+                                KJLGXXSTR(groupOfElement(tii)) = KJLGXXSTR(groupOfElement(tii)) & " " & tii
                             Else
-                                KJLGXXSTR(tnn(tii)) = Mid(KJLGXXSTR(tnn(tii)), 1, tff - 1) & "-" & tii
+                                KJLGXXSTR(groupOfElement(tii)) = Mid(KJLGXXSTR(groupOfElement(tii)), 1, charPos - 1) & "-" & tii
                             End If
                         Else
-                            KJLGXXSTR(tnn(tii)) = KJLGXXSTR(tnn(tii)) & " " & tii
+                            KJLGXXSTR(groupOfElement(tii)) = KJLGXXSTR(groupOfElement(tii)) & " " & tii
                         End If
                     End If
                     ' Skips creating a new group for an element already matched.
@@ -296,13 +296,13 @@ Partial Module DrawDXF
             Next
             KJLGJM = KJLGJM + 1
             KJLGXXSTR(KJLGJM) = tii
-            tnn(tii) = KJLGJM
+            groupOfElement(tii) = KJLGJM
 10:     Next
-        ' Groups are numbered in order of their first member, so tnn exceeds the running count
+        ' Groups are numbered in order of their first member, so groupOfElement exceeds the running count
         ' exactly at each group's first element.
         KJLGJM = 0
         For tii = 1 To JED + FJED
-            If tnn(tii) > KJLGJM Then
+            If groupOfElement(tii) > KJLGJM Then
                 KJLGJM = KJLGJM + 1
                 If tii > JED Then
                     KJLGXXI(KJLGJM, 0) = FQMXDYXXI(tii - JED, 1)
