@@ -64,8 +64,8 @@ Partial Module CreateSBAStructure
         Dim mark2 As Integer
         Dim k, kt As Integer
         Dim tmpparaLength As Double
-        Dim tmqn As Double = 0.0
-        Dim tta, sta As Double
+        Dim segmentLength As Double = 0.0
+        Dim girderEndX, sta As Double
 
         Dim arrUper As Double()
 
@@ -83,7 +83,7 @@ Partial Module CreateSBAStructure
                         tmpparaLength = 0.0
                         kt = 0
 
-                        tmqn = 0.0
+                        segmentLength = 0.0
 
                         For ii = 1 To Zongzuobiaoshuzhu.Length - 3
 
@@ -103,16 +103,16 @@ Partial Module CreateSBAStructure
                             READWRITE.JEOR(AJED + ii, 1) = ii + AJED
                             READWRITE.JEOR(AJED + ii, 2) = ii + 1 + AJED
 
-                            ' tmqn is recomputed for the current kt before the comparison.
+                            ' segmentLength is recomputed for the current kt before the comparison.
                             ' tmpparaLength then adds the length of the segment being left.
-                            tmqn = ComputStrZongHe(JiaJingLiang.arrKua(k).arrHunningtu(kt, 4))
+                            segmentLength = ComputStrZongHe(JiaJingLiang.arrKua(k).arrHunningtu(kt, 4))
 
                             ' An element belongs to segment kt while its start x is no more than
                             ' spanStartX(k) plus the lengths of the earlier segments plus this one.
                             ' Example: spanStartX(k) = 105 with segments 20 and 30 puts elements starting
                             ' up to 125 in segment 0. The next one moves to segment 1 with limit
                             ' 155.
-                            If (Zongzuobiaoshuzhu(ii) <= spanStartX(k) + tmqn + tmpparaLength) Then
+                            If (Zongzuobiaoshuzhu(ii) <= spanStartX(k) + segmentLength + tmpparaLength) Then
 
                                 DrawDXF.SectionCoordinate(Convert.ToInt32(JiaJingLiang.arrKua(k).arrHunningtu(kt, 2)), 1)
                                 ParaX0 = Drawpicture.TKZ(0)
@@ -130,7 +130,7 @@ Partial Module CreateSBAStructure
                                 ' properties.
                                 If kt < JiaJingLiang.arrKua(k).duanCount Then
                                     kt += 1
-                                    tmpparaLength = tmpparaLength + tmqn
+                                    tmpparaLength = tmpparaLength + segmentLength
 
                                 End If
 
@@ -159,10 +159,10 @@ Partial Module CreateSBAStructure
                             SXZ(AJED + ii, 7) = Drawpicture.LiMianZuoBiao_Z(LXJH, SXZ(AJED + ii, 5))
                             SXZ(AJED + ii, 8) = Drawpicture.LiMianZuoBiao_Z(LXJH, SXZ(AJED + ii, 6)) - ParaY0
 
-                            ' tta keeps the x of the girder's last node for the right back-stay
+                            ' girderEndX keeps the x of the girder's last node for the right back-stay
                             ' element built later.
                             If k = JiaJingLiang.arrKua.Length - 1 And ii = Zongzuobiaoshuzhu.Length - 3 Then
-                                tta = Zongzuobiaoshuzhu(ii + 1)
+                                girderEndX = Zongzuobiaoshuzhu(ii + 1)
                             End If
 
 
@@ -218,7 +218,7 @@ Partial Module CreateSBAStructure
                     Case 1
                         tmpparaLength = 0.0
                         kt = 0
-                        tmqn = 0.0
+                        segmentLength = 0.0
 
                         ' caifengangliang must be filled from this span's layout before the loop
                         ' reads lengths and types from it.
@@ -233,9 +233,9 @@ Partial Module CreateSBAStructure
                             ' The segment length is arrInfo(1) times num. Both ends use
                             ' arrInfo(0), so columns 3 and 4 of JEOR are equal and ParaX0 equals
                             ' ParaY0.
-                            tmqn = ComputStrZongHe(GangXiangLiangData.arrGangxiangID(caifengangliang(kt).type).arrInfo(1)) * caifengangliang(kt).num
+                            segmentLength = ComputStrZongHe(GangXiangLiangData.arrGangxiangID(caifengangliang(kt).type).arrInfo(1)) * caifengangliang(kt).num
 
-                            If (Zongzuobiaoshuzhu(ii) <= spanStartX(k) + tmqn + tmpparaLength) Then
+                            If (Zongzuobiaoshuzhu(ii) <= spanStartX(k) + segmentLength + tmpparaLength) Then
 
                                 DrawDXF.SectionCoordinate(Convert.ToInt32(GangXiangLiangData.arrGangxiangID(caifengangliang(kt).type).arrInfo(0)), 1)
                                 ParaX0 = Drawpicture.TKZ(0)
@@ -252,7 +252,7 @@ Partial Module CreateSBAStructure
                                 ' lengths beyond the layout reuse it.
                                 If kt < caifengangliang.Length - 1 Then
                                     kt += 1
-                                    tmpparaLength = tmpparaLength + tmqn
+                                    tmpparaLength = tmpparaLength + segmentLength
 
                                 End If
 
@@ -288,7 +288,7 @@ Partial Module CreateSBAStructure
                             End If
 
                             If (k = JiaJingLiang.arrKua.Length - 1 And ii = Zongzuobiaoshuzhu.Length - 3) Then
-                                tta = Zongzuobiaoshuzhu(ii + 1)
+                                girderEndX = Zongzuobiaoshuzhu(ii + 1)
                             End If
 
                         Next
@@ -822,8 +822,8 @@ Partial Module CreateSBAStructure
             JEOR(AJED + 1 + AFJED, 5) = Platecount
             JEOR(AJED + 1 + AFJED, 6) = 1
 
-            SXZ(AJED + 1 + AFJED, 1) = tta - 0.5 * sinSlope
-            SXZ(AJED + 1 + AFJED, 2) = tta + 0.5 * sinSlope
+            SXZ(AJED + 1 + AFJED, 1) = girderEndX - 0.5 * sinSlope
+            SXZ(AJED + 1 + AFJED, 2) = girderEndX + 0.5 * sinSlope
             SXZ(AJED + 1 + AFJED, 3) = Drawpicture.LiMianZuoBiao_Z(LXJH, SXZ(AJED + 1 + AFJED, 1)) - 0.5 * cosSlope
             SXZ(AJED + 1 + AFJED, 4) = Drawpicture.LiMianZuoBiao_Z(LXJH, SXZ(AJED + 1 + AFJED, 2)) + 0.5 * cosSlope
 
