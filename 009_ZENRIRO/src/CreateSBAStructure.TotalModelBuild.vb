@@ -766,14 +766,14 @@ Partial Module CreateSBAStructure
 
         If ZongTi.typeMaoGu = 1 Then
 
-            Dim tmpbk As Double
-            ' tmpbk is the slope from the anchor to the first tower. sinSlope and cosSlope are its
+            Dim anchorSlope As Double
+            ' anchorSlope is the slope from the anchor to the first tower. sinSlope and cosSlope are its
             ' sine and cosine, so the ±0.5 offsets give a 1.0 depth across the member. Example:
             ' slope 0.75 gives 0.6 and 0.8.
-            tmpbk = (Drawpicture.LiMianZuoBiao_Z(LXJH, ZongTi.arrMaoGuDian(0, 0) + ZongTi.takuachangdu(0)) / ZongTi.takuachangdu(0))
+            anchorSlope = (Drawpicture.LiMianZuoBiao_Z(LXJH, ZongTi.arrMaoGuDian(0, 0) + ZongTi.takuachangdu(0)) / ZongTi.takuachangdu(0))
             Dim sinSlope, cosSlope As Double
-            sinSlope = tmpbk / (Math.Sqrt(1 + tmpbk ^ 2.0))
-            cosSlope = 1.0 / (Math.Sqrt(1 + tmpbk ^ 2.0))
+            sinSlope = anchorSlope / (Math.Sqrt(1 + anchorSlope ^ 2.0))
+            cosSlope = 1.0 / (Math.Sqrt(1 + anchorSlope ^ 2.0))
 
             JEOR(AJED + 1 + AFJED, 1) = FilterHengLan
             JEOR(AJED + 1 + AFJED, 2) = 1
@@ -810,9 +810,9 @@ Partial Module CreateSBAStructure
 
             ' The run is measured from x = anchor + total length − takuachangdu(Length − 2) to the
             ' right anchor x arrMaoGuDian(1, 0).
-            tmpbk = (Drawpicture.LiMianZuoBiao_Z(LXJH, ZongTi.arrMaoGuDian(0, 0) + tjsumlen)) / (ZongTi.arrMaoGuDian(1, 0) - (tjsumlen - ZongTi.takuachangdu(ZongTi.takuachangdu.Length - 2)) - ZongTi.arrMaoGuDian(0, 0))
-            sinSlope = tmpbk / (Math.Sqrt(1 + tmpbk ^ 2.0))
-            cosSlope = 1.0 / (Math.Sqrt(1 + tmpbk ^ 2.0))
+            anchorSlope = (Drawpicture.LiMianZuoBiao_Z(LXJH, ZongTi.arrMaoGuDian(0, 0) + tjsumlen)) / (ZongTi.arrMaoGuDian(1, 0) - (tjsumlen - ZongTi.takuachangdu(ZongTi.takuachangdu.Length - 2)) - ZongTi.arrMaoGuDian(0, 0))
+            sinSlope = anchorSlope / (Math.Sqrt(1 + anchorSlope ^ 2.0))
+            cosSlope = 1.0 / (Math.Sqrt(1 + anchorSlope ^ 2.0))
 
             JEOR(AJED + 1 + AFJED, 1) = JED + 1
             mark2 = FilterHengLan
