@@ -241,10 +241,10 @@ Partial Module CreateSBAStructure
         If ZongTi.taCount > 1 Then
             For i = 1 To ZongTi.taCount - 1
                 BeamElementDivision(ZhuLanDiaoGan.arrMidLan(i).diaoganbuzhi)
-                Dim ttemp As Double
-                ttemp = 0
+                Dim spanStartFromAnchor As Double
+                spanStartFromAnchor = 0
                 For j = 0 To i
-                    ttemp += ZongTi.takuachangdu(j)
+                    spanStartFromAnchor += ZongTi.takuachangdu(j)
                 Next
 
                 Dim k As Integer
@@ -254,17 +254,17 @@ Partial Module CreateSBAStructure
                     For j = 1 To k
                         numAdd += JiaJingLiang.strNoLength(j)
                     Next
-                    Ganzuobiao(i + 1, k) = numAdd + ttemp + ZongTi.arrMaoGuDian(0, 0)
+                    Ganzuobiao(i + 1, k) = numAdd + spanStartFromAnchor + ZongTi.arrMaoGuDian(0, 0)
                 Next
 
 
                 If ZhuLanDiaoGan.arrMidLan(i).exsitkou Then
 
                     ' After the For loop above, k is one past its upper bound, so the two midspan
-                    ' points, centred at ttemp + takuachangdu(i + 1) / 2 and offset by ±s1, land
+                    ' points, centred at spanStartFromAnchor + takuachangdu(i + 1) / 2 and offset by ±s1, land
                     ' in the two columns right after the last hanger.
-                    Ganzuobiao(i + 1, k) = ttemp + ZongTi.takuachangdu(i + 1) / 2 + ZongTi.arrMaoGuDian(0, 0) - ZhuLanDiaoGan.arrMidLan(i).s1
-                    Ganzuobiao(i + 1, k + 1) = ttemp + ZongTi.takuachangdu(i + 1) / 2 + ZongTi.arrMaoGuDian(0, 0) + ZhuLanDiaoGan.arrMidLan(i).s1
+                    Ganzuobiao(i + 1, k) = spanStartFromAnchor + ZongTi.takuachangdu(i + 1) / 2 + ZongTi.arrMaoGuDian(0, 0) - ZhuLanDiaoGan.arrMidLan(i).s1
+                    Ganzuobiao(i + 1, k + 1) = spanStartFromAnchor + ZongTi.takuachangdu(i + 1) / 2 + ZongTi.arrMaoGuDian(0, 0) + ZhuLanDiaoGan.arrMidLan(i).s1
 
                 End If
 
