@@ -112,29 +112,29 @@ Module Drawpicture
         ' Rows after ke move down one place, and their JEOR node numbers 1 and 2 rise by 1 to make
         ' room for the inserted element's numbering.
         For ii = 1 To JE0
-            Dim ii44 As Integer
+            Dim shiftedRow As Integer
             If ii > ke Then
-                ii44 = ii + 1
+                shiftedRow = ii + 1
             Else
-                ii44 = ii
+                shiftedRow = ii
             End If
             For jj = 0 To 17
-                JEOR(ii44, jj) = jdeor1(ii, jj)
+                JEOR(shiftedRow, jj) = jdeor1(ii, jj)
             Next jj
             If ii > ke Then
-                JEOR(ii44, 1) = JEOR(ii44, 1) + 1
-                JEOR(ii44, 2) = JEOR(ii44, 2) + 1
+                JEOR(shiftedRow, 1) = JEOR(shiftedRow, 1) + 1
+                JEOR(shiftedRow, 2) = JEOR(shiftedRow, 2) + 1
             End If
         Next ii
         For ii = 1 To JE1
-            Dim ii44 As Integer
+            Dim shiftedRow As Integer
             If ii > ke Then
-                ii44 = ii + 1
+                shiftedRow = ii + 1
             Else
-                ii44 = ii
+                shiftedRow = ii
             End If
             For jj = 1 To 8
-                SXZ(ii44, jj) = sxzba4(ii, jj)
+                SXZ(shiftedRow, jj) = sxzba4(ii, jj)
             Next jj
         Next ii
         ' This must run before the midpoint update below, which overwrites SXZ(ke, 5..8).
