@@ -146,18 +146,18 @@ a1:         For i = 1 To mainprog.QCLXZS '循环次数
                             For g = 1 To mainprog.QCHZS(mainprog.HZGK)
                                 mainprog.QCHZXXD(g, 1, mainprog.HZGK) = mainprog.QCHZXXD(g, 1, mainprog.HZGK)
                             Next
-                            Dim ttt As Boolean
-                            ttt = False
+                            Dim vehiclesOnBothSides As Boolean
+                            vehiclesOnBothSides = False
                             For h = 1 To mainprog.QCHZS(mainprog.HZGK)
                                 ' A negative product means vehicle h lies on the opposite side of
                                 ' BMJSDZX from vehicle 1. A vehicle exactly on BMJSDZX never
                                 ' triggers this.
                                 If (mainprog.QCHZXXD(h, 1, mainprog.HZGK) - BMJSDZX) * (mainprog.QCHZXXD(1, 1, mainprog.HZGK) - BMJSDZX) < 0 Then
-                                    ttt = True
+                                    vehiclesOnBothSides = True
                                     Exit For
                                 End If
                             Next
-                            If ttt = False Then
+                            If vehiclesOnBothSides = False Then
 
                                 Dim cfx2 As Single
                                 Dim cfx22 As Single
@@ -544,17 +544,17 @@ a1:         For i = 1 To mainprog.QCLXZS '循环次数
                             For g = 1 To mainprog.QCHZS(mainprog.HZGK)
                                 mainprog.QCHZXXD(g, 1, mainprog.HZGK) = mainprog.QCHZXXD(g, 1, mainprog.HZGK)
                             Next
-                            Dim ttt As Boolean
-                            ttt = False
+                            Dim vehiclesOnBothSides As Boolean
+                            vehiclesOnBothSides = False
                             For h = 1 To mainprog.QCHZS(mainprog.HZGK)
                                 ' A negative product means vehicle h lies on the opposite side of
                                 ' BMJSDZX from vehicle 1.
                                 If (mainprog.QCHZXXD(h, 1, mainprog.HZGK) - BMJSDZX) * (mainprog.QCHZXXD(1, 1, mainprog.HZGK) - BMJSDZX) < 0 Then
-                                    ttt = True
+                                    vehiclesOnBothSides = True
                                     Exit For
                                 End If
                             Next
-                            If ttt = False Then
+                            If vehiclesOnBothSides = False Then
 
                                 Dim cfx2 As Single
                                 Dim cfx22 As Single
