@@ -76,7 +76,7 @@ LA20:       '进入穷举法求解载重
             ' The body runs once and leaves through Exit While; repetition comes only from GoTo
             ' LA20.
             While True
-                Dim CX, A, B, M, AAA As Integer
+                Dim CX, A, B, M, targetRow As Integer
                 Dim ZZX1, ZYX1, SSYSX, SSYXX, ZZX2, ZYX2 As Single
                 Dim I1 As Integer
                 Dim NRQ0, NRW0, NR As Integer
@@ -273,16 +273,16 @@ LA20:       '进入穷举法求解载重
 
                                         End If
 
-                                        AAA = I1
+                                        targetRow = I1
 
                                         ' A For loop that ends without Exit For leaves its counter
                                         ' at 20, so 20 means no row qualified. The first unused
                                         ' row is then taken instead.
-                                        If AAA = 20 Then
+                                        If targetRow = 20 Then
                                             If CXZ Mod QCLS(mainprog.HZGK) = 0 Then
-                                                AAA = Int(CXZ / QCLS(mainprog.HZGK)) + 1
+                                                targetRow = Int(CXZ / QCLS(mainprog.HZGK)) + 1
                                             Else
-                                                AAA = Int(CXZ / QCLS(mainprog.HZGK)) + 2
+                                                targetRow = Int(CXZ / QCLS(mainprog.HZGK)) + 2
                                             End If
                                         End If
 
@@ -292,11 +292,11 @@ LA20:       '进入穷举法求解载重
                                         ' vehicles means the first added vehicle overwrites slot
                                         ' CXZ, the last in-band vehicle. Example: in-band count 6
                                         ' and A 2 give QCHZS 7, with vehicles 6 and 7 placed in
-                                        ' row AAA.
+                                        ' row targetRow.
                                         CXZ = CXZ - 1
 
                                         ' A grows by 2 up to QCLS, and all added vehicles share
-                                        ' row AAA with lateral places from a full row. Trials stop
+                                        ' row targetRow with lateral places from a full row. Trials stop
                                         ' once HZXL exceeds XLBZ1; no lower-bound test is made
                                         ' here.
                                         For A = 2 To QCLS(mainprog.HZGK) Step 2
@@ -314,8 +314,8 @@ LA20:       '进入穷举法求解载重
                                                     QCHZXXD(CXZ + B, 2, mainprog.HZGK) = XC(QCLS(mainprog.HZGK), B Mod QCLS(mainprog.HZGK))
                                                 End If
                                                 ' Every added vehicle gets the same position,
-                                                ' ZWSX(AAA) less QCC.
-                                                QCHZXXD(CXZ + B, 1, mainprog.HZGK) = CInt(ZWSX(AAA) - QCC)
+                                                ' ZWSX(targetRow) less QCC.
+                                                QCHZXXD(CXZ + B, 1, mainprog.HZGK) = CInt(ZWSX(targetRow) - QCC)
 
                                             Next
 
@@ -351,7 +351,7 @@ LA20:       '进入穷举法求解载重
                                                     Else
                                                         QCHZXXD(CXZ + B, 2, mainprog.HZGK) = XC(QCLS(mainprog.HZGK), B Mod QCLS(mainprog.HZGK))
                                                     End If
-                                                    QCHZXXD(CXZ + B, 1, mainprog.HZGK) = CInt(ZWSX(AAA) - QCC)
+                                                    QCHZXXD(CXZ + B, 1, mainprog.HZGK) = CInt(ZWSX(targetRow) - QCC)
 
                                                 Next
 
@@ -392,7 +392,7 @@ LA20:       '进入穷举法求解载重
                                         ' ZWSX lies before ZX; otherwise the search looks after
                                         ' ZX. When CXZ fills its rows exactly, or the vehicle
                                         ' count on the searched side fills whole rows, the search
-                                        ' starts at the first unused row. Otherwise AAA is the
+                                        ' starts at the first unused row. Otherwise targetRow is the
                                         ' partial last row itself, ceil(CXZ / QCLS).
                                         If (CXDY >= ZX) Then
                                             If CXZ Mod QCLS(mainprog.HZGK) = 0 Then
@@ -410,7 +410,7 @@ LA20:       '进入穷举法求解载重
                                             Else
                                                 I1 = Int(CXZ / QCLS(mainprog.HZGK)) + 1
                                             End If
-                                            AAA = I1
+                                            targetRow = I1
 
                                         Else
                                             If CXZ Mod QCLS(mainprog.HZGK) = 0 Then
@@ -431,7 +431,7 @@ LA20:       '进入穷举法求解载重
                                                 I1 = Int(CXZ / QCLS(mainprog.HZGK)) + 1
                                             End If
 
-                                            AAA = I1
+                                            targetRow = I1
                                         End If
 
                                         ' M is the number of rows in use, ceil(CXZ / QCLS); for
@@ -441,10 +441,10 @@ LA20:       '进入穷举法求解载重
                                         Else
                                             M = Int(CXZ / QCLS(mainprog.HZGK)) + 1
                                         End If
-                                        If AAA = 20 Then AAA = M + 1
+                                        If targetRow = 20 Then targetRow = M + 1
 
                                         ' ZHEN becomes the last row up to M whose ZWSX lies on the
-                                        ' side of ZX opposite the AAA search. It is assigned only
+                                        ' side of ZX opposite the targetRow search. It is assigned only
                                         ' when such a row exists.
                                         For I1 = 1 To M
                                             If CXDY >= ZX Then
@@ -485,11 +485,11 @@ LA20:       '进入穷举法求解载重
                                             End If
                                         Next
 
-                                        ' When AAA is the last used row, only its free lateral
+                                        ' When targetRow is the last used row, only its free lateral
                                         ' places are filled. A then runs up to QCLS - (in-band
                                         ' count) Mod QCLS; for QCLS 4 and in-band 6, only A = 2 is
                                         ' tried. A full last row gives the whole range 2 to QCLS.
-                                        If AAA = M Then
+                                        If targetRow = M Then
                                             For A = 2 To QCLS(mainprog.HZGK) - (CXZ + I) Mod QCLS(mainprog.HZGK) Step 2
                                                 QCHZS(mainprog.HZGK) = CXZ + A
 
@@ -507,7 +507,7 @@ LA20:       '进入穷举法求解载重
                                                     Else
                                                         QCHZXXD(CXZ + B, 2, mainprog.HZGK) = XC(QCLS(mainprog.HZGK), (CXZ + B + I) Mod QCLS(mainprog.HZGK))
                                                     End If
-                                                    QCHZXXD(CXZ + B, 1, mainprog.HZGK) = CInt(ZWSX(AAA) - QCC)
+                                                    QCHZXXD(CXZ + B, 1, mainprog.HZGK) = CInt(ZWSX(targetRow) - QCC)
                                                 Next
 
                                                 Call HZJS()
@@ -535,7 +535,7 @@ LA20:       '进入穷举法求解载重
                                                         QCHZXXD(CXZ + B, 2, mainprog.HZGK) = XC(QCLS(mainprog.HZGK), B Mod QCLS(mainprog.HZGK))
                                                     End If
 
-                                                    QCHZXXD(CXZ + B, 1, mainprog.HZGK) = CInt(ZWSX(AAA) - QCC)
+                                                    QCHZXXD(CXZ + B, 1, mainprog.HZGK) = CInt(ZWSX(targetRow) - QCC)
 
                                                 Next
 
@@ -582,7 +582,7 @@ LA20:       '进入穷举法求解载重
                                                 End If
                                             Next
 
-                                            If AAA = M Then
+                                            If targetRow = M Then
                                                 For A = 2 To QCLS(mainprog.HZGK) - (CXZ + I) Mod QCLS(mainprog.HZGK) Step 2
                                                     QCHZS(mainprog.HZGK) = CXZ + A
 
@@ -595,7 +595,7 @@ LA20:       '进入穷举法求解载重
                                                         Else
                                                             QCHZXXD(CXZ + B, 2, mainprog.HZGK) = XC(QCLS(mainprog.HZGK), (CXZ + B + I) Mod QCLS(mainprog.HZGK))
                                                         End If
-                                                        QCHZXXD(CXZ + B, 1, mainprog.HZGK) = CInt(ZWSX(AAA) - QCC)
+                                                        QCHZXXD(CXZ + B, 1, mainprog.HZGK) = CInt(ZWSX(targetRow) - QCC)
                                                     Next
 
                                                     Call HZJS()
@@ -625,7 +625,7 @@ LA20:       '进入穷举法求解载重
                                                             QCHZXXD(CXZ + B, 2, mainprog.HZGK) = XC(QCLS(mainprog.HZGK), B Mod QCLS(mainprog.HZGK))
                                                         End If
 
-                                                        QCHZXXD(CXZ + B, 1, mainprog.HZGK) = CInt(ZWSX(AAA) - QCC)
+                                                        QCHZXXD(CXZ + B, 1, mainprog.HZGK) = CInt(ZWSX(targetRow) - QCC)
 
                                                     Next
 
@@ -780,13 +780,13 @@ LA20:       '进入穷举法求解载重
                                         End If
 
 
-                                        AAA = I1
+                                        targetRow = I1
 
-                                        If AAA = 20 Then
+                                        If targetRow = 20 Then
                                             If CXZ Mod QCLS(mainprog.HZGK) = 0 Then
-                                                AAA = Int(CXZ / QCLS(mainprog.HZGK)) + 1
+                                                targetRow = Int(CXZ / QCLS(mainprog.HZGK)) + 1
                                             Else
-                                                AAA = Int(CXZ / QCLS(mainprog.HZGK)) + 2
+                                                targetRow = Int(CXZ / QCLS(mainprog.HZGK)) + 2
                                             End If
                                         End If
 
@@ -806,7 +806,7 @@ LA20:       '进入穷举法求解载重
                                                 Else
                                                     QCHZXXD(CXZ + B, 2, mainprog.HZGK) = XC(QCLS(mainprog.HZGK), B Mod QCLS(mainprog.HZGK))
                                                 End If
-                                                QCHZXXD(CXZ + B, 1, mainprog.HZGK) = CInt(ZWSX(AAA) + QCC)
+                                                QCHZXXD(CXZ + B, 1, mainprog.HZGK) = CInt(ZWSX(targetRow) + QCC)
 
                                             Next
 
@@ -840,7 +840,7 @@ LA20:       '进入穷举法求解载重
                                                     Else
                                                         QCHZXXD(CXZ + B, 2, mainprog.HZGK) = XC(QCLS(mainprog.HZGK), B Mod QCLS(mainprog.HZGK))
                                                     End If
-                                                    QCHZXXD(CXZ + B, 1, mainprog.HZGK) = CInt(ZWSX(AAA) + QCC)
+                                                    QCHZXXD(CXZ + B, 1, mainprog.HZGK) = CInt(ZWSX(targetRow) + QCC)
 
                                                 Next
 
@@ -888,7 +888,7 @@ LA20:       '进入穷举法求解载重
                                             Else
                                                 I1 = Int(CXZ / QCLS(mainprog.HZGK)) + 1
                                             End If
-                                            AAA = I1
+                                            targetRow = I1
 
                                         Else
                                             If CXZ Mod QCLS(mainprog.HZGK) = 0 Then
@@ -909,14 +909,14 @@ LA20:       '进入穷举法求解载重
                                                 I1 = Int(CXZ / QCLS(mainprog.HZGK)) + 1
                                             End If
 
-                                            AAA = I1
+                                            targetRow = I1
                                         End If
                                         If CXZ Mod QCLS(mainprog.HZGK) = 0 Then
                                             M = CXZ / QCLS(mainprog.HZGK)
                                         Else
                                             M = Int(CXZ / QCLS(mainprog.HZGK)) + 1
                                         End If
-                                        If AAA = 20 Then AAA = M + 1
+                                        If targetRow = 20 Then targetRow = M + 1
                                         For I1 = 1 To M
                                             If CXDY >= ZX Then
                                                 If ZWSX(I1) > ZX Then
@@ -950,7 +950,7 @@ LA20:       '进入穷举法求解载重
                                                 End If
                                             End If
                                         Next
-                                        If AAA = M Then
+                                        If targetRow = M Then
                                             For A = 2 To QCLS(mainprog.HZGK) - (CXZ + I) Mod QCLS(mainprog.HZGK) Step 2
                                                 QCHZS(mainprog.HZGK) = CXZ + A
 
@@ -963,7 +963,7 @@ LA20:       '进入穷举法求解载重
                                                     Else
                                                         QCHZXXD(CXZ + B, 2, mainprog.HZGK) = XC(QCLS(mainprog.HZGK), (CXZ + B + I) Mod QCLS(mainprog.HZGK))
                                                     End If
-                                                    QCHZXXD(CXZ + B, 1, mainprog.HZGK) = CInt(ZWSX(AAA) + QCC)
+                                                    QCHZXXD(CXZ + B, 1, mainprog.HZGK) = CInt(ZWSX(targetRow) + QCC)
                                                 Next
 
                                                 Call HZJS()
@@ -992,7 +992,7 @@ LA20:       '进入穷举法求解载重
                                                         QCHZXXD(CXZ + B, 2, mainprog.HZGK) = XC(QCLS(mainprog.HZGK), B Mod QCLS(mainprog.HZGK))
                                                     End If
 
-                                                    QCHZXXD(CXZ + B, 1, mainprog.HZGK) = CInt(ZWSX(AAA) + QCC)
+                                                    QCHZXXD(CXZ + B, 1, mainprog.HZGK) = CInt(ZWSX(targetRow) + QCC)
 
                                                 Next
 
@@ -1037,7 +1037,7 @@ LA20:       '进入穷举法求解载重
                                                 End If
                                             Next
 
-                                            If AAA = M Then
+                                            If targetRow = M Then
                                                 For A = 2 To QCLS(mainprog.HZGK) - (CXZ + I) Mod QCLS(mainprog.HZGK) Step 2
                                                     QCHZS(mainprog.HZGK) = CXZ + A
 
@@ -1050,7 +1050,7 @@ LA20:       '进入穷举法求解载重
                                                         Else
                                                             QCHZXXD(CXZ + B, 2, mainprog.HZGK) = XC(QCLS(mainprog.HZGK), (CXZ + B + I) Mod QCLS(mainprog.HZGK))
                                                         End If
-                                                        QCHZXXD(CXZ + B, 1, mainprog.HZGK) = CInt(ZWSX(AAA) + QCC)
+                                                        QCHZXXD(CXZ + B, 1, mainprog.HZGK) = CInt(ZWSX(targetRow) + QCC)
                                                     Next
 
                                                     Call HZJS()
@@ -1080,7 +1080,7 @@ LA20:       '进入穷举法求解载重
                                                             QCHZXXD(CXZ + B, 2, mainprog.HZGK) = XC(QCLS(mainprog.HZGK), B Mod QCLS(mainprog.HZGK))
                                                         End If
 
-                                                        QCHZXXD(CXZ + B, 1, mainprog.HZGK) = CInt(ZWSX(AAA) + QCC)
+                                                        QCHZXXD(CXZ + B, 1, mainprog.HZGK) = CInt(ZWSX(targetRow) + QCC)
 
                                                     Next
 
