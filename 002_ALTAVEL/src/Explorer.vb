@@ -90,16 +90,16 @@ Public Class Explorer
     End Sub
     Private Sub Form1Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
         Dim IniFileStr As String = ALTAVEL_Path + "\ALTAVEL.ini"
-        Dim I, JJJ As Integer
+        Dim I, lastSlashPos As Integer
         Dim StrRW, KK As String
         If File.Exists(IniFileStr) Then
             StrRW = GetPrivateFileString("Compatibility", "File1", IniFileStr)
             ' Find the last backslash or slash so only the folder part is kept, e.g. "C:\Data\a.gda" gives
-            ' "C:\Data\". With neither, JJJ stays 0, KK is empty and nothing is expanded.
+            ' "C:\Data\". With neither, lastSlashPos stays 0, KK is empty and nothing is expanded.
             For I = 1 To Len(StrRW)
-                If Mid(StrRW, I, 1) = "\" Or Mid(StrRW, I, 1) = "/" Then JJJ = I
+                If Mid(StrRW, I, 1) = "\" Or Mid(StrRW, I, 1) = "/" Then lastSlashPos = I
             Next
-            KK = Mid(StrRW, 1, JJJ)
+            KK = Mid(StrRW, 1, lastSlashPos)
             If Directory.Exists(KK) Then ExpTree1.ExpandANode(KK)
         End If
     End Sub
