@@ -67,7 +67,7 @@ Public Class Fuzhi
     End Sub
 
     Private Sub Enterexit()
-        Dim SXSB, DDM, DDMT, TEMP1, K, L, I, J, LL, Y11, K0 As Integer
+        Dim SXSB, DDM, DDMT, numberOffset, K, L, I, J, LL, Y11, K0 As Integer
         Dim DYX, Y22, X22, SMALL, X11, XX1 As Single
         Dim JBB(,) As Integer, FFX(,) As Integer, FQXI(,) As Integer
         Dim FF(,) As Single
@@ -90,7 +90,7 @@ Public Class Fuzhi
         DDM = Text2.Text
         DDMT = Text3.Text
         DYX = Text4.Text
-        TEMP1 = Text5.Text
+        numberOffset = Text5.Text
 
         If Option3.Checked = False Then
             If ww = 1 Then JEK = JED
@@ -212,7 +212,7 @@ Public Class Fuzhi
                                 JDRD = JDRD + 1
                                 SDKD(JDRD) = SSSCL1(LL)
                             End If
-                            JLBR(L, 1) = JBBa(I, 1) + TEMP1
+                            JLBR(L, 1) = JBBa(I, 1) + numberOffset
                             SXZ(JE0 + L, 1) = XDQB(JE0 + I, 1) + DYX
                             SXZ(JE0 + L, 3) = XDQB(JE0 + I, 3)
                         Next
@@ -228,7 +228,7 @@ Public Class Fuzhi
                                 JDRD = JDRD + 1
                                 SDKD(JDRD) = SSSCL1(LL)
                             End If
-                            JLBR(L, 1) = JBBa(I, 1) + TEMP1
+                            JLBR(L, 1) = JBBa(I, 1) + numberOffset
                             SXZ(JE0 + L, 1) = 2 * DYX - XDQB(JE0 + I, 1)
                             SXZ(JE0 + L, 3) = XDQB(JE0 + I, 3)
                         Next
@@ -363,11 +363,11 @@ Public Class Fuzhi
                             SXZ(L, 6) = 2 * DYX - XDQB(I, 2)
                             SXZ(L, 7) = XDQB(I, 3) : SXZ(L, 8) = XDQB(I, 4)
                         End If
-                        ' Node numbers always follow the forward order and are offset by TEMP1,
+                        ' Node numbers always follow the forward order and are offset by numberOffset,
                         ' even for a mirror copy.
                         L = DDMT + I - SXSB + 1
-                        JEOR(L, 1) = FFX(I, 1) + TEMP1
-                        JEOR(L, 2) = FFX(I, 2) + TEMP1
+                        JEOR(L, 1) = FFX(I, 1) + numberOffset
+                        JEOR(L, 2) = FFX(I, 2) + numberOffset
                     Next
 
                     For I = JEK + DDMT + K + 1 To JE0
