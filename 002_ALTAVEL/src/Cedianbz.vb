@@ -65,7 +65,7 @@ Public Class Cedianbz
         ' Deck distance is the picked elevation minus the deck elevation at that station.
         TextBox2.Text = Format(BZYDS_xy(0, 1) - LiMianZuoBiao_Z(LXJH, BZYDS_xy(0, 0)), "0.000")
         '测点轴向方向
-        BZYDS_xy(2, 1) = Drawpicture.Angle_p1_p2(SXZ(jwz, 1), SXZ(jwz, 3), SXZ(jwz, 5), SXZ(jwz, 7)) / 0.01745329251994F
+        BZYDS_xy(2, 1) = Drawpicture.Angle_p1_p2(SXZ(jwz, 1), SXZ(jwz, 3), SXZ(jwz, 5), SXZ(jwz, 7)) / JIAODU_HUDU
         ' Dividing by pi/180 turns radians into degrees; e.g. 0.5236 shows as 30.000. This is the
         ' direction of the element side from corner (1,3) to corner (5,7).
         TextBox3.Text = Format(BZYDS_xy(2, 1), "0.000")
