@@ -376,13 +376,13 @@ L0:
     '“计算”
     Private Sub Button8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button8.Click
         On Error GoTo lrj
-        Dim xxk, xxk1, xxk2, xxk3, xxk4 As Integer
+        Dim savedJtst1, savedJtst2, savedJtst3, savedJtst4, savedZF As Integer
         Dim bc As Boolean
         ReDim SJJSZ(4, 2)
         ' The stored case settings are saved so the selection below only applies to this
         ' calculation and can be put back afterwards.
-        xxk = JTST(HZGK, 1) : xxk1 = JTST(HZGK, 2) : xxk2 = JTST(HZGK, 3)
-        xxk3 = JTST(HZGK, 4) : xxk4 = ZF(HZGK) : bc = True
+        savedJtst1 = JTST(HZGK, 1) : savedJtst2 = JTST(HZGK, 2) : savedJtst3 = JTST(HZGK, 3)
+        savedJtst4 = JTST(HZGK, 4) : savedZF = ZF(HZGK) : bc = True
         ' An empty box keeps the previously stored element number.
         If Text7.Text <> "" Then JTST1(HZGK, 2) = CInt(Text7.Text)
         ' Index 0 is deck elements and index 1 is non-deck elements. The cable and support checks
@@ -424,8 +424,8 @@ L0:
             '测试荷载效应组合
             If HZJS1() = False Then
                 Me.Cursor = Cursors.Default
-                JTST(HZGK, 1) = xxk : JTST(HZGK, 2) = xxk1 : JTST(HZGK, 3) = xxk2
-                JTST(HZGK, 4) = xxk3 : ZF(HZGK) = xxk4
+                JTST(HZGK, 1) = savedJtst1 : JTST(HZGK, 2) = savedJtst2 : JTST(HZGK, 3) = savedJtst3
+                JTST(HZGK, 4) = savedJtst4 : ZF(HZGK) = savedZF
                 Exit Sub
             End If
 
@@ -438,11 +438,11 @@ L0:
         Me.Cursor = Cursors.Default
 
         ' Puts back the settings saved at the start.
-        JTST(HZGK, 1) = xxk : JTST(HZGK, 2) = xxk1 : JTST(HZGK, 3) = xxk2
-        JTST(HZGK, 4) = xxk3 : ZF(HZGK) = xxk4
+        JTST(HZGK, 1) = savedJtst1 : JTST(HZGK, 2) = savedJtst2 : JTST(HZGK, 3) = savedJtst3
+        JTST(HZGK, 4) = savedJtst4 : ZF(HZGK) = savedZF
         Exit Sub
 lrj:
-        If bc Then JTST(HZGK, 1) = xxk : JTST(HZGK, 2) = xxk1 : JTST(HZGK, 3) = xxk2 : JTST(HZGK, 4) = xxk3 : ZF(HZGK) = xxk4
+        If bc Then JTST(HZGK, 1) = savedJtst1 : JTST(HZGK, 2) = savedJtst2 : JTST(HZGK, 3) = savedJtst3 : JTST(HZGK, 4) = savedJtst4 : ZF(HZGK) = savedZF
         MsgBox("输入数据有误！", , "桥梁试验荷载分析系统——BLT")
         Exit Sub
     End Sub
