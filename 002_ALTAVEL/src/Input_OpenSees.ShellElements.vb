@@ -8,7 +8,7 @@ Partial Module Input_OpenSees
 
     Sub Input_OPSE_Shell(ByVal f As Integer, ByRef LkN As Integer, ByVal XYZ_Ele As Object)
         Dim x, i As Integer
-        Dim temp47 As Single
+        Dim previousThickness As Single
         Dim tempMaterialGroup4Shell As Integer
         If XYZ_Ele.ShellGN <> -1 Then
 
@@ -32,7 +32,7 @@ Partial Module Input_OpenSees
                 ' A new section is written only when the group changes or the thickness in column
                 ' 0 differs from the previous element, so consecutive same-group elements of equal
                 ' thickness share one section number.
-                If tempMaterialGroup4Shell <> i Or XYZ_Ele.ShellN4(NET, 0) <> temp47 Then
+                If tempMaterialGroup4Shell <> i Or XYZ_Ele.ShellN4(NET, 0) <> previousThickness Then
                     numeleM = numeleM + 1
                     ' Thickness is scaled by 0.001 (200 becomes 0.2) and ShellGroupD divided by
                     ' 9.81 (25 gives about 2.548).
@@ -48,7 +48,7 @@ Partial Module Input_OpenSees
                 PrintLine(f, "puts $fileId """ & "element ShellMITC4   " & LkN & " " & FORMATL(XYZ_Ele.ShellN4(NET, 1), 5) & " " & FORMATL(XYZ_Ele.ShellN4(NET, 2), 5) _
                 & " " & FORMATL(XYZ_Ele.ShellN4(NET, 3), 5) & " " & FORMATL(XYZ_Ele.ShellN4(NET, 4), 5) & " " & FORMATL(XYZ_Ele.ShellN4(NET, 0) * 0.001, 5) & """")
 
-                temp47 = XYZ_Ele.ShellN4(NET, 0)
+                previousThickness = XYZ_Ele.ShellN4(NET, 0)
                 tempMaterialGroup4Shell = i
             Next
             shellNumEnd = LkN
