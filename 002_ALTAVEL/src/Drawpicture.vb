@@ -1152,7 +1152,7 @@ Module Drawpicture
     Public Sub PMSXZB()
         On Error Resume Next
         Dim jj As Integer
-        Dim jjk As Integer, jscbs As Integer
+        Dim endColumnOffset As Integer, jscbs As Integer
         ReDim SXZBPM(JED, 8)
         If Not IniPingQuXiax() Then Exit Sub
         Dim JMK1 As Single, JMKB0 As Single
@@ -1162,8 +1162,8 @@ Module Drawpicture
         ' Overwrites the tangent angle returned above with the chord direction used for rotation.
         xxd = Angle_p1_p2(xx0, yy0, xx1, yy1)
         For jj = 1 To JED
-            For jjk = 0 To 4 Step 4
-                If jjk = 0 Then
+            For endColumnOffset = 0 To 4 Step 4
+                If endColumnOffset = 0 Then
                     jscbs = 1
                 Else
                     jscbs = 2
@@ -1173,11 +1173,11 @@ Module Drawpicture
                 If jj = 1 Or (jj > 1) And (JEOR(jj, 3) <> JEOR(jj - 1, 4)) Then
                     JMK1 = JieMianKuanDu(jj, jscbs, 2, 0, xx1) ' 计算空心板的宽度。
                 End If
-                Call PingMianZuoBiao_X_Y(SXZBPM(jj, jjk + 1), SXZBPM(jj, jjk + 2), JMKB0, SXZ(jj, jjk + 1), -xx1)
-                Call changeXY(SXZBPM(jj, jjk + 1), SXZBPM(jj, jjk + 2), xx0, yy0, xxd)
-                Call PingMianZuoBiao_X_Y(SXZBPM(jj, jjk + 3), SXZBPM(jj, jjk + 4), JMKB0, SXZ(jj, jjk + 1), JMK1 - xx1)
-                Call changeXY(SXZBPM(jj, jjk + 3), SXZBPM(jj, jjk + 4), xx0, yy0, xxd)
-            Next jjk
+                Call PingMianZuoBiao_X_Y(SXZBPM(jj, endColumnOffset + 1), SXZBPM(jj, endColumnOffset + 2), JMKB0, SXZ(jj, endColumnOffset + 1), -xx1)
+                Call changeXY(SXZBPM(jj, endColumnOffset + 1), SXZBPM(jj, endColumnOffset + 2), xx0, yy0, xxd)
+                Call PingMianZuoBiao_X_Y(SXZBPM(jj, endColumnOffset + 3), SXZBPM(jj, endColumnOffset + 4), JMKB0, SXZ(jj, endColumnOffset + 1), JMK1 - xx1)
+                Call changeXY(SXZBPM(jj, endColumnOffset + 3), SXZBPM(jj, endColumnOffset + 4), xx0, yy0, xxd)
+            Next endColumnOffset
         Next jj
 
     End Sub
