@@ -56,7 +56,7 @@ Partial Public Class HZ
             Nmax = 0#
             Qmax = 0#
             Mmax = 0#
-            If JTST(HZGK, 4) >= 3 Then GoTo lll
+            If JTST(HZGK, 4) >= 3 Then GoTo ReadDeflectionLine
             Do While EOF(totallinearray) = 0
                 linearray = LineInput(totallinearray)
                 If InStr(linearray, "********* 内  力  影  响  线") > 0 Then   '－－－λ－－－ 1
@@ -109,8 +109,8 @@ Partial Public Class HZ
                     weiyiduan(I, 1) = weiyiduan(I, 2)
                 Next
             End If
-            GoTo lll2
-lll:
+            GoTo LinesRead
+ReadDeflectionLine:
             Do While EOF(totallinearray) = 0
                 linearray = LineInput(totallinearray)
                 If InStr(linearray, "********* 挠  度  影  响  线") > 0 Then
@@ -132,7 +132,7 @@ lll:
                     Exit Do
                 End If
             Loop
-lll2:
+LinesRead:
             ' Internal-force lines copy rows 0 to J1-1, so the zero origin becomes point 1. Column
             ' 3 feeds mode 0, column 2 mode 1, and column 1 mode 2.
             If JTST(HZGK, 4) < 3 Then
