@@ -53,15 +53,15 @@ Partial Module Input_OpenSees
                     End If
                 End If
                 For k = 0 To 1
-                    Dim tempNum As Integer = If(k = 0, XYZ_Ele.TrussN1(kG), XYZ_Ele.TrussN2(kG))
-                    If Not dict_truss_gravity.ContainsKey(tempNum) Then
+                    Dim trussNode As Integer = If(k = 0, XYZ_Ele.TrussN1(kG), XYZ_Ele.TrussN2(kG))
+                    If Not dict_truss_gravity.ContainsKey(trussNode) Then
                         ' Half of each member's weight goes to TrussN1(kG) and TrussN2(kG).
                         ' Gr1*9.81 gives back A*D, so with A=0.01, D=78.5 and l0=2 each node gets
                         ' 0.785.
-                        dict_truss_gravity.Add(tempNum, l0 * Gr1 * 9.81 * 0.5)
+                        dict_truss_gravity.Add(trussNode, l0 * Gr1 * 9.81 * 0.5)
                     Else
 
-                        dict_truss_gravity(tempNum) = dict_truss_gravity(tempNum) + l0 * Gr1 * 9.81 * 0.5
+                        dict_truss_gravity(trussNode) = dict_truss_gravity(trussNode) + l0 * Gr1 * 9.81 * 0.5
                     End If
                 Next
                 If InStr(XYZ_Ele.trussGroups(Lk), "支撑杆单元") > 0 Or InStr(XYZ_Ele.trussGroups(Lk), "拉索单元线性单元组") > 0 Then
