@@ -5,7 +5,7 @@ Partial Public Class HZ
 
     Private Function Sjhzjs1() As Boolean
         Dim temp_min As Single
-        Dim filenum As Integer, temp_current As String, temp_x As Integer
+        Dim filenum As Integer, temp_current As String, sectionNo As Integer
         Dim JDS As Integer, i As Integer, JED1 As Integer
         Dim temp_n As Integer, temp_m As Integer
         Dim filename_1() As String, picture_filename As String
@@ -66,8 +66,8 @@ Partial Public Class HZ
                         ' Only the section whose number in columns 13 to 16 equals JTST(HZGK, 3)
                         ' is read. Other sections with the same heading are skipped and the search
                         ' goes on.
-                        temp_x = CInt(Mid(temp_current, 13, 4))
-                        If temp_x = JTST(HZGK, 3) Then
+                        sectionNo = CInt(Mid(temp_current, 13, 4))
+                        If sectionNo = JTST(HZGK, 3) Then
                             temp_current = LineInput(filenum)
                             JED1 = 0
                             ' Reading stops at the first row whose position reaches the limit
