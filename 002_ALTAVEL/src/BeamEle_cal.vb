@@ -7,7 +7,7 @@ Public Class BeamEle_cal
 
     Private Sub Lgjmcs_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Lgjmcs.Click
         mainprog.LGJM_YN = True
-        HotKey(82)
+        HotKey(Keys.R)
     End Sub
     Private Sub FormLoad()
         Lgjmcs.Visible = True
@@ -48,8 +48,8 @@ Public Class BeamEle_cal
         ' Errors from recomputing or from opening the help file are ignored silently.
         On Error Resume Next
 
-        ' 82 and 112 are the values of Keys.R and Keys.F1; other codes do nothing.
-        If KeyCode = 82 Then LGJMTXJS()
+        ' Only Keys.R and Keys.F1 act; other codes do nothing.
+        If KeyCode = Keys.R Then LGJMTXJS()
         If KeyCode = Keys.F1 Then
             Dim path As String = System.IO.Path.GetDirectoryName(Application.ExecutablePath) & "\" & "BLT.chm"
             Help.ShowHelp(Button1, path, HelpNavigator.KeywordIndex, "梁格单元截面几何参数")

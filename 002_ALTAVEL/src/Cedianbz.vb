@@ -113,11 +113,11 @@ Public Class Cedianbz
     End Sub
 
     Private Sub cedianbz_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        ' Yes saves through HotKey(69). No restores the last backup, so unsaved edits do not stay
+        ' Yes saves through HotKey(Keys.E). No restores the last backup, so unsaved edits do not stay
         ' in the global arrays.
         If Me.is_Change_Data = True Then     '如果有改动，则询问是否保存
             If MsgBox("是否保存测点布置信息当前所做的修改?", MsgBoxStyle.YesNo, "桥梁荷载试验分析系统——BLT") = MsgBoxResult.Yes Then
-                HotKey(69)
+                HotKey(Keys.E)
             Else
                 RestoreCD()
                 Me.is_Change_Data = False
@@ -306,15 +306,15 @@ Public Class Cedianbz
 
     
     Private Sub Command3Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command3.Click '确定
-        HotKey(69)
+        HotKey(Keys.E)
     End Sub
 
     Private Sub Command4Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command4.Click '还原
-        HotKey(70)
+        HotKey(Keys.F)
     End Sub
 
     Private Sub Command6Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command6.Click
-        HotKey(67)
+        HotKey(Keys.C)
     End Sub
     ''' <summary>
     ''' KeyCode follows the shortcut key codes: 0 column edit, 67 copy, 68 delete, 69 save, 70
@@ -371,27 +371,27 @@ Public Class Cedianbz
 L0:         MsgBox("输入数据有误！", , "桥梁荷载试验分析系统——BLT")
             Exit Sub
         End If
-        If KeyCode = 67 Then '复制
+        If KeyCode = Keys.C Then '复制
             Enterexit(True)
             Dim cp As New Copy
             cp.ShowDialog()
             
         End If
         
-        If KeyCode = 73 Then '插入
+        If KeyCode = Keys.I Then '插入
             AddGridline(CDBZXXB)
             Label1.Focus()
             ' Keeps Text1 equal to the row count so Enterexit's count check passes.
             Text1.Text = CDBZXXB.RowCount
             SetText(CDBZXXB, Currentrowindex + 1, 1, "测点" & CDBZXXB.RowCount) '重排号码
         End If
-        If KeyCode = 68 Then '删除
+        If KeyCode = Keys.D Then '删除
             DelGridline(CDBZXXB)
             Label1.Focus()
             Text1.Text = CDBZXXB.RowCount
         End If
 
-        If KeyCode = 69 Then  '确定
+        If KeyCode = Keys.E Then  '确定
             ' Nothing is backed up or announced when Enterexit rejects the data.
             If Enterexit(True) = True Then
                 is_Change_Data = False
@@ -400,7 +400,7 @@ L0:         MsgBox("输入数据有误！", , "桥梁荷载试验分析系统—
                 MsgBox("当前页面数据已经保存 !", , "桥梁荷载试验分析系统——BLT")
             End If
         End If
-        If KeyCode = 70 Then '还原
+        If KeyCode = Keys.F Then '还原
             If MsgBox("是否确定还原测点布置？", MsgBoxStyle.YesNo, "桥梁荷载试验分析系统——BLT") = MsgBoxResult.No Then
                 Exit Sub
             End If
@@ -588,22 +588,22 @@ L1:     If cdBacked Then RestoreCD()
         End If
         If e.KeyCode = Keys.F Then '复制67
             Me.is_Change_Data = True
-            HotKey(67)
+            HotKey(Keys.C)
         End If
         If e.KeyCode = Keys.E Then  ' 确定69
-            HotKey(69)
+            HotKey(Keys.E)
         End If
         If e.KeyCode = Keys.I Then   ' 还原70
             Me.is_Change_Data = True
-            HotKey(70)
+            HotKey(Keys.F)
         End If
         If e.Control = True And e.KeyCode = Keys.Insert Then '73
             Me.is_Change_Data = True
-            HotKey(73)
+            HotKey(Keys.I)
         End If
         If e.Control = True And e.KeyCode = Keys.Delete Then '68
             Me.is_Change_Data = True
-            HotKey(68)
+            HotKey(Keys.D)
         End If
         If e.KeyCode = Keys.F1 Then '112
             HotKey(Keys.F1)
@@ -903,11 +903,11 @@ L0:     MsgBox("输入数据有误 !", , "桥梁荷载试验分析系统——BL
     End Sub
 
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
-        HotKey(73)
+        HotKey(Keys.I)
     End Sub
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
-        HotKey(68)
+        HotKey(Keys.D)
     End Sub
 
     Private Sub CalTheCD(ByVal kgID As Integer)

@@ -222,17 +222,17 @@ Public Class Copy
     ''' both close it.
     ''' </summary>
     Private Sub HotKey(ByVal KeyCode As Integer)
-        If KeyCode = 69 Then
+        If KeyCode = Keys.E Then
             Call Enterexit()
         End If
-        If KeyCode = 81 Or KeyCode = 27 Then
+        If KeyCode = Keys.Q Or KeyCode = Keys.Escape Then
             Me.Close()
         End If
     End Sub
 
     Private Sub Command2Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command2.Click
 
-        Call HotKey(81)
+        Call HotKey(Keys.Q)
     End Sub
 
     Private Sub Command2_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Command2.KeyDown

@@ -5,12 +5,12 @@ Public Class CopyGJ
 
         ' Key codes 69, 81 and 27 are E, Q and Esc. The form closes on E only when EnterExit
         ' returns True.
-        If KeyCode = 69 Then
+        If KeyCode = Keys.E Then
             If EnterExit() Then Me.Close()
             Exit Sub
         End If
 
-        If KeyCode = 81 Or KeyCode = 27 Then
+        If KeyCode = Keys.Q Or KeyCode = Keys.Escape Then
             Me.Close()
         End If
 
@@ -243,7 +243,7 @@ Public Class CopyGJ
     End Sub
 
     Private Sub CopyGJ_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
-        If e.KeyCode = Keys.E Then HotKey(69)
+        If e.KeyCode = Keys.E Then HotKey(Keys.E)
     End Sub
 
     Private Sub CopyGJ_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
@@ -258,11 +258,11 @@ Public Class CopyGJ
     End Sub
 
     Private Sub Command1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command1.Click
-        HotKey(69)
+        HotKey(Keys.E)
     End Sub
 
     Private Sub Command2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command2.Click
-        HotKey(81)
+        HotKey(Keys.Q)
     End Sub
 
 End Class

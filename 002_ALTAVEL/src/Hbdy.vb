@@ -15,7 +15,7 @@ Partial Public Class Hbdy
     Private Sub HBDY_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
         With e
             If .KeyCode = Keys.E Then
-                HotKey(69)
+                HotKey(Keys.E)
             ElseIf .KeyCode = Keys.Q Or .KeyCode = Keys.Escape Then
                 HotKey(CInt(.KeyCode))
             End If
@@ -30,11 +30,11 @@ Partial Public Class Hbdy
 
 	Private Sub HotKey(ByRef KeyCode As Integer)
 		On Error Resume Next
-		If KeyCode = 69 Then
+		If KeyCode = Keys.E Then
             Enterexit()
 			Me.Close()
 		End If
-		If KeyCode = 81 Or KeyCode = 27 Then
+		If KeyCode = Keys.Q Or KeyCode = Keys.Escape Then
 			Me.Close()
 		End If
 	End Sub

@@ -42,7 +42,7 @@ Public Class JfQyBz
         ' since then.
         If is_Change_Data = True Then
             If MsgBox("是否保存内力积分区域布置信息当前所做的修改?", vbYesNo, "桥梁荷载试验分析系统——BLT") = vbYes Then
-                Call HotKey(69)
+                Call HotKey(Keys.E)
             Else
                 '用备份还原
                 Call RestoreJF()
@@ -223,14 +223,14 @@ Public Class JfQyBz
     End Sub
 
     Private Sub Command3Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command3.Click
-        HotKey(69)
+        HotKey(Keys.E)
     End Sub
 
     Private Sub Command4Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command4.Click
-        HotKey(70)
+        HotKey(Keys.F)
     End Sub
     Private Sub Command6Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command6.Click
-        HotKey(67)
+        HotKey(Keys.C)
     End Sub
     ''' <summary>
     ''' Codes: 0 edits a whole column, 67 opens the copy dialog, 73 adds a row, 68 deletes one, 69
@@ -276,25 +276,25 @@ Public Class JfQyBz
             Exit Sub
         End If
 
-        If KeyCode = 67 Then
+        If KeyCode = Keys.C Then
             Enterexit()
             copyForm = New Copy
             copyForm.ShowDialog()
         End If
 
-        If KeyCode = 73 Then
+        If KeyCode = Keys.I Then
             Call AddGridline(JfqyXXB)
             Label1.Focus()
             Text1.Text = JfqyXXB.RowCount
         End If
 
-        If KeyCode = 68 Then
+        If KeyCode = Keys.D Then
             Call DelGridline(JfqyXXB)
             Label1.Focus()
             Text1.Text = JfqyXXB.RowCount
         End If
 
-        If KeyCode = 69 Then
+        If KeyCode = Keys.E Then
             If Enterexit() = True Then
                 is_Change_Data = False
                 MainForm.ReDraw()
@@ -303,7 +303,7 @@ Public Class JfQyBz
         End If
         ' Restore reloads the grid from the backup taken when the form was loaded, not from the
         ' last save.
-        If KeyCode = 70 Then
+        If KeyCode = Keys.F Then
             Call RestoreJF()
             Call FormLoad()
         End If
@@ -402,18 +402,18 @@ Public Class JfQyBz
         End If
         If e.KeyCode = Windows.Forms.Keys.F Then
             is_Change_Data = True
-            Call HotKey(67)
+            Call HotKey(Keys.C)
         End If
 
-        If e.KeyCode = Windows.Forms.Keys.E Then Call HotKey(69)
-        If e.KeyCode = Windows.Forms.Keys.I Then Call HotKey(70)
+        If e.KeyCode = Windows.Forms.Keys.E Then Call HotKey(Keys.E)
+        If e.KeyCode = Windows.Forms.Keys.I Then Call HotKey(Keys.F)
         If e.Control And e.KeyCode = Windows.Forms.Keys.Insert Then
             is_Change_Data = True
-            Call HotKey(73)
+            Call HotKey(Keys.I)
         End If
         If e.Control And e.KeyCode = Windows.Forms.Keys.Delete Then
             is_Change_Data = True
-            Call HotKey(68)
+            Call HotKey(Keys.D)
         End If
         If e.KeyCode = Windows.Forms.Keys.F1 Then Call HotKey(Keys.F1)
         ' The main form's change flag mirrors this form's flag after every key.
