@@ -358,10 +358,10 @@ L0:
         End If
         If e.KeyCode = Keys.F Then
             is_Change_Data = True
-            HotKey(67)
+            HotKey(Keys.C)
         End If
         If e.KeyCode = Keys.E Then
-            HotKey(69)
+            HotKey(Keys.E)
         End If
 
         If e.Control And e.KeyCode = Keys.V Then
@@ -372,11 +372,11 @@ L0:
         End If
         If e.Control And e.KeyCode = Keys.Insert Then '插入行
             is_Change_Data = True
-            HotKey(73)
+            HotKey(Keys.I)
         End If
         If e.Control And e.KeyCode = Keys.Delete Then '删除数据行 
             is_Change_Data = True
-            HotKey(68)
+            HotKey(Keys.D)
         End If
         If e.KeyCode = Keys.F1 Then
             HotKey(Keys.F1)
