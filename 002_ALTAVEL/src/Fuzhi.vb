@@ -474,7 +474,6 @@ NOW:
 
     Private Sub HotKey(ByRef KeyCode As Integer)
         If KeyCode = Asc("E") Then Enterexit()
-        ' 27 is the Escape key code.
-        If KeyCode = Asc("Q") Or KeyCode = 27 Then Me.Close()
+        If KeyCode = Asc("Q") Or KeyCode = Keys.Escape Then Me.Close()
     End Sub
 End Class
