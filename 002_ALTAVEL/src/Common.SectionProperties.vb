@@ -159,7 +159,7 @@ Partial Module Common
                         ' And binds tighter than Or here. Points tagged -yin are taken, and
                         ' outline 1 also takes the first three points. The 0.001 tolerance
                         ' compares the Single tag.
-                        If Math.Abs(SSC(3, xin) + yin) < 0.001F Or yin = 1 And (xin - ks1) < 3 Then
+                        If Math.Abs(SSC(3, xin) + yin) < ABS_3 Or yin = 1 And (xin - ks1) < 3 Then
                             js1 = js1 + 1
                             xbj1(js1) = SSC(1, xin) : ybj1(js1) = SSC(2, xin)
                         End If
@@ -317,14 +317,14 @@ Partial Module Common
             ' For (0,0),(1,0),(0,1), ic = (1*1 - 0*0)/2 = 0.5.
             ic = (ss3 * ss - ss2 * KB) / 2
             ' Collinear triangles are skipped, so they add nothing and cause no divide by zero.
-            If Math.Abs(ic) > 0.000001F Then
+            If Math.Abs(ic) > MINWUCHA Then
                 KB1 = (ss + KB) / 3 : ss4 = (ss2 + ss3) / 3 : ss1 = xbj1(1) + KB1 : ss5 = ybj1(1) + ss4
                 dxx = ic * ((ss2 * ss + ss3 * KB) / 3 - KB1 * ss4) / 4
                 dyy = ic * ((ss2 * ss2 + ss2 * ss3 + ss3 * ss3) / 6 - ss4 * ss4)
                 dzz = ic * ((ss * ss + ss * KB + KB * KB) / 6 - KB1 * KB1)
                 Sy = Sy + ic * ss5 : Sx = Sx + ic * ss1
                 Ar = Area(0) + ic ' 求面积
-                If Math.Abs(Ar) > 0.000001F Then
+                If Math.Abs(Ar) > MINWUCHA Then
                     yc1 = Sy / Ar : xc1 = Sx / Ar
                     ' xc and yc become the shift from the old running centroid to the new one. The
                     ' area already summed is moved by this shift.
@@ -340,7 +340,7 @@ Partial Module Common
         Next
         ' With zero or negative total area the centroid is not written, and TKZ(1) and TKY(1) keep
         ' the largest y and x.
-        If Area(0) > 0.000001F Then
+        If Area(0) > MINWUCHA Then
             TKZ(1) = Sy / Area(0) : TKY(1) = Sx / Area(0)
         End If
         Exit Sub
