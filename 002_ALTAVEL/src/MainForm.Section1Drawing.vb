@@ -344,7 +344,7 @@ Partial Public Class MainForm
                     BZXX = "■"
                     If CedianXXI(j) = 1 Then
                         pFillRectangle(1, p, e, BZYDS_xy(1, 0), BZYDS_xy(1, 1) - 0.25 * CDBZTG, CDBZTG, 0.5 * CDBZTG, System.Drawing.Color.Red)
-                        c = Math.Abs(Math.Sin(BZYDS_xy(2, 1) * 0.017453292!)) ' Math.PI / 180
+                        c = Math.Abs(Math.Sin(BZYDS_xy(2, 1) * JIAODU_HUDU))
 
                         ' Every angle whose sine is strictly between 0 and 1 counts as 0.5, so the
                         ' label shift is 0, half or all of C22 units.

@@ -480,7 +480,7 @@ L1:
             If BZYDSHU = 1 Then
                 ' This converts degrees to radians, so 30 gives about 0.5236; the 2*DW stroke
                 ' always uses -|angle|.
-                HCHA = BZYDS_xy(2, 1) * 0.017453292!
+                HCHA = BZYDS_xy(2, 1) * JIAODU_HUDU
                 X1 = BZYDS_xy(0, 0) + 2 * DW * Cos(-Abs(HCHA))
                 Y1 = BZYDS_xy(0, 1) + 2 * DW * Sin(-Abs(HCHA))
                 If Not (BZYDS_xy(2, 0) = 90) And Not (BZYDS_xy(2, 0) = -90) Then
@@ -503,10 +503,10 @@ L1:
                     Xmin = SXZ(DrawDanYuan, 2) : Ymin = SXZ(DrawDanYuan, 4)
                     ' Subtracting pi/2 (90 degrees) turns the end edge direction into the local
                     ' axis angle.
-                    A1 = Angle_p1_p2(Xmin, Ymin, SXZ(DrawDanYuan, 1), SXZ(DrawDanYuan, 3)) - 1.5707964!
+                    A1 = Angle_p1_p2(Xmin, Ymin, SXZ(DrawDanYuan, 1), SXZ(DrawDanYuan, 3)) - pi_2
                 Else
                     Xmin = SXZ(DanYuanShow, 1) - JZX : Ymin = SXZ(DanYuanShow, 3)
-                    A1 = Angle_p1_p2(SXZ(DanYuanShow, 2), SXZ(DanYuanShow, 4), Xmin, Ymin) - 1.5707964!
+                    A1 = Angle_p1_p2(SXZ(DanYuanShow, 2), SXZ(DanYuanShow, 4), Xmin, Ymin) - pi_2
                 End If
                 Call drawZBZ(0, p, e, Xmin, Ymin, 2 * DW, A1, "Ze", "Ye", LL)
             End If
