@@ -149,7 +149,7 @@ Partial Module READWRITE
                 End If
                 s = SCIP(jc, 3)
                 ' Angles are in degrees and accumulate along the tendon. The constant is pi/180.
-                anglesum = anglesum + SCIP(jc, 4) * 0.017453292F
+                anglesum = anglesum + SCIP(jc, 4) * JIAODU_HUDU
                 ' The columns shift by one. Column 4 gets the magnitude of the old column 3,
                 ' column 3 the old column 2, and column 2 the running offset. The offset only
                 ' grows on points whose old column 3 was negative.
