@@ -123,9 +123,9 @@ nextNode:
                         dis1 = Math.Abs(Angle_p1_p2(XYZ_Ele.X(k4(0)), XYZ_Ele.Z(k4(0)), XYZ_Ele.X(k4(1)), XYZ_Ele.Z(k4(1))) - _
                             Angle_p1_p2(XYZ_Ele.X(XYZ_Ele.BeamN3(e, 0)), XYZ_Ele.Z(XYZ_Ele.BeamN3(e, 0)), _
                             XYZ_Ele.X(XYZ_Ele.BeamN3(e, 1)), XYZ_Ele.Z(XYZ_Ele.BeamN3(e, 1))))
-                        ' 0.7853982 rad is 45 degrees. Only beams whose X-Z direction turns more
+                        ' pi_4 rad is 45 degrees. Only beams whose X-Z direction turns more
                         ' than that are followed.
-                        If dis1 > 0.7853982F Then '角度的差大于45度
+                        If dis1 > pi_4 Then '角度的差大于45度
                             For ii = 0 To 1
                                 For j1 = 1 To g
                                     If XYZ_Ele.BeamN3(e, ii) = k4(j1) AndAlso Array.IndexOf(k4, CInt(XYZ_Ele.BeamN3(e, 1 - ii)), 0, g + 1) < 0 Then
