@@ -404,7 +404,7 @@ wwww:
 			Dim rmax As Integer = obj.RowCount
 			Dim cmax As Integer = obj.ColumnCount
 			For r = 0 To rows.Length - 1
-				Dim cells() As String = rows(r).TrimStart(Chr(10)).Split(ControlChars.Tab)
+				Dim cells() As String = rows(r).TrimStart(ControlChars.Lf).Split(ControlChars.Tab)
 				For c = 0 To cells.Length - 1
 					' Clipboard cells past the grid's last row or column are dropped. Pasting
 					' never adds rows.

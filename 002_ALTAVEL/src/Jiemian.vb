@@ -1095,7 +1095,7 @@ L0:
                 End If
             Next
             For m = 0 To r.Length - 1  '粘帖到单元格且为1行时
-                Dim s As String = r(m).TrimStart(Chr(10))
+                Dim s As String = r(m).TrimStart(ControlChars.Lf)
                 t = s.Split(ControlChars.Tab)
                 For n = 0 To t.Length - 1
                     If n + i < y And m + j < x Then

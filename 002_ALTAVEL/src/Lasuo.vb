@@ -658,7 +658,7 @@ L0:
                     End If
                 Next
                 For i = 0 To ClipBoardStringArray.Length - 1
-                    LinArray = ClipBoardStringArray(i).TrimStart(Chr(10)).Split(vbTab)
+                    LinArray = ClipBoardStringArray(i).TrimStart(ControlChars.Lf).Split(vbTab)
                     For j = 0 To LinArray.Length - 1
                         ' Cells beyond the last row or column are dropped.
                         If ((j + StartCol < mostright) And (i + StartRow < mostbottom)) Then
