@@ -182,7 +182,7 @@ Public Class Lasuo
     End Sub
     Private Function Enterexit() As Boolean
         Dim p2I, j2I, j1, j2, jI, j, J1J, k, k0 As Integer
-        Dim dist, ddd As Single
+        Dim dist, nodeDistance As Single
         Dim XY(,) As Single
         Dim Z0() As Single
         Dim fXY(4), Y(4), bb As Single
@@ -335,10 +335,10 @@ Public Class Lasuo
                     For j = 0 To 1
                         dist = 9999999
                         For k = 1 To JL0
-                            ddd = Math.Sqrt((XY(k, 1) - SXZ(J1J + jI, 1 + j * 4)) * (XY(k, 1) - SXZ(J1J + jI, 1 + j * 4)) + _
+                            nodeDistance = Math.Sqrt((XY(k, 1) - SXZ(J1J + jI, 1 + j * 4)) * (XY(k, 1) - SXZ(J1J + jI, 1 + j * 4)) + _
                                 (XY(k, 2) - SXZ(J1J + jI, 3 + j * 4)) * (XY(k, 2) - SXZ(J1J + jI, 3 + j * 4)))
-                            If dist > ddd Then
-                                dist = ddd : k0 = k
+                            If dist > nodeDistance Then
+                                dist = nodeDistance : k0 = k
                             End If
                         Next k
                         JEOR(J1J + jI, 1 + j) = k0
