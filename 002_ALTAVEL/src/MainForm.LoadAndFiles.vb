@@ -74,7 +74,7 @@ Partial Public Class MainForm
     Public Sub SaveFile5() '关闭程序时将文件名转存到记录文件中
         Dim biao As String
         Dim ic, J As Integer
-        Dim FL, temp(4) As String
+        Dim FL, recentFiles(4) As String
         'SAVE FILENAME TO PROFILE "[Compatibility]" File1, File2, File3, File4, File5, ToolStripStatusLabe
         On Error Resume Next
         ' The crash backup file is never recorded in the recent list. Any error below is skipped
@@ -82,43 +82,43 @@ Partial Public Class MainForm
         If Len(filename) > 3 And InStr(filename, "SAVEBAK") = 0 Then
             FL = Mypic_Path & "\ElmeBex.bmp"
             BIAO = GetPrivateFileString("Compatibility", "File1", FL)
-            If IO.File.Exists(BIAO) Then temp(0) = BIAO
+            If IO.File.Exists(BIAO) Then recentFiles(0) = BIAO
             BIAO = GetPrivateFileString("Compatibility", "File2", FL)
-            If IO.File.Exists(BIAO) Then temp(1) = BIAO
+            If IO.File.Exists(BIAO) Then recentFiles(1) = BIAO
             BIAO = GetPrivateFileString("Compatibility", "File3", FL)
-            If IO.File.Exists(BIAO) Then temp(2) = BIAO
+            If IO.File.Exists(BIAO) Then recentFiles(2) = BIAO
             BIAO = GetPrivateFileString("Compatibility", "File4", FL)
-            If IO.File.Exists(BIAO) Then temp(3) = BIAO
+            If IO.File.Exists(BIAO) Then recentFiles(3) = BIAO
             BIAO = GetPrivateFileString("Compatibility", "File5", FL)
-            If IO.File.Exists(BIAO) Then temp(4) = BIAO
+            If IO.File.Exists(BIAO) Then recentFiles(4) = BIAO
             Dim j1 As Integer = -1
             ' Compact the stored list: keep entries longer than 3 characters that differ from the
             ' current file, and drop an entry equal to the one kept just before it. j1 ends as the
             ' index of the last kept entry, or -1 if none.
             For ic = 0 To 4
-                If temp(ic) <> filename And Len(temp(ic)) > 3 Then
+                If recentFiles(ic) <> filename And Len(recentFiles(ic)) > 3 Then
                     j1 = j1 + 1
-                    temp(j1) = temp(ic)
-                    If j1 > 0 Then If temp(j1 - 1) = temp(j1) Then j1 = j1 - 1
+                    recentFiles(j1) = recentFiles(ic)
+                    If j1 > 0 Then If recentFiles(j1 - 1) = recentFiles(j1) Then j1 = j1 - 1
                 End If
             Next
             ' Shift every slot down by one so slot 0 is free for the current file. The old slot 4
             ' is lost. Example: stored A,B,C,D,E and opening C gives A,B,D,E after compaction,
             ' then C,A,B,D,E. Opening a new F gives F,A,B,C,D.
             For ic = 4 To 1 Step -1
-                temp(ic) = temp(ic - 1)
+                recentFiles(ic) = recentFiles(ic - 1)
             Next
             ' Slots past the shifted list are written as a single space. The loader treats any
             ' trimmed entry of 3 characters or fewer as empty and hides its menu item.
             For ic = j1 + 2 To 4
-                temp(ic) = " "
+                recentFiles(ic) = " "
             Next
-            temp(0) = filename
-            WritePrivateFileString("Compatibility", "File1", temp(0), FL)
-            WritePrivateFileString("Compatibility", "File2", temp(1), FL)
-            WritePrivateFileString("Compatibility", "File3", temp(2), FL)
-            WritePrivateFileString("Compatibility", "File4", temp(3), FL)
-            WritePrivateFileString("Compatibility", "File5", temp(4), FL)
+            recentFiles(0) = filename
+            WritePrivateFileString("Compatibility", "File1", recentFiles(0), FL)
+            WritePrivateFileString("Compatibility", "File2", recentFiles(1), FL)
+            WritePrivateFileString("Compatibility", "File3", recentFiles(2), FL)
+            WritePrivateFileString("Compatibility", "File4", recentFiles(3), FL)
+            WritePrivateFileString("Compatibility", "File5", recentFiles(4), FL)
             ' 0 means the status strip is visible and 1 means hidden. MainFormLoad reads this key
             ' back.
             If StatusStrip.Visible Then ToolStripStatusLabeID = 0 Else ToolStripStatusLabeID = 1

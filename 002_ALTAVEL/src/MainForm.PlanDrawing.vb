@@ -15,9 +15,9 @@ Partial Public Class MainForm
         Dim L As Single, b As Single, c As Single, d As Single, f As Single, X0 As Single, Y0 As Single, perpendicular_K As Single
         Dim Xq As Single, Yq As Single, X1 As Single, X2 As Single, y2 As Single, X3 As Single, y3 As Single, X4 As Single, y4 As Single
         Dim At As Single
-        Dim temp As Single, str As String
+        Dim arrowHeadLength As Single, str As String
         Dim e2dpic(,) As Single, EH As Single
-        Dim kkk As Int32, i As Int32, j As Int32, l1 As Int32, m1 As Int32, m As Int32
+        Dim elementEndCount As Int32, i As Int32, j As Int32, l1 As Int32, m1 As Int32, m As Int32
         Dim C1 As Color
         Dim j2 As Integer, j3 As Integer, nzs As Integer, jzs() As Integer, yylpmj() As Single
         Dim angleQ As Single, jifa As Integer
@@ -73,17 +73,17 @@ Partial Public Class MainForm
         If JIEDIAN = True And JDWY_YN = False Then
             ' A node is placed at the average of the end midpoints of the displayed deck elements
             ' (the ones with plan coordinates) that start or end at it. A node with no such element
-            ' (kkk = 0) is skipped, which also avoids dividing by zero.
+            ' (elementEndCount = 0) is skipped, which also avoids dividing by zero.
             For l1 = 1 To JL0
-                X1 = 0 : EH = 0 : kkk = 0
+                X1 = 0 : EH = 0 : elementEndCount = 0
                 For m1 = 1 To JED
                     If JEOR(m1, 6) > 0 Then
-                        If JEOR(m1, 1) = l1 Then X1 = X1 + (SXZBPM(m1, 1) + SXZBPM(m1, 3)) / 2 : EH = EH + (SXZBPM(m1, 2) + SXZBPM(m1, 4)) / 2 : kkk = kkk + 1
-                        If JEOR(m1, 2) = l1 Then X1 = X1 + (SXZBPM(m1, 7) + SXZBPM(m1, 5)) / 2 : EH = EH + (SXZBPM(m1, 6) + SXZBPM(m1, 8)) / 2 : kkk = kkk + 1
+                        If JEOR(m1, 1) = l1 Then X1 = X1 + (SXZBPM(m1, 1) + SXZBPM(m1, 3)) / 2 : EH = EH + (SXZBPM(m1, 2) + SXZBPM(m1, 4)) / 2 : elementEndCount = elementEndCount + 1
+                        If JEOR(m1, 2) = l1 Then X1 = X1 + (SXZBPM(m1, 7) + SXZBPM(m1, 5)) / 2 : EH = EH + (SXZBPM(m1, 6) + SXZBPM(m1, 8)) / 2 : elementEndCount = elementEndCount + 1
                     End If
                 Next
-                If kkk > 0 Then
-                    X1 = X1 / kkk : EH = EH / kkk
+                If elementEndCount > 0 Then
+                    X1 = X1 / elementEndCount : EH = EH / elementEndCount
                     str = "■"
                     ' The white square is drawn first so the blue number stays readable over the
                     ' lines.
@@ -129,15 +129,15 @@ Partial Public Class MainForm
                 If JZZLXXI(l1, HZGK) = 3 Then
                     Call pCircle(3, p, e, X1, EH, d, d, C1)
                 Else
-                    temp = -Sign(JZZLXXD(l1, 3, HZGK)) * d
+                    arrowHeadLength = -Sign(JZZLXXD(l1, 3, HZGK)) * d
                     If JZZLXXI(l1, HZGK) = 2 Then At = At - Math.PI / 2  '铰为侧面节点时，调整角度
-                    X4 = X0 + 3 * temp * Math.Cos(At) : y4 = Y0 + 3 * temp * Math.Sin(At)
+                    X4 = X0 + 3 * arrowHeadLength * Math.Cos(At) : y4 = Y0 + 3 * arrowHeadLength * Math.Sin(At)
                     Call changeXY(X4, y4, Xq, Yq, angleQ)
                     Call pLine(3, p, e, X1, EH, X4, y4, C1)
-                    X4 = X0 + temp * Math.Cos(At - perpendicular_K) : y4 = Y0 + temp * Math.Sin(At - perpendicular_K)
+                    X4 = X0 + arrowHeadLength * Math.Cos(At - perpendicular_K) : y4 = Y0 + arrowHeadLength * Math.Sin(At - perpendicular_K)
                     Call changeXY(X4, y4, Xq, Yq, angleQ)
                     Call pLine(3, p, e, X1, EH, X4, y4, C1)
-                    X4 = X0 + temp * Math.Cos(At + perpendicular_K) : y4 = Y0 + temp * Math.Sin(At + perpendicular_K)
+                    X4 = X0 + arrowHeadLength * Math.Cos(At + perpendicular_K) : y4 = Y0 + arrowHeadLength * Math.Sin(At + perpendicular_K)
                     Call changeXY(X4, y4, Xq, Yq, angleQ)
                     Call pLine(3, p, e, X1, EH, X4, y4, C1)
                 End If

@@ -203,7 +203,7 @@ Partial Public Class MainForm
         Dim i, DrawNodei As Integer
         ' Available B/W colors
         Dim Color0, Color, ColorHz As Color
-        Dim x0dz, Ux, Uy, kkk As Single
+        Dim x0dz, Ux, Uy, labelY As Single
 
         If JTST(HZGK, 4) < 3 Then
             '影响线按节点算画图函数
@@ -223,7 +223,7 @@ Partial Public Class MainForm
             XmaxA(3) = weiyiduan(DrawNodei, 0) + x0dz
             YminA(3) = -1.1
             '加载数字的小桥面位置
-            kkk = 2 * Scale
+            labelY = 2 * Scale
             ' Each curve is drawn only when its maximum exceeds 0.005, which keeps the division
             ' away from zero.
             If JTST(HZGK, 4) = 2 And Nmax > 0.005 Then
@@ -233,7 +233,7 @@ Partial Public Class MainForm
                 pLine_X_Y(3, p, e, weiyiduan(NI, 0), weiyiduan(NI, 1) / Nmax, weiyiduan(NI, 0), 0, ColorHz)
                 Ux = weiyiduan(NI, 0) - 2 * Scale
                 TextString = Format(weiyiduan(NI, 0), "0.00")
-                pString_X_Y(3, p, e, TextString, Ux, kkk, Color.FromArgb(255, 0, 0))
+                pString_X_Y(3, p, e, TextString, Ux, labelY, Color.FromArgb(255, 0, 0))
             End If
             If JTST(HZGK, 4) = 1 And Qmax > 0.005 Then
                 pLine_X_Y(3, p, e, weiyiduan(1, 0), weiyiduan(0, 2) / Qmax, weiyiduan(1, 0), 0, Color.FromArgb(255, 0, 0))
@@ -241,7 +241,7 @@ Partial Public Class MainForm
                 pLine_X_Y(3, p, e, weiyiduan(Qi, 0), weiyiduan(Qi, 2) / Qmax, weiyiduan(Qi, 0), 0, Color.FromArgb(255, 0, 0))
                 Ux = weiyiduan(Qi, 0) - 2 * Scale
                 TextString = Format(weiyiduan(Qi, 0), "0.00")
-                pString_X_Y(3, p, e, TextString, Ux, kkk, Color.FromArgb(255, 0, 0))
+                pString_X_Y(3, p, e, TextString, Ux, labelY, Color.FromArgb(255, 0, 0))
             End If
             If JTST(HZGK, 4) = 0 And Mmax > 0.005 Then
                 pLine_X_Y(3, p, e, weiyiduan(1, 0), weiyiduan(0, 3) / Mmax, weiyiduan(1, 0), 0, Color)
@@ -249,7 +249,7 @@ Partial Public Class MainForm
                 pLine_X_Y(3, p, e, weiyiduan(Mi, 0), weiyiduan(Mi, 3) / Mmax, weiyiduan(Mi, 0), 0, Color)
                 Ux = weiyiduan(Mi, 0) - 2 * Scale
                 TextString = Format(weiyiduan(Mi, 0), "0.00")
-                pString_X_Y(3, p, e, TextString, Ux, kkk, Color.FromArgb(255, 0, 0))
+                pString_X_Y(3, p, e, TextString, Ux, labelY, Color.FromArgb(255, 0, 0))
             End If
             pLine_X_Y(3, p, e, weiyiduan(1, 0), -1, weiyiduan(1, 0), 1.1, Color.FromArgb(255, 0, 0))
             pLine_X_Y(3, p, e, weiyiduan(1, 0) - 0.1 * Scale, 0.9, weiyiduan(1, 0), 1.1, Color.FromArgb(255, 0, 0))
