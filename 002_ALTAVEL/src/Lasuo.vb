@@ -575,7 +575,7 @@ L0:
     Private Sub LSDYXX_CellDoubleClick1(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles LSDYXX.CellDoubleClick
         row = CInt(Text1.Text)
         ' Columns 0 and 16 are read-only and are excluded from the bulk edit.
-        If col > 0 And col < 16 Then HotKey(CInt(0))
+        If col > 0 And col < 16 Then HotKey(0)
     End Sub
 
     Private Sub LSDYXX_CellValueChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles LSDYXX.CellValueChanged
@@ -585,7 +585,7 @@ L0:
     Private Sub LSDYXX_KeyDown1(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles LSDYXX.KeyDown
         If e.Alt Then  'Alt 键表示复制
             row = CInt(Text1.Text)
-            If (col > 0 And col < 16) Then HotKey(CInt(0))
+            If (col > 0 And col < 16) Then HotKey(0)
         End If
         is_Change_Data = True
         MainForm.is_Change_Data = is_Change_Data
