@@ -97,11 +97,9 @@ Module OutOpenSees_new
         Dim tempvec2 As New Geometry.Vector(pt02, pt03)
         Dim tempvec3 As New Geometry.Vector(pt03, pt01)
         Dim tempvecN As New Geometry.Vector
-        Dim tempvecOutput As Geometry.Vector
         tempvecN = Geometry.Vector.Cross(tempvec1, tempvec2)
         tempvecN.Normalize()
-        tempvecOutput = tempvecN
-        GetnormaleofPlane = tempvecOutput
+        GetnormaleofPlane = tempvecN
     End Function
 
     ''' <summary>
