@@ -312,70 +312,70 @@ REXT4:
         If DanYuanShow > JE0 - jSCB Then
 
             Call Common.lgxHDM(row1, 1, 1, 0.0!, 0)
-            Dim axb, bb, ss As Integer
-            Dim bax As Single
-            axb = col1
-            XIANSHU1 = axb * XIANSHU
+            Dim copyCount, bb, ss As Integer
+            Dim halvesSpacing As Single
+            copyCount = col1
+            XIANSHU1 = copyCount * XIANSHU
             ReDim JiemianTX1(XIANSHU1, 4)
             ' XIANSHU1 first sizes the array, then restarts at 0 as the fill counter.
             XIANSHU1 = 0
-            Dim ss11 As Single
-            bax = Nmax
+            Dim copyOffset As Single
+            halvesSpacing = Nmax
             x1 = SJi
-            For ss = 1 To axb
-                If axb = 2 Then
+            For ss = 1 To copyCount
+                If copyCount = 2 Then
                     If ss = 1 Then
-                        ss11 = -0.5 * bax
+                        copyOffset = -0.5 * halvesSpacing
                     Else
-                        ss11 = 0.5 * bax
+                        copyOffset = 0.5 * halvesSpacing
                     End If
                 End If
-                If axb > 2 Then
-                    If ss <= axb / 2 Then
-                        ' Two copies sit at ±bax/2. With more, each half forms a row spaced x1
-                        ' apart, centred on -bax/2 or +bax/2. Example: axb = 4, bax = 10 and x1 =
-                        ' 2 give -6, -4, 4 and 6. With axb = 1, ss11 stays 0.
-                        ss11 = -0.5 * bax + (2 * ss - (axb / 2 + 1)) * x1 / 2
+                If copyCount > 2 Then
+                    If ss <= copyCount / 2 Then
+                        ' Two copies sit at ±halvesSpacing/2. With more, each half forms a row spaced
+                        ' x1 apart, centred on -halvesSpacing/2 or +halvesSpacing/2. Example: copyCount = 4,
+                        ' halvesSpacing = 10 and x1 = 2 give -6, -4, 4 and 6. With copyCount = 1, copyOffset stays 0.
+                        copyOffset = -0.5 * halvesSpacing + (2 * ss - (copyCount / 2 + 1)) * x1 / 2
                     Else
-                        ss11 = 0.5 * bax + (2 * ss - (3 * axb / 2 + 1)) * x1 / 2
+                        copyOffset = 0.5 * halvesSpacing + (2 * ss - (3 * copyCount / 2 + 1)) * x1 / 2
                     End If
                 End If
                 For bb = 1 To XIANSHU
                     XIANSHU1 += 1
-                    JiemianTX1(XIANSHU1, 1) = JiemianTX(bb, 1) + ss11
+                    JiemianTX1(XIANSHU1, 1) = JiemianTX(bb, 1) + copyOffset
                     JiemianTX1(XIANSHU1, 2) = JiemianTX(bb, 2)
-                    JiemianTX1(XIANSHU1, 3) = JiemianTX(bb, 3) + ss11
+                    JiemianTX1(XIANSHU1, 3) = JiemianTX(bb, 3) + copyOffset
                     JiemianTX1(XIANSHU1, 4) = JiemianTX(bb, 4)
                 Next
 
 
             Next
 
-            XIANSHU2 = axb * XIANSHU
+            XIANSHU2 = copyCount * XIANSHU
             ReDim JiemianTX2(XIANSHU2, 4)
             XIANSHU2 = 0
-            bax = Qmax
+            halvesSpacing = Qmax
             x1 = SJj
-            For ss = 1 To axb
-                If axb = 2 Then
+            For ss = 1 To copyCount
+                If copyCount = 2 Then
                     If ss = 1 Then
-                        ss11 = -0.5 * bax
+                        copyOffset = -0.5 * halvesSpacing
                     Else
-                        ss11 = 0.5 * bax
+                        copyOffset = 0.5 * halvesSpacing
                     End If
                 End If
-                If axb > 2 Then
-                    If ss <= axb / 2 Then
-                        ss11 = -0.5 * bax + (2 * ss - (axb / 2 + 1)) * x1 / 2
+                If copyCount > 2 Then
+                    If ss <= copyCount / 2 Then
+                        copyOffset = -0.5 * halvesSpacing + (2 * ss - (copyCount / 2 + 1)) * x1 / 2
                     Else
-                        ss11 = 0.5 * bax + (2 * ss - (3 * axb / 2 + 1)) * x1 / 2
+                        copyOffset = 0.5 * halvesSpacing + (2 * ss - (3 * copyCount / 2 + 1)) * x1 / 2
                     End If
                 End If
                 For bb = 1 To XIANSHU
                     XIANSHU2 += 1
-                    JiemianTX2(XIANSHU2, 1) = JiemianTX(bb, 1) + ss11
+                    JiemianTX2(XIANSHU2, 1) = JiemianTX(bb, 1) + copyOffset
                     JiemianTX2(XIANSHU2, 2) = JiemianTX(bb, 2)
-                    JiemianTX2(XIANSHU2, 3) = JiemianTX(bb, 3) + ss11
+                    JiemianTX2(XIANSHU2, 3) = JiemianTX(bb, 3) + copyOffset
                     JiemianTX2(XIANSHU2, 4) = JiemianTX(bb, 4)
                 Next
             Next
@@ -504,7 +504,7 @@ REXT4:
 
 
         On Error Resume Next
-        Dim aba As Single
+        Dim rowSpacing As Single
         Dim JJ As Single
         Dim i3, ss, bb, i5, i6 As Integer
 
@@ -513,9 +513,9 @@ REXT4:
             XIANSHU1 = i1 * XIANSHU
             ReDim JiemianTX1(XIANSHU1, 4)
             XIANSHU1 = 0
-            ' i1 is the copy count and x the spacing between the two halves. aba is the spacing
-            ' within a half, taken from the i or j end according to Mi.
-            If Mi = 1 Then aba = SJi Else aba = SJj
+            ' i1 is the copy count and x the spacing between the two halves. rowSpacing is the
+            ' spacing within a half, taken from the i or j end according to Mi.
+            If Mi = 1 Then rowSpacing = SJi Else rowSpacing = SJj
 
             For i3 = 1 To i1
                 If i1 = 2 Then
@@ -526,8 +526,8 @@ REXT4:
                 End If
                 If i1 > 2 Then
                     If i3 <= i1 / 2 Then
-                        JJ = -0.5 * x + (2 * i3 - (i1 / 2 + 1)) * aba / 2
-                    Else : JJ = 0.5 * x + (2 * i3 - (3 * i1 / 2 + 1)) * aba / 2
+                        JJ = -0.5 * x + (2 * i3 - (i1 / 2 + 1)) * rowSpacing / 2
+                    Else : JJ = 0.5 * x + (2 * i3 - (3 * i1 / 2 + 1)) * rowSpacing / 2
                     End If
                 End If
                 For ss = 1 To XIANSHU
