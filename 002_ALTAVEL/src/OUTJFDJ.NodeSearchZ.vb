@@ -13,7 +13,7 @@ Partial Module OUTJFDJ
         ' whatever the caller passed in.
         dd1 = 1000
         Dim kk As Integer = -1
-        Dim dd11, dd22 As Single
+        Dim beamMidX, beamMidY As Single
         For jds1 = 0 To XYZ_Ele.SolidGN
             For jdj1 = 1 To XYZ_Ele.SolidGroup(jds1)
                 kk = kk + 1
@@ -131,9 +131,9 @@ Partial Module OUTJFDJ
                     n9 = kk
                     For jdj1 = 1 To XYZ_Ele.BeamGroup(jds1)
                         kk = kk + 1
-                        dd11 = 0.5 * (XYZ_Ele.X(XYZ_Ele.BeamN3(kk, 0)) + XYZ_Ele.X(XYZ_Ele.BeamN3(kk, 1)))
-                        dd22 = 0.5 * (XYZ_Ele.Y(XYZ_Ele.BeamN3(kk, 0)) + XYZ_Ele.Y(XYZ_Ele.BeamN3(kk, 1)))
-                        b = Distance2D(xx, yy, dd11, dd22)
+                        beamMidX = 0.5 * (XYZ_Ele.X(XYZ_Ele.BeamN3(kk, 0)) + XYZ_Ele.X(XYZ_Ele.BeamN3(kk, 1)))
+                        beamMidY = 0.5 * (XYZ_Ele.Y(XYZ_Ele.BeamN3(kk, 0)) + XYZ_Ele.Y(XYZ_Ele.BeamN3(kk, 1)))
+                        b = Distance2D(xx, yy, beamMidX, beamMidY)
                         If dd1 > b Then
                             dd1 = b
                             k = kk
@@ -144,9 +144,9 @@ Partial Module OUTJFDJ
                     For jdj1 = 1 To XYZ_Ele.BeamGroup(jds1)
                         kk = kk + 1
                         If kk <> k Then
-                            dd11 = 0.5 * (XYZ_Ele.X(XYZ_Ele.BeamN3(kk, 0)) + XYZ_Ele.X(XYZ_Ele.BeamN3(kk, 1)))
-                            dd22 = 0.5 * (XYZ_Ele.Y(XYZ_Ele.BeamN3(kk, 0)) + XYZ_Ele.Y(XYZ_Ele.BeamN3(kk, 1)))
-                            b = Distance2D(xx, yy, dd11, dd22)
+                            beamMidX = 0.5 * (XYZ_Ele.X(XYZ_Ele.BeamN3(kk, 0)) + XYZ_Ele.X(XYZ_Ele.BeamN3(kk, 1)))
+                            beamMidY = 0.5 * (XYZ_Ele.Y(XYZ_Ele.BeamN3(kk, 0)) + XYZ_Ele.Y(XYZ_Ele.BeamN3(kk, 1)))
+                            b = Distance2D(xx, yy, beamMidX, beamMidY)
                             If dd1 > b Then
                                 dd1 = b
                                 n9 = kk
