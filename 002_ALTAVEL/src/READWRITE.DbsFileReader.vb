@@ -15,7 +15,7 @@ Partial Module READWRITE
         Dim K1(1000) As Integer
         Dim Arr1(,) As Single
         Dim K7 As Integer, x, y, R1, i, j, k, k3, K2, kk2, K5, J4 As Integer, K4 As Integer
-        Dim st1 As String, dou1 As Single, st2 As String, l1(2000) As Boolean
+        Dim st1 As String, stageTimeSum As Single, st2 As String, l1(2000) As Boolean
         Dim B1(2000) As Boolean
         Dim B3(2000, 1) As Boolean
         Dim BJM(100, 1) As Integer
@@ -63,7 +63,7 @@ Partial Module READWRITE
         JSIP = 0
         J3 = 0
         K7 = 0
-        dou1 = 0
+        stageTimeSum = 0
         st1 = ""
         Do While InStr(st1, "GEN.PrjTitle") = 0
             st1 = LineInput(f)
@@ -380,8 +380,8 @@ Partial Module READWRITE
             If InStr(st1, "施工周期") > 0 Then
                 ' Stage periods accumulate into absolute times. For example, periods 7 and 14 give
                 ' ArrH 7 and 21.
-                dou1 = dou1 + str_int(st1, "=", ";")
-                ArrH(JST0) = dou1
+                stageTimeSum = stageTimeSum + str_int(st1, "=", ";")
+                ArrH(JST0) = stageTimeSum
             End If
             If InStr(st1, "//安装杆件号") > 0 Then
                 st2 = str_str(st1, "=", ";")
