@@ -34,7 +34,7 @@ Public Class Jiemian
 
         row2 = CInt(Text2.Text)
         If row2 > JS0 Or row2 < 1 Then
-            MsgBox("参考截面号错 ！", 0, "桥梁荷载试验分析系统——BLT")
+            MsgBox("参考截面号错 ！", MsgBoxStyle.OkOnly, "桥梁荷载试验分析系统——BLT")
             Exit Sub
         End If
         Dim L, K As Integer
@@ -144,7 +144,7 @@ Public Class Jiemian
         Dim Lj As Integer
         On Error GoTo L0
         If A * I * H <= 0 Then
-            MsgBox("截面特征值有误，A、I、H不能小于等于 0 !", 0, "桥梁荷载试验分析系统——BLT")
+            MsgBox("截面特征值有误，A、I、H不能小于等于 0 !", MsgBoxStyle.OkOnly, "桥梁荷载试验分析系统——BLT")
             Exit Sub
         End If
         For LP = 1 To JBV0
@@ -185,7 +185,7 @@ Public Class Jiemian
         Text7.Text = JVS(JieMianShow)
         Exit Sub
 L0:
-        MsgBox("输入数据有误 !", 0, "桥梁荷载试验分析系统——BLT")
+        MsgBox("输入数据有误 !", MsgBoxStyle.OkOnly, "桥梁荷载试验分析系统——BLT")
     End Sub
 
     ''' <summary>
@@ -359,7 +359,7 @@ L0:
             Return (False)
         End If
         If GetInt(jieman, JieMianShow, 1) <> biankuan.RowCount Then
-            MsgBox("变宽点信息表格行数不正确 ！", 0, "桥梁荷载试验分析系统——BLT")
+            MsgBox("变宽点信息表格行数不正确 ！", MsgBoxStyle.OkOnly, "桥梁荷载试验分析系统——BLT")
             Return (False)
         End If
 
@@ -564,7 +564,7 @@ L1:
 
         Return (Enterexit)
 L2:
-        MsgBox("输入数据有误 !", 0, "桥梁荷载试验分析系统——BLT")
+        MsgBox("输入数据有误 !", MsgBoxStyle.OkOnly, "桥梁荷载试验分析系统——BLT")
         Return (Enterexit)
     End Function
 
@@ -587,7 +587,7 @@ L2:
         Dim I, J As Integer
         is_Change_Data = True
         If CInt(Text1.Text) < 1 Or CInt(Text1.Text) >= 500 Then
-            MsgBox("截面几何类型数 " & CInt(Text1.Text) & " 不得超出系统容许值范围 1 ～ " & 500 & "，请调整 ！", 0, "桥梁荷载试验分析系统——BLT")
+            MsgBox("截面几何类型数 " & CInt(Text1.Text) & " 不得超出系统容许值范围 1 ～ " & 500 & "，请调整 ！", MsgBoxStyle.OkOnly, "桥梁荷载试验分析系统——BLT")
             Exit Sub
         End If
         J = CInt(Text1.Text)
@@ -603,7 +603,7 @@ L2:
             row2 = JieMianShow
             MainForm.SectionIni1(0, -1)
             If J < 1 Then
-                MsgBox("几何截面类型数至少应为1!", 0, "桥梁荷载试验分析系统——BLT")
+                MsgBox("几何截面类型数至少应为1!", MsgBoxStyle.OkOnly, "桥梁荷载试验分析系统——BLT")
             Else
 
                 ReDim Preserve JVS(J)
@@ -642,7 +642,7 @@ L2:
         End If
         Exit Sub
 L0:
-        MsgBox("输入数据有误 !", 0, "桥梁荷载试验分析系统——BLT")
+        MsgBox("输入数据有误 !", MsgBoxStyle.OkOnly, "桥梁荷载试验分析系统——BLT")
     End Sub
     ''' <summary>
     ''' Codes: 67 copy a section, 68/73 delete/add a grid row, 69 save, 70 DXF import, 74 torsion,
@@ -679,7 +679,7 @@ L0:
         If KeyCode = 74 Then
             Dim SelectedKjjm As Integer = CurrentKJJM
             If SelectedKjjm < 1 Or SelectedKjjm > KJLGJM Then
-                MsgBox("请在表格中选择计算那个截面的抗扭惯矩!", 0, "桥梁荷载试验分析系统——BLT")
+                MsgBox("请在表格中选择计算那个截面的抗扭惯矩!", MsgBoxStyle.OkOnly, "桥梁荷载试验分析系统——BLT")
                 Exit Sub
             End If
             ReDim SXZB(2, XIANSHU * 4, 8)
@@ -720,7 +720,7 @@ L0:
                 FormLoad()
                 MainForm.ReDraw()
                 JMdatabak()
-                MsgBox("当前页面数据已经保存 !", 0, "桥梁荷载试验分析系统——BLT")
+                MsgBox("当前页面数据已经保存 !", MsgBoxStyle.OkOnly, "桥梁荷载试验分析系统——BLT")
             End If
         End If
         ' Restores the snapshot from form Load or from the last save; the grids are rebuilt from
@@ -788,7 +788,7 @@ L0:
         Exit Sub
 
 L0:
-        MsgBox("输入数据有误 !", 0, "桥梁荷载试验分析系统——BLT")
+        MsgBox("输入数据有误 !", MsgBoxStyle.OkOnly, "桥梁荷载试验分析系统——BLT")
     End Sub
 
     ''' <summary>
@@ -937,7 +937,7 @@ L0:
             Label2.Text = row & " 号截面点数"
             Text7.Text = JVS(row)
             If CInt(jieman.Rows(row - 1).Cells(1).Value) <> JVS(row) Then
-                MsgBox("变宽点信息表格行数不正确.", 0, "桥梁荷载试验分析系统——BLT")
+                MsgBox("变宽点信息表格行数不正确.", MsgBoxStyle.OkOnly, "桥梁荷载试验分析系统——BLT")
                 Exit Sub
             End If
 
@@ -1005,13 +1005,13 @@ L0:
         is_Change_Data = True
         If e.KeyCode = Keys.Enter Then
             If Text7.Text = "" Then
-                MsgBox("点数错，请调整 ！", 0, "桥梁荷载试验分析系统——BLT")
+                MsgBox("点数错，请调整 ！", MsgBoxStyle.OkOnly, "桥梁荷载试验分析系统——BLT")
                 Text7.Focus()
                 Exit Sub
             End If
 
             If CInt(Text7.Text) < 0 Or CInt(Text7.Text) >= 2000 Then
-                MsgBox("点数 " & CInt(Text7.Text) & " 不得超出系统容许值范围 0 ～ " & 2000 & "，请调整 ！", 0, "桥梁荷载试验分析系统——BLT")
+                MsgBox("点数 " & CInt(Text7.Text) & " 不得超出系统容许值范围 0 ～ " & 2000 & "，请调整 ！", MsgBoxStyle.OkOnly, "桥梁荷载试验分析系统——BLT")
                 Exit Sub
             End If
             J = biankuan.RowCount
