@@ -399,7 +399,7 @@ Partial Public Class MainForm
                 outfilename = SAVEFILENAME + ".out"
                 ' When the .out file is absent, no result window opens.
                 If Not File.Exists(outfilename) Then
-                    MsgBox("读计算结果文件有误！请检查计算结果文件（" & outfilename & "）是否存在？计算结果是否正确？", 48, "桥梁荷载试验分析系统——BLT")
+                    MsgBox("读计算结果文件有误！请检查计算结果文件（" & outfilename & "）是否存在？计算结果是否正确？", MsgBoxStyle.Exclamation, "桥梁荷载试验分析系统——BLT")
                     Exit Sub
                 End If
                 ' As with the preview, PROSTART(103) and PROSTOP pair up only on first opening.
@@ -786,7 +786,7 @@ Partial Public Class MainForm
                 SAVEFILENAME = Strings.Left(filename, Len(filename) - 4)
                 outfilename = SAVEFILENAME + ".out"
                 If Not File.Exists(outfilename) Then
-                    MsgBox("读计算结果文件有误！请检查计算结果文件（" & outfilename & "）是否存在？计算结果是否正确？", 48, "桥梁荷载试验分析系统——BLT")
+                    MsgBox("读计算结果文件有误！请检查计算结果文件（" & outfilename & "）是否存在？计算结果是否正确？", MsgBoxStyle.Exclamation, "桥梁荷载试验分析系统——BLT")
                     Exit Sub
                 End If
                 If My.Application.OpenForms("ShowResult3D") Is Nothing Then
