@@ -18,7 +18,6 @@ Partial Public Class MainForm
         If XIANSHU1 < 1 Then
             Exit Sub
         End If
-        Dim CCCCCD As Single
         Dim CCCLS(, ) As Single
         Dim CC0, XmaxZ11, XZ1, XFJJ1, CHCHAA1, CHCHAB1, CHCHAA11, CHCHAB11 As Single
         Dim CChazfen As Boolean
@@ -60,7 +59,6 @@ Partial Public Class MainForm
 
 
         Dim Cxybs1 As Integer
-        Dim cccsss As Single
 
 
         Dim cdjl As Single     '测点距离
