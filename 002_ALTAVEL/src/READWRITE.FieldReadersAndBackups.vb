@@ -264,19 +264,13 @@ ERR:    tm(km + 1) = 0
         READASTRINGLN = s
     End Function
     Public Function RREAD(ByVal f As Integer) As Single
-        Dim x As Single
-        x = READASTRING(f)
-        RREAD = x
+        RREAD = READASTRING(f)
     End Function
     Public Function RREADLN(ByVal f As Integer) As Single
-        Dim x As Single
-        x = READASTRINGLN(f)
-        RREADLN = x
+        RREADLN = READASTRINGLN(f)
     End Function
     Public Function IREADLN(ByVal f As Integer) As Integer
-        Dim xy As String
-        xy = READASTRINGLN(f)
-        IREADLN = xy
+        IREADLN = READASTRINGLN(f)
     End Function
 
     Sub SAVEDATA()

@@ -91,9 +91,7 @@ L1:
         End If
     End Function
     Function GetText(ByVal eventSender As System.Windows.Forms.DataGridView, ByVal i As Integer, ByVal j As Integer) As String
-        Dim S As String
-        S = eventSender.Rows(i - 1).Cells(j).Value
-        GetText = S
+        GetText = eventSender.Rows(i - 1).Cells(j).Value
     End Function
     Sub SetText(ByVal eventSender As System.Windows.Forms.DataGridView, ByVal i As Integer, ByVal j As Integer, ByVal s As String)
         eventSender.Rows(i - 1).Cells(j).Value = s
