@@ -90,10 +90,10 @@ line2:
         Dim kk0 As Integer, kkd As Integer
         Dim i3 As Integer
         Dim kk1 As Integer
-        Dim tmpLLL As Single
+        Dim plateLength As Single
 
         ' CSng throws if the text is not numeric.
-        Dim Tmpvalue As Single = CSng(TextBox1.Text)
+        Dim shortPlateLimit As Single = CSng(TextBox1.Text)
         L = Distance2D(ZBXYH(k0, 0, 0), ZBXYH(k0, 0, 1), ZBXYH(k0, 1, 0), ZBXYH(k0, 1, 1))
         L0 = Distance2D(ZBXYH(Z0, 0, 0), ZBXYH(Z0, 0, 1), ZBXYH(Z0, 1, 0), ZBXYH(Z0, 1, 1))
         L1 = Distance2D(ZBXYH(Z1, 0, 0), ZBXYH(Z1, 0, 1), ZBXYH(Z1, 1, 0), ZBXYH(Z1, 1, 1))
@@ -101,8 +101,8 @@ line2:
         i3 = -1
         For i1 = 0 To k
             If i1 <> kk0 Then
-                tmpLLL = Distance2D(ZBXYH(i1, 0, 0), ZBXYH(i1, 0, 1), ZBXYH(i1, 1, 0), ZBXYH(i1, 1, 1))
-                If tmpLLL < Tmpvalue Then
+                plateLength = Distance2D(ZBXYH(i1, 0, 0), ZBXYH(i1, 0, 1), ZBXYH(i1, 1, 0), ZBXYH(i1, 1, 1))
+                If plateLength < shortPlateLimit Then
                     For i2 = 0 To 1
                         If Math.Abs(ZBXYH(i1, i2, 0) - ZBXYH(kk0, kkd, 0)) < BHWUCHA And Math.Abs(ZBXYH(i1, i2, 1) - ZBXYH(kk0, kkd, 1)) < BHWUCHA Then
                             i3 = i3 + 1
@@ -120,15 +120,15 @@ line2:
         L2 = L * ZBXYH(k0, 2, 0)
         If i3 = 1 Then
             For i1 = 0 To i3
-                tmpLLL = Distance2D(ZBXYH(JiaYinDian(i1, 0), 0, 0), ZBXYH(JiaYinDian(i1, 0), 0, 1), ZBXYH(JiaYinDian(i1, 0), 1, 0), ZBXYH(JiaYinDian(i1, 0), 1, 1))
-                L2 = L2 + tmpLLL * ZBXYH(JiaYinDian(i1, 0), 2, 0)
+                plateLength = Distance2D(ZBXYH(JiaYinDian(i1, 0), 0, 0), ZBXYH(JiaYinDian(i1, 0), 0, 1), ZBXYH(JiaYinDian(i1, 0), 1, 0), ZBXYH(JiaYinDian(i1, 0), 1, 1))
+                L2 = L2 + plateLength * ZBXYH(JiaYinDian(i1, 0), 2, 0)
                 ZBYN(JiaYinDian(i1, 0)) = True
             Next
         End If
 
         If i3 = 0 Then
-            tmpLLL = Distance2D(ZBXYH(JiaYinDian(0, 0), 0, 0), ZBXYH(JiaYinDian(0, 0), 0, 1), ZBXYH(JiaYinDian(0, 0), 1, 0), ZBXYH(JiaYinDian(0, 0), 1, 1))
-            L2 = L2 + tmpLLL * ZBXYH(JiaYinDian(0, 0), 2, 0)
+            plateLength = Distance2D(ZBXYH(JiaYinDian(0, 0), 0, 0), ZBXYH(JiaYinDian(0, 0), 0, 1), ZBXYH(JiaYinDian(0, 0), 1, 0), ZBXYH(JiaYinDian(0, 0), 1, 1))
+            L2 = L2 + plateLength * ZBXYH(JiaYinDian(0, 0), 2, 0)
             ZBYN(JiaYinDian(0, 0)) = True
             Do
                 kk0 = JiaYinDian(i3, 0)
@@ -137,8 +137,8 @@ line2:
                 i3 = 0
                 For i1 = 0 To k
                     If ZBYN(i1) = False And i1 <> kk0 Then
-                        tmpLLL = Distance2D(ZBXYH(i1, 0, 0), ZBXYH(i1, 0, 1), ZBXYH(i1, 1, 0), ZBXYH(i1, 1, 1))
-                        If tmpLLL < Tmpvalue Then
+                        plateLength = Distance2D(ZBXYH(i1, 0, 0), ZBXYH(i1, 0, 1), ZBXYH(i1, 1, 0), ZBXYH(i1, 1, 1))
+                        If plateLength < shortPlateLimit Then
                             For i2 = 0 To 1
                                 If Math.Abs(ZBXYH(i1, i2, 0) - ZBXYH(kk0, kkd, 0)) < BHWUCHA And Math.Abs(ZBXYH(i1, i2, 1) - ZBXYH(kk0, kkd, 1)) < BHWUCHA Then
                                     kk1 = kk1 + 1
@@ -154,8 +154,8 @@ line2:
                     End If
                 Next
                 If kk1 = 1 Then
-                    tmpLLL = Distance2D(ZBXYH(JiaYinDian(i3, 0), 0, 0), ZBXYH(JiaYinDian(i3, 0), 0, 1), ZBXYH(JiaYinDian(i3, 0), 1, 0), ZBXYH(JiaYinDian(i3, 0), 1, 1))
-                    L2 = L2 + tmpLLL * ZBXYH(JiaYinDian(i3, 0), 2, 0)
+                    plateLength = Distance2D(ZBXYH(JiaYinDian(i3, 0), 0, 0), ZBXYH(JiaYinDian(i3, 0), 0, 1), ZBXYH(JiaYinDian(i3, 0), 1, 0), ZBXYH(JiaYinDian(i3, 0), 1, 1))
+                    L2 = L2 + plateLength * ZBXYH(JiaYinDian(i3, 0), 2, 0)
                     ZBYN(JiaYinDian(i3, 0)) = True
                 Else
                     Exit Do
