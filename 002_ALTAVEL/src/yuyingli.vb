@@ -477,7 +477,7 @@ L0:
     '**************************************************************************************************************
     Public Function Enterexit() As Boolean
         '**************************************************************************************************************
-        Dim count, eee, i, j, p, Valuei, Valuej, gjCount, ipz, side As Integer
+        Dim count, groupOffset, i, j, p, Valuei, Valuej, gjCount, ipz, side As Integer
         ' Saves the whole window. It validates the counts, saves the group on show, then copies
         ' LIXUE into SCAA and GANJIN into JTCN/yylpmcsR/yylSTR. Next it runs the guide-point
         ' checks and the anchor-to-element-end checks for each group. It returns True only when
@@ -549,18 +549,18 @@ L0:
         JCV0 = JC0
         count = 0
         p = 0
-        eee = 0
-        ' eee is the index just before group j's first point. It advances by JNC0(j) at the end of
+        groupOffset = 0
+        ' groupOffset is the index just before group j's first point. It advances by JNC0(j) at the end of
         ' each pass.
         For j = 1 To JC0
             If CheckGangjinJH(j) = False Then Exit Function
             ' Groups whose first and last stations are within 0.005 are skipped. That also leaves
             ' out single-point groups, where Step JNC0(j) - 1 would be zero. Otherwise only the
             ' first and last point, the anchors, are visited.
-            If Math.Abs(SCIP(eee + 1, 1) - SCIP(eee + JNC0(j), 1)) > 0.005 Then
+            If Math.Abs(SCIP(groupOffset + 1, 1) - SCIP(groupOffset + JNC0(j), 1)) > 0.005 Then
                 For i = 1 To JNC0(j) Step JNC0(j) - 1
                     ARGy = 0
-                    ARGz = SCIP(eee + i, 1)
+                    ARGz = SCIP(groupOffset + i, 1)
                     ' Each longitudinal set is offset by yylpmcsR(j, 2) from the one before.
                     ' Example: anchor 12.0, 3 sets, spacing 0.5, stations checked 12.0, 12.5 and
                     ' 13.0.
@@ -570,7 +570,7 @@ L0:
                         ARGh = 1000
                         For RASIP = 1 To JED + FJED
                             For side = 0 To 4 Step 4
-                                ARGx = LiMianZuoBiao_Z(LXJH, ARGz + ARGy) - GetSCIP(eee + i)
+                                ARGx = LiMianZuoBiao_Z(LXJH, ARGz + ARGy) - GetSCIP(groupOffset + i)
                                 If QUYU(ARGz + ARGy, ARGx, SXZ(RASIP, 1), SXZ(RASIP, 3), SXZ(RASIP, 5), SXZ(RASIP, 7), SXZ(RASIP, 6), SXZ(RASIP, 8), SXZ(RASIP, 2), SXZ(RASIP, 4)) = True Then
                                     ARGx = DianXianJu(ARGz + ARGy, ARGx, SXZ(RASIP, 1 + side), SXZ(RASIP, 3 + side), SXZ(RASIP, 2 + side), SXZ(RASIP, 4 + side))
                                     If ARGx < ARGh Then
@@ -605,17 +605,17 @@ L0:
                                     ' No moves the anchor onto the nearest end, less this set's
                                     ' offset. Example: nearest end 12.3 and set offset 0.5 give an
                                     ' anchor of 11.8.
-                                    SCIP(eee + i, 1) = SXZ(Valuej, 1 + 4 * (Valuei - 1)) - ARGy
-                                    If j = Currentrowindex + 1 Then DAOXIAN2.Item(1, Currentrowindex2 - 1).Value() = SCIP(eee + i, 1)
+                                    SCIP(groupOffset + i, 1) = SXZ(Valuej, 1 + 4 * (Valuei - 1)) - ARGy
+                                    If j = Currentrowindex + 1 Then DAOXIAN2.Item(1, Currentrowindex2 - 1).Value() = SCIP(groupOffset + i, 1)
                                 End If
                                 If count = 6 Then
-                                    ARGx = LiMianZuoBiao_Z(LXJH, SCIP(eee + i, 1)) - GetSCIP(eee + i)
+                                    ARGx = LiMianZuoBiao_Z(LXJH, SCIP(groupOffset + i, 1)) - GetSCIP(groupOffset + i)
                                     If Valuei = 1 Then
                                         Ngongji(1) = ARGh
-                                        Ngongji(2) = DianXianJu(SCIP(eee + i, 1), ARGx, SXZ(Valuej, 5), SXZ(Valuej, 7), SXZ(Valuej, 6), SXZ(Valuej, 8))
+                                        Ngongji(2) = DianXianJu(SCIP(groupOffset + i, 1), ARGx, SXZ(Valuej, 5), SXZ(Valuej, 7), SXZ(Valuej, 6), SXZ(Valuej, 8))
                                     Else
                                         Ngongji(2) = ARGh
-                                        Ngongji(1) = DianXianJu(SCIP(eee + i, 1), ARGx, SXZ(Valuej, 1), SXZ(Valuej, 3), SXZ(Valuej, 2), SXZ(Valuej, 4))
+                                        Ngongji(1) = DianXianJu(SCIP(groupOffset + i, 1), ARGx, SXZ(Valuej, 1), SXZ(Valuej, 3), SXZ(Valuej, 2), SXZ(Valuej, 4))
                                     End If
                                     VarSection.JMNCCAL(Valuej, 2, Ngongji, ma)
                                 End If
@@ -625,7 +625,7 @@ L0:                     ARGy = ARGy + yylpmcsR(j, 2)
                     Next
                 Next
             End If
-            eee = eee + JNC0(j)
+            groupOffset = groupOffset + JNC0(j)
         Next
 1:      is_Change_Data = False
         Enterexit = True
