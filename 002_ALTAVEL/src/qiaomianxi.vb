@@ -751,7 +751,7 @@ L0:
 
         If RowAry(RowAry.Length - 1) = ChrW(10) Then ReDim Preserve RowAry(RowAry.Length - 2)
         If cy.GetCellCount(DataGridViewElementStates.Selected) > 0 Then
-            Dim yui As Integer
+            Dim pasteRow As Integer
             Dim Row0 As Integer = cy.RowCount
             Dim Col0 As Integer = cy.ColumnCount
             Dim minrow As Integer = Row0
@@ -766,11 +766,11 @@ L0:
                     mincol = cellItem.ColumnIndex
                 End If
             Next
-            For yui = 0 To RowAry.Length - 1
-                Dim results() As String = RowAry(yui).TrimStart(ChrW(10)).Split(ChrW(9))
+            For pasteRow = 0 To RowAry.Length - 1
+                Dim results() As String = RowAry(pasteRow).TrimStart(ChrW(10)).Split(ChrW(9))
                 For j As Integer = 0 To results.Length - 1
-                    If j + mincol < Col0 And yui + minrow < Row0 Then
-                        cy.Item(j + mincol, yui + minrow).Value = results(j)
+                    If j + mincol < Col0 And pasteRow + minrow < Row0 Then
+                        cy.Item(j + mincol, pasteRow + minrow).Value = results(j)
                     End If
                 Next
             Next
