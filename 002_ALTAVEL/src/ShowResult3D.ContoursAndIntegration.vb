@@ -229,7 +229,7 @@ Partial Public Class ShowResult3D
         Dim NumberOfElements As Integer
         Dim JFelemID As Integer
         Dim Result(40) As Single
-        Dim k As Integer, temp100 As String
+        Dim k As Integer, fileText As String
         Dim nR As Integer, row As Integer
         Dim Sx As Single, sy As Single, Sz As Single, Sxy As Single, Syz As Single, Szx As Single
         Dim arrint(4000) As Integer
@@ -266,20 +266,20 @@ Partial Public Class ShowResult3D
         If Not SetCD_JF() Then Exit Sub
 
 
-        temp100 = " "
+        fileText = " "
         F = FreeFile()
         FileOpen(F, OUTPath & "CD_JF_3D.dat", OpenMode.Input)
         row = -1
         nR = 0
         Me.Cursor = Cursors.WaitCursor
         Do Until EOF(F)
-            temp100 = LineInput(F)
-            If InStr(temp100, "内力积分区域总数：") > 0 Then
+            fileText = LineInput(F)
+            If InStr(fileText, "内力积分区域总数：") > 0 Then
                 ' The count is the 9 characters after the full-width colon. The line right after
                 ' the header is skipped.
-                k = READWRITE.kNstr(temp100, "：") + 1
-                nR = Mid(temp100, k, 9)
-                temp100 = LineInput(F)
+                k = READWRITE.kNstr(fileText, "：") + 1
+                nR = Mid(fileText, k, 9)
+                fileText = LineInput(F)
                 ' Each record holds an ID, 17 values in Result(0..16), then a name string. Every
                 ' record is read, matched or not, to stay in step with the file.
                 For jj = 1 To nR
@@ -287,7 +287,7 @@ Partial Public Class ShowResult3D
                     For ii = 0 To 16
                         Input(F, Result(ii))
                     Next
-                    Input(F, temp100)
+                    Input(F, fileText)
                     For k = 1 To NumberOfElements
                         If (JFelemID = arrint(k)) Then
                             row = row + 1
@@ -296,7 +296,7 @@ Partial Public Class ShowResult3D
                             If (row > 2000) Then GoTo loopexit
 
                             DataGridViewJF.Rows(row).Cells(0).Value = JFelemID
-                            DataGridViewJF.Rows(row).Cells(1).Value = temp100
+                            DataGridViewJF.Rows(row).Cells(1).Value = fileText
 
                             ' Result(9..11) is the normal, Result(12..14) is the in-plane
                             ' direction, and Result(6..8) is the point. Result(15) and Result(16)
