@@ -369,7 +369,7 @@ L0:
         'NOTE从JEGINFOR.INI 中OPEN最后一次的结果数据及边界显示
         On Error Resume Next
 
-        Dim aa As String
+        Dim iniLine As String
         Dim FN As Integer
         Dim Longth As Integer
         FN = FreeFile()
@@ -379,29 +379,29 @@ L0:
         End If
         path += "\JEGINFOR.INI"
         FileOpen(FN, path, OpenMode.Input)
-        aa = LineInput(FN)
+        iniLine = LineInput(FN)
 
         Dim Bcolor As String
         Dim Bcolorss() As String
         Dim JEGDIS1 As JIEGUODINFOR
         ' When the file is absent or empty, JEGDIS keeps its current values.
-        If aa <> Nothing Then
-            Longth = Len(aa)
+        If iniLine <> Nothing Then
+            Longth = Len(iniLine)
             ' "背景颜色：" is five characters, so the text from character 6 holds A R G B separated by
             ' spaces, as WRITEDATA writes it.
-            Bcolor = Mid(aa, 6, Longth - 5)
+            Bcolor = Mid(iniLine, 6, Longth - 5)
             Bcolorss = Split(Bcolor, " ")
             JEGDIS1.BoundryColor = Color.FromArgb(CInt(Bcolorss(0)), CInt(Bcolorss(1)), CInt(Bcolorss(2)), CInt(Bcolorss(3)))
 
 
-            aa = LineInput(FN)
-            Longth = Len(aa)
+            iniLine = LineInput(FN)
+            Longth = Len(iniLine)
             ' Only the last two characters are read. This matches the width-2 field written by
             ' WRITEDATA, so the two must change together.
-            JEGDIS1.WYDISTYPE = CInt(Mid(aa, Longth - 1, 2))
-            aa = LineInput(FN)
-            Longth = Len(aa)
-            JEGDIS1.LGDISTYPE = CInt(Mid(aa, Longth - 1, 2))
+            JEGDIS1.WYDISTYPE = CInt(Mid(iniLine, Longth - 1, 2))
+            iniLine = LineInput(FN)
+            Longth = Len(iniLine)
+            JEGDIS1.LGDISTYPE = CInt(Mid(iniLine, Longth - 1, 2))
             JEGDIS = JEGDIS1
 
         End If
