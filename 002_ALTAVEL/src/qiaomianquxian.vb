@@ -283,7 +283,7 @@ errorhandle1:
     End Sub
     Private Sub Text1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Text1.KeyDown
         On Error Resume Next
-        Dim Temp As Integer
+        Dim pointNo As Integer
         If e.KeyCode = Keys.Enter Then
             '如果按回车键
             '平曲线导线点数值赋值
@@ -307,9 +307,9 @@ errorhandle1:
             Pingqvxian.RowCount = CInt(Text1.Text)
             '平曲线导线点数内循环,给平曲线点值
             '旧导线节点的值已在程序开始赋完
-            For Temp = 1 To CInt(Text1.Text) 'Text1.Tag,原为表中实际行数，可能是新值Text1.Text,或原始值LXJH0.jdzs
-                SetText(Pingqvxian, Temp, 0, FORMATI(Temp, 2))
-            Next Temp
+            For pointNo = 1 To CInt(Text1.Text) 'Text1.Tag,原为表中实际行数，可能是新值Text1.Text,或原始值LXJH0.jdzs
+                SetText(Pingqvxian, pointNo, 0, FORMATI(pointNo, 2))
+            Next pointNo
         End If
         is_Change_Data = True
     End Sub
@@ -329,7 +329,7 @@ errorhandle1:
         ' the horizontal grid until a vertical cell is clicked.
         ww = 4
         On Error GoTo errorhandle
-        Dim Temp As Integer
+        Dim pointNo As Integer
 
         ' Accepted vertical range is 0..99. Enterexit later requires at least 2.
         If CInt(Text22.Text) < 0 Or CInt(Text22.Text) >= 100 Then
@@ -338,9 +338,9 @@ errorhandle1:
         End If
         shuqvxian.RowCount = CInt(Text22.Text) '准备桥面竖曲线导线点数行空间
 
-        For Temp = 1 To CInt(Text22.Text) '桥面竖曲线导线点数内循环,给桥面竖曲线点值Text1.Tag,原为表中实际行数，可能是新值Text1.Text,或原始值LXJH0.jdzs
-            SetText(shuqvxian, Temp, 0, FORMATI(Temp, 2))
-        Next Temp
+        For pointNo = 1 To CInt(Text22.Text) '桥面竖曲线导线点数内循环,给桥面竖曲线点值Text1.Tag,原为表中实际行数，可能是新值Text1.Text,或原始值LXJH0.jdzs
+            SetText(shuqvxian, pointNo, 0, FORMATI(pointNo, 2))
+        Next pointNo
 
         Exit Sub
 errorhandle:  '错误处理
