@@ -274,9 +274,7 @@ L0:
         sreader.Close()
     End Sub
     Private Function GetBlenth() As Single '计算加劲梁长
-        Dim length As Single  '需要定义的节点数
-        length = SXZ(JED, 5) - SXZ(1, 1)
-        Return length
+        Return SXZ(JED, 5) - SXZ(1, 1)
     End Function
     '*******************************************读笛卡尔梁杆单元型信息***************************************
     Sub READBEAMTRUSSIZE(ByVal spath As String)
