@@ -561,7 +561,7 @@ Module mainprog
     ''' the starting extremes; with no end in range the result is -2000. Ends at x -3 and 5 give 8.
     ''' </summary>
     Public Function SectionWidth(ByVal m As Integer, ByVal Xmax As Single) As Single
-        Dim i As Integer, jj As Integer, SectionWidth1 As Single, Xmin As Single, Ymin As Single, Ymax As Single, Yc As Single
+        Dim i As Integer, jj As Integer, Xmin As Single, Ymin As Single, Ymax As Single, Yc As Single
         Xmin = 1000.0#
         Xmax = -1000.0#
         If m = 0 Then
@@ -597,8 +597,7 @@ Module mainprog
                 Next
             End If
         End If
-        SectionWidth1 = Xmax - Xmin
-        Return SectionWidth1
+        Return Xmax - Xmin
     End Function
     ' 将线段截面先转换为面积截面信息传递给模型文件 7.18 7.21 add
     Public Function CHANGELINETOBKD() As Boolean
