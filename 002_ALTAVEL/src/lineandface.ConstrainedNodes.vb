@@ -85,10 +85,10 @@ Partial Module lineandface
                         Next j
 
                         m = n + 1
-                        Call paixu(0.000001, m, CoordiArray)
+                        Call paixu(MINWUCHA, m, CoordiArray)
                         For j = 0 To n
                             For p = 1 To m
-                                If Math.Abs(CoordiArray(p) - Distance(j)) < 0.000001F Then
+                                If Math.Abs(CoordiArray(p) - Distance(j)) < MINWUCHA Then
                                     ' Mirrors the rank of Distance(j) in the sorted array. Equal
                                     ' distances within 1e-6 match the first hit and share a rank.
                                     law(j) = m - p
@@ -130,7 +130,7 @@ ErrorHandler:
         D1 = Math.Sqrt(A * A + B1 * B1 + C * C)
         DianXianJu3D = D1
         ' If the two line points are closer than 0.005, the line length itself is returned.
-        If D1 < 0.005F Or D > D1 Then Exit Function
+        If D1 < WUCHA100 Or D > D1 Then Exit Function
         D2 = y0 - 0.5 * (y1 + y2)
         D3 = z0 - 0.5 * (z1 + z2)
         D = x0 - 0.5 * (x1 + x2)
