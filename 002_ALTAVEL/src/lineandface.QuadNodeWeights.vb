@@ -77,7 +77,7 @@ Partial Module lineandface
                     For JED = 0 To 3
                         B(JED) = Distance3D(XX, YY, ZZ, XYZ_Ele.X(XYZ_Ele.SolidN8(IJKL, FMXLS(JED))), XYZ_Ele.Y(XYZ_Ele.SolidN8(IJKL, FMXLS(JED))), XYZ_Ele.Z(XYZ_Ele.SolidN8(IJKL, FMXLS(JED))))
                         ' Within 0.005 of a corner, only that single node is returned.
-                        If B(JED) < 0.005F Then
+                        If B(JED) < WUCHA100 Then
                             N3 = 0
                             kD(0, 0) = XYZ_Ele.SolidN8(IJKL, FMXLS(JED))
                             GoTo 100
@@ -90,7 +90,7 @@ Partial Module lineandface
                         ' of its distances to both ends. Example: edge 2.0 and distances 0.8
                         ' and 1.2. iWZ starts at the last corner, so the closing edge 3-0 is
                         ' tested first.
-                        If Math.Abs(D2 - B(iWZ) - B(JED)) < 0.005F Then
+                        If Math.Abs(D2 - B(iWZ) - B(JED)) < WUCHA100 Then
                             N3 = 1
                             kD(0, 0) = XYZ_Ele.SolidN8(IJKL, FMXLS(iWZ))
                             kD(1, 0) = XYZ_Ele.SolidN8(IJKL, FMXLS(JED))
@@ -117,7 +117,7 @@ Partial Module lineandface
                     Next jjEle
                     For JED = 1 To 4
                         B(JED) = Distance3D(XX, YY, ZZ, XYZ_Ele.X(XYZ_Ele.ShellN4(IJKL, JED)), XYZ_Ele.Y(XYZ_Ele.ShellN4(IJKL, JED)), XYZ_Ele.Z(XYZ_Ele.ShellN4(IJKL, JED)))
-                        If B(JED) < 0.005F Then
+                        If B(JED) < WUCHA100 Then
                             N3 = 0
                             kD(0, 0) = XYZ_Ele.ShellN4(IJKL, JED)
                             GoTo 100
@@ -126,7 +126,7 @@ Partial Module lineandface
                     iWZ = 4
                     For JED = 1 To 4
                         D2 = Distance3D(XYZ_Ele.X(XYZ_Ele.ShellN4(IJKL, iWZ)), XYZ_Ele.Y(XYZ_Ele.ShellN4(IJKL, iWZ)), XYZ_Ele.Z(XYZ_Ele.ShellN4(IJKL, iWZ)), XYZ_Ele.X(XYZ_Ele.ShellN4(IJKL, JED)), XYZ_Ele.Y(XYZ_Ele.ShellN4(IJKL, JED)), XYZ_Ele.Z(XYZ_Ele.ShellN4(IJKL, JED)))
-                        If Math.Abs(D2 - B(iWZ) - B(JED)) < 0.005F Then
+                        If Math.Abs(D2 - B(iWZ) - B(JED)) < WUCHA100 Then
                             N3 = 1
                             kD(0, 0) = XYZ_Ele.ShellN4(IJKL, iWZ)
                             kD(1, 0) = XYZ_Ele.ShellN4(IJKL, JED)
@@ -198,17 +198,17 @@ Partial Module lineandface
                     ' The tolerance grows with the cable section: sqrt(|area|), never below
                     ' 0.005. Example: an area of 0.0004 gives 0.02.
                     D2 = Math.Sqrt(Math.Abs(XYZ_Ele.TrussGroupA(JZ)))
-                    If D2 < 0.005F Then D2 = 0.005F
+                    If D2 < WUCHA100 Then D2 = WUCHA100
                     For i = 1 To CInt(XYZ_Ele.TrussGroup(JZ))
                         JED = JED + 1
                         B(1) = Distance3D(XX, YY, ZZ, XYZ_Ele.X(XYZ_Ele.TrussN1(JED)), XYZ_Ele.Y(XYZ_Ele.TrussN1(JED)), XYZ_Ele.Z(XYZ_Ele.TrussN1(JED)))
-                        If B(1) < 0.005F Then
+                        If B(1) < WUCHA100 Then
                             N3 = 0
                             kD(0, 0) = XYZ_Ele.TrussN1(JED)
                             GoTo 100
                         End If
                         B(2) = Distance3D(XX, YY, ZZ, XYZ_Ele.X(XYZ_Ele.TrussN2(JED)), XYZ_Ele.Y(XYZ_Ele.TrussN2(JED)), XYZ_Ele.Z(XYZ_Ele.TrussN2(JED)))
-                        If B(2) < 0.005F Then
+                        If B(2) < WUCHA100 Then
                             N3 = 0
                             kD(0, 0) = XYZ_Ele.TrussN2(JED)
                             GoTo 100
@@ -242,11 +242,11 @@ Partial Module lineandface
                 A(i + 1) = B(i)
             Next i
             JED = N3 + 1
-            Call paixu(0.000001, JED, A)
+            Call paixu(MINWUCHA, JED, A)
             For i = 0 To N3
                 For JZ = 1 To JED
                     ' Two distances within 1e-6 of each other take separate ranks.
-                    If Not Used(JZ) AndAlso Math.Abs(A(JZ) - B(i)) < 0.000001F Then
+                    If Not Used(JZ) AndAlso Math.Abs(A(JZ) - B(i)) < MINWUCHA Then
                         Used(JZ) = True
                         XUHAO(i) = JED - JZ
                         Exit For
