@@ -98,7 +98,7 @@ L0:     Cursor = Cursors.Default
         ReDim HIGH_Z(JE0)
         ReDim CENT_Z(JE0)
         On Error Resume Next
-        Dim AAA As String
+        Dim structureFlags As String
         Dim I, k, JS(1) As Integer
         Dim Xyz0(1, 1) As Single
         Call JDZBJS(Xyz0)
@@ -117,7 +117,7 @@ L0:     Cursor = Cursors.Default
         Xyz0(NodeNumber, 1) = Xhi + 0.1 * (SXZ(JED, 5) - SXZ(1, 1))
         Xyz0(NodeNumber, 2) = Xlow + 0.1 * (SXZ(JED, 5) - SXZ(1, 1))
         '结构标识
-        AAA = "010101"
+        structureFlags = "010101"
         '自定义单元约束条件数
         If NodeNumber - NodeStructure > 1 Then JS(0) = 1 Else JS(0) = 0
         '是否输入单元自重
@@ -134,7 +134,7 @@ L0:     Cursor = Cursors.Default
             ZhenXingNumber = 8
         End If
         PrintLine(f, DESCRIB)
-        PrintLine(f, FORMATL(NodeNumber, 6) & AAA & FORMATI(JS(0), 4) & FORMATI(JS(1), 4) & "    1    0       1.0       0.0    1")
+        PrintLine(f, FORMATL(NodeNumber, 6) & structureFlags & FORMATI(JS(0), 4) & FORMATI(JS(1), 4) & "    1    0       1.0       0.0    1")
         PrintLine(f, " ")
         PrintLine(f, " ")
         PrintLine(f, "    1")
