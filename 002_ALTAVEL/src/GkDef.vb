@@ -959,7 +959,7 @@ checked:
 
     Private Sub Command5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command5.Click
         '功能:帮助按钮．
-        HotKey(&H70S) ''添加的帮助
+        HotKey(Keys.F1) ''添加的帮助
     End Sub
 
 
@@ -971,14 +971,14 @@ checked:
     Private Sub HotKey(ByRef KeyCode As Integer)
         '采用Ascii码值
         On Error Resume Next
-        If KeyCode = &H43S Then '按下的是"C"
+        If KeyCode = Keys.C Then '按下的是"C"
             is_Change_Data = True
             ww = 304
             Dim cop As New Copy
             cop.ShowDialog()
             Call Enterexit()
         End If
-        If KeyCode = &H45S Then '按下的是"E"
+        If KeyCode = Keys.E Then '按下的是"E"
             ' The backup is taken only after the grid has passed Enterexit. Restore therefore
             ' returns to the last successfully saved state.
             If Enterexit() = True Then
@@ -986,7 +986,7 @@ checked:
                 MsgBox("当前页面数据已经保存 !", , "桥梁荷载试验分析系统——BLT")
             End If
         End If
-        If KeyCode = &H46S Then '按下的是"F"
+        If KeyCode = Keys.F Then '按下的是"F"
             If MsgBox("是否确定还原本页面数据？", MsgBoxStyle.YesNo, "桥梁荷载试验分析系统——BLT") = MsgBoxResult.No Then Exit Sub
             ' Restore replaces the globals first, and FormLoad then rebuilds the grid from them.
             ' Reversing the order would show the old grid.
@@ -994,7 +994,7 @@ checked:
             Call FormLoad()
         End If
         '功能:插入行(工况)．
-        If KeyCode = &H49S Then
+        If KeyCode = Keys.I Then
             '将所有的GridView的网格线均显示
             AddGridline(GKDY)
             Label1.Focus()
@@ -1007,7 +1007,7 @@ checked:
             Call AddGk()
         End If
         '删除行(工况)．
-        If KeyCode = &H44S Then
+        If KeyCode = Keys.D Then
             '将所有的GridView的网格线均隐藏
             DelGridline(GKDY)
             Label1.Focus()
@@ -1017,7 +1017,7 @@ checked:
         End If
 
         '帮助：
-        If KeyCode = &H70S Then
+        If KeyCode = Keys.F1 Then
             Dim hh As String
             ' The help file is expected next to the executable.
             hh = IO.Path.GetDirectoryName(Application.ExecutablePath) & "\BLT.chm"
@@ -1393,16 +1393,16 @@ checked:
     End Sub
 
     Private Sub GkDef_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
-        If e.KeyCode = Keys.F1 Then HotKey(&H70S) ''添加的帮助
+        If e.KeyCode = Keys.F1 Then HotKey(Keys.F1) ''添加的帮助
         ' KeyPreview is set on the form, so these keys reach the form before the grid handles
         ' them. In VB, = binds tighter than And, so the test is Control And (KeyCode = Insert).
         If e.Control And e.KeyCode = Keys.Insert Then
             is_Change_Data = True
-            HotKey(&H49S)
+            HotKey(Keys.I)
         End If
         If e.Control And e.KeyCode = Keys.Delete Then
             is_Change_Data = True
-            HotKey(&H44S)
+            HotKey(Keys.D)
         End If
     End Sub
 
@@ -1839,11 +1839,11 @@ checked:
     End Sub
 
     Private Sub Insert_Btn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Insert_Btn.Click
-        HotKey(&H49S)
+        HotKey(Keys.I)
     End Sub
 
     Private Sub Del_Btn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Del_Btn.Click
-        HotKey(&H44S)
+        HotKey(Keys.D)
     End Sub
 
 End Class

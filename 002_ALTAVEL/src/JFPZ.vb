@@ -14,7 +14,7 @@ Partial Public Class JFPZ
 	Private Sub Command2Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command2.Click
 		
 		' 81 is Asc("Q"), so this closes the form.
-		HotKey(81)
+		HotKey(Keys.Q)
 		
 	End Sub
 	

@@ -88,7 +88,7 @@ Public Class Jiegoucailiao
         CLFZH(0, 2000, 2000, 0, 0.00001, 10)
     End Sub
     Private Sub Command2Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
-        HotKey(70)
+        HotKey(Keys.F)
     End Sub
     Private Sub FormLoad()
         On Error Resume Next
@@ -258,24 +258,24 @@ wwww:
 			CmsPasteDo()
 		End If
 		If e.KeyCode = Keys.E Then
-            HotKey(69)
+            HotKey(Keys.E)
 		End If
         If e.KeyCode = Keys.F1 Then
             HotKey(Keys.F1)
         End If
         If e.Control And e.KeyCode = Keys.Insert Then   '增加行1格
             is_Change_Data = True
-            HotKey(73)
+            HotKey(Keys.I)
         End If
         If e.Control And e.KeyCode = Keys.Delete Then    '删除行1格
             is_Change_Data = True
-            HotKey(68)
+            HotKey(Keys.D)
         End If
         MainForm.is_Change_Data = is_Change_Data
     End Sub
 
     Private Sub OkClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Ok.Click
-        HotKey(69)
+        HotKey(Keys.E)
     End Sub
     Private Sub Text1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Text1.KeyDown
         On Error Resume Next
@@ -310,14 +310,14 @@ wwww:
 	Private Sub HotKey(ByRef KeyCode As Integer)
 		On Error Resume Next
 
-		If KeyCode = 69 Then
+		If KeyCode = Keys.E Then
 			If Enterexit(True) Then
                 MainForm.ReDraw()
 				is_Change_Data = False
 				MsgBox("当前页面数据已经保存 !", MsgBoxStyle.OkOnly, "桥梁荷载试验分析系统——BLT")
 			End If
 		End If
-		If KeyCode = 73 Then
+		If KeyCode = Keys.I Then
 			If ww = 10 Then
 				READWRITE.AddGridline(yibancailiao)
 				Label1.Focus()
@@ -325,14 +325,14 @@ wwww:
 				Text1.Text = CStr(yibancailiao.RowCount)
 			End If
 		End If
-		If KeyCode = 68 Then
+		If KeyCode = Keys.D Then
 			If ww = 10 Then
 				READWRITE.DelGridline(yibancailiao)
 				Label1.Focus()
 				Text1.Text = CStr(yibancailiao.RowCount)
 			End If
 		End If
-		If KeyCode = 81 Then
+		If KeyCode = Keys.Q Then
 			FormLoad()
 		End If
 
@@ -434,7 +434,7 @@ wwww:
 		If is_Change_Data Then
             If MsgBox("是否保存材料信息当前所做的修改?", MsgBoxStyle.YesNo, "桥梁荷载试验分析系统——BLT") = MsgBoxResult.Yes Then
                 ' Yes runs the full save, including the duplicate merge.
-                HotKey(69)
+                HotKey(Keys.E)
 			Else
 				is_Change_Data = False
 			End If

@@ -87,11 +87,11 @@ Public Class Jiemian
         FormLoad()
     End Sub
     Private Sub command1Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command1.Click
-        HotKey(67)
+        HotKey(Keys.C)
     End Sub
 
     Private Sub Command4Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command4.Click
-        HotKey(70)
+        HotKey(Keys.F)
     End Sub
 
     Private Sub OutputZB()
@@ -132,7 +132,7 @@ Public Class Jiemian
 
 
     Private Sub Command5Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command5.Click
-        HotKey(80)
+        HotKey(Keys.P)
     End Sub
     Private Sub Command6Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
         Dim A, I, H As Single
@@ -239,7 +239,7 @@ L0:
     Private Sub jiemian_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         If is_Change_Data Then
             If MsgBox("是否保存截面信息当前所做的修改?", MsgBoxStyle.YesNo, "桥梁荷载试验分析系统——BLT") = MsgBoxResult.Yes Then
-                HotKey(69)
+                HotKey(Keys.E)
                 If is_Change_Data Then e.Cancel = True
             Else
                 RestoreEle()
@@ -259,39 +259,39 @@ L0:
             CmsPasteDo()
         End If
         If e.Control And e.KeyCode = Keys.Z Then
-            HotKey(81)
+            HotKey(Keys.Q)
         End If
         If e.Control And e.KeyCode = Keys.E Then
-            HotKey(69)
+            HotKey(Keys.E)
         End If
         If e.Control And e.KeyCode = Keys.I Then
-            HotKey(90)
+            HotKey(Keys.Z)
         End If
         If e.KeyCode = Keys.F1 Then
             HotKey(Keys.F1)
         End If
         If e.Control And e.KeyCode = Keys.F Then
-            HotKey(70)
+            HotKey(Keys.F)
         End If
         If e.Control And e.KeyCode = Keys.J Then
-            HotKey(74)
+            HotKey(Keys.J)
         End If
         If e.Control And e.KeyCode = Keys.L Then
-            HotKey(82)
+            HotKey(Keys.R)
         End If
         If e.Control And e.KeyCode = Keys.T Then
-            HotKey(67)
+            HotKey(Keys.C)
         End If
         If e.Control And e.KeyCode = Keys.O Then
-            HotKey(80)
+            HotKey(Keys.P)
         End If
         If e.Control And e.KeyCode = Keys.Insert Then
             is_Change_Data = True
-            HotKey(73)
+            HotKey(Keys.I)
         End If
         If e.Control And e.KeyCode = Keys.Delete Then
             is_Change_Data = True
-            HotKey(68)
+            HotKey(Keys.D)
         End If
         '----保存修改状态到外壳
         MainForm.is_Change_Data = is_Change_Data
@@ -569,7 +569,7 @@ L2:
     End Function
 
     Private Sub OkClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Ok.Click
-        HotKey(69)
+        HotKey(Keys.E)
     End Sub
 
     Private Sub Text1_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Text1.KeyDown
@@ -651,32 +651,32 @@ L0:
     Private Sub HotKey(ByRef KeyCode As Integer)
         On Error Resume Next
 
-        If KeyCode = 67 Then
+        If KeyCode = Keys.C Then
             Call CopyJM()
         End If
         ' ww is 1 only after a key was pressed in the point grid, so row edits apply to that grid.
         ' The count cell is refreshed so Enterexit's row check passes.
-        If KeyCode = 68 And ww = 1 Then
+        If KeyCode = Keys.D And ww = 1 Then
             Call DelGridline(biankuan)
             Label1.Focus()
             Text7.Text = biankuan.RowCount
             jieman.Rows(JieMianShow - 1).Cells(1).Value = CInt(Text7.Text)
 
         End If
-        If KeyCode = 70 Then  '在产生的图像文件中查找，导入DXF后显示
+        If KeyCode = Keys.F Then  '在产生的图像文件中查找，导入DXF后显示
             col = -11
             is_Change_Data = False
             DxfSign = False
             MainForm.ShowDxf()
         End If
-        If KeyCode = 73 And ww = 1 Then '添加行
+        If KeyCode = Keys.I And ww = 1 Then '添加行
             Call AddGridline(biankuan)
             Label1.Focus()
             Text7.Text = biankuan.RowCount
             jieman.Rows(JieMianShow - 1).Cells(1).Value = CInt(Text7.Text)
         End If
 
-        If KeyCode = 74 Then
+        If KeyCode = Keys.J Then
             Dim SelectedKjjm As Integer = CurrentKJJM
             If SelectedKjjm < 1 Or SelectedKjjm > KJLGJM Then
                 MsgBox("请在表格中选择计算那个截面的抗扭惯矩!", MsgBoxStyle.OkOnly, "桥梁荷载试验分析系统——BLT")
@@ -694,12 +694,12 @@ L0:
             ReDim Xyz(SelectedKjjm * 11, 2), ElementXX(10), Ele821(SelectedKjjm, 12)
         End If
 
-        If KeyCode = 80 Then
+        If KeyCode = Keys.P Then
             OutputZB()
         End If
         ' The dialog changes data itself, so the form reloads from SSC and drops its own change
         ' flag.
-        If KeyCode = 81 Then
+        If KeyCode = Keys.Q Then
             Call ZebanJH.ShowDialog()
             is_Change_Data = False
             FormLoad()
@@ -713,7 +713,7 @@ L0:
         End If
 
         ' A successful save also becomes the new restore point through JMdatabak.
-        If KeyCode = 69 Then
+        If KeyCode = Keys.E Then
             If Enterexit(True) = True Then
                 Call Section1_Point()
                 is_Change_Data = False
@@ -725,7 +725,7 @@ L0:
         End If
         ' Restores the snapshot from form Load or from the last save; the grids are rebuilt from
         ' it.
-        If KeyCode = 90 Then
+        If KeyCode = Keys.Z Then
             Dim I, J As Integer
             ReDim JVS(JMJS0), SSC(3, JMJBV0)
             JS0 = JMJS0
@@ -1030,7 +1030,7 @@ L0:
     End Sub
 
     Private Sub Command2Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command2.Click
-        HotKey(90)
+        HotKey(Keys.Z)
     End Sub
 
     Private Sub HXLCLXX_CellClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
@@ -1058,10 +1058,10 @@ L0:
     End Sub
 
     Private Sub LGJMClick(ByVal sender As Object, ByVal e As EventArgs)
-        HotKey(82)
+        HotKey(Keys.R)
     End Sub
     Private Sub KangNiuClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles KangNiu.Click
-        HotKey(74)
+        HotKey(Keys.J)
     End Sub
     ''' <summary>
     ''' Pastes tab-separated rows from the clipboard into the point grid, starting at the top-left
@@ -1185,7 +1185,7 @@ L0:
     End Sub
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
-        HotKey(81)
+        HotKey(Keys.Q)
 
     End Sub
 

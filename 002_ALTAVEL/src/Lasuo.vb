@@ -10,7 +10,7 @@ Public Class Lasuo
     Private col As Integer
 
     Private Sub Command6Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command6.Click
-        HotKey(&H43)
+        HotKey(Keys.C)
     End Sub
 
     Private Sub lasuo_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
@@ -69,7 +69,7 @@ Public Class Lasuo
     Private Sub lasuo_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         If is_Change_Data = True Then
             If MsgBox("是否保存拉索信息当前所做的修改?", MsgBoxStyle.YesNo, "桥梁荷载试验分析系统——BLT") = MsgBoxResult.Yes Then
-                HotKey(&H45)   '保存当前页面输入的内容
+                HotKey(Keys.E)   '保存当前页面输入的内容
                 If is_Change_Data = True Then
                     e.Cancel = True
                     Exit Sub
@@ -101,18 +101,18 @@ Public Class Lasuo
         End If
 
         ' F / E / I / INSERT / DELETE / F1
-        If e.KeyCode = Keys.F Then HotKey(&H43)
+        If e.KeyCode = Keys.F Then HotKey(Keys.C)
         If e.KeyCode = Keys.E Then
-            HotKey(&H45)
+            HotKey(Keys.E)
         End If
-        If e.KeyCode = Keys.I Then HotKey(&H46)
+        If e.KeyCode = Keys.I Then HotKey(Keys.F)
         If e.Control And e.KeyCode = Keys.Insert Then
             is_Change_Data = True
-            HotKey(&H49)
+            HotKey(Keys.I)
         End If
         If e.Control And e.KeyCode = Keys.Delete Then
             is_Change_Data = True
-            HotKey(&H44)
+            HotKey(Keys.D)
         End If
         If e.KeyCode = Keys.F1 Then HotKey(Keys.F1)
 
@@ -382,7 +382,7 @@ L0:
         MsgBox("输入数据有误 !", MsgBoxStyle.OkOnly, "桥梁荷载试验分析系统——BLT")
     End Function
     Private Sub OkClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Ok.Click
-        HotKey(&H45)
+        HotKey(Keys.E)
     End Sub
     Private Sub HotKey(ByRef KeyCode As Integer)
         ' Every hot key marks the data as changed, and only a successful save (&H45) clears the
@@ -422,20 +422,20 @@ L0:
             Exit Sub
         End If
 
-        If KeyCode = &H49 Then
+        If KeyCode = Keys.I Then
             AddGridline(LSDYXX)
             Label1.Focus()
             ' Text1 follows the row count, so the next Enterexit sees a count change and resizes
             ' the arrays.
             Text1.Text = LSDYXX.RowCount
         End If
-        If KeyCode = &H44 Then
+        If KeyCode = Keys.D Then
             DelGridline(LSDYXX)
             Label1.Focus()
             Text1.Text = LSDYXX.RowCount
         End If
 
-        If KeyCode = &H43 Then '复制
+        If KeyCode = Keys.C Then '复制
             ' Copying works on validated data, so the grid is committed first.
             If Enterexit() = False Then Exit Sub
             ww = 3
@@ -448,7 +448,7 @@ L0:
             FormLoad()
         End If
 
-        If KeyCode = &H45 Then   '确定
+        If KeyCode = Keys.E Then   '确定
             If Enterexit() = True Then
                 FormLoad()
                 BackupEle()
@@ -458,7 +458,7 @@ L0:
             End If
         End If
 
-        If KeyCode = &H46 Then  '还原
+        If KeyCode = Keys.F Then  '还原
             If MsgBox("是否确定还原本页面数据？", MsgBoxStyle.YesNo, "桥梁荷载试验分析系统——BLT") = MsgBoxResult.No Then Exit Sub
             RestoreEle()
             PictureNew = True
@@ -613,7 +613,7 @@ L0:
 
     Private Sub Command2Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command2.Click
         '复原
-        HotKey(&H46)
+        HotKey(Keys.F)
     End Sub
 
     Private Sub CmsCopyClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmsCopy.Click

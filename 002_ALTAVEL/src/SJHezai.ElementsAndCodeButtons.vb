@@ -146,7 +146,7 @@ Partial Public Class SJHezai
     End Sub
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
 
-        HotKey(72)
+        HotKey(Keys.H)
     End Sub
 
     Private Sub syjieduan_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyUp
@@ -165,13 +165,13 @@ Partial Public Class SJHezai
             MainForm.ReDraw()
         End If
 
-        If e.KeyCode = Keys.D Then HotKey(68)
-        If e.KeyCode = Keys.E Then HotKey(69)
-        If e.KeyCode = Keys.H Then HotKey(72)
+        If e.KeyCode = Keys.D Then HotKey(Keys.D)
+        If e.KeyCode = Keys.E Then HotKey(Keys.E)
+        If e.KeyCode = Keys.H Then HotKey(Keys.H)
 
         If e.KeyCode = Keys.F1 Then HotKey(Keys.F1)
 
-        If e.KeyCode = Keys.J Then HotKey(67)
+        If e.KeyCode = Keys.J Then HotKey(Keys.C)
         If e.KeyCode = Keys.O Then HotKey(60)
     End Sub
     ''' <summary>

@@ -55,7 +55,7 @@ Partial Public Class SJHezai
     End Sub
 
     Private Sub Command9Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command9.Click
-        HotKey(74)
+        HotKey(Keys.J)
     End Sub
 
     Private Sub syjieduan_Activated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Activated
@@ -121,7 +121,7 @@ Partial Public Class SJHezai
         If is_Change_Data Then
             ' Only Yes/No is offered, so closing is never cancelled here.
             If MsgBox("是否保存荷载效率信息当前所做的修改?", MsgBoxStyle.YesNo, "桥梁荷载试验分析系统——BLT") = MsgBoxResult.Yes Then
-                HotKey(69)
+                HotKey(Keys.E)
             End If
         End If
 

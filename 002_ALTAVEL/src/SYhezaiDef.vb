@@ -167,7 +167,7 @@ ERROR_handle:
 
     Private Sub Command6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command6.Click
         ' 69 is Keys.E, the save branch of HotKey.
-        HotKey(69)
+        HotKey(Keys.E)
     End Sub
     Public Sub HotKey(ByRef KeyCode As Integer)
         On Error Resume Next
@@ -265,12 +265,12 @@ ERROR_handle:
     End Sub
     Private Sub Command1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command1.Click
         ' 70 is Keys.F, the restore branch.
-        HotKey(70)
+        HotKey(Keys.F)
     End Sub
 
     Private Sub Command11_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command11.Click
         ' 67 is Keys.C, the copy branch.
-        HotKey(67)
+        HotKey(Keys.C)
     End Sub
 
     Private Sub SYhezaiDef_Activated(sender As Object, e As System.EventArgs) Handles MyBase.Activated

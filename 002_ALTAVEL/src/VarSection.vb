@@ -123,7 +123,7 @@ Partial Public Class VarSection
     End Sub
 
     Private Sub CmdEnsureClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles CmdEnsure.Click
-        Call HotKey(69)
+        Call HotKey(Keys.E)
     End Sub
 
 
@@ -171,18 +171,18 @@ Partial Public Class VarSection
             Call HotKey(Keys.F1)
         End If
         If e.KeyCode = Keys.E Then
-            Call HotKey(69)
+            Call HotKey(Keys.E)
         End If
         ' N is sent as 81, the Q (cancel) code.
         If e.KeyCode = Keys.N Then
-            Call HotKey(81)
+            Call HotKey(Keys.Q)
         End If
         If e.KeyCode = Keys.F Then
             is_Change_Data = True
-            Call HotKey(70)
+            Call HotKey(Keys.F)
         End If
         If e.KeyCode = Keys.S Then
-            Call HotKey(83)
+            Call HotKey(Keys.S)
         End If
         ' is_Change_Data becomes True only after F, and it is copied to MainForm on every key
         ' press.

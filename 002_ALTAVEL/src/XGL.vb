@@ -53,16 +53,16 @@ Err_:
         MsgBox("输入数据有误！", , "桥梁荷载试验分析系统——BLT")
     End Function
     Private Sub HotKey(ByVal KeyCode As Integer)
-        If KeyCode = 69 Then Enterexit()
+        If KeyCode = Keys.E Then Enterexit()
         ' Cancel sets row to 0 before closing; the OK path leaves row as it was.
-        If KeyCode = 81 Or KeyCode = 27 Then row = 0 : Me.Close()
+        If KeyCode = Keys.Q Or KeyCode = Keys.Escape Then row = 0 : Me.Close()
     End Sub
     Private Sub Command1Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command1.Click
         Enterexit()
     End Sub
 
     Private Sub Command2Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command2.Click
-        HotKey(81)
+        HotKey(Keys.Q)
     End Sub
 
     Private Sub XGL_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown

@@ -81,7 +81,7 @@ Public Class Zcgan
         ' next deactivate or close.
         If is_Change_Data Then
             If MsgBox("是否保存支撑信息当前所做的修改?", MsgBoxStyle.YesNo, "桥梁荷载试验分析系统——BLT") = MsgBoxResult.Yes Then
-                HotKey(69)
+                HotKey(Keys.E)
             Else
                 RestoreZC()
                 is_Change_Data = False
@@ -92,7 +92,7 @@ Public Class Zcgan
     Private Sub zcgan_FormClosing(ByVal sender As Object, ByVal e As Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         If is_Change_Data Then
             If MsgBox("是否保存支撑信息当前所做的修改?", MsgBoxStyle.YesNo, "桥梁荷载试验分析系统——BLT") = MsgBoxResult.Yes Then
-                HotKey(69)
+                HotKey(Keys.E)
                 If is_Change_Data Then e.Cancel = True
             Else
                 RestoreZC()
@@ -112,11 +112,11 @@ Public Class Zcgan
 
         If e.Control And e.KeyCode = Keys.Insert Then
             is_Change_Data = True
-            HotKey(73)
+            HotKey(Keys.I)
         End If
         If e.Control And e.KeyCode = Keys.Delete Then
             is_Change_Data = True
-            HotKey(68)
+            HotKey(Keys.D)
         End If
         If e.KeyCode = Keys.F1 Then
             HotKey(Keys.F1)
@@ -293,7 +293,7 @@ L0:
             Exit Sub
         End If
         On Error Resume Next
-        If KeyCode = 73 Then
+        If KeyCode = Keys.I Then
             is_Change_Data = True
             If ww = 4 Then
                 AddGridline(XINXI)
@@ -306,7 +306,7 @@ L0:
                 Text1.Text = CStr(XINXI.RowCount)
             End If
         End If
-        If KeyCode = 68 Then
+        If KeyCode = Keys.D Then
             is_Change_Data = True
             If ww = 4 Then
                 DelGridline(XINXI)
@@ -315,7 +315,7 @@ L0:
             End If
         End If
 
-        If KeyCode = 69 Then
+        If KeyCode = Keys.E Then
             If Enterexit() Then
                 ' A successful save becomes the new restore point for Command1 and for a declined
                 ' save prompt.
@@ -328,7 +328,7 @@ L0:
             End If
         End If
 
-        If KeyCode = 70 Then
+        If KeyCode = Keys.F Then
             If MsgBox("是否确定还原本页面数据？", MsgBoxStyle.YesNo, "桥梁荷载试验分析系统——BLT") = MsgBoxResult.No Then Exit Sub
             RestoreZC()
             FormLoad()
@@ -462,7 +462,7 @@ L0:
     End Sub
 
     Private Sub Command1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command1.Click
-        HotKey(70)
+        HotKey(Keys.F)
     End Sub
 
     ''' <summary>

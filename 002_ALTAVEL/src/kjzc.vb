@@ -141,7 +141,7 @@ ERRORHANDLE:
     Private Sub HotKey(ByRef KeyCode As Integer)
         Dim I, K As Integer
         Dim help_filepath As String
-        If KeyCode = 70 Then
+        If KeyCode = Keys.F Then
             If MsgBox("是否确定还原本页面数据？", MsgBoxStyle.YesNo, "桥梁荷载试验分析系统——BLT") = vbNo Then Exit Sub
             Call RestoreZC()
             FormLoad()
@@ -201,7 +201,7 @@ ERRORHANDLE1:
         End If
         ' From here on, errors in the remaining key codes are silently skipped.
         On Error Resume Next
-        If KeyCode = 73 Then
+        If KeyCode = Keys.I Then
             is_Change_Data = True
             If ww = 5 Then
                 ' ww = 5 marks the grid as the target; only the grid handlers set it.
@@ -210,7 +210,7 @@ ERRORHANDLE1:
                 Text2.Text = ZCHGJYXX.RowCount
             End If
         End If
-        If KeyCode = 68 Then
+        If KeyCode = Keys.D Then
             is_Change_Data = True
             If ww = 5 Then
                 Call DelGridline(ZCHGJYXX)
@@ -218,7 +218,7 @@ ERRORHANDLE1:
                 Text2.Text = ZCHGJYXX.RowCount
             End If
         End If
-        If KeyCode = 69 Then
+        If KeyCode = Keys.E Then
             ' The backup becomes the new restore point only after validation passes.
             If Enterexit() Then
                 Call BackupZC()
@@ -394,7 +394,7 @@ ERRORHANDLE1:
     End Sub
 
     Private Sub Ok_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Ok.Click
-        HotKey(69)
+        HotKey(Keys.E)
     End Sub
 
     Private Sub CmdHELP_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmdHELP.Click
@@ -414,12 +414,12 @@ ERRORHANDLE1:
 
         If e.Control = True And e.KeyCode = Keys.Insert Then  '插入新行
             is_Change_Data = True
-            HotKey(73)
+            HotKey(Keys.I)
         End If
 
         If e.Control = True And e.KeyCode = Keys.Delete Then  '删除行
             is_Change_Data = True
-            HotKey(68)
+            HotKey(Keys.D)
         End If
 
         If e.KeyCode = Keys.F1 Then  '帮助
@@ -427,12 +427,12 @@ ERRORHANDLE1:
         End If
 
         If e.Control = True And e.KeyCode = Keys.E Then  '确定
-            HotKey(69)
+            HotKey(Keys.E)
         End If
 
         If e.KeyCode = Keys.I Then  '还原 
             is_Change_Data = True
-            HotKey(70)
+            HotKey(Keys.F)
         End If
         If e.Control = True And e.KeyCode = Keys.S Then  '空间支撑自动计算 
             HotKey(60)
@@ -530,7 +530,7 @@ ERRORHANDLE1:
     Private Sub kjzc_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         If is_Change_Data Then
             If MsgBox("是否保存截面信息当前所做的修改?", MsgBoxStyle.YesNo, "桥梁荷载试验分析系统——BLT") = vbYes Then
-                HotKey(69)
+                HotKey(Keys.E)
             End If
         End If
     End Sub
@@ -550,7 +550,7 @@ ERRORHANDLE1:
     End Sub
 
     Private Sub Command1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command1.Click
-        HotKey(70)
+        HotKey(Keys.F)
     End Sub
 
     ''' <summary>

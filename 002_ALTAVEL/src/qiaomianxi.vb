@@ -9,10 +9,10 @@ Public Class qiaomianxi
     Private WithEvents CmsPaste As New System.Windows.Forms.ToolStripMenuItem
     Dim col As Integer
     Private Sub CmdVarSecClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles CmdVarSec.Click
-        HotKey(86)
+        HotKey(Keys.V)
     End Sub
     Private Sub Command11Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command11.Click
-        HotKey(72)
+        HotKey(Keys.H)
     End Sub
     ''' <summary>
     ''' Checks the form and grid, rebuilds the deck part of JEOR, SXZ and QMXHLJM, then moves the
@@ -327,13 +327,13 @@ L0:
 
     End Function
     Private Sub Command3Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command3.Click
-        HotKey(69)
+        HotKey(Keys.E)
     End Sub
     Private Sub Command5Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command5.Click
         HotKey(Keys.F1)
     End Sub
     Private Sub Command9Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command9.Click
-        HotKey(67)
+        HotKey(Keys.C)
     End Sub
     ''' <summary>
     ''' Matches the grid rows to Text1. New rows get chained nodes, copy columns 3 to 7 from the
@@ -409,13 +409,13 @@ L0:
         End If
     End Sub
     ''' <summary>
-    ''' Yes goes through HotKey(69), which checks the data and backs it up. No restores the last
+    ''' Yes goes through HotKey(Keys.E), which checks the data and backs it up. No restores the last
     ''' backup.
     ''' </summary>
     Private Sub qiaomianxi_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         If is_Change_Data Then
             If MsgBox("是否保存桥面系信息当前所做的修改?", MsgBoxStyle.YesNo, "桥梁荷载试验分析系统——BLT") = MsgBoxResult.Yes Then
-                HotKey(69)
+                HotKey(Keys.E)
                 If is_Change_Data Then e.Cancel = True
             Else
                 RestoreEle()
@@ -440,31 +440,31 @@ L0:
         End If
         If e.KeyCode = Keys.B Then
             is_Change_Data = True
-            HotKey(86)
+            HotKey(Keys.V)
         End If
 
         If e.KeyCode = Keys.H Then
             is_Change_Data = True
-            HotKey(72)
+            HotKey(Keys.H)
         End If
 
         If e.KeyCode = Keys.J Then
-            HotKey(77)
+            HotKey(Keys.M)
         End If
         If e.KeyCode = Keys.F Then
             is_Change_Data = True
-            HotKey(67)
+            HotKey(Keys.C)
         End If
 
         If e.KeyCode = Keys.E Then HotKey(Keys.E)
-        If e.KeyCode = Keys.I Then HotKey(70)
+        If e.KeyCode = Keys.I Then HotKey(Keys.F)
         If e.Control = True And e.KeyCode = Keys.Insert Then
             is_Change_Data = True
-            HotKey(73)
+            HotKey(Keys.I)
         End If
         If e.Control = True And e.KeyCode = Keys.Delete Then
             is_Change_Data = True
-            HotKey(68)
+            HotKey(Keys.D)
         End If
         If e.KeyCode = Keys.F1 Then HotKey(Keys.F1)
         MainForm.is_Change_Data = Me.is_Change_Data
@@ -586,7 +586,7 @@ L0:
             Exit Sub
         End If
         On Error Resume Next
-        If KeyCode = 77 Then  '形成桥面系铰缝连接实体单元
+        If KeyCode = Keys.M Then  '形成桥面系铰缝连接实体单元
             ww = 1
             If Not Enterexit() Then Exit Sub
             num = FJED
@@ -600,7 +600,7 @@ L0:
                 MainForm.ShowFQMX()
             End If
             is_Change_Data = True
-        ElseIf KeyCode = 73 Then
+        ElseIf KeyCode = Keys.I Then
             ' Insert and delete act only when ww is 2, which a grid click or grid key sets. Text1
             ' is updated so the next Enterexit sees the new count.
             If ww = 2 Then
@@ -609,13 +609,13 @@ L0:
                 Text1.Text = CStr(danyuanxinxi.RowCount)
             End If
             Exit Sub
-        ElseIf KeyCode = 68 Then
+        ElseIf KeyCode = Keys.D Then
             If ww = 2 Then
                 READWRITE.DelGridline(danyuanxinxi)
                 Label1.Focus()
                 Text1.Text = CStr(danyuanxinxi.RowCount)
             End If
-        ElseIf KeyCode = 67 Then
+        ElseIf KeyCode = Keys.C Then
             ww = 1
             If Enterexit() Then
                 Dim tempfz As New Fuzhi '定义窗体
@@ -626,13 +626,13 @@ L0:
             Else
                 Exit Sub
             End If
-        ElseIf KeyCode = 72 Then
+        ElseIf KeyCode = Keys.H Then
             Dim temphbdy As New Hbdy
             temphbdy.ShowDialog()
             PictureNew = True
             PictureNewPM = True
             FormLoad()
-        ElseIf KeyCode = 86 Then
+        ElseIf KeyCode = Keys.V Then
             If Enterexit() Then
                 VarSection.MdiParent = MainForm
                 VarSection.Show()
@@ -641,7 +641,7 @@ L0:
             Else
                 Exit Sub
             End If
-        ElseIf KeyCode = 69 Then
+        ElseIf KeyCode = Keys.E Then
             ' A successful save renews the backup, so a later restore returns to this point.
             If Enterexit() Then
                 is_Change_Data = False
@@ -652,7 +652,7 @@ L0:
             Else
                 Exit Sub
             End If
-        ElseIf KeyCode = 70 Then
+        ElseIf KeyCode = Keys.F Then
             If MsgBox("是否确定还原本页面数据？", MsgBoxStyle.YesNo, "桥梁荷载试验分析系统——BLT") = MsgBoxResult.No Then Exit Sub
             RestoreEle()
             PictureNew = True
@@ -786,11 +786,11 @@ L0:
     End Sub
 
     Private Sub Command2Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command2.Click
-        HotKey(70)
+        HotKey(Keys.F)
     End Sub
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
-        HotKey(77)
+        HotKey(Keys.M)
     End Sub
 
 End Class

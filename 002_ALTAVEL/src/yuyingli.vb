@@ -299,11 +299,11 @@ L0:
         MainForm.UltraDockManager1.ControlPanes("结构立面").Close()
         MainForm.UltraDockManager1.ControlPanes("结构平面").Close()
         MainForm.UltraDockManager1.ControlPanes("截面2").Close()
-        ' Yes saves through HotKey(69), the E branch, which also shows a saved message. No calls
+        ' Yes saves through HotKey(Keys.E), the E branch, which also shows a saved message. No calls
         ' RestoreGJ. The close goes ahead either way.
         If is_Change_Data Then
             If MsgBox("是否保存钢筋信息当前所做的修改?", vbYesNo, "桥梁荷载试验分析系统——BLT") = vbYes Then
-                Call HotKey(69)
+                Call HotKey(Keys.E)
             Else
                 Call RestoreGJ()
             End If
@@ -328,7 +328,7 @@ L0:
     '**************************************************************************************************************
     Private Sub Command2Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command2.Click
         '**************************************************************************************************************
-        Call HotKey(67)
+        Call HotKey(Keys.C)
     End Sub
     Private Sub HotKey(ByVal KeyCode As Integer)
         '**************************************************************************************************************
@@ -698,11 +698,11 @@ L0:
     '**************************************************************************************************************
     Private Sub OkClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Ok.Click
         '**************************************************************************************************************
-        Call HotKey(69)
+        Call HotKey(Keys.E)
     End Sub
     '*****************************************************************************************************************
     Private Sub Command4Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command4.Click
-        Call HotKey(71)
+        Call HotKey(Keys.G)
     End Sub
     ''' <summary>
     ''' CellClick has already set col. Only columns 1..6 can be bulk-edited.
@@ -928,16 +928,16 @@ L0:
             Enterexit()
             MainForm.ReDraw()
         End If
-        If e.Control And e.KeyCode = Keys.Insert Then is_Change_Data = True : Call HotKey(73)
-        If e.Control And e.KeyCode = Keys.Delete Then is_Change_Data = True : Call HotKey(68)
+        If e.Control And e.KeyCode = Keys.Insert Then is_Change_Data = True : Call HotKey(Keys.I)
+        If e.Control And e.KeyCode = Keys.Delete Then is_Change_Data = True : Call HotKey(Keys.D)
         If e.Control And e.KeyCode = Keys.V Then is_Change_Data = True : e.Handled = True : Call CmsPasteDo()
-        If e.KeyCode = Keys.B Then is_Change_Data = True : Call HotKey(86)
-        If e.KeyCode = Keys.H Then is_Change_Data = True : Call HotKey(72)
-        If e.KeyCode = Keys.F Then is_Change_Data = True : Call HotKey(67)
-        If e.KeyCode = Keys.E Then Call HotKey(69)
-        If e.KeyCode = Keys.I Then Call HotKey(70)
-        If e.Control And e.KeyCode = Keys.Insert Then is_Change_Data = True : Call HotKey(73)
-        If e.Control And e.KeyCode = Keys.Delete Then is_Change_Data = True : Call HotKey(68)
+        If e.KeyCode = Keys.B Then is_Change_Data = True : Call HotKey(Keys.V)
+        If e.KeyCode = Keys.H Then is_Change_Data = True : Call HotKey(Keys.H)
+        If e.KeyCode = Keys.F Then is_Change_Data = True : Call HotKey(Keys.C)
+        If e.KeyCode = Keys.E Then Call HotKey(Keys.E)
+        If e.KeyCode = Keys.I Then Call HotKey(Keys.F)
+        If e.Control And e.KeyCode = Keys.Insert Then is_Change_Data = True : Call HotKey(Keys.I)
+        If e.Control And e.KeyCode = Keys.Delete Then is_Change_Data = True : Call HotKey(Keys.D)
         If e.KeyCode = Keys.F1 Then Call HotKey(Keys.F1)
         ' Mirrors the unsaved flag to MainForm.
         MainForm.is_Change_Data = is_Change_Data
@@ -951,7 +951,7 @@ L0:
     '*****************************************************************************************************************
     Private Sub Command1Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command1.Click
         '**********************************************************************************************************************************************************************************************************
-        Call HotKey(70)
+        Call HotKey(Keys.F)
     End Sub
     ''' <summary>
     ''' Resizes DAOXIAN2 to the typed count, which must be 2..99. Added rows copy the last existing
