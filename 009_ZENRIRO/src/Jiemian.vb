@@ -307,11 +307,11 @@ On Error Resume Next
         DRAWPicture.row1 = DRAWPicture.JieMianShow : Call DRAWPicture.SectionIni1(section1, 0, 1)
     End Sub
     Private Sub command1Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command1.Click
-        Call HotKey(67)
+        Call HotKey(Keys.C)
     End Sub
     Private Sub Command4Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command4.Click
         JieMianData.flag = False
-        Call HotKey(70)
+        Call HotKey(Keys.F)
     End Sub
     ''' <summary>
     ''' Commits the grid (Enterexit without the merge), levels the outline when the test below
@@ -415,7 +415,7 @@ On Error Resume Next
         Exit Sub
     End Sub
     Private Sub Command5Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command5.Click
-        Call HotKey(80)
+        Call HotKey(Keys.P)
     End Sub
     ''' <summary>
     ''' Replaces the shown section with a 6-point outline built by ChangeSSC from H (Text3), A
@@ -484,7 +484,7 @@ On Error Resume Next
     Private Sub jiemian_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         If is_Change_Data = True Then
             If MsgBox("是否保存截面信息当前所做的修改?", MsgBoxStyle.YesNo, DRAWPicture.TileName) = MsgBoxResult.Yes Then
-                Call HotKey(69)
+                Call HotKey(Keys.E)
             End If
         End If
     End Sub
@@ -565,7 +565,7 @@ On Error Resume Next
 
     End Sub
     Private Sub command7Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command7.Click
-        Call HotKey(112)
+        Call HotKey(Keys.F1)
     End Sub
     Private Function Enterexit(ByVal endyn As Boolean) As Boolean
         Dim i, j, k, jk, i11, js, pointCountDiff As Integer, zhi As Double, JBV0_B As Integer, ssch(,) As Double
@@ -743,7 +743,7 @@ On Error Resume Next
         Exit Function
     End Function
     Private Sub OkClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Ok.Click
-        Call HotKey(69)
+        Call HotKey(Keys.E)
 
     End Sub
     Private Sub Text1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Text1.KeyDown
@@ -827,8 +827,8 @@ On Error Resume Next
         On Error Resume Next
         ' Runs only after a key was pressed in the point grid, since biankuan_KeyDown sets WW = 1.
         ' Text7 and the section's count cell then follow the grid's new row count.
-        If KeyCode = 73 And DRAWPicture.WW = 1 Then Call DRAWPicture.AddGridline(biankuan) : Label1.Focus() : Text7.Text = biankuan.RowCount : jieman.Rows(DRAWPicture.JieMianShow - 1).Cells(1).Value = CInt(Text7.Text)
-        If KeyCode = 68 And DRAWPicture.WW = 1 Then Call DRAWPicture.DelGridline(biankuan) : Label1.Focus() : Text7.Text = biankuan.RowCount : jieman.Rows(DRAWPicture.JieMianShow - 1).Cells(1).Value = CInt(Text7.Text)
+        If KeyCode = Keys.I And DRAWPicture.WW = 1 Then Call DRAWPicture.AddGridline(biankuan) : Label1.Focus() : Text7.Text = biankuan.RowCount : jieman.Rows(DRAWPicture.JieMianShow - 1).Cells(1).Value = CInt(Text7.Text)
+        If KeyCode = Keys.D And DRAWPicture.WW = 1 Then Call DRAWPicture.DelGridline(biankuan) : Label1.Focus() : Text7.Text = biankuan.RowCount : jieman.Rows(DRAWPicture.JieMianShow - 1).Cells(1).Value = CInt(Text7.Text)
 
 
         If KeyCode = 20 Then
@@ -1170,14 +1170,14 @@ On Error Resume Next
         is_Change_Data = True
     End Sub
     Private Sub Command2Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command2.Click
-        Call HotKey(90)
+        Call HotKey(Keys.Z)
     End Sub
     Private Sub biankuan_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles biankuan.KeyDown
         DRAWPicture.WW = 1 : is_Change_Data = True
 
     End Sub
     Private Sub LGJMClick(ByVal sender As Object, ByVal e As System.EventArgs)
-        Call HotKey(82)
+        Call HotKey(Keys.R)
     End Sub
     Private WithEvents CmsCopy As New ToolStripMenuItem
     Private WithEvents CmsPaste As New ToolStripMenuItem
@@ -1214,7 +1214,7 @@ On Error Resume Next
     Dim JMJBV0 As Integer
     Dim JMJVS() As Integer
     ''' <summary>
-    ''' The snapshot for HotKey(90) is taken here, before FormLoad or any edit.
+    ''' The snapshot for HotKey(Keys.Z) is taken here, before FormLoad or any edit.
     ''' </summary>
     Private Sub Jiemian_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim i, j As Integer
@@ -1351,19 +1351,19 @@ On Error Resume Next
 
             HotKey(20)
         End If
-        If e.KeyCode = Keys.E Then HotKey(69)       '确定
-        If e.KeyCode = Keys.R Then HotKey(80)
-        If e.KeyCode = Keys.F1 Then HotKey(112)
-        If e.KeyCode = Keys.F Then HotKey(70)
-        If e.KeyCode = Keys.J Then HotKey(74)
-        If e.KeyCode = Keys.L Then HotKey(82)
-        If e.KeyCode = Keys.T Then HotKey(67)
-        If e.KeyCode = Keys.Z Then HotKey(90)
+        If e.KeyCode = Keys.E Then HotKey(Keys.E)       '确定
+        If e.KeyCode = Keys.R Then HotKey(Keys.P)
+        If e.KeyCode = Keys.F1 Then HotKey(Keys.F1)
+        If e.KeyCode = Keys.F Then HotKey(Keys.F)
+        If e.KeyCode = Keys.J Then HotKey(Keys.J)
+        If e.KeyCode = Keys.L Then HotKey(Keys.R)
+        If e.KeyCode = Keys.T Then HotKey(Keys.C)
+        If e.KeyCode = Keys.Z Then HotKey(Keys.Z)
         If e.Control And e.KeyCode = Keys.Insert Then
-            HotKey(73)
+            HotKey(Keys.I)
         End If
         If e.Control And e.KeyCode = Keys.Delete Then
-            HotKey(68)
+            HotKey(Keys.D)
         End If
 
 

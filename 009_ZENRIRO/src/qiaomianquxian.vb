@@ -183,11 +183,11 @@ Err1:
     End Function
 	
     Private Sub command1Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command1.Click
-        Call HotKey(69)
+        Call HotKey(Keys.E)
 	End Sub
 	
     Private Sub Command3Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command3.Click
-        Call HotKey(112)
+        Call HotKey(Keys.F1)
     End Sub
 	
     Private Sub FormLoad()
