@@ -394,5 +394,28 @@ namespace BRD.Tests
             FormHelper.Field<TextBox>(through, "txtHeight").Text = "12";
             Assert.Equal(new[] { 60f, 5f, 12f }, new[] { "brdLength", "brdStartPos", "spanHeight" }.Select(f => FormHelper.Field<float>(through, f)));
         }
+
+        /// <summary>
+        /// A control that draws over ShapeEx after its paint draws on the same paint Graphics.
+        /// </summary>
+        [Fact]
+        public void ShapeEx_LeavesThePaintGraphicsToTheControlDrawingAfterIt()
+        {
+            using (System.Drawing.Bitmap bmp = new System.Drawing.Bitmap(40, 30))
+            using (MarkedShape shape = new MarkedShape { Size = new System.Drawing.Size(40, 30), ReSizeble = true })
+            {
+                shape.DrawToBitmap(bmp, new System.Drawing.Rectangle(0, 0, 40, 30));
+                Assert.Equal(System.Drawing.Color.Red.ToArgb(), bmp.GetPixel(20, 15).ToArgb());
+            }
+        }
+
+        private class MarkedShape : WindowsExtendedControls.ShapeEx
+        {
+            protected override void OnPaint(PaintEventArgs pe)
+            {
+                base.OnPaint(pe);
+                pe.Graphics.FillRectangle(System.Drawing.Brushes.Red, 18, 13, 4, 4);
+            }
+        }
     }
 }

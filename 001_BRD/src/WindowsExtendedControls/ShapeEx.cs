@@ -276,12 +276,6 @@ namespace WindowsExtendedControls
 			{
 				throw ex;
 			}
-			finally
-			{
-				// The Graphics passed in comes from PaintEventArgs and is disposed here, after the
-				// outline and handles are both drawn.
-				graphics.Dispose();
-			}
 		}
 		/// <summary>
 		/// Returns the four corners of an axis-aligned rectangle clockwise from (x,y), used as the
