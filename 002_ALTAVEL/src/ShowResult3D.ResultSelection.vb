@@ -285,7 +285,7 @@ L3:         sline = sf.ReadLine
                 pts = New Geometry.Point3D(Convert.ToSingle(BeijingjuStr(14)), Convert.ToSingle(BeijingjuStr(15)), Convert.ToSingle(BeijingjuStr(16)))
                 curElement.AddNodeValue(Idd, pts)
             End If
-            If k <= 2 And sline <> Nothing Then GoTo L3
+            If k <= 2 And sline IsNot Nothing Then GoTo L3
         End If
 
 l1:     If read1start = True Then GoTo l0
@@ -307,8 +307,8 @@ l1:     If read1start = True Then GoTo l0
         On Error GoTo 90
 
 l0:     sline = sf.ReadLine()
-        ' A line equal to Nothing ends the scan, and an empty line compares the same way.
-        If (sline = Nothing) Then GoTo l1
+        ' The end of the file ends the scan.
+        If (sline Is Nothing) Then GoTo l1
         If sline.Contains("E L E M E N T   G R O U P ........................... =") Then
             ' The group id is taken from up to 9 characters starting one past the position kNstr
             ' returns for "=".

@@ -265,4 +265,27 @@ Public Class ResultTests
             drv.Dispose()
         End Try
     End Sub
+
+    ' The window's own readers read past blank lines: the nodal block (NodesReadOUTFile), blank
+    ' lines around its heading, gives the four nodes of the grillage with their coordinates, and
+    ' the element group (ReadSolidserie), after blank lines, is found.
+    <Fact>
+    Public Sub ResultWindowReadersReadPastBlankLines()
+        Dim file = Path.Combine(AnalysisTests.NewDir(), "bridge.out")
+        WriteBeamResult(file)
+        ALTAVEL.Assistance.curElement = New openglFramework.Bridge3DShow
+        Dim drv As New DialogDriver, r As New ALTAVEL.ShowResult3D
+        Try
+            GetType(ALTAVEL.ShowResult3D).GetMethod("NodesReadOUTFile", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(r, {file})
+            Dim nodes = ALTAVEL.Assistance.curElement.NodeList
+            Assert.Equal(4, nodes.Count)
+            Assert.Equal({10.0!, 1.0!}, {nodes(3).PosOrigin.x, nodes(4).PosOrigin.y})
+            GetType(ALTAVEL.ShowResult3D).GetMethod("ReadSolidserie", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(r, {file})
+            Assert.Equal({1}, ALTAVEL.Assistance.curElement.SeriesList.Keys)
+            Assert.Empty(drv.Messages)
+        Finally
+            r.Dispose()
+            drv.Dispose()
+        End Try
+    End Sub
 End Class
