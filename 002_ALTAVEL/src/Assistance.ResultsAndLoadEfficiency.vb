@@ -465,6 +465,9 @@ Partial Module Assistance
             If WRITEDATAGQJS_GDA(NFILE, 1) Then
                 FileClose(NFILE)
                 If Not RunGQJS(FileStr) Then Exit Function
+            Else
+                FileClose(NFILE)
+                Exit Function
             End If
             FileClose(NFILE)
             SJHHZ_YXX_CAL = True

@@ -307,6 +307,21 @@ Public Class ModelElementsLoadsTests
         Assert.True(File.Exists(Path.Combine(dir, "GQJSD1.INP")))
     End Sub
 
+    ' 效率计算 on the layout (Button10) with a span of 1000 m (计算跨径, as 定义设计荷载 takes it):
+    ' the engine input refuses the span, and the calculation stops there.
+    <Fact>
+    Public Sub LoadEfficiencyStopsWhenTheEngineInputIsRefused()
+        Dim h = PlaceVehicle()
+        ALTAVEL.READWRITE.WritePrivateFileString("Compatibility", "WINHR_DATA", dir & "\", dir & "\ElmeBex.bmp")
+        ALTAVEL.mainprog.CJSKJ = 1000
+        Try
+            Press(h.Button10)
+            Assert.Equal({"计算跨径有误，不能大于999米！", "计算有误！"}, Said())
+        Finally
+            ALTAVEL.mainprog.CJSKJ = 0   ' no new project clears it
+        End Try
+    End Sub
+
     ' 测点布置 (Cedianbz): two displacement points for case 1, the second moved to station 5;
     ' 确定 (Command3) checks that they lie on the structure and stores them.
     <Fact>
