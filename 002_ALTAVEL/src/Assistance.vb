@@ -617,7 +617,7 @@ L0:     Beep()
                         emptyCount = emptyCount + 1
                     End If
                     ' Node rows are read only after the second blank line following the heading. A
-                    ' third blank line ends the block.
+                    ' third blank line ends the block, and din is left open for the elements too.
                     If emptyCount = 2 And jiedian <> "" Then
                         If jiedian.Contains("ELEMENT") Then
                             ' This path leaves din open. ReadEleandNodeinfor_OS goes on to read
@@ -637,7 +637,6 @@ L0:     Beep()
             End If
             item = curElement.NodeList.Count
         Loop While JD1
-        din.Close()
         Return True
 L0:     MessageBox.Show("节点坐标有误！", "结果查询模块")
         IsReadsucc = False

@@ -70,6 +70,25 @@ Public Class ResultTests
         End Try
     End Sub
 
+    ' An OpenSees result (BLTS) of a model with no truss or solid, such as a grillage: the script
+    ' writes no element heading, so the blank line before the step count ends the node block, and
+    ' the elements are read on from the same file.
+    <Fact>
+    Public Sub NodeBlockEndedByABlankLineLeavesTheFileToTheElements()
+        Dim out = Project(AnalysisTests.NewDir())
+        AnalysisTests.WriteBrickResult(out)
+        Dim w = IO.File.ReadAllLines(out).ToList()
+        w.RemoveRange(w.FindIndex(Function(l) l.StartsWith("ELEMENT")), 3)
+        IO.File.WriteAllLines(out, w)
+        Using drv As New DialogDriver
+            ALTAVEL.Assistance.Initialhcl()
+            ALTAVEL.Assistance.ReadEleandNodeinfor_OS()
+            Assert.Equal(8, ALTAVEL.Assistance.curElement.NodeList.Count)
+            Assert.Empty(drv.Messages)
+            Assert.True(ALTAVEL.Assistance.IsReadsucc)
+        End Using
+    End Sub
+
     ' The window shown: its 3D view, laid out after it was made, draws the model over its whole
     ' area (MidnightBlue around it), none of it left undrawn.
     <Fact>
