@@ -96,8 +96,8 @@ a1:
                 KJLGXXD(KJLGJM, 2) = 0.5 * (Area(0) + Area(1))
                 KJLGXXD(KJLGJM, 3) = 0.5 * (iYY(0) + iYY(1))
                 KJLGXXD(KJLGJM, 4) = 0.5 * (iZZ(0) + iZZ(1))
-                ' This sum uses only the start-section values held in index 1.
-                KJLGXXD(KJLGJM, 5) = iZZ(1) + iYY(1)
+                ' The torsion constant is the sum of the two mean inertias, over both end sections.
+                KJLGXXD(KJLGJM, 5) = KJLGXXD(KJLGJM, 3) + KJLGXXD(KJLGJM, 4)
                 KJLGXXD(KJLGJM, 6) = SEG(JEOR(i, 5), 3)
                 If i > JED Then
                     KJLGXXD(KJLGJM, 7) = 0

@@ -169,8 +169,8 @@ Partial Module DrawDXF
             KJLGXXD(zjd.ID, 3) = (Drawpicture.IYY(0) + Drawpicture.IYY(1)) * 0.5
             KJLGXXD(zjd.ID, 4) = (Drawpicture.IZZ(0) + Drawpicture.IZZ(1)) * 0.5
             If jd = 0 Then
-                ' This uses the start section's IZZ + IYY from slot 1, not the averaged value.
-                KJLGXXD(zjd.ID, 5) = Drawpicture.IZZ(1) + Drawpicture.IYY(1)
+                ' The sum of the two mean inertias, over both end sections.
+                KJLGXXD(zjd.ID, 5) = KJLGXXD(zjd.ID, 3) + KJLGXXD(zjd.ID, 4)
             Else
                 If zjd.StNe > JED Then
                     If Not JM_cal.TryGetValue(JEOR(zjd.StNe, 3), I) Then I = KangNiuJiSuan(zjd.StNe, wg, jd, cc, bl, dl, zjd.ID)
@@ -328,7 +328,7 @@ Partial Module DrawDXF
                 KJLGXXD(KJLGJM, 3) = (Drawpicture.IYY(0) + Drawpicture.IYY(1)) * 0.5
                 KJLGXXD(KJLGJM, 4) = (Drawpicture.IZZ(0) + Drawpicture.IZZ(1)) * 0.5
                 If jd = 0 Then
-                    KJLGXXD(KJLGJM, 5) = Drawpicture.IZZ(1) + Drawpicture.IYY(1)
+                    KJLGXXD(KJLGJM, 5) = KJLGXXD(KJLGJM, 3) + KJLGXXD(KJLGJM, 4)
                 Else
                     If I = 0.0 Then
                         MsgBox(KJLGJM & "号截面抗扭计算有误！", , Drawpicture.TileName)

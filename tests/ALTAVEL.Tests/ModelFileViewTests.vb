@@ -529,6 +529,29 @@ Public Class ModelFileViewTests
         Assert.Equal(0.4!, ALTAVEL.mainprog.KJLGXXD(1, 2), 3)
     End Sub
 
+    ' A tapered member, from the 0.2 m wall of section 1 to a 0.4 m one in section 2: its
+    ' torsion constant is the sum of its mean inertias, 0.1347 and 0.2773 averaged to 0.206.
+    <Fact>
+    Public Sub TaperedBeamTorsionTakesBothEnds()
+        NewProject("bridge")
+        ReDim ALTAVEL.mainprog.SSC(3, 4)
+        Dim ssc = ALTAVEL.mainprog.SSC
+        ssc(1, 1) = 0 : ssc(2, 1) = 0 : ssc(3, 1) = 0.2!
+        ssc(1, 2) = 2 : ssc(2, 2) = 0 : ssc(3, 2) = -11
+        ssc(1, 3) = 0 : ssc(2, 3) = 0 : ssc(3, 3) = 0.4!
+        ssc(1, 4) = 2 : ssc(2, 4) = 0 : ssc(3, 4) = -11
+        ALTAVEL.mainprog.JS0 = 2 : ALTAVEL.mainprog.JBV0 = 4
+        ReDim ALTAVEL.mainprog.JVS(2)
+        ALTAVEL.mainprog.JVS(1) = 2 : ALTAVEL.mainprog.JVS(2) = 2
+        ALTAVEL.mainprog.JEOR(1, 4) = 2
+        f.ShowLGjmcs()
+        Dim b = ALTAVEL.My.MyProject.Forms.BeamEle_cal
+        Activate(b)
+        Raise(b.Lgjmcs, "OnClick")
+        Assert.Equal(0.6!, ALTAVEL.mainprog.KJLGXXD(1, 2), 3)
+        Assert.Equal(0.206!, ALTAVEL.mainprog.KJLGXXD(1, 5), 3)
+    End Sub
+
     ' 折板简化 (ZebanJH, Button1 of Jiemian): a wall section of two butting collinear plates (1 m
     ' x 0.2 m and 2 m x 0.5 m) is simplified into a new section of one 3 m plate whose thickness
     ' is the length-weighted 0.4 m.

@@ -39,6 +39,26 @@ Public Class SectionTests
             End Sub)
     End Sub
 
+    ' Grid member properties (LGXSECTION, segments not divided): a member tapering from a 0.2 m
+    ' wall (section 1) to a 0.4 m one (section 2) takes the torsion constant of its mean
+    ' inertias, 0.1347 and 0.2773 averaged to 0.206.
+    <Fact>
+    Public Sub TaperedGridMemberTorsionTakesBothEnds()
+        UiThread.Run(
+            Sub()
+                READWRITE.JS0 = 2 : READWRITE.JBV0 = 4 : READWRITE.JVS = {0, 2, 2}
+                READWRITE.SSC = New Double(3, 4) {}
+                READWRITE.SSC(1, 2) = 2 : READWRITE.SSC(3, 1) = 0.2 : READWRITE.SSC(3, 2) = -11
+                READWRITE.SSC(1, 4) = 2 : READWRITE.SSC(3, 3) = 0.4 : READWRITE.SSC(3, 4) = -11
+                READWRITE.JED = 1 : READWRITE.FJED = 0 : READWRITE.QMXHXFDSHU = 1
+                READWRITE.JEOR = New Integer(1, 6) {} : READWRITE.SEG = New Double(1, 5) {}
+                READWRITE.JEOR(1, 3) = 1 : READWRITE.JEOR(1, 4) = 2 : READWRITE.JEOR(1, 5) = 1
+                Assert.True(DrawDXF.LGXSECTION(1, 0, 0, 0, 0, 0))
+                Assert.Equal(0.6, READWRITE.KJLGXXD(1, 2), 3)
+                Assert.Equal(0.206, READWRITE.KJLGXXD(1, 5), 3)
+            End Sub)
+    End Sub
+
     Private Shared Function Run(ByVal f As Jiemian, ByVal name As String, ByVal ParamArray args() As Object) As Object
         Return f.GetType().GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, args)
     End Function
