@@ -314,7 +314,7 @@ Module DefSpectral
         ' RMB 2009 spectrum parameters
         Public Property chnHW89() As chnHW89
             Get
-                Return _chnHW89
+                Return _chnHW89Spectr
             End Get
             Set(ByVal value As chnHW89)
                 _chnHW89Spectr = value

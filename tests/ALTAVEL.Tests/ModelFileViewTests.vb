@@ -295,6 +295,24 @@ Public Class ModelFileViewTests
         File.WriteAllLines(dir & "/" & name, File.ReadAllLines(dir & "/Data/BLTSAVEBAK.BLT").Skip(1))
     End Sub
 
+    ' Each spectrum (DefSpectral.Spectr) keeps its own code-spectrum factors: the backup writer
+    ' puts the site type of each curve, 1 and 3, in the file.
+    <Fact>
+    Public Sub SpectraKeepTheirOwnSiteTypes()
+        NewProject("bridge")
+        Try
+            For Each soil In {1, 3}
+                Dim c As New ALTAVEL.chnHW89 With {.TypSoil = soil}
+                ALTAVEL.DefSpectral.storePuDat.Add(New ALTAVEL.DefSpectral.Spectr With {.chnHW89 = c})
+            Next
+            ALTAVEL.READWRITE.SAVEBAK()
+            Dim sites = File.ReadAllLines(dir & "/Data/BLTSAVEBAK.BLT").Where(Function(l) l.Contains("场地类型")).Select(Function(l) l.Trim())
+            Assert.Equal({"1    场地类型", "3    场地类型"}, sites)
+        Finally
+            ALTAVEL.DefSpectral.storePuDat.Clear()
+        End Try
+    End Sub
+
     ' 预览打开: the Explorer lists the .BLT files of the folder chosen in its tree, and a click on
     ' one (arrow key in the list, Fileclick) reads that model for the preview.
     <Fact>
