@@ -1439,7 +1439,7 @@ checked:
             temp(i) = a(i)
         Next i
         If b <= nsize Then
-            ReDim a(nsize + 1)
+            ReDim a(nsize - 1)
             For i = 1 To b - 1
                 a(i) = temp(i)
             Next i
@@ -1457,7 +1457,7 @@ checked:
             temp(i) = a(i)
         Next i
         If b <= nsize Then
-            ReDim a(nsize + 1)
+            ReDim a(nsize - 1)
             For i = 1 To b - 1
                 a(i) = temp(i)
             Next i
@@ -1593,7 +1593,7 @@ checked:
                     tem(i, j) = a(i, j)
                 Next j
             Next i
-            ReDim a(nsize1 + 1, nsize2)
+            ReDim a(nsize1 - 1, nsize2)
             For i = 1 To b - 1
                 For j = 1 To nsize2
                     a(i, j) = tem(i, j)
@@ -1618,7 +1618,7 @@ checked:
                     tem(i, j) = a(i, j)
                 Next j
             Next i
-            ReDim a(nsize1 + 1, nsize2)
+            ReDim a(nsize1 - 1, nsize2)
             For i = 1 To b - 1
                 For j = 1 To nsize2
                     a(i, j) = tem(i, j)

@@ -365,6 +365,23 @@ Public Class ModelElementsLoadsTests
         Assert.Equal(2, c.CDBZXXB.RowCount)
     End Sub
 
+    ' 删除 (Del_Btn) on the first of the three recommended cases: the per-case arrays drop that
+    ' case with its grid row, two cases left in each.
+    <Fact>
+    Public Sub DeletedCaseRowShrinksThePerCaseArrays()
+        NewProject()
+        CutDeck("4", "2.5")
+        Dim g = Open(Of ALTAVEL.GkDef)("定义工况")
+        g.ComboBox2.SelectedIndex = 0
+        Press(g.Button1)
+        Press(g.Command3)
+        g.GKDY.CurrentCell = g.GKDY.Rows(0).Cells(1)
+        ClickCell(g.GKDY, 1, 0)
+        Press(g.Del_Btn)
+        Assert.Equal(2, g.GKDY.RowCount)
+        Assert.Equal({2, 2, 2, 2}, {UBound(ALTAVEL.Assistance.QCLS), UBound(ALTAVEL.mainprog.JZZLS), UBound(ALTAVEL.Assistance.HHZXL, 1), UBound(ALTAVEL.Assistance.SJHZZR, 1)})
+    End Sub
+
     ' A point of case 2 turned to 应力 in the grid is that point (global 2): case 1's point
     ' keeps its type 位移.
     <Fact>
