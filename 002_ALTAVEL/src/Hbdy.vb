@@ -79,9 +79,9 @@ Partial Public Class Hbdy
         For K = 1 To JED
             For I = 0 To 1
                 If K >= L2 Then
-                    ' Negative entries inside the merged range keep their own row instead of being
-                    ' shifted.
-                    If SHU(K, 0) < 0 And K < L3 Then
+                    ' A negative entry on the merged element itself keeps its own row instead of
+                    ' being shifted.
+                    If SHU(K, 0) < 0 And K = L2 Then
                         QMXHLJM(K, I) = SHU(K, I)
                     Else
                         QMXHLJM(K, I) = SHU(K + LD, I)

@@ -484,6 +484,28 @@ Public Class ModelElementsLoadsTests
         Assert.Equal("3", q.Text1.Text)
     End Sub
 
+    ' Elements 1 to 3 merged, element 2 with tie beam -1 and element 4 with tie beam 1: element
+    ' 4, now element 2, keeps its tie beam.
+    <Fact>
+    Public Sub ElementMergeMovesTheTieBeamOfTheNextElement()
+        NewProject()
+        Dim q = CutDeck("4", "2.5")
+        q.danyuanxinxi.Rows(1).Cells(8).Value = "-1"
+        q.danyuanxinxi.Rows(3).Cells(8).Value = "1"
+        Press(q.Command3)
+        drv.Messages.Clear()
+        drv.Answer(Of ALTAVEL.Hbdy)(
+            Sub(h)
+                h.Text2.Text = "3"
+                h.Command1.PerformClick()
+            End Sub)
+        Press(q.Command11)
+        Assert.True(drv.Done)
+        Assert.Empty(Said())
+        Assert.Equal(2, ALTAVEL.mainprog.JED)
+        Assert.Equal({0, 1}, {ALTAVEL.mainprog.QMXHLJM(1, 0), ALTAVEL.mainprog.QMXHLJM(2, 0)})
+    End Sub
+
     ' Column edit on the deck grid (XGL, a double click in the length column): lengths of
     ' elements 1 to 4 are filled from 2 m rising by 1 m; 保存 takes a 14 m deck.
     <Fact>
