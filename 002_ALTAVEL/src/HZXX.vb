@@ -145,7 +145,8 @@ On Error GoTo LE
             A1 = CInt(Text3.Text)
             ' The first dimension is 100, matching the 0 to 100 limit on each load count checked
             ' above. Row and case indices start at 1.
-            ReDim JZZLS(A1), QCHZS(A1), JBHZZS(A1), JBHZXXD(100, 4, A1), JZZLXXI(100, A1), JZZLXXD(100, 3, A1), QCHZXXI(100, 2, A1), QCHZXXD(100, 2, A1), HZGKXXS(A1), JTST(A1, 4)
+            ReDim JZZLS(A1), QCHZS(A1), JBHZZS(A1), JBHZXXD(100, 4, A1), JZZLXXI(100, A1), JZZLXXD(100, 3, A1), QCHZXXI(100, 2, A1), QCHZXXD(100, 2, A1), JTST(A1, 4)
+            ReDim Preserve HZGKXXS(A1)
             For X = 1 To HZGKZS
                 JZZLS(X) = ZB(X)
                 QCHZS(X) = ZS(X)
