@@ -154,7 +154,7 @@ Public Class JfQyBz
         BZYDS_xy(0, 0) = JfqyXXB.Item(2, ijf).Value
         BZYDS_xy(0, 1) = LiMianZuoBiao_Z(LXJH, BZYDS_xy(0, 0)) + JfqyXXB.Item(6, ijf).Value
         BZYDS_xy(1, 0) = JfqyXXB.Item(3, ijf).Value
-        BZYDS_xy(1, 1) = LiMianZuoBiao_Z(LXJH, BZYDS_xy(0, 0)) + JfqyXXB.Item(7, ijf).Value
+        BZYDS_xy(1, 1) = LiMianZuoBiao_Z(LXJH, BZYDS_xy(1, 0)) + JfqyXXB.Item(7, ijf).Value
         drawHDM(Qmax, row1, col2, Mi)
 
         BZYDS_xy(2, 0) = JfqyXXB.Item(4, ijf).Value

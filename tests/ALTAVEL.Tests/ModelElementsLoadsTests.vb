@@ -810,6 +810,28 @@ Public Class ModelElementsLoadsTests
         Assert.Equal(1, ALTAVEL.mainprog.JFQYZS)
         Assert.Equal({2.0!, 8.0!}, {CSng(ALTAVEL.mainprog.JFQYXXD(1, 0)), CSng(ALTAVEL.mainprog.JFQYXXD(1, 1))})
     End Sub
+
+    ' 积分区域 on a deck whose grade line rises 0.1 through station 5 (the region's midpoint,
+    ' which stays on the deck): the region drawn from station 2 to 8 ends 0.3 below and 0.3
+    ' above the midpoint's elevation, each end at its own station.
+    <Fact>
+    Public Sub IntegrationRegionEndsFollowTheGradeLine()
+        NewProject()
+        Dim lx = ALTAVEL.mainprog.LXJH
+        Dim z = lx.zgc(1)
+        lx.zgc(1) = z + 0.1! * (lx.xzh(1) - 5) : lx.zgc(2) = z + 0.1! * (lx.xzh(2) - 5)
+        Dim j = Open(Of ALTAVEL.JfQyBz)("积分区域")
+        j.Text1.Text = "1"
+        Key(j.Text1, Keys.Enter)
+        j.JfqyXXB.Rows(0).Cells(2).Value = "2"
+        j.JfqyXXB.Rows(0).Cells(3).Value = "8"
+        Press(j.Command3)
+        Assert.True(j.JFChange(0))
+        Dim e = ALTAVEL.mainprog.BZYDS_xy
+        Assert.Equal({2.0!, 8.0!}, {e(0, 0), e(1, 0)})
+        Assert.Equal(z - 0.3!, e(0, 1), 3)
+        Assert.Equal(z + 0.3!, e(1, 1), 3)
+    End Sub
 End Class
 
 ''' <summary>
