@@ -713,6 +713,7 @@ a1:         For i = 1 To mainprog.QCLXZS '循环次数
                                 Else
                                     YZZZX = Int(k / Assistance.QCLS(mainprog.HZGK)) + 1
                                 End If
+                                If af = 20 Then af = YZZZX + 1
                                 For j = 1 To YZZZX
                                     If CXDY >= BMJSDZX Then
                                         If ZWSX(j) > BMJSDZX Then cj = j

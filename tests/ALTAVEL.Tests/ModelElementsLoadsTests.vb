@@ -195,6 +195,36 @@ Public Class ModelElementsLoadsTests
         Assert.Equal(4.5!, CSng(ALTAVEL.mainprog.QCHZXXD(1, 1, 1)))
     End Sub
 
+    ' 智能布车 向前, no median (QJJS2), behind the GQJS run that the dongle check refuses: the
+    ' influence line and the design value are set as SYhzjs leaves them, the peak positions as
+    ' ZWPX does. One vehicle a row: two give exactly the band's top (1.0) on both sides of the
+    ' case's section, and no peak from row 3 to 19 lies beyond it; the refined layout keeps the
+    ' second vehicle and adds one at the next row's peak (3), where the line is 0.95: in the band.
+    <Fact>
+    Public Sub PeakPlacementForwardFallsBackToTheNextRow()
+        Dim h = PlaceVehicle()
+        Dim flags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic
+        Dim d = ALTAVEL.mainprog.QCLXD
+        Dim bm = (ALTAVEL.mainprog.SXZ(1, 5) + ALTAVEL.mainprog.SXZ(1, 6)) / 2
+        Dim z(20) As Single
+        For r = 3 To 19 : z(r) = bm - 30 : Next
+        z(1) = bm - 12 : z(2) = bm + 2 : z(20) = bm + 20
+        GetType(ALTAVEL.HZ).GetField("ZWSX", flags).SetValue(h, z)
+        GetType(ALTAVEL.HZ).GetField("J1", flags).SetValue(h, 4)
+        ALTAVEL.mainprog.xbj1 = {0, bm - 100, bm - 20, bm - 15, bm + 100}
+        ALTAVEL.mainprog.ybj1 = {0, 0.95!, 0.95!, 1, 1}
+        ALTAVEL.Assistance.QCLS(1) = 1
+        ALTAVEL.Assistance.SJHZLXS = 1
+        ALTAVEL.Assistance.SJHZZ(1, 1) = 2 * (d(1, 2) + d(1, 4) + d(1, 6) + d(1, 8) + d(1, 10))
+        h.ComboBox1.Text = "向前" : h.TextBox1.Text = "0.95" : h.TextBox2.Text = "1"
+        GetType(ALTAVEL.HZ).GetMethod("QJJS2", flags).Invoke(h, Nothing)
+        ALTAVEL.Assistance.SJHZLXS = 0
+        Dim qcc = d(1, 3) + d(1, 5) + d(1, 7) + d(1, 9)
+        Assert.Empty(Said())
+        Assert.Equal(2, ALTAVEL.mainprog.QCHZS(1))
+        Assert.Equal({z(2) + qcc, z(3) + qcc}, {ALTAVEL.mainprog.QCHZXXD(1, 1, 1), ALTAVEL.mainprog.QCHZXXD(2, 1, 1)})
+    End Sub
+
     ' 复制 on the layout (Copy): the vehicle is copied after itself, moved 10 m along the
     ' bridge; 保存 takes both.
     <Fact>
