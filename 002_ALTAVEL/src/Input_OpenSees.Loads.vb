@@ -180,9 +180,9 @@ Partial Module Input_OpenSees
 
             For Potn = 0 To ZhenXingNumber - 1
                 ' The same positive-eigenvalue check guards each mode's output at run time. Potn
-                ' is passed as a zero-based mode index.
+                ' indexes the zero-based eigenvalue list, and the mode number passed is Potn + 1.
                 PrintLine(f, " if {[lindex $eigens " & Potn & " ] > 0 } { ")
-                output_disp(f, XYZ_Ele.node, ndm, ndf, Potn, JSFANGAN, outputfilename)
+                output_disp(f, XYZ_Ele.node, ndm, ndf, Potn + 1, JSFANGAN, outputfilename)
                 '=======================================================
 
                 PrintLine(f, "}")

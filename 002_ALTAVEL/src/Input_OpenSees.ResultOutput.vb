@@ -17,8 +17,8 @@ Partial Module Input_OpenSees
         Else
             PrintLine(f, "incr kkk")
             ' kkk is a counter in the generated script and is raised once per call, so mode
-            ' numbers follow call order. CS must already hold the frequency at index stage.
-            PrintLine(f, "puts $fileId ""M O D E  S H A P E  N O .   $kkk                                                       (FREQUENCY =$CS(" & stage & "))""")
+            ' numbers follow call order. CS must already hold the frequency at index stage - 1.
+            PrintLine(f, "puts $fileId ""M O D E  S H A P E  N O .   $kkk                                                       (FREQUENCY =$CS(" & stage - 1 & "))""")
         End If
         PrintLine(f, "set dofTag1 1;")
         PrintLine(f, "set dofTag2 2;")

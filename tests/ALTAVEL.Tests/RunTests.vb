@@ -200,6 +200,21 @@ Public Class RunTests
         Assert.Contains("set eleNumEnd " & beams & " ;", tcl)
     End Sub
 
+    ' The OpenSees input of a modal run (计算 with OpenSees, 模态 with three modes): the shapes of
+    ' modes 1 to 3 are printed (OpenSees numbers eigenvectors from 1), each with its own frequency.
+    <Fact>
+    Public Sub OpenSeesModalInputPrintsEveryModeShape()
+        BeamModel()
+        ALTAVEL.mainprog.JSFANGAN = 1
+        ALTAVEL.mainprog.ZhenXingNumber = 3
+        Using k As New ALTAVEL.Kongzhi
+            k.OPENSEESCAL()
+        End Using
+        Dim tcl = File.ReadAllText(Directory.GetFiles(dir, "*.tcl").Single())
+        Dim shapes = Text.RegularExpressions.Regex.Matches(tcl, "\(FREQUENCY =\$CS\((\d+)\)\)""[^\[]*\[nodeEigenvector \$i (\d+) ").Cast(Of Text.RegularExpressions.Match).Select(Function(m) m.Groups(1).Value & ":" & m.Groups(2).Value)
+        Assert.Equal({"0:1", "1:2", "2:3"}, shapes)
+    End Sub
+
     ' 新建 through Newprogram, then the deck cut into ten 1 m elements on 桥面系单元 (11 nodes:
     ' the frequency needs 10 or more).
     Private Sub TenElementDeck()
