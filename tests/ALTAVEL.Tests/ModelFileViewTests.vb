@@ -259,6 +259,18 @@ Public Class ModelFileViewTests
         Assert.NotEqual(bar, f.UltraToolbarsManager1.Toolbars(0).Visible)
     End Sub
 
+    ' A right-click in the middle of the elevation, inside the new model's deck element, selects
+    ' it and the status line names its nodes and end midpoints.
+    <Fact>
+    Public Sub RightClickOnElementShowsItInTheStatusLine()
+        NewProject("bridge")
+        Dim p = f.Picture1
+        Snapshot(p)
+        Raise(p, "OnMouseDown", New MouseEventArgs(MouseButtons.Right, 1, p.Width \ 2, p.Height \ 2, 0))
+        Assert.Equal(1, ALTAVEL.mainprog.DanYuanShow)
+        Assert.Equal("1单元节点号：1,2,坐标：x1=0.000,y1=-0.500,x2=10.000,y2=-0.500", f.ToolStripStatusLabel.Text)
+    End Sub
+
     ' 截面: Jiemian lists the sections; section 1 clicked shows its width/height points; a third
     ' point typed in and 确定 pressed write them into SSC and JVS, heights measured from the top.
     <Fact>
