@@ -424,7 +424,7 @@ L1:
             K = 2
             For H1 = JE0 + 1 To JE0 + JLB
 
-                If JLBR(H1 - JE0, 5) <= J And JLBR(H1 - JE0, 6) > J Then
+                If JLBR(H1 - JE0, 5) <= JST0 And JLBR(H1 - JE0, 6) > JST0 Then
                     K = K + 1
                     XD(K) = SXZ(H1, 1)
                 End If

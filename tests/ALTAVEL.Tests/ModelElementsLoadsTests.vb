@@ -567,8 +567,18 @@ Public Class ModelElementsLoadsTests
     ' depth here: the supports are put at the deck line (桥面距 0).
     <Fact>
     Public Sub SupportScreenAddsAMidSpanSupport()
+        Dim z = AddMidSpanSupport()
+        Assert.Equal({"当前页面数据已经保存 !"}, Said())
+        Dim je0 As Integer = ALTAVEL.mainprog.JE0
+        Assert.Equal(3, ALTAVEL.mainprog.JLB)
+        Assert.Equal(3, ALTAVEL.mainprog.JLBR(3, 1))
+        Assert.Equal({5.0!, 0.0!}, {CSng(ALTAVEL.mainprog.SXZ(je0 + 3, 1)), CSng(ALTAVEL.mainprog.SXZ(je0 + 3, 3))})
+    End Sub
+
+    Private Function AddMidSpanSupport() As ALTAVEL.Zcgan
         NewProject()
         Dim q = CutDeck("4", "2.5")
+        ModelFileViewTests.Snapshot(f.Picture1)   ' the elevation drawn, as the window shows it
         drv.Messages.Clear()
         Dim z = Open(Of ALTAVEL.Zcgan)("支撑单元")
         Assert.Equal("2", z.Text1.Text)
@@ -578,11 +588,35 @@ Public Class ModelElementsLoadsTests
         Key(z.Text1, Keys.Enter)
         z.XINXI.Rows(2).Cells(6).Value = "5.000"
         Press(z.Ok)
-        Assert.Equal({"当前页面数据已经保存 !"}, Said())
-        Dim je0 As Integer = ALTAVEL.mainprog.JE0
-        Assert.Equal(3, ALTAVEL.mainprog.JLB)
-        Assert.Equal(3, ALTAVEL.mainprog.JLBR(3, 1))
-        Assert.Equal({5.0!, 0.0!}, {CSng(ALTAVEL.mainprog.SXZ(je0 + 3, 1)), CSng(ALTAVEL.mainprog.SXZ(je0 + 3, 3))})
+        Return z
+    End Function
+
+    ' The elevation's span dimensions stop at the supports standing at the shown stage JST0. A
+    ' model read with construction stages (the GQJS, DBS and SBCC readers fill JLBR columns 5
+    ' and 6 with each support's first and removal stage) whose three supports all stand at
+    ' stage 1 is drawn as the same model without stages (its JLBR ends at column 5, the lateral
+    ' restraint flag, 1 on each support here), with the node numbers shown or not.
+    <Fact>
+    Public Sub StagedSupportsStandingAtTheShownStageAreDimensioned()
+        AddMidSpanSupport()
+        Click("坐标轴和尺寸线")   ' on, as the program starts (the test's window skipped its Load)
+        Dim unstaged = ModelFileViewTests.Snapshot(f.Picture1)
+        ReDim Preserve ALTAVEL.mainprog.JLBR(3, 7)
+        For i = 1 To 3
+            Assert.Equal(1, ALTAVEL.mainprog.JLBR(i, 5))
+            ALTAVEL.mainprog.JLBR(i, 6) = 2
+        Next
+        ALTAVEL.mainprog.JST0 = 1
+        Assert.False(ModelFileViewTests.Differ(unstaged, ModelFileViewTests.Snapshot(f.Picture1)))
+        Click("节点编号")
+        Try
+            Dim labelled = ModelFileViewTests.Snapshot(f.Picture1)
+            ReDim Preserve ALTAVEL.mainprog.JLBR(3, 5)
+            Assert.False(ModelFileViewTests.Differ(ModelFileViewTests.Snapshot(f.Picture1), labelled))
+        Finally
+            Click("节点编号")
+            ALTAVEL.mainprog.JST0 = 0
+        End Try
     End Sub
 
     ' 悬索桥 / 拱桥: the main window starts the assistant the build lays out beside ALTAVEL

@@ -213,7 +213,7 @@ Public Class ModelFileViewTests
         Assert.Equal(modulus, ALTAVEL.mainprog.SEG(1, 2))
     End Sub
 
-    Private Function Snapshot(p As Control) As Bitmap
+    Friend Shared Function Snapshot(p As Control) As Bitmap
         Dim b As New Bitmap(p.Width, p.Height)
         p.DrawToBitmap(b, New Rectangle(0, 0, p.Width, p.Height))
         Return b
@@ -227,7 +227,7 @@ Public Class ModelFileViewTests
         Return b
     End Function
 
-    Private Shared Function Differ(a As Bitmap, b As Bitmap) As Boolean
+    Friend Shared Function Differ(a As Bitmap, b As Bitmap) As Boolean
         For x = 0 To a.Width - 1 Step 2
             For y = 0 To a.Height - 1 Step 2
                 If a.GetPixel(x, y) <> b.GetPixel(x, y) Then Return True
