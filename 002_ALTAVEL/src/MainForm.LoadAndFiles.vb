@@ -324,7 +324,9 @@ Partial Public Class MainForm
                     qiaomianxi.Show()
                     AliveControls()
                 Else
-                    ' Choosing No discards the backup, so recovery is not offered again.
+                    ' Choosing No discards the backup, so recovery is not offered again; it is
+                    ' closed first, as an open file cannot be deleted.
+                    FileClose(f)
                     If IO.File.Exists(A) Then
                         Kill(A)
                     End If
