@@ -187,13 +187,13 @@ Module OUTJSS
             ' Word rows are 1-based and row 1 is the header, so data starts at row 2.
             i = i + 1
             Nt = 1
-            For j = 0 To Table.Columns.Count - 1
+            For j = 0 To Table.Columns.Count - 2
                 Nt = Nt + 1
-                If row.Cells(0).ToString = "true" Then
-                    ii = ii + 1
+                If row.Cells(0).Value = True Then
+                    If j = 0 Then ii = ii + 1
                     Contstr = row.Cells(j + 1).Value.ToString
                     tableaninimate.Cell(i, Nt).Range.InsertAfter(Contstr)
-                    tableaninimate.Cell(i, 1).Range.InsertAfter(ii)
+                    If j = 0 Then tableaninimate.Cell(i, 1).Range.InsertAfter(ii)
                 End If
             Next
         Next

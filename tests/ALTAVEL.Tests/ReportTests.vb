@@ -130,4 +130,29 @@ Public Class ReportTests
             Assert.Equal({"S1", "-2.250", "应力"}, {1, 2, 3}.Select(Function(i) doc.Tables(0).GetRow(1).GetCell(i).GetText()))
         End Using
     End Sub
+
+    ' The calculation report's table of the rows ticked in a grid's first column (OutSbTble):
+    ' each ticked row gets its number in the first column and its values after it; an unticked
+    ' row stays empty.
+    <Fact>
+    Public Sub CheckedRowsTableNumbersTheTickedRows()
+        Dim g As New DataGridView With {.AllowUserToAddRows = False}
+        g.Columns.Add(New DataGridViewCheckBoxColumn With {.HeaderText = "序号"})
+        g.Columns.Add("name", "名称") : g.Columns.Add("value", "数值")
+        g.Rows.Add(True, "S1", "1.5") : g.Rows.Add(False, "S2", "2.5") : g.Rows.Add(True, "S3", "3.5")
+        Dim flags = Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic
+        Dim word = CreateObject("Word.Application")
+        Dim doc = word.Documents.Add()
+        GetType(ALTAVEL.OUTJSS).GetField("oWordApplic", flags).SetValue(Nothing, word)
+        GetType(ALTAVEL.OUTJSS).GetField("oDoc", flags).SetValue(Nothing, doc)
+        GetType(ALTAVEL.OUTJSS).GetMethod("OutSbTble", flags).Invoke(Nothing, {g})
+        doc.SaveAs(Path.Combine(dir, "table.docx"))
+        Using s = File.OpenRead(Path.Combine(dir, "table.docx"))
+            Dim t = New XWPFDocument(s).Tables(0)
+            Assert.Equal({"序号", "名称", "数值"}, t.GetRow(0).GetTableCells().Select(Function(x) x.GetText()))
+            Assert.Equal({"1", "S1", "1.5"}, t.GetRow(1).GetTableCells().Select(Function(x) x.GetText()))
+            Assert.Equal({"", "", ""}, t.GetRow(2).GetTableCells().Select(Function(x) x.GetText()))
+            Assert.Equal({"2", "S3", "3.5"}, t.GetRow(3).GetTableCells().Select(Function(x) x.GetText()))
+        End Using
+    End Sub
 End Class
