@@ -269,7 +269,7 @@ ChangeGJERR:
         ReDim JNC0(tmpJC0)
         ReDim SCIP(tmpJSIP, 4)
         ReDim JYYL(tmpJSIP)
-        ReDim yylpmcsR(tmpJC0, 1)
+        ReDim yylpmcsR(tmpJC0, 2), yylSTR(tmpJC0)
         For jc = 1 To tmpJC0
             JNC0(jc) = tmpJNC0(jc)
             yylpmcsR(jc, 0) = tmpyylpcsR(jc)
@@ -343,7 +343,7 @@ qxf0:
         ReDim JNC0(JC0)
         ReDim SCIP(JSIP, 4)
         ReDim JYYL(JSIP)
-        ReDim yylpmcsR(JC0, 2)
+        ReDim yylpmcsR(JC0, 2), yylSTR(JC0)
         JC0 = 0 : JSIP = 0 : cw = 0
         For jc = 1 To gjs
             If gdcl(jc, 4) > 0 Then

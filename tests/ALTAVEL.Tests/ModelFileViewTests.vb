@@ -458,6 +458,29 @@ Public Class ModelFileViewTests
         Assert.Equal(-0.8!, ALTAVEL.mainprog.SCIP(4, 3))
     End Sub
 
+    ' A GQJS data file's tendon groups split as its reader splits them: group 1 (two tendons 0.2 m
+    ' apart) by ChangeG_Q, where a V9.6 file stops, then group 2 (two tendons whose offset varies
+    ' along them) into a mirrored pair by ChangeGJ96 for the other versions. The model is then
+    ' written (the backup writer) with each tendon.
+    <Fact>
+    Public Sub SplitTendonGroupsAreWritten()
+        NewProject("bridge")
+        For Each v96 In {True, False}
+            ALTAVEL.mainprog.JC0 = 2 : ALTAVEL.mainprog.JSIP = 4
+            ReDim ALTAVEL.mainprog.JTCN(2, 8), ALTAVEL.mainprog.yylSTR(2), ALTAVEL.mainprog.yylpmcsR(2, 2), ALTAVEL.mainprog.JYYL(4)
+            ALTAVEL.mainprog.JNC0 = {0, 2, 2}
+            ALTAVEL.mainprog.JTCN(1, 4) = 2 : ALTAVEL.mainprog.JTCN(2, 4) = 2 : ALTAVEL.mainprog.yylpmcsR(1, 1) = 0.2!
+            ALTAVEL.mainprog.SCIP = New Single(4, 4) {{0, 0, 0, 0, 0},
+                {0, 1, 0, -0.8, 0}, {0, 9, 0, -0.8, 0}, {0, 1, 0.5, -0.8, 0}, {0, 9, 0.6, -0.8, 0}}
+            ALTAVEL.READWRITE.ChangeG_Q()
+            If Not v96 Then ALTAVEL.READWRITE.ChangeGJ96()
+            messages.Clear()
+            ALTAVEL.READWRITE.SAVEBAK()
+            Assert.Empty(messages)
+            Assert.Contains("        钢筋总数：" & If(v96, "    3", "    4"), File.ReadAllLines(dir & "/Data/BLTSAVEBAK.BLT"))
+        Next
+    End Sub
+
     ' The tendon screen backs the tendons up when it opens (backupGJ) and restores them when its
     ' changes are given up (RestoreGJ): every column of the tendon parameters comes back.
     <Fact>
