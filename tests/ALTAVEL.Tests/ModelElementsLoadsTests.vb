@@ -377,13 +377,7 @@ Public Class ModelElementsLoadsTests
     ' and 测点布置 then places points on case 3 as on a typed case.
     <Fact>
     Public Sub MeasuringPointsArePlacedOnARecommendedCase()
-        NewProject()
-        CutDeck("4", "2.5")
-        drv.Messages.Clear()
-        Dim g = Open(Of ALTAVEL.GkDef)("定义工况")
-        g.ComboBox2.SelectedIndex = 0
-        Press(g.Button1)
-        Press(g.Command3)
+        RecommendedCases()
         Assert.Equal({"是否自动推荐工况？", "当前页面数据已经保存 !"}, Said())
         drv.Messages.Clear()
         Assert.Equal(3, ALTAVEL.mainprog.HZGKZS)
@@ -395,16 +389,23 @@ Public Class ModelElementsLoadsTests
         Assert.Equal(2, c.CDBZXXB.RowCount)
     End Sub
 
-    ' 删除 (Del_Btn) on the first of the three recommended cases: the per-case arrays drop that
-    ' case with its grid row, two cases left in each.
-    <Fact>
-    Public Sub DeletedCaseRowShrinksThePerCaseArrays()
+    ' 推荐工况 (Button1) on the 简支梁桥 deck of four elements, taken by 确定 (Command3).
+    Private Function RecommendedCases() As ALTAVEL.GkDef
         NewProject()
         CutDeck("4", "2.5")
+        drv.Messages.Clear()
         Dim g = Open(Of ALTAVEL.GkDef)("定义工况")
         g.ComboBox2.SelectedIndex = 0
         Press(g.Button1)
         Press(g.Command3)
+        Return g
+    End Function
+
+    ' 删除 (Del_Btn) on the first of the three recommended cases: the per-case arrays drop that
+    ' case with its grid row, two cases left in each.
+    <Fact>
+    Public Sub DeletedCaseRowShrinksThePerCaseArrays()
+        Dim g = RecommendedCases()
         g.GKDY.CurrentCell = g.GKDY.Rows(0).Cells(1)
         ClickCell(g.GKDY, 1, 0)
         Press(g.Del_Btn)
@@ -416,12 +417,7 @@ Public Class ModelElementsLoadsTests
     ' keeps its type 位移.
     <Fact>
     Public Sub PointTypeChangedOnTheSecondCaseLeavesTheFirstCase()
-        NewProject()
-        CutDeck("4", "2.5")
-        Dim g = Open(Of ALTAVEL.GkDef)("定义工况")
-        g.ComboBox2.SelectedIndex = 0
-        Press(g.Button1)
-        Press(g.Command3)
+        RecommendedCases()
         Dim c = Open(Of ALTAVEL.Cedianbz)("测点布置")
         For Each gk In {"1", "2"}
             c.GKCOMBOX.Text = gk
