@@ -43,8 +43,8 @@ Public Class yuyingli
    ''' <summary>
    ''' First writes the group on show (GangJinShow) back from its GANJIN row and the DAOXIAN2 grid
    ''' into the model arrays. Then, if ag &gt;= 0, it shows group ag + 1 (ag is a 0-based grid row).
-   ''' It returns False after a message when a cell fails to convert. By then the arrays may already
-   ''' hold part of the grid's data.
+   ''' It returns False after a message when a cell fails to convert or the typed point count is
+   ''' refused. By then the arrays may already hold part of the grid's data.
    ''' </summary>
    Private Function ChangeGangGin(ByVal ag As Integer) As Boolean
         '**************************************************************************************************************
@@ -77,8 +77,8 @@ Public Class yuyingli
                 ' Snapshot first, because ReDim without Preserve clears SCIP and JYYL.
                 ReDim ipp1(JSIP, 4), ipp2(JSIP)
                 ' Resizes DAOXIAN2 to the new count before the slice is filled from it, so every
-                ' slot has a grid row to read.
-                Call GJDXSHUKeyDown()
+                ' slot has a grid row to read. A count it refuses leaves the group as it is.
+                If Not GJDXSHUKeyDown() Then Exit Function
                 For j = 1 To JSIP
                     For k = 0 To 4
                         ipp1(j, k) = SCIP(j, k)
@@ -954,20 +954,20 @@ L0:
         Call HotKey(Keys.F)
     End Sub
     ''' <summary>
-    ''' Resizes DAOXIAN2 to the typed count, which must be 2..99. Added rows copy the last existing
-    ''' row. SCIP is not touched here; ChangeGangGin resizes it.
+    ''' Resizes DAOXIAN2 to the typed count, which must be 2..99, and returns True. Added rows copy
+    ''' the last existing row. SCIP is not touched here; ChangeGangGin resizes it.
     ''' </summary>
-    Private Sub GJDXSHUKeyDown()
+    Private Function GJDXSHUKeyDown() As Boolean
         '*****************************************************************************************************************
         is_Change_Data = True
         On Error GoTo 10
         If CDbl(GJDXSHU.Text) < 0 Or CDbl(GJDXSHU.Text) >= 100 Then
             MsgBox("号钢筋导线点数 " & GJDXSHU.Text & " 不得超出系统容许值范围 0 ～ " & 100 & "，请调整 ！", vbOKOnly, "桥梁荷载试验分析系统——BLT")
-            Exit Sub
+            Exit Function
         End If
         If CDbl(GJDXSHU.Text) <= 1 Then
             MsgBox("平曲线导线点数应大于 1 !", vbOKOnly, "桥梁荷载试验分析系统——BLT")
-            Exit Sub
+            Exit Function
         End If
         Dim rowOld, r, c As Integer
         rowOld = DAOXIAN2.RowCount
@@ -981,9 +981,10 @@ L0:
             Next
         End If
         GANJIN.Rows(GangJinShow - 1).Cells(7).Value = CInt(GJDXSHU.Text)
-        Exit Sub
+        GJDXSHUKeyDown = True
+        Exit Function
 10:     MsgBox("输入数据有误 !", vbOKOnly, "桥梁荷载试验分析系统——BLT")
-    End Sub
+    End Function
     '*****************************************************************************************************************
     Private Sub LIXUE_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles LIXUE.KeyUp
         '*****************************************************************************************************************

@@ -458,6 +458,25 @@ Public Class ModelFileViewTests
         Assert.Equal(-0.8!, ALTAVEL.mainprog.SCIP(4, 3))
     End Sub
 
+    ' yuyingli 确定 with a guide point count of 1 typed for rebar group 1 (two points): the count
+    ' is refused with its message and the group keeps its two points.
+    <Fact>
+    Public Sub RefusedGuidePointCountLeavesTheGroup()
+        NewProject("bridge")
+        ALTAVEL.mainprog.JC0 = 1 : ALTAVEL.mainprog.JSIP = 2
+        ReDim ALTAVEL.mainprog.JTCN(1, 4), ALTAVEL.mainprog.JNC0(1), ALTAVEL.mainprog.yylSTR(1),
+              ALTAVEL.mainprog.yylpmcsR(1, 2), ALTAVEL.mainprog.JYYL(2), ALTAVEL.mainprog.SCIP(2, 4)
+        ALTAVEL.mainprog.JNC0(1) = 2 : ALTAVEL.mainprog.SCIP(2, 1) = 9.0!
+        Click("钢筋信息")
+        Dim y = ALTAVEL.My.MyProject.Forms.yuyingli
+        Activate(y)
+        y.GJDXSHU.Text = "1"
+        Raise(y.Ok, "OnClick")
+        Assert.Contains("平曲线导线点数应大于 1 !", messages)
+        Assert.Equal({2, 2}, {ALTAVEL.mainprog.JSIP, ALTAVEL.mainprog.JNC0(1)})
+        Assert.Equal(9.0!, ALTAVEL.mainprog.SCIP(2, 1))
+    End Sub
+
     ' A GQJS data file's tendon groups split as its reader splits them: group 1 (two tendons 0.2 m
     ' apart) by ChangeG_Q, where a V9.6 file stops, then group 2 (two tendons whose offset varies
     ' along them) into a mirrored pair by ChangeGJ96 for the other versions. The model is then
