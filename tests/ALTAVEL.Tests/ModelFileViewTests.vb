@@ -194,6 +194,17 @@ Public Class ModelFileViewTests
         Assert.Equal(18.4!, ALTAVEL.mainprog.SEG(2, 5))
     End Sub
 
+    ' The conversion for the calculation gives each of two rigid connections (SSCL) its own
+    ' row of SSCL2.
+    <Fact>
+    Public Sub ConversionKeepsEachRigidConnection()
+        NewProject("bridge")
+        ALTAVEL.mainprog.JSCB = 2
+        ALTAVEL.mainprog.SSCL = {0!, 5.0!, 7.0!}
+        ALTAVEL.lineandface.Change_To_Gda()
+        Assert.Equal({5.0!, 7.0!}, {ALTAVEL.mainprog.SSCL2(1, 1), ALTAVEL.mainprog.SSCL2(2, 1)})
+    End Sub
+
     ' 材料 with a second material added and a typing slip in the first one's modulus: 确定 says
     ' so, and the materials stay as they were.
     <Fact>
