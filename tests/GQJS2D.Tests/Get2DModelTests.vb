@@ -47,4 +47,35 @@ Public Class Get2DModelTests
         Assert.Equal(2.0, Area(0), 3)
         Assert.Equal(2.0, TKZ(0), 3)
     End Sub
+
+    ' The writer (WRITEDATAGQJS_GDA) copies each tendon's guide points and lets addSCIP put in the
+    ' points of a haunch that lies between two guide points set from the elements (JYYL 1).
+    <Fact>
+    Public Sub HaunchBetweenTwoGuidePointsGetsItsArcPoint()
+        ' Ten 5 m deck elements under a level road, 2 m deep, with a haunch from x = 15 down to
+        ' 4 m at x = 35; one tendon 0.1 m above the bottom from x = 2 to x = 48.
+        JED = 10
+        ReDim SXZ(JED, 8)
+        Dim bottom = {-2.0, -2, -2, -2, -2.2, -2.6, -3.2, -4, -4, -4, -4}
+        For i = 1 To JED
+            SXZ(i, 1) = 5 * (i - 1) : SXZ(i, 4) = bottom(i - 1)
+            SXZ(i, 5) = 5 * i : SXZ(i, 8) = bottom(i)
+        Next
+        LXJH.dxdzs = 2 : LXJH.xzh = {0, 0, 50.0} : LXJH.zgc = {0, 0, 0.0} : LXJH.rbj = {0, 0, 0.0}
+        SCIP = New Double(2, 4) {{0, 0, 0, 0, 0}, {0, 2, 0, 0.1, 0}, {0, 48, 0, 0.1, 0}}
+        JYYL = {0, 1, 1}
+        Dim k1 = {0, 2}, lastC(12) As Integer, SLEQ(12, 5) As Double, ij = 0
+        For dx = 1 To 2
+            If dx > 1 Then addSCIP(1, ij, dx, k1, lastC, SLEQ, 0)
+            ij = ij + 1
+            lastC(ij) = JYYL(dx)
+            For k2 = 1 To 4
+                SLEQ(ij, k2) = SCIP(dx, k2)
+            Next
+        Next
+        ' The arc through (20, 2.1), (25, 2.5) and (35, 3.9) below the road has its centre at
+        ' (12.332, 129.4); its point goes where the tangents at its ends meet.
+        Assert.Equal(27.553, SLEQ(3, 1), 3)
+        Assert.Equal(2.555, SLEQ(3, 3), 3)
+    End Sub
 End Class
