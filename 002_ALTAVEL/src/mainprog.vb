@@ -1974,7 +1974,7 @@ L_6:    AA1 = AA / HH '变化后相应信息存入SSC
     ''' end when the angle exceeds WUCHA100. New rows go to scipB, JYYLB and JNC0B(JC0B), with JYYL
     ''' set to 0.
     ''' </summary>
-    Public Sub addSCIP(ByVal JC0B As Integer, ByVal JSIPB As Integer, ByVal k2 As Integer, ByVal JNC0B() As Integer, ByVal JYYLB() As Integer, ByVal scipB(,) As Single, ByVal y1 As Single)
+    Public Sub addSCIP(ByVal JC0B As Integer, ByRef JSIPB As Integer, ByVal k2 As Integer, ByVal JNC0B() As Integer, ByVal JYYLB() As Integer, ByVal scipB(,) As Single, ByVal y1 As Single)
         '''''''added 2012-11-28 针对烟雾传感器所在的线段非水平，导致布置在线段上的烟雾传感器失效的问题而
         ''''''''''提出的解决方法
         Dim Tan As Single, R1 As Single, R As Single

@@ -13,7 +13,7 @@ Partial Module Common2D
     ''' JNC0B(JC0B) by one, sets JYYLB to 0, and takes column 2 by linear interpolation along column
     ''' 1 between the two rows.
     ''' </summary>
-    Public Sub addSCIP(ByVal JC0B As Integer, ByVal JSIPB As Integer, ByVal k2 As Integer, ByVal JNC0B() As Integer, ByVal JYYLB() As Integer, ByVal scipB(,) As Double, ByVal y1 As Double)
+    Public Sub addSCIP(ByVal JC0B As Integer, ByRef JSIPB As Integer, ByVal k2 As Integer, ByVal JNC0B() As Integer, ByVal JYYLB() As Integer, ByVal scipB(,) As Double, ByVal y1 As Double)
         Dim JZ, i, JT As Integer
         Dim z3, zz1, CM As Double
         Dim x(3), Y(3), p, p2, y4 As Double

@@ -77,5 +77,10 @@ Public Class Get2DModelTests
         ' (12.332, 129.4); its point goes where the tangents at its ends meet.
         Assert.Equal(27.553, SLEQ(3, 1), 3)
         Assert.Equal(2.555, SLEQ(3, 3), 3)
+        ' The haunch's top, arc and foot points stand between the two guide points, each in the
+        ' count of the tendon's points.
+        Assert.Equal(5, k1(1))
+        Assert.Equal(5, ij)
+        Assert.Equal({2.0, 15, 27.553, 35, 48}, Enumerable.Range(1, 5).Select(Function(j) Math.Round(SLEQ(j, 1), 3)))
     End Sub
 End Class
