@@ -433,7 +433,18 @@ Partial Module READWRITE2D
                                     If kq > 11 Then
                                         For jp = 0 To 5
                                             If (kq - 11 = jlwdzh(jp)) Then
-                                                FIJX(0) = FIJX(0) + 1000 * Common2D.CENT_Z4(J, JE4, jp, M)
+                                                ' M is the bar here, not a section point: the
+                                                ' temperature stress is interpolated at the bar's
+                                                ' distance to the bottom edge between the two
+                                                ' section points (0 at the top, 5 at the bottom)
+                                                ' around it.
+                                                For kr = 0 To 4
+                                                    X2 = YINGLI4(J, JE4, kr, 0) - YINGLI4(J, JE4, kr + 1, 0)
+                                                    If GJYL4(J, JE4, M, 1) <= YINGLI4(J, JE4, kr, 0) And GJYL4(J, JE4, M, 1) >= YINGLI4(J, JE4, kr + 1, 0) And X2 > MINWUCHA Then
+                                                        FIJX(0) = FIJX(0) + 1000 * (Common2D.CENT_Z4(J, JE4, jp, kr + 1) + (Common2D.CENT_Z4(J, JE4, jp, kr) - Common2D.CENT_Z4(J, JE4, jp, kr + 1)) * (GJYL4(J, JE4, M, 1) - YINGLI4(J, JE4, kr + 1, 0)) / X2)
+                                                        Exit For
+                                                    End If
+                                                Next
                                             End If
                                         Next
                                         If JPRC = 1 Then

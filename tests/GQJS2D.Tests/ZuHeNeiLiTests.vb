@@ -15,6 +15,14 @@ Public Class ZuHeNeiLiTests
                     L.Add(CStr(e).PadLeft(7) & Space(20) & "2.0".PadLeft(15) & Space(30) & "0.666667".PadLeft(15) & "1.0".PadLeft(15))
                 Next
             Next
+            ' One bar at each end, 0.1 m above the bottom edge, at 1000 MPa; read only when
+            ' prestress is computed (计算内容 1).
+            L.AddRange({"", "******** 收缩徐变引起钢筋应力损失及钢筋应力 (阶段=1) ********"})
+            For e = 1 To 2
+                For en = 1 To 2
+                    L.AddRange({CStr(e).PadLeft(14) & CStr(en).PadLeft(5), "1".PadLeft(26) & Space(14) & "1000.0".PadLeft(15) & "0.1".PadLeft(15)})
+                Next
+            Next
             L.AddRange({"", "******** 截面沿高度分布六点应力 (阶段=1) ********", "-"})
             For e = 1 To 2
                 L.Add(CStr(e).PadLeft(4) & "单元")
@@ -163,6 +171,43 @@ Public Class ZuHeNeiLiTests
         Assert.Contains("fck=32.40 ", text)
         Assert.Contains("最大主压应力≤0.6fck=19.44)", text)
         Assert.Contains("正截面最大压应力≤0.5fck=16.20)", text)
+    End Sub
+
+    <Fact>
+    Public Sub TendonStressTakesTheTemperatureStressAtTheBar()
+        ReadProject(3, True)
+        JSYF = 1 ' 计算内容 1: the bars and their stresses are read and reported
+        ReDim ElementXX(JE0)
+        ReDim ElementXX1(JE0)
+        ZuheJiemian(True)
+        shiyongjieduan = True
+        ReDim YINGLI4(Sum2, 1, 5, 5)
+        ReDim YYLYL(Sum2, 1, 1)
+        ReDim ZDNQM(JCO0, Sum2, 1, 2, 1, 2)
+        ReDim JMK3(Sum2, 1, 1)
+        ReDim GJYL4(Sum2, 1, 1, 1)
+        Dim k4 = DllFiles.Open(202, OUTFile, OpenMode.Input)
+        Read_Sec(k4, JST0 - 1)
+        ReadGJYL(k4, JST0 - 1)
+        Read6DYL(k4, JST0 - 1)
+        XiangYingReadNEILI(k4)
+        ' Temperature group 1 acts in combination 1. Its stress at the six section points, as
+        ' ReadWENDU leaves it: 0.8 at the bottom (0 m), 0.4 at 0.4 m, none from 0.8 m up.
+        jlwdzh(0) = 1
+        JNCO(1, 12) = 1
+        ReDim CENT_Z4(Sum2, 1, 0, 5)
+        For J = 1 To Sum2
+            For en = 0 To 1
+                CENT_Z4(J, en, 0, 4) = 0.4
+                CENT_Z4(J, en, 0, 5) = 0.8
+            Next
+        Next
+        Dim report = Path.Combine(File_Path, "GQJSJ.OUT")
+        zuheyingli4(DllFiles.Open(203, report, OpenMode.Output), ZDNQM)
+        DllFiles.CloseAll()
+        ' At the bar, 0.9 m below the centroid: 10/2 + 0.9 x 30/(2/3) from the vehicle and 0.7
+        ' from the temperature; times Es/Ec = 200000/34500 on top of the 1000.
+        Assert.Contains("钢筋最大拉应力=1004.32  (1 单元 1 节点 1 号钢筋)", File.ReadAllText(report))
     End Sub
 
     <Fact>
