@@ -1115,14 +1115,14 @@ L0:
                     Next
                     For m = 1 To ZJiemianTX(1)
                         If SSCTMP(l, k, 2) > SSCTMP(1, m, 2) And SSCTMP(l, k, 2) < SSCTMP(1, m + 1, 2) Then
-                            For n = ZJiemianTX(1) + 1 To m + 1
+                            For n = ZJiemianTX(1) + 1 To m + 1 Step -1
                                 SSCTMP(1, n, 1) = SSCTMP(1, n - 1, 1)
                                 SSCTMP(1, n, 2) = SSCTMP(1, n - 1, 2)
                                 SSCTMP(1, n, 3) = SSCTMP(1, n - 1, 3)
                             Next
-                            SSCTMP(1, m, 1) = SSCTMP(l, k, 1) + SSCTMP(1, m, 1) + (SSCTMP(1, m + 2, 1) - SSCTMP(1, m, 1)) / (SSCTMP(1, m + 2, 2) - SSCTMP(1, m, 2)) * (SSCTMP(l, k, 2) - SSCTMP(1, m, 2))
-                            SSCTMP(1, m, 2) = SSCTMP(l, k, 2)
-                            SSCTMP(1, m, 3) = SSCTMP(l, k, 3) + SSCTMP(1, m, 3) + (SSCTMP(1, m + 2, 3) - SSCTMP(1, m, 3)) / (SSCTMP(1, m + 2, 2) - SSCTMP(1, m, 2)) * (SSCTMP(l, k, 2) - SSCTMP(1, m, 2))
+                            SSCTMP(1, m + 1, 1) = SSCTMP(l, k, 1) + SSCTMP(1, m, 1) + (SSCTMP(1, m + 2, 1) - SSCTMP(1, m, 1)) / (SSCTMP(1, m + 2, 2) - SSCTMP(1, m, 2)) * (SSCTMP(l, k, 2) - SSCTMP(1, m, 2))
+                            SSCTMP(1, m + 1, 2) = SSCTMP(l, k, 2)
+                            SSCTMP(1, m + 1, 3) = SSCTMP(l, k, 3) + SSCTMP(1, m, 3) + (SSCTMP(1, m + 2, 3) - SSCTMP(1, m, 3)) / (SSCTMP(1, m + 2, 2) - SSCTMP(1, m, 2)) * (SSCTMP(l, k, 2) - SSCTMP(1, m, 2))
                             ZJiemianTX(1) = ZJiemianTX(1) + 1
                             Exit For
                         End If

@@ -477,14 +477,14 @@ L0:
 
                     For j = 1 To JMK(1)
                         If Sjj(kk, i, 2) > Sjj(1, j, 2) And Sjj(kk, i, 2) < Sjj(1, j + 1, 2) Then
-                            For m = JMK(1) + 1 To j + 1
+                            For m = JMK(1) + 1 To j + 1 Step -1
                                 Sjj(1, m, 1) = Sjj(1, m - 1, 1)
                                 Sjj(1, m, 2) = Sjj(1, m - 1, 2)
                                 Sjj(1, m, 3) = Sjj(1, m - 1, 3)
                             Next m
-                            Sjj(1, j, 1) = Sjj(kk, i, 1) + Sjj(1, j, 1) + ((Sjj(1, j + 2, 1) - Sjj(1, j, 1)) / (Sjj(1, j + 2, 2) - Sjj(1, j, 2))) * (Sjj(kk, i, 2) - Sjj(1, j, 2))
-                            Sjj(1, j, 2) = Sjj(kk, i, 2)
-                            Sjj(1, j, 3) = Sjj(kk, i, 3) + Sjj(1, j, 3) + ((Sjj(1, j + 2, 3) - Sjj(1, j, 3)) / (Sjj(1, j + 2, 2) - Sjj(1, j, 2))) * (Sjj(kk, i, 2) - Sjj(1, j, 2))
+                            Sjj(1, j + 1, 1) = Sjj(kk, i, 1) + Sjj(1, j, 1) + ((Sjj(1, j + 2, 1) - Sjj(1, j, 1)) / (Sjj(1, j + 2, 2) - Sjj(1, j, 2))) * (Sjj(kk, i, 2) - Sjj(1, j, 2))
+                            Sjj(1, j + 1, 2) = Sjj(kk, i, 2)
+                            Sjj(1, j + 1, 3) = Sjj(kk, i, 3) + Sjj(1, j, 3) + ((Sjj(1, j + 2, 3) - Sjj(1, j, 3)) / (Sjj(1, j + 2, 2) - Sjj(1, j, 2))) * (Sjj(kk, i, 2) - Sjj(1, j, 2))
                             JMK(1) = JMK(1) + 1
                             Exit For
                         End If

@@ -72,6 +72,32 @@ Public Class MyDllTests
         Assert.Equal(2, lines)
     End Sub
 
+    ''' <summary>
+    ''' The rows (solid width, height, hollow width) of the section that CHANGEDXFM makes of the
+    ''' segments tx (row and column 0 unused).
+    ''' </summary>
+    Private Shared Function WidthRows(tx(,) As Double) As String()
+        Dim xianshu = tx.GetUpperBound(0), js0 = 1, jbv0 = 2
+        Dim jvs() As Integer = {0, 2}
+        Dim ssc(3, 2) As Double
+        Assert.True(New MyDll().CHANGEDXFM(False, 1, xianshu, js0, jbv0, jvs, ssc, tx))
+        Dim rows(jvs(1) - 1) As String
+        For i = 1 To jvs(1)
+            rows(i - 1) = ssc(1, i) & "," & ssc(2, i) & "," & ssc(3, i)
+        Next
+        Return rows
+    End Function
+
+    <Fact>
+    Public Sub ChangeDxfMergesARowBetweenTwoRowsOfTheFirstBlock()
+        ' Block 1 is a 2 x 2 box from y = -1 to 1; block 2, 1 wide, stops at 0.5. Block 2 has no
+        ' line at y = 1, so its row there keeps height 0, which goes between block 1's rows at -1
+        ' and 0.5; the bottom row stays. Heights count from the bottom row.
+        Assert.Equal({"3,0,0", "3,1,0", "3,1.5,0", "2,2,0"},
+                     WidthRows({{0, 0, 0, 0, 0}, {0, 0, -1, 2, -1}, {0, 2, -1, 2, 1}, {0, 2, 1, 0, 1}, {0, 0, 1, 0, -1},
+                                {0, 3, -1, 4, -1}, {0, 4, -1, 4, 0.5}, {0, 4, 0.5, 3, 0.5}, {0, 3, 0.5, 3, -1}}))
+    End Sub
+
     <Fact>
     Public Sub LoadsGoToTheNodesBesideThem()
         ' Load case 1 holds 100 downwards at stake 5, halfway between nodes 1 and 3. Beam ends
