@@ -1084,12 +1084,12 @@ L0:
         Next
         '--------------- 组建第一段和第二段截面化 ------------------
         For l = 2 To jy
-            ReDim ff(2 * ZJiemianTX(l))
+            ReDim ff(2 * (ZJiemianTX(1) + ZJiemianTX(l)))
             ReDim adjug1(2 * ZJiemianTX(1))
             For k = 1 To ZJiemianTX(l)
                 If Not adjug1(k) Then
                     For m = 1 To ZJiemianTX(1)
-                        If Not adjug1(m) And Math.Abs(SSCTMP(l, k, 2) - SSCTMP(1, m, 2)) < WUCHA100 Then
+                        If Not ff(m) And Math.Abs(SSCTMP(l, k, 2) - SSCTMP(1, m, 2)) < WUCHA100 Then
                             SSCTMP(1, m, 1) = SSCTMP(1, m, 1) + SSCTMP(l, k, 1)
                             SSCTMP(1, m, 3) = SSCTMP(1, m, 3) + SSCTMP(l, k, 3)
                             If Math.Abs(SSCTMP(1, m + 1, 2) - SSCTMP(1, m, 2)) < WUCHA100 Then
@@ -1102,13 +1102,13 @@ L0:
                                 End If
                                 SSCTMP(1, m + 1, 1) = SSCTMP(1, m + 1, 1) + SSCTMP(l, k, 1)
                                 SSCTMP(1, m + 1, 3) = SSCTMP(1, m + 1, 3) + SSCTMP(l, k, 3)
-                                adjug1(k + 1) = True
+                                ff(m + 1) = True
                                 GoTo 740
                             End If
                             If Math.Abs(SSCTMP(l, k + 1, 2) - SSCTMP(l, k, 2)) < WUCHA100 Then
                                 SSCTMP(1, m, 1) = SSCTMP(1, m, 1) + SSCTMP(l, k + 1, 1)
                                 SSCTMP(1, m, 3) = SSCTMP(1, m, 3) + SSCTMP(l, k + 1, 3)
-                                ff(m + 1) = True
+                                adjug1(k + 1) = True
                             End If
                             GoTo 740
                         End If

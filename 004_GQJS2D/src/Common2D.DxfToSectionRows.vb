@@ -415,7 +415,7 @@ Partial Module Common2D
                                 If Math.Abs(CC(k1, myk + 1, 2) - CC(k1, myk, 2)) < WUCHA100 Then
                                     CC(1, sk, 1) = CC(1, sk, 1) + CC(k1, myk + 1, 1)
                                     CC(1, sk, 3) = CC(1, sk, 3) + CC(k1, myk + 1, 3)
-                                    Flag(sk + 1) = True
+                                    adjug1(myk + 1) = True
                                 End If
                             End If
                             GoTo 60

@@ -441,7 +441,7 @@ L0:
 
         '将第2个以后分块的变宽点信息合并到第1个分块
         For kk = 2 To kk0
-            ReDim ALONE(2 * JMK(kk))
+            ReDim ALONE(2 * (JMK(1) + JMK(kk)))
             ReDim adjug1(2 * JMK(1))
             For i = 1 To JMK(kk)
                 If adjug1(i) = False Then
@@ -449,7 +449,7 @@ L0:
                         ' A row of another block at a height already present in block 1 is added
                         ' into block 1 there. A width step at that height, two rows, is added
                         ' pairwise.
-                        If adjug1(j) = False And Abs(Sjj(kk, i, 2) - Sjj(1, j, 2)) < 0.009 Then
+                        If ALONE(j) = False And Abs(Sjj(kk, i, 2) - Sjj(1, j, 2)) < 0.009 Then
                             Sjj(1, j, 1) = Sjj(1, j, 1) + Sjj(kk, i, 1)
                             Sjj(1, j, 3) = Sjj(1, j, 3) + Sjj(kk, i, 3)
                             If Abs(Sjj(1, j + 1, 2) - Sjj(1, j, 2)) < 0.009 Then
@@ -461,13 +461,13 @@ L0:
                                 Else
                                     Sjj(1, j + 1, 1) = Sjj(1, j + 1, 1) + Sjj(kk, i, 1)
                                     Sjj(1, j + 1, 3) = Sjj(1, j + 1, 3) + Sjj(kk, i, 3)
-                                    adjug1(i + 1) = True
+                                    ALONE(j + 1) = True
                                 End If
                             Else
                                 If Abs(Sjj(kk, i + 1, 2) - Sjj(kk, i, 2)) < 0.009 Then
                                     Sjj(1, j, 1) = Sjj(1, j, 1) + Sjj(kk, i + 1, 1)
                                     Sjj(1, j, 3) = Sjj(1, j, 3) + Sjj(kk, i + 1, 3)
-                                    ALONE(j + 1) = True
+                                    adjug1(i + 1) = True
                                 End If
                             End If
                             GoTo 300

@@ -83,4 +83,31 @@ Public Class Get2DModelTests
         Assert.Equal(5, ij)
         Assert.Equal({2.0, 15, 27.553, 35, 48}, Enumerable.Range(1, 5).Select(Function(j) Math.Round(SLEQ(j, 1), 3)))
     End Sub
+
+    ' CHANGEDXF on the segments tx (row and column 0 unused), replacing section 1 of two rows;
+    ' returns the new rows (solid width, height, hollow width).
+    Private Shared Function WidthRows(tx(,) As Double) As String()
+        JiemianTX = tx
+        XIANSHU = tx.GetUpperBound(0)
+        JS0 = 1
+        JBV0 = 2
+        JVS = {0, 2}
+        ReDim SSC(3, 2)
+        CHANGEDXF(False, 1)
+        Dim rows(JVS(1) - 1) As String
+        For i = 1 To JVS(1)
+            rows(i - 1) = SSC(1, i) & "," & SSC(2, i) & "," & SSC(3, i)
+        Next
+        Return rows
+    End Function
+
+    ' Block 1 steps from width 2 to 1 at y = 2; block 2 is two 1 x 1 boxes, y 0..1 and 2..3.
+    ' Block 2's rows at y = 1 and 2 come in pairs, each merged once, and its top row is still added.
+    <Fact>
+    Public Sub ChangeDxfAddsTheTopRowOfABlockInTwoParts()
+        Assert.Equal({"3,0,0", "3,1,0", "2,2,0", "2,2,0", "2,3,0"},
+                     WidthRows({{0, 0, 0, 0, 0}, {0, 0, 0, 2, 0}, {0, 2, 0, 2, 2}, {0, 2, 2, 1, 2}, {0, 1, 2, 1, 3}, {0, 1, 3, 0, 3}, {0, 0, 3, 0, 0},
+                                {0, 3, 0, 4, 0}, {0, 4, 0, 4, 1}, {0, 4, 1, 3, 1}, {0, 3, 1, 3, 0},
+                                {0, 3, 2, 4, 2}, {0, 4, 2, 4, 3}, {0, 4, 3, 3, 3}, {0, 3, 3, 3, 2}}))
+    End Sub
 End Class

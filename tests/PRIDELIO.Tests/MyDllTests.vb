@@ -99,6 +99,26 @@ Public Class MyDllTests
     End Sub
 
     <Fact>
+    Public Sub ChangeDxfKeepsTheRowAboveAWidthStepOfTheFirstBlock()
+        ' Block 1 steps from width 2 (y 0..1) to 1 (y 1..2); block 2 is 1 x 2. At y = 1 block 2's
+        ' one row goes into both rows of block 1's step, and its row at y = 2 is still added.
+        Assert.Equal({"3,0,0", "3,1,0", "2,1,0", "2,2,0"},
+                     WidthRows({{0, 0, 0, 0, 0}, {0, 0, 0, 2, 0}, {0, 2, 0, 2, 1}, {0, 2, 1, 1, 1}, {0, 1, 1, 1, 2}, {0, 1, 2, 0, 2}, {0, 0, 2, 0, 0},
+                                {0, 3, 0, 4, 0}, {0, 4, 0, 4, 2}, {0, 4, 2, 3, 2}, {0, 3, 2, 3, 0}}))
+    End Sub
+
+    <Fact>
+    Public Sub ChangeDxfAddsTheTopRowOfABlockInTwoParts()
+        ' Block 1 steps from width 2 to 1 at y = 2; block 2 is two 1 x 1 boxes, y 0..1 and 2..3.
+        ' Block 2's rows at y = 1 and 2 come in pairs, each merged once, and its top row is still
+        ' added.
+        Assert.Equal({"3,0,0", "3,1,0", "2,2,0", "2,2,0", "2,3,0"},
+                     WidthRows({{0, 0, 0, 0, 0}, {0, 0, 0, 2, 0}, {0, 2, 0, 2, 2}, {0, 2, 2, 1, 2}, {0, 1, 2, 1, 3}, {0, 1, 3, 0, 3}, {0, 0, 3, 0, 0},
+                                {0, 3, 0, 4, 0}, {0, 4, 0, 4, 1}, {0, 4, 1, 3, 1}, {0, 3, 1, 3, 0},
+                                {0, 3, 2, 4, 2}, {0, 4, 2, 4, 3}, {0, 4, 3, 3, 3}, {0, 3, 3, 3, 2}}))
+    End Sub
+
+    <Fact>
     Public Sub LoadsGoToTheNodesBesideThem()
         ' Load case 1 holds 100 downwards at stake 5, halfway between nodes 1 and 3. Beam ends
         ' are free nodes, so each half also gets its moment (code 5) about the load point.
