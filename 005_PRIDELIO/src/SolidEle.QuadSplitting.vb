@@ -42,14 +42,13 @@ Partial Module SolidEle
                     End If
                 Else
                     ' On neither line, i is kept and reshaped instead of deleted, so its entry in
-                    ' the deletion list is zeroed and the count lowered.
+                    ' the deletion list is zeroed; the count stays, so every other listed quad is
+                    ' still deleted.
                     For KJX = 1 To KSJX
                         If SJXQY(KJX) = i Then
                             SJXQY(KJX) = 0 : Exit For
                         End If
                     Next KJX
-
-                    KSJX = KSJX - 1
 
                     ' The edge of j whose first corner is farther in y from the point is cut at
                     ' its midpoint; j keeps one half and i is rebuilt on the other, so both meet

@@ -204,6 +204,26 @@ Public Class MyDllTests
     End Sub
 
     <Fact>
+    Public Sub SectionWeb2DropsEveryListedDegenerateQuadButTheKeptOne()
+        ' Quad 1 is a triangle (zero edge 7-1) against square 2, its apex on neither of the
+        ' square's edge lines, so it is kept and reshaped; triangle 3 (zero edge 3-5) has no
+        ' partner and is dropped, so no cell is left at x 5 to 6.
+        Model("BLTSAVEBAK.BLT", False)
+        Dim q(,) As Double = {{-1, -0.2, 0, 0, 0, -1, -1, -0.2}, {0, 0, 1, 0, 1, -1, 0, -1}, {5, 0, 6, -0.5, 6, -0.5, 5, -1}}
+        ReDim mainprog.SXZB(1, 10, 8)
+        For j = 1 To 3
+            For n = 1 To 8
+                mainprog.SXZB(0, j, n) = q(j - 1, n - 1)
+            Next
+        Next
+        SolidEle.JMK(0) = 3 : SolidEle.JMK(1) = 0
+        Assert.True(SolidEle.SectionWeb2(1))
+        For j = 1 To SolidEle.JMK(0)
+            Assert.InRange(mainprog.SXZB(0, j, 1), -1.0, 1.0)
+        Next
+    End Sub
+
+    <Fact>
     Public Sub AddJiemianTXSplitsALineAtTheOtherLinesEnd()
         ' Line 2 runs from (0, 1) to (4, 3); line 1 ends at height 2, reached halfway along it.
         Dim tx(,) As Double = {{0, 0, 0, 0, 0}, {0, 5, 0, 6, 2}, {0, 0, 1, 4, 3}, {0, 0, 0, 0, 0}}
