@@ -120,6 +120,34 @@ Public Class MyDll3DTests
     End Sub
 
     <Fact>
+    Public Sub ChangeDxf2AppendsAWholeSectionWhenTheZonesGiveFourProfiles()
+        ' A deck 16 wide and 1 thick on four legs 2 high and 1.0, 1.2, 1.4, 1.6 wide: four zones,
+        ' each its own profile, so the zoned import (answered Yes) falls back to the whole outline.
+        Dim pts(,) As Single = {{-8, 3}, {8, 3}, {8, 2}, {6.8, 2}, {6.8, 0}, {5.2, 0}, {5.2, 2}, {2.7, 2}, {2.7, 0}, {1.3, 0}, {1.3, 2},
+            {-1.4, 2}, {-1.4, 0}, {-2.6, 0}, {-2.6, 2}, {-5.5, 2}, {-5.5, 0}, {-6.5, 0}, {-6.5, 2}, {-8, 2}}
+        Dim xianshu = 20, js0 = 1, jbv0 = 2, tx(20, 4) As Single
+        For i = 1 To 20
+            tx(i, 1) = pts(i - 1, 0) : tx(i, 2) = pts(i - 1, 1) : tx(i, 3) = pts(i Mod 20, 0) : tx(i, 4) = pts(i Mod 20, 1)
+        Next
+        Dim jvs() As Integer = {0, 2}
+        Dim ssc(3, 2) As Single, asked As String = ""
+        Using yes As New Windows.Forms.Timer With {.Interval = 50}
+            AddHandler yes.Tick, Sub()
+                                     For Each d As Windows.Forms.Form In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form)().ToArray()
+                                         If d.GetType().Name = "MessageBoxForm" Then asked &= d.Text : d.Controls.OfType(Of Windows.Forms.Button)().First(Function(b) b.Text = "Yes").PerformClick()
+                                     Next
+                                 End Sub
+            yes.Start()
+            mainprog3D.CHANGEDXF2M(True, 2, xianshu, js0, jbv0, jvs, ssc, tx)
+        End Using
+        Assert.NotEqual("", asked)
+        ' 20 corners, 6 cuts at the zone borders and the first point again; the old count stays.
+        Assert.Equal(27, jvs(2))
+        Assert.Equal(2, jbv0)
+        Assert.Equal(29, ssc.GetUpperBound(1))
+    End Sub
+
+    <Fact>
     Public Sub ChaFenXBSplitsAGapOnceIntoPiecesBelowTheElementSize()
         ' A 1.0 gap with element size 0.3 gets 4 pieces of 0.25, which are not split again.
         Dim size = mainprog3D.SHITIDYCC, xb(20) As Single, l = 2
