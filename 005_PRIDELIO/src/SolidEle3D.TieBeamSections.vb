@@ -179,7 +179,7 @@ L4:
             xl0 = 0.5 * (Xt(i) + Xt(i + 1))
             Dim zd As Integer = 0
             ' zd counts the outline lines spanning x = xl0 and selects the tracing case below (4,
-            ' 3, 2 or 0). YY holds at most 18 entries.
+            ' 2 or 0). YY holds at most 18 entries.
             For j = 1 To mainprog3D.XIANSHU0
                 If (mainprog3D.JiemianTX0(j, 1) - xl0) * (mainprog3D.JiemianTX0(j, 3) - xl0) <= 0 Then
                     zd = zd + 1
@@ -191,6 +191,9 @@ L4:
                 End If
             Next j
             READWRITE3D.paixu(0.02!, zd, YY)
+            ' Three levels (a slab with a step on the centre line) close as two: the zd = 3 closing
+            ' below joins the two chains of the zd = 0 case at their k0.
+            If zd = 3 Then zd = 2
             ReDim mainprog3D.JiemianTX(mainprog3D.XIANSHU0, 4)
 
             ' LM0 and LM1 are the outline indices of the gap's left and right web sides, matched

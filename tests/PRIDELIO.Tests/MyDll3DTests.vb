@@ -43,6 +43,29 @@ Public Class MyDll3DTests
     End Sub
 
     <Fact>
+    Public Sub GetModelKeepsTheTieBeamBetweenTheWebsUnderASteppedSlab()
+        ' SOLID.G10 with a 2 m deep pi section (webs 0.8 to 1.2 either side, slab 0.25 thick left
+        ' of the centre and 0.35 right of it) and a tie beam 250 below the top at node 2.
+        Dim g = File.ReadAllLines(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Data", "SOLID.G10")).ToList()
+        g(23) = "0 0 10 8 10 10 10 8" : g(24) = "10 10 10 8 20 20 10 8" : g(51) = "1 250"
+        g.RemoveRange(27, 3)
+        g.InsertRange(27, {"11", "-1.2 0 1", "1.2 0 0", "1.2 -2 0", "0.8 -2 0", "0.8 -0.35 0", "0 -0.35 0", "0 -0.25 0",
+                           "-0.8 -0.25 0", "-0.8 -2 0", "-1.2 -2 0", "-1.2 0 -1"})
+        File.WriteAllLines(Path.Combine(Folder, "Data", "SAVEBAK.G10"), g)
+        Dim xyz As Object = Nothing
+        Assert.True(New MyDll3D().GetModelM(True, 1, xyz))
+        Dim m As mainprog3D.XYZ_Element = xyz
+        ' The third group is the tie beam: its corners stay between the webs and under the slab.
+        Assert.Equal(2, m.SolidGN)
+        For i = m.SolidGroup(0) + m.SolidGroup(1) To m.Solid
+            For j = 0 To 7
+                Assert.InRange(m.Y(m.SolidN8(i, j)), -0.801F, 0.801F)
+                Assert.InRange(m.Z(m.SolidN8(i, j)), 7.999F, 9.751F)
+            Next
+        Next
+    End Sub
+
+    <Fact>
     Public Sub Read3DMReadsTheCachedModelOfTheSameBackup()
         Backup("SAVEBAK.G10")
         Assert.True(New MyDll3D().OpenSAVEBAK())
