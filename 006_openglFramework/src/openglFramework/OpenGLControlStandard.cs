@@ -63,14 +63,14 @@ namespace openglFramework
 		}
 		public void WSView()
 		{
-			rotAxis.x = 1; rotAxis.y = 1; rotAxis.z = 1; rotAxis.Normalize();
+			rotAxis.x = -1; rotAxis.y = 1; rotAxis.z = -1; rotAxis.Normalize();
 			rotAngle = MU.degToRad(45);
 			UpdateCameraQuat(false);
 			ZoomFit();
 		}		
 		public void WNView()
 		{
-			rotAxis.x = -1; rotAxis.y = 1; rotAxis.z = 1; rotAxis.Normalize();
+			rotAxis.x = 1; rotAxis.y = 1; rotAxis.z = -1; rotAxis.Normalize();
 			rotAngle = MU.degToRad(-45);
 			UpdateCameraQuat(false);
 			ZoomFit();
