@@ -1,6 +1,10 @@
 using System.Collections.Generic;
 using Geometry;
 
+// The test classes run one after another, as in the other test projects: run side by side under
+// Mono, the test host crashed now and then with a SIGSEGV in native code.
+[assembly: Xunit.CollectionBehavior(DisableTestParallelization = true)]
+
 namespace Geometry.Tests
 {
     static class Shapes
