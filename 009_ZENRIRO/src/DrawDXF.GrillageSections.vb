@@ -260,6 +260,7 @@ Partial Module DrawDXF
 
         Dim I, tk, temp, a(4), k(4) As Double
         ReDim KJLGXXSTR(JED + FJED), KJLGXXI(JED + FJED, 2), KJLGXXD(JED + FJED, 11)
+        JM_cal = New Dictionary(Of Integer, Double)
         On Error Resume Next
         Dim groupOfElement(JED + FJED), listedNumbers(JED + FJED) As Integer, tii, tjj, listedCount, charPos As Integer
         KJLGJM = 0
@@ -330,6 +331,7 @@ Partial Module DrawDXF
                 If jd = 0 Then
                     KJLGXXD(KJLGJM, 5) = KJLGXXD(KJLGJM, 3) + KJLGXXD(KJLGJM, 4)
                 Else
+                    If Not JM_cal.TryGetValue(JEOR(tii, 3), I) Then I = KangNiuJiSuan(tii, wg, jd, cc, bl, dl, KJLGJM)
                     If I = 0.0 Then
                         MsgBox(KJLGJM & "号截面抗扭计算有误！", , Drawpicture.TileName)
                         Return False

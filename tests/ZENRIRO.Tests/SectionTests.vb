@@ -59,6 +59,28 @@ Public Class SectionTests
             End Sub)
     End Sub
 
+    ' The same member with its segments divided (jd = 2, the grouping overload): the torsion
+    ' constant comes from the divided segment model, 0.1347 for the 0.2 m wall that model takes.
+    <Fact>
+    Public Sub DividedGridMemberTorsionComesFromTheSegmentModel()
+        UiThread.Run(
+            Sub()
+                READWRITE.JS0 = 2 : READWRITE.JBV0 = 4 : READWRITE.JVS = {0, 2, 2} : READWRITE.JM0 = 2
+                READWRITE.SSC = New Double(3, 4) {}
+                READWRITE.SSC(1, 2) = 2 : READWRITE.SSC(3, 1) = 0.2 : READWRITE.SSC(3, 2) = -11
+                READWRITE.SSC(1, 4) = 2 : READWRITE.SSC(3, 3) = 0.4 : READWRITE.SSC(3, 4) = -11
+                READWRITE.JED = 1 : READWRITE.FJED = 0 : READWRITE.QMXHXFDSHU = 1
+                READWRITE.JEOR = New Integer(1, 6) {} : READWRITE.SEG = New Double(2, 5) {}
+                READWRITE.SXZ = New Double(2, 8) {} : READWRITE.JLBR = New Integer(1, 7) {}
+                READWRITE.JE0 = 1 : READWRITE.JE1 = 2 : READWRITE.JSCB = 0 : READWRITE.JLB = 1
+                READWRITE.Mypic_Path = Path.GetTempPath()
+                READWRITE.JEOR(1, 3) = 1 : READWRITE.JEOR(1, 4) = 2 : READWRITE.JEOR(1, 5) = 1
+                Assert.True(DrawDXF.LGXSECTION(1, 2, 0, 0, 1, 0))
+                Assert.Equal(0.1347, READWRITE.KJLGXXD(1, 5), 4)
+                Assert.Equal(2, READWRITE.JEOR(1, 4))
+            End Sub)
+    End Sub
+
     Private Shared Function Run(ByVal f As Jiemian, ByVal name As String, ByVal ParamArray args() As Object) As Object
         Return f.GetType().GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, args)
     End Function
