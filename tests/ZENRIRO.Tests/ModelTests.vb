@@ -37,4 +37,32 @@ Public Class ModelTests
                 Assert.Equal(0.75, READWRITE.SSC(2, 29), 6)
             End Sub)
     End Sub
+
+    ' A steel-box segment saved, then given the weight -1 and saved again by the press on the
+    ' segment list: the failed save takes back the segment's mark, so the save-all check no
+    ' longer counts it as filled.
+    <Fact>
+    Public Sub FailedResaveTakesBackTheSegmentMark()
+        UiThread.Run(
+            Sub()
+                Using f As New SAMainForm
+                    LayoutTests.Handler(f, "ZTbtnExam_Click") : LayoutTests.Handler(f, "ZTbtnSave_Click")
+                    f.JJLcbType.SelectedIndex = 1
+                    f.JJLtbLiangduan.Text = "1"
+                    f.GetType().GetMethod("JJLtbLiangduan_KeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, {f.JJLtbLiangduan, New KeyEventArgs(Keys.Enter)})
+                    Using g As New Gangliangjieduan
+                        g.Show()
+                        LayoutTests.Handler(g, "btnExam_Click") : LayoutTests.Handler(g, "btnSave_Click")
+                    End Using
+                    Dim mark As Func(Of String) = Function() CType(LayoutTests.Field(f, "arrRecordGangxiangID"), String())(1)
+                    Dim press As Action = Sub() f.GetType().GetMethod("JJLcbBianhao_MouseDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, {f.JJLcbBianhao, New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0)})
+                    f.JJLtbName.Text = "S1" : f.JJLtbZhongliang.Text = "50"
+                    press()
+                    Assert.Equal("1", mark())
+                    f.JJLtbZhongliang.Text = "-1"
+                    press()
+                    Assert.Equal("0", mark())
+                End Using
+            End Sub)
+    End Sub
 End Class
