@@ -81,6 +81,37 @@ Public Class SectionTests
             End Sub)
     End Sub
 
+    ' A deck segment (span 1, one 1 m piece with a 0.1 m diaphragm at 0.2 m) whose member runs
+    ' from a 2-point section to a 3-point one: its torsion cannot be worked out, and the segment
+    ' model's material rows and counters are put back (row 2 kept its 7, JED its 1).
+    <Fact>
+    Public Sub DeckSegmentWithUnlikeEndSectionsLeavesTheModelAsItWas()
+        UiThread.Run(
+            Sub()
+                READWRITE.JS0 = 2 : READWRITE.JBV0 = 5 : READWRITE.JVS = {0, 2, 3} : READWRITE.JM0 = 2
+                READWRITE.SSC = New Double(3, 5) {}
+                READWRITE.SSC(1, 2) = 2 : READWRITE.SSC(3, 1) = 0.2 : READWRITE.SSC(3, 2) = -11
+                READWRITE.SSC(1, 4) = 1 : READWRITE.SSC(1, 5) = 2 : READWRITE.SSC(3, 3) = 0.4 : READWRITE.SSC(3, 4) = 0.4 : READWRITE.SSC(3, 5) = -11
+                READWRITE.JED = 1 : READWRITE.FJED = 0 : READWRITE.QMXHXFDSHU = 1
+                READWRITE.JEOR = New Integer(1, 6) {} : READWRITE.SEG = New Double(2, 5) {}
+                READWRITE.SXZ = New Double(2, 8) {} : READWRITE.JLBR = New Integer(1, 7) {}
+                READWRITE.JE0 = 1 : READWRITE.JE1 = 2 : READWRITE.JSCB = 0 : READWRITE.JLB = 1
+                READWRITE.JEOR(1, 3) = 1 : READWRITE.JEOR(1, 4) = 2 : READWRITE.JEOR(1, 5) = 1
+                READWRITE.SEG(1, 1) = 3 : READWRITE.SEG(2, 1) = 7 : READWRITE.SXZ(1, 5) = 1
+                Dim kua() As JiaJingLiang.kuaInfo = JiaJingLiang.arrKua
+                JiaJingLiang.arrKua = New JiaJingLiang.kuaInfo(1) {}
+                JiaJingLiang.arrKua(1).youLiang = True : JiaJingLiang.arrKua(1).duanCount = 1
+                JiaJingLiang.arrKua(1).arrHunningtu = New String(0, 6) {}
+                JiaJingLiang.arrKua(1).arrHunningtu(0, 4) = "1" : JiaJingLiang.arrKua(1).arrHunningtu(0, 6) = "0.2#0.1"
+                ZongTi.taCount = 0 : ZongTi.takuachangdu = {0.0} : ZongTi.arrMaoGuDian(0, 0) = 0
+                Assert.False(DrawDXF.LGXSECTION(1, 2, 0, 0, 1))
+                JiaJingLiang.arrKua = kua
+                Assert.Contains("1 单元两端号截面不相似无法计算抗扭惯矩！请检查数据!", UiThread.Answered)
+                Assert.Equal(7.0, READWRITE.SEG(2, 1))
+                Assert.Equal(1, READWRITE.JED)
+            End Sub)
+    End Sub
+
     Private Shared Function Run(ByVal f As Jiemian, ByVal name As String, ByVal ParamArray args() As Object) As Object
         Return f.GetType().GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, args)
     End Function
