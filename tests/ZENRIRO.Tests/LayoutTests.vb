@@ -29,6 +29,27 @@ Public Class LayoutTests
             End Sub)
     End Sub
 
+    ' The hanger and girder pages' structure view, repainted to be rescaled (a member 100 long and
+    ' 10 high in an 800 x 260 box, the tower page's box 400 x 460): the extents take the painted
+    ' box's shape, 200 high for 800 wide, not the tower box's.
+    <Fact>
+    Public Sub StructureViewIsFittedToTheBoxPainted()
+        UiThread.Run(
+            Sub()
+                Using f As New SAMainForm, bmp As New Drawing.Bitmap(800, 260), g As Drawing.Graphics = Drawing.Graphics.FromImage(bmp)
+                    READWRITE.OUTPath = Path.GetTempPath() : READWRITE.JE0 = 1 : READWRITE.JE1 = 1
+                    READWRITE.SXZ = New Double(1, 8) {} : READWRITE.SXZ(1, 5) = 100 : READWRITE.SXZ(1, 6) = 100 : READWRITE.SXZ(1, 7) = 10
+                    f.TDpic1.Dock = Windows.Forms.DockStyle.None : f.TDpic1.Size = New Drawing.Size(400, 460)
+                    For Each p As Windows.Forms.PictureBox In {f.ZLDGpic1, f.JJLpic1}
+                        p.Dock = Windows.Forms.DockStyle.None : p.Size = New Drawing.Size(800, 260)
+                        Drawpicture.PictureNew = True
+                        f.GetType().GetMethod(p.Name & "_Paint", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, {p, New Windows.Forms.PaintEventArgs(g, New Drawing.Rectangle(0, 0, 800, 260))})
+                        Assert.Equal(0.25, (Drawpicture.YmaxA(0) - Drawpicture.YminA(0)) / (Drawpicture.XmaxA(0) - Drawpicture.XminA(0)), 6)
+                    Next
+                End Using
+            End Sub)
+    End Sub
+
     <Fact>
     Public Sub TowerTabIsSavedAndShownBack()
         UiThread.Run(
