@@ -39,6 +39,16 @@ Public Class SectionTests
             End Sub)
     End Sub
 
+    ' Element 1 from section 1 to section 2 in material 1, with the element tables that a
+    ' torsion run backs up and puts back.
+    Private Shared Sub OneElement()
+        READWRITE.JED = 1 : READWRITE.FJED = 0 : READWRITE.QMXHXFDSHU = 1 : READWRITE.JM0 = 2
+        READWRITE.JEOR = New Integer(1, 6) {} : READWRITE.SEG = New Double(2, 5) {}
+        READWRITE.SXZ = New Double(2, 8) {} : READWRITE.JLBR = New Integer(1, 7) {}
+        READWRITE.JE0 = 1 : READWRITE.JE1 = 2 : READWRITE.JSCB = 0 : READWRITE.JLB = 1
+        READWRITE.JEOR(1, 3) = 1 : READWRITE.JEOR(1, 4) = 2 : READWRITE.JEOR(1, 5) = 1
+    End Sub
+
     ' Grid member properties (LGXSECTION, segments not divided): a member tapering from a 0.2 m
     ' wall (section 1) to a 0.4 m one (section 2) takes the torsion constant of its mean
     ' inertias, 0.1347 and 0.2773 averaged to 0.206.
@@ -50,9 +60,7 @@ Public Class SectionTests
                 READWRITE.SSC = New Double(3, 4) {}
                 READWRITE.SSC(1, 2) = 2 : READWRITE.SSC(3, 1) = 0.2 : READWRITE.SSC(3, 2) = -11
                 READWRITE.SSC(1, 4) = 2 : READWRITE.SSC(3, 3) = 0.4 : READWRITE.SSC(3, 4) = -11
-                READWRITE.JED = 1 : READWRITE.FJED = 0 : READWRITE.QMXHXFDSHU = 1
-                READWRITE.JEOR = New Integer(1, 6) {} : READWRITE.SEG = New Double(1, 5) {}
-                READWRITE.JEOR(1, 3) = 1 : READWRITE.JEOR(1, 4) = 2 : READWRITE.JEOR(1, 5) = 1
+                OneElement()
                 Assert.True(DrawDXF.LGXSECTION(1, 0, 0, 0, 0, 0))
                 Assert.Equal(0.6, READWRITE.KJLGXXD(1, 2), 3)
                 Assert.Equal(0.206, READWRITE.KJLGXXD(1, 5), 3)
@@ -65,16 +73,12 @@ Public Class SectionTests
     Public Sub DividedGridMemberTorsionComesFromTheSegmentModel()
         UiThread.Run(
             Sub()
-                READWRITE.JS0 = 2 : READWRITE.JBV0 = 4 : READWRITE.JVS = {0, 2, 2} : READWRITE.JM0 = 2
+                READWRITE.JS0 = 2 : READWRITE.JBV0 = 4 : READWRITE.JVS = {0, 2, 2}
                 READWRITE.SSC = New Double(3, 4) {}
                 READWRITE.SSC(1, 2) = 2 : READWRITE.SSC(3, 1) = 0.2 : READWRITE.SSC(3, 2) = -11
                 READWRITE.SSC(1, 4) = 2 : READWRITE.SSC(3, 3) = 0.4 : READWRITE.SSC(3, 4) = -11
-                READWRITE.JED = 1 : READWRITE.FJED = 0 : READWRITE.QMXHXFDSHU = 1
-                READWRITE.JEOR = New Integer(1, 6) {} : READWRITE.SEG = New Double(2, 5) {}
-                READWRITE.SXZ = New Double(2, 8) {} : READWRITE.JLBR = New Integer(1, 7) {}
-                READWRITE.JE0 = 1 : READWRITE.JE1 = 2 : READWRITE.JSCB = 0 : READWRITE.JLB = 1
+                OneElement()
                 READWRITE.Mypic_Path = Path.GetTempPath()
-                READWRITE.JEOR(1, 3) = 1 : READWRITE.JEOR(1, 4) = 2 : READWRITE.JEOR(1, 5) = 1
                 Assert.True(DrawDXF.LGXSECTION(1, 2, 0, 0, 1, 0))
                 Assert.Equal(0.1347, READWRITE.KJLGXXD(1, 5), 4)
                 Assert.Equal(2, READWRITE.JEOR(1, 4))
@@ -88,15 +92,11 @@ Public Class SectionTests
     Public Sub DeckSegmentWithUnlikeEndSectionsLeavesTheModelAsItWas()
         UiThread.Run(
             Sub()
-                READWRITE.JS0 = 2 : READWRITE.JBV0 = 5 : READWRITE.JVS = {0, 2, 3} : READWRITE.JM0 = 2
+                READWRITE.JS0 = 2 : READWRITE.JBV0 = 5 : READWRITE.JVS = {0, 2, 3}
                 READWRITE.SSC = New Double(3, 5) {}
                 READWRITE.SSC(1, 2) = 2 : READWRITE.SSC(3, 1) = 0.2 : READWRITE.SSC(3, 2) = -11
                 READWRITE.SSC(1, 4) = 1 : READWRITE.SSC(1, 5) = 2 : READWRITE.SSC(3, 3) = 0.4 : READWRITE.SSC(3, 4) = 0.4 : READWRITE.SSC(3, 5) = -11
-                READWRITE.JED = 1 : READWRITE.FJED = 0 : READWRITE.QMXHXFDSHU = 1
-                READWRITE.JEOR = New Integer(1, 6) {} : READWRITE.SEG = New Double(2, 5) {}
-                READWRITE.SXZ = New Double(2, 8) {} : READWRITE.JLBR = New Integer(1, 7) {}
-                READWRITE.JE0 = 1 : READWRITE.JE1 = 2 : READWRITE.JSCB = 0 : READWRITE.JLB = 1
-                READWRITE.JEOR(1, 3) = 1 : READWRITE.JEOR(1, 4) = 2 : READWRITE.JEOR(1, 5) = 1
+                OneElement()
                 READWRITE.SEG(1, 1) = 3 : READWRITE.SEG(2, 1) = 7 : READWRITE.SXZ(1, 5) = 1
                 Dim kua() As JiaJingLiang.kuaInfo = JiaJingLiang.arrKua
                 JiaJingLiang.arrKua = New JiaJingLiang.kuaInfo(1) {}
